@@ -1,0 +1,57 @@
+Partial Class frmwirelesssimulator
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents cboserverindex As System.Windows.Forms.ComboBox
+    Friend WithEvents lblserverindex As System.Windows.Forms.Label
+    Friend WithEvents cbomacdelimeter As System.Windows.Forms.ComboBox
+    Friend WithEvents lblmacdelimeter As System.Windows.Forms.Label
+    Friend WithEvents lblaeskeywrap1 As System.Windows.Forms.Label
+    Friend WithEvents chkaeskeywrap As System.Windows.Forms.CheckBox
+    Friend WithEvents lblaeskeywrap As System.Windows.Forms.Label
+    Friend WithEvents cbostationidtype As System.Windows.Forms.ComboBox
+    Friend WithEvents lblstationidtype As System.Windows.Forms.Label
+    Friend WithEvents dgradiusserver As System.Windows.Forms.DataGridView
+    Friend WithEvents lblradiusdescription As System.Windows.Forms.Label
+    Friend WithEvents DataGridViewCheckBoxColumn1 As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents DataGridViewCheckBoxColumn2 As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents DataGridViewLinkColumn1 As System.Windows.Forms.DataGridViewLinkColumn
+    Friend WithEvents DataGridViewTextBoxColumn13 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn14 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn15 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn16 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column2 As System.Windows.Forms.DataGridViewLinkColumn
+    Friend WithEvents Column3 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column4 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column5 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column6 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column7 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column1 As System.Windows.Forms.DataGridViewLinkColumn
+    Friend WithEvents DataGridViewTextBoxColumn1 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn2 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn3 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn11 As System.Windows.Forms.DataGridViewLinkColumn
+    Friend WithEvents DataGridViewTextBoxColumn12 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents tabwlansecurity As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage5 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage6 As System.Windows.Forms.TabPage
+    Friend WithEvents chkwebpolicy As System.Windows.Forms.CheckBox
+    Friend WithEvents cbolayer3sec As System.Windows.Forms.ComboBox
+    Friend WithEvents lbllayer3sec As System.Windows.Forms.Label
+    Friend WithEvents TabPage7 As System.Windows.Forms.TabPage
+    Friend WithEvents lbllocaleap2 As System.Windows.Forms.Label
+    Friend WithEvents chkradiusaccserver As System.Windows.Forms.CheckBox
+    Friend WithEvents chkradiusauthserver As System.Windows.Forms.CheckBox
+    Friend WithEvents cboldapserv3 As System.Windows.Forms.ComboBox
+    Friend WithEvents cboldapserv2 As System.Windows.Forms.ComboBox
+    Friend WithEvents cboldapserv1 As System.Windows.Forms.ComboBox
+    Friend WithEvents lblldapserver As System.Windows.Forms.Label
+    Friend WithEvents chklocaleap As System.Windows.Forms.CheckBox
+    Friend WithEvents lbllocaleap1 As System.Windows.Forms.Label
+    Friend WithEvents cboradiusaccserv3 As System.Windows.Forms.ComboBox
+    Friend WithEvents cboradiusauthserv3 As System.Windows.Forms.ComboBox
+    Friend WithEvents cboradiusaccserv2 As System.Windows.Forms.ComboBox
+    Friend WithEvents cboradiusauthserv2 As System.Windows.Forms.ComboBox
+    Friend WithEvents cboradiusaccserv1 As System.Windows.Forms.ComboBox
+    Friend WithEvents cboradiusauthserv1 As System.Windows.Forms.ComboBox
+    Friend WithEvents lblradiusservr3 As System.Windows.Forms.Label
+End Class
