@@ -304,7 +304,7 @@ Public Class frmipv6staticroute
     Private Sub checkfor_useranswers(ByVal tmpuservalue As String)
         ' Cleared first so the flag ends True only if this entry completes the lab step.
         gblnlabsuccess = False
-        Dim cmdcheckuser As OleDbCommand = New OleDbCommand("select * from LabGUI_CorAnswers where labind=? and devname=?", con)
+        Dim cmdcheckuser As OleDbCommand = New OleDbCommand("select * from LabDemoGUI_CorAnswers where labind=? and devname=?", con)
         cmdcheckuser.Parameters.AddWithValue("?", gintlabind)
         cmdcheckuser.Parameters.AddWithValue("?", If(deviceused, ""))
         Dim rdcheckuser As OleDbDataReader = cmdcheckuser.ExecuteReader
@@ -316,7 +316,7 @@ Public Class frmipv6staticroute
 
             If tmpdevname = deviceused Then
                 If UCase(tmpuservalue) = UCase(tmpcorans) Then
-                    Dim cmdcorupdate As OleDbCommand = New OleDbCommand("update LabGUI_CorAnswers set userans= true where labind=? and devname=? and corans=?", con)
+                    Dim cmdcorupdate As OleDbCommand = New OleDbCommand("update LabDemoGUI_CorAnswers set userans= true where labind=? and devname=? and corans=?", con)
                     cmdcorupdate.Parameters.AddWithValue("?", gintlabind)
                     cmdcorupdate.Parameters.AddWithValue("?", If(deviceused, ""))
                     cmdcorupdate.Parameters.AddWithValue("?", If(tmpcorans, ""))
@@ -341,7 +341,7 @@ Public Class frmipv6staticroute
     ''' flag is still set to True.
     ''' </summary>
     Private Sub update_labanswerstable()
-        Dim cmdlabs As OleDbCommand = New OleDbCommand("select labsuccess from Lab_GUIAnswers where labind=? and devname=?", con)
+        Dim cmdlabs As OleDbCommand = New OleDbCommand("select labsuccess from Lab_DemoGUIAnswers where labind=? and devname=?", con)
         cmdlabs.Parameters.AddWithValue("?", gintlabind)
         cmdlabs.Parameters.AddWithValue("?", If(deviceused, ""))
         Dim rdlabs As OleDbDataReader = cmdlabs.ExecuteReader
@@ -353,14 +353,14 @@ Public Class frmipv6staticroute
         rdlabs.Close()
         If blnlabsuccess = False Then
             gblnlabsuccess = True
-            cmdlabs = New OleDbCommand("update Lab_GUIAnswers set labsuccess=yes where labind=? and devname=?", con)
+            cmdlabs = New OleDbCommand("update Lab_DemoGUIAnswers set labsuccess=yes where labind=? and devname=?", con)
             cmdlabs.Parameters.AddWithValue("?", gintlabind)
             cmdlabs.Parameters.AddWithValue("?", If(deviceused, ""))
             cmdlabs.ExecuteNonQuery()
         End If
     End Sub
     Private Function checkfor_corans() As Boolean
-        Dim cmdcorans As OleDbCommand = New OleDbCommand("select count(*) from LabGUI_CorAnswers where labind=? and devname=?", con)
+        Dim cmdcorans As OleDbCommand = New OleDbCommand("select count(*) from LabDemoGUI_CorAnswers where labind=? and devname=?", con)
         cmdcorans.Parameters.AddWithValue("?", gintlabind)
         cmdcorans.Parameters.AddWithValue("?", If(deviceused, ""))
         Dim rdcorans As OleDbDataReader = cmdcorans.ExecuteReader
@@ -368,7 +368,7 @@ Public Class frmipv6staticroute
         rdcorans.Read()
         intnoofrecords = rdcorans.Item(0)
         rdcorans.Close()
-        cmdcorans = New OleDbCommand("SELECT count(*) FROM LabGUI_CorAnswers where labind=? and userans = yes and devname=?", con)
+        cmdcorans = New OleDbCommand("SELECT count(*) FROM LabDemoGUI_CorAnswers where labind=? and userans = yes and devname=?", con)
         cmdcorans.Parameters.AddWithValue("?", gintlabind)
         cmdcorans.Parameters.AddWithValue("?", If(deviceused, ""))
         rdcorans = cmdcorans.ExecuteReader

@@ -143,7 +143,9 @@ Partial Public Class frmwirelesssimulator
     End Sub
 
     Private Sub butsaveandexit_Click(sender As Object, e As EventArgs) Handles butsaveandexit.Click
-
+        checkfor_wirelessuseranswers()
+        proctosave_wlcconf()
+        Me.Close()
     End Sub
 
 #Region "Controller"
@@ -202,7 +204,7 @@ Partial Public Class frmwirelesssimulator
     ''' The monitor page is shown only after all panels have been hidden, so it is the only page
     ''' visible at start.
     ''' </summary>
-    Private Sub frmwirelesssimulator_Load(sender As Object, e As EventArgs)
+    Private Sub frmwirelesssimulator_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         procto_vis_inviscontrols()
         panelmonitormain.Visible = True
         panelmonitormain.Dock = DockStyle.Fill
@@ -214,7 +216,7 @@ Partial Public Class frmwirelesssimulator
 
     End Sub
 
-    Private Sub butmonitor_Click(sender As Object, e As EventArgs)
+    Private Sub butmonitor_Click(sender As Object, e As EventArgs) Handles butmonitor.Click
         lbldisplay.Text = "Monitor"
         procto_vis_inviscontrols()
         panelmonitormain.Visible = True
@@ -323,8 +325,8 @@ Partial Public Class frmwirelesssimulator
         myImageList.Images.Add(New Bitmap(1, 1))
         ' The arrow images are loaded from the application folder, and Image.FromFile throws if
         ' either file is missing. A new ImageList is built on every page switch.
-        myImageList.Images.Add(Image.FromFile(My.Application.Info.DirectoryPath & "\img_rightarrow.jpg"))
-        myImageList.Images.Add(Image.FromFile(My.Application.Info.DirectoryPath & "\img_downarrow.jpg"))
+        myImageList.Images.Add(Image.FromFile(My.Application.Info.DirectoryPath & "/img_rightarrow.jpg"))
+        myImageList.Images.Add(Image.FromFile(My.Application.Info.DirectoryPath & "/img_downarrow.jpg"))
         treDevices.ImageList = myImageList
         treDevices.ImageIndex = 0
         treDevices.SelectedImageIndex = 0
@@ -356,7 +358,7 @@ Partial Public Class frmwirelesssimulator
     ''' This handler and proctodosplay_wlans run the same steps and must be kept in step. The PSK
     ''' format controls start hidden and both WPA2 checkboxes start ticked.
     ''' </summary>
-    Private Sub butwlans_Click(sender As Object, e As EventArgs)
+    Private Sub butwlans_Click(sender As Object, e As EventArgs) Handles butwlans.Click
         strtemptext = ""
         lbldisplay.Text = "WLANs"
         procto_vis_inviscontrols()
@@ -642,7 +644,7 @@ Partial Public Class frmwirelesssimulator
 #End Region
 
 #Region "Controller-Sub sections"
-    Private Sub butcontroller_Click(sender As Object, e As EventArgs)
+    Private Sub butcontroller_Click(sender As Object, e As EventArgs) Handles butcontroller.Click
         lbldisplay.Text = "Controller"
         procto_vis_inviscontrols()
         panelcontroller.Visible = True
@@ -773,28 +775,9 @@ Partial Public Class frmwirelesssimulator
     End Sub
 
 #Region "Wireless"
-    Private Sub butwireless_Click(sender As Object, e As EventArgs)
+    Private Sub butwireless_Click(sender As Object, e As EventArgs) Handles butwireless.Click
         lbldisplay.Text = "Wireless"
-        ' Every panel is hidden before the wireless panel is shown, and the timer and band labels
-        ' start hidden.
-        procto_vis_inviscontrols()
-        panelwireless.Visible = True
-        panelwireless.Location = New Point(3, 3)
-        panelwireless.Dock = DockStyle.Fill
-        panelwireless.AutoScroll = True
-        lblwirelessallaps.Text = "All APs"
-        lblwirelesscurfilter.Visible = True
-        lblwirelessnumofaps.Visible = True
-        dgwirelssallaps.Visible = True
-        lblwirelesschangefilter.Visible = True
-        lblwirelessclearfilter.Visible = True
-        lblwirelessentries.Visible = True
-        txtwirelesstimers.Visible = False
-        lblwirelesscurfilter.Text = "Current Filter              None"
-        lblwirelessglobalassignment.Visible = False
-
-        lblwirelessgn.Visible = False
-        lblwirelessan.Visible = False
+        procto_fetch_accesspoints_nodes()
         ' The tree is cleared before the wireless list is added, so nodes from the previous page
         ' do not remain.
         treDevices.Nodes.Clear()

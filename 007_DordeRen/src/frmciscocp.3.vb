@@ -237,25 +237,6 @@ Partial Public Class frmciscocp
 
         cbocomumember.Text = strhostname
     End Sub
-    ''' <summary>
-    ''' Returns "" when no device has this number. Column 1 holds the name.
-    ''' </summary>
-    Private Function fetch_devname(ByVal intrefid As Integer) As String
-        Dim strsql As String
-        Dim dr_fetchdevname As OleDbDataReader
-        Dim strdevname As String = ""
-        strsql = "SELECT * from " & rdevtble & " where dev_no = " & intrefid
-        Dim cmddev As New OleDbCommand(strsql, con)
-        dr_fetchdevname = cmddev.ExecuteReader
-        If dr_fetchdevname.HasRows Then
-            dr_fetchdevname.Read()
-
-
-            strdevname = dr_fetchdevname(1)
-        End If
-        dr_fetchdevname.Close()
-        Return strdevname
-    End Function
 
     Private Sub procto_readfromafile()
         Dim i As Integer
@@ -441,6 +422,12 @@ Partial Public Class frmciscocp
 
         ElseIf strmenuitem = "Site-to-Site VPN" Then
             MsgBox("This feature is not available in demo version", , "GNC")
+        ElseIf strmenuitem = "IPv6 Static Routing" Then
+            blnisfrunning = True
+            trdevconf.Enabled = False
+            butconfigure.Enabled = False
+            Dim ipv6staticroutefrms As New frmipv6routing
+            ipv6staticroutefrms.Show()
 
         End If
 

@@ -395,4 +395,68 @@ Partial Public Class frmciscocp
     End Sub
 
 
+    Private Sub butconfigure_Click(sender As Object, e As EventArgs) Handles butconfigure.Click
+        navpanel1.Enabled = True
+        trdevconf.Enabled = True
+        trdevconf.Focus()
+    End Sub
+
+    Private Sub cbocomumember_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbocomumember.SelectedIndexChanged
+        device = cbocomumember.Text
+        fetchhostnameforthe_device()
+        fetchdeviceindexfromtable()
+    End Sub
+
+    Private Sub cbocomumember_KeyPress(sender As Object, e As KeyPressEventArgs) Handles cbocomumember.KeyPress
+        e.Handled = True
+    End Sub
+
+    ''' <summary>
+    ''' The console and the JSON simulator keep this form open behind them; their FormClosing clears
+    ''' both flags again.
+    ''' </summary>
+    Private Sub butconsole_Click(sender As Object, e As EventArgs) Handles butconsole.Click
+        blnisfrunning = True
+        gblnconsole = True
+        trdevconf.Enabled = False
+        butconfigure.Enabled = False
+        Dim objconsole As New frmconsole
+        objconsole.Show()
+    End Sub
+
+    Private Sub butjson_Click(sender As Object, e As EventArgs) Handles butjson.Click
+        blnisfrunning = True
+        gblnconsole = True
+        trdevconf.Enabled = False
+        butconfigure.Enabled = False
+        Dim objjson As New frmjsonsimulator
+        objjson.Show()
+    End Sub
+
+    Private Sub butwirelsssimulator_Click(sender As Object, e As EventArgs) Handles butwirelsssimulator.Click
+        blnisfrunning = True
+        trdevconf.Enabled = False
+        butconfigure.Enabled = False
+        Dim objwireless As New frmwirelesssimulator
+        objwireless.Show()
+    End Sub
+
+    Private Sub cmdnetwdgm_Click(sender As Object, e As EventArgs) Handles cmdnetwdgm.Click
+        Dim objnetdgm As New frmnetworkdgm
+        objnetdgm.ShowDialog()
+    End Sub
+
+    Private Sub butlabmanual_Click(sender As Object, e As EventArgs) Handles butlabmanual.Click
+        If blnlabmanual = False Then
+            blnlabmanual = True
+            Dim objlabs As New frmlabs
+            objlabs.Show()
+            objlabs.TopMost = False
+        End If
+    End Sub
+
+    Private Sub butexit_Click(sender As Object, e As EventArgs) Handles butexit.Click
+        Me.Close()
+    End Sub
+
 End Class

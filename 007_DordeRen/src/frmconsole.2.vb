@@ -457,7 +457,7 @@ Partial Public Class frmconsole
         Dim exptypestr As String
         exptypestr = ""
         exptypestr = InStrRev(ndgmpath, ".")
-        picnetdgm.Load(ndgmpath)
+        picnetdgm.Load(Replace(ndgmpath, "\", "/"))
         ' Device coordinates are reloaded from the export file only when gblnopenexp is False and
         ' an export path is set.
         If gblnopenexp = False Then
@@ -622,58 +622,6 @@ Partial Public Class frmconsole
             SendKeys.Send("{END}")
             startpmt = False
         End If
-    End Sub
-
-    Private Sub fetchdeviceindexfromtable()
-        Dim rdr As OleDbDataReader
-        Dim cmdselrouter As New OleDbCommand("select * from device where Device_Name = ?", con)
-        cmdselrouter.Parameters.AddWithValue("?", If(deviceused, ""))
-        rdr = cmdselrouter.ExecuteReader
-        If rdr.HasRows Then
-            rdr.Read()
-            dev_used_ind = rdr.Item(0)
-            device_cat = rdr.Item(1)
-        End If
-        rdr.Close()
-        If dev_used_ind = 3 Then
-            prompt = ":"
-            prompt1 = device & ":"
-        Else
-            prompt = ">"
-            prompt1 = device & ">"
-        End If
-    End Sub
-
-    Private Sub fetchhostnameforthe_device()
-        Dim rdr As OleDbDataReader
-        Dim cmdrvble As OleDbCommand
-        cmdrvble = New OleDbCommand("select * from " & rvblestble & " where Config_Variable = 'HostName'", con)
-        rdr = cmdrvble.ExecuteReader
-        rdr.Read()
-        Dim fldcnt, i As Integer
-        fldcnt = rdr.FieldCount
-        ' Only this branch also updates prevdev and prevdevused.
-        If (rvblestble = "routervariables") Then
-            ' In this table every column after the first is a device column.
-            For i = 1 To fldcnt - 1
-                If rdr.Item(i) = device Then
-                    deviceused = rdr.GetName(i)
-                    prevdev = device
-                    prevdevused = deviceused
-                    Exit For
-                End If
-            Next
-        Else
-            ' In the default table the host names sit in columns 2, 4 and so on, the same columns
-            ' the pair copy in fetch_devicedefand_insertdevtable fills.
-            For i = 2 To fldcnt Step 2
-                If rdr.Item(i) = device Then
-                    deviceused = rdr.GetName(i)
-                    Exit For
-                End If
-            Next
-        End If
-        rdr.Close()
     End Sub
 
 End Class

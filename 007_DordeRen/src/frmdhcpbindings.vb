@@ -154,62 +154,6 @@ Public Class frmdhcpbindings
         End If
         drref.Close()
     End Sub
-    Private Function fetch_devname(ByVal intrefid As Integer) As String
-        Dim cmd As OleDbCommand
-        Dim dr As OleDbDataReader
-        Dim tmpdevname As String = ""
-
-        cmd = New OleDbCommand("SELECT * from " & rdevtble & " where dev_no = " & intrefid, con)
-        dr = cmd.ExecuteReader
-
-        If dr.HasRows = True Then
-            dr.Read()
-            tmpdevname = dr.Item(1)
-        End If
-        dr.Close()
-
-        fetch_devname = tmpdevname
-
-    End Function
-    Private Function fetchhostname(ByVal intrefid As Integer) As String
-        'In the device selected, host name was included,if no namestatic or DHCPpool found,
-        'obtained form hostname table by giving hostname as config variable
-        Dim devword As String
-        Dim rwhosttble As DataRow
-        Dim clmhosttble As DataColumn
-        Dim tmphostname As String = ""
-        Dim da_table As OleDbDataAdapter
-        Dim dttmphosttble As DataTable
-
-        dttmphosttble = New DataTable
-
-
-        devword = fetch_devname(intrefid)
-
-        da_table = New OleDbDataAdapter("select * from " & rvblestble & " where Config_Variable = 'hostname' ", con)
-        da_table.Fill(dttmphosttble)
-
-
-        For Each rwhosttble In dttmphosttble.Rows
-            For Each clmhosttble In dttmphosttble.Columns
-                ' The column whose name matches the device name (case-insensitive) holds that
-                ' device's host name; if no column matches, an empty string is returned.
-                If StrComp(clmhosttble.ColumnName, devword, CompareMethod.Text) = 0 Then
-
-                    ' The inner Exit For stops at the first matching column.
-                    tmphostname = rwhosttble.Item(clmhosttble)
-                    Exit For
-                End If
-
-            Next
-            ' Only the first row of the hostname table is examined; later rows are never read.
-            Exit For
-        Next
-
-
-        fetchhostname = tmphostname
-
-    End Function
     Private Sub fill_interfacetypecombo()
         Dim cmd As OleDbCommand
         Dim dr As OleDbDataReader

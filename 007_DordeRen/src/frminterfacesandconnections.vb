@@ -167,7 +167,7 @@ Public Class frminterfacesandconnections
     Private Sub procto_loadnetdgm()
         Dim typpos As Integer
         typpos = InStrRev(ndgmpath, ".")
-        picrouterdgm.Load(ndgmpath)
+        picrouterdgm.Load(Replace(ndgmpath, "\", "/"))
     End Sub
 
     Private Sub checkfor_device_interfaceconfigured()

@@ -39,7 +39,7 @@ Public Class frmnetworkdgm
         gblnnetdgmclose = False
         procto_restoreformsettings()
         Dim loc As Integer = InStrRev(ndgmpath, ".", -1, CompareMethod.Binary)
-        picnetdgm.Load(ndgmpath)
+        picnetdgm.Load(Replace(ndgmpath, "\", "/"))
 
         proctoload_defconf()
         If gblnopenexp = False Then
@@ -176,43 +176,6 @@ Public Class frmnetworkdgm
         End If
         dtr.Close()
         fetch_deviceusedindex = device_used_ind
-    End Function
-    ''' <summary>
-    ''' Only the first row of the hostname query is examined, because the Exit For ends the outer
-    ''' loop after it whether or not a column matched. Returns "" when the device number has no name
-    ''' or no column matches.
-    ''' </summary>
-    Private Function fetchhostname(ByVal intrefid As Integer) As String
-        Dim strhostname As String = ""
-        Dim dt As New DataTable
-        Dim strdevname As String = fetch_devname(intrefid)
-        Dim ad As New OleDbDataAdapter("select * from " & rvblestble & " where Config_Variable = 'hostname' ", con)
-        ad.Fill(dt)
-        For Each row As DataRow In dt.Rows
-            For Each col As DataColumn In dt.Columns
-                If StrComp(col.ColumnName, strdevname, vbTextCompare) = 0 Then
-                    strhostname = row(col)
-                    GoTo lab
-                End If
-            Next
-            Exit For
-        Next
-lab:    fetchhostname = strhostname
-    End Function
-    ''' <summary>
-    ''' Column 1 of the device table is the name; an unknown number gives "".
-    ''' </summary>
-    Private Function fetch_devname(ByVal intrefid As Integer) As String
-        fetch_devname = ""
-        Dim strdev As String = ""
-        Dim cmd As New OleDbCommand("SELECT * from " & rdevtble & " where dev_no = " & intrefid, con)
-        Dim dtr As OleDbDataReader = cmd.ExecuteReader
-        If dtr.HasRows Then
-            dtr.Read()
-            strdev = dtr(1)
-        End If
-        dtr.Close()
-        fetch_devname = strdev
     End Function
     Private Function functoret_devindex() As Integer
         Dim devindex As Integer
@@ -811,67 +774,6 @@ lab:    fetchhostname = strhostname
 
     End Sub
     Private Sub butselandexit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-
-    End Sub
-    ''' <summary>
-    ''' Maps the hostname in device to its device column name in deviceused. prevdev and prevdevused
-    ''' are updated only for routervariables.
-    ''' </summary>
-    Private Sub fetchhostnameforthe_device()
-        Dim i As Integer = 0
-        Dim cmd As New OleDbCommand("select * from " & rvblestble & " where Config_Variable = 'HostName'", con)
-        Dim dtr As OleDbDataReader = cmd.ExecuteReader()
-        dtr.Read()
-        Dim fldcount As Integer = dtr.FieldCount
-
-
-        If rvblestble = "routervariables" Then
-            'checktoselect the corresponding devicename to the value selected
-            For i = 1 To fldcount - 1
-                If dtr(i) = device Then
-                    deviceused = dtr.GetName(i)
-                    prevdev = device
-                    prevdevused = deviceused
-                    Exit For
-                End If
-            Next
-
-
-        Else
-            'checktoselect the corresponding devicename to the value selected
-            For i = 2 To fldcount Step 2
-
-                If dtr(i) = device Then
-                    deviceused = dtr.GetName(i)
-                    Exit For
-                End If
-            Next
-
-
-        End If
-        dtr.Close()
-    End Sub
-    ''' <summary>
-    ''' Sets the globals dev_used_ind and device_cat for deviceused; an unknown name leaves the
-    ''' previous values. Index 3 uses ":" as the prompt and all others use "&gt;", e.g. "R1&gt;".
-    ''' </summary>
-    Private Sub fetchdeviceindexfromtable()
-        Dim cmd As New OleDbCommand("select * from device where Device_Name = ?", con)
-        cmd.Parameters.AddWithValue("?", If(deviceused, ""))
-        Dim dtr As OleDbDataReader = cmd.ExecuteReader
-        If dtr.HasRows Then
-            dtr.Read()
-            dev_used_ind = dtr(0)
-            device_cat = dtr(1)
-        End If
-        dtr.Close()
-        If dev_used_ind = 3 Then
-            prompt = ":"
-            prompt1 = device & ":"
-        Else
-            prompt = ">"
-            prompt1 = device & ">"
-        End If
 
     End Sub
     Private Sub picnetdgm_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picnetdgm.MouseDown

@@ -282,6 +282,10 @@ Partial Module modciscocp
             Call update_crptomaptable()
         ElseIf scmds(0) = "match" And scmds(1) = "address" And prompt = "(config-crypto-map)#" Then
             Call update_crptomaptable()
+        ElseIf scmds(0) = "ipv6" And scmds(1) = "route" Then
+            update_ipv6_staticroutetable()
+        ElseIf scmds(0) = "no" And scmds(1) = "ipv6" And scmds(2) = "route" Then
+            remove_ipv6_staticroutetable()
         End If
     End Sub
 

@@ -840,7 +840,7 @@ Module modwirelesssim
     ''' calls must follow strfldnamelist. With 3 values the text becomes "insert into t(a,b,c)
     ''' values(?,?,?)". fldvalues must not be empty, because Left with a length of -1 throws.
     ''' </summary>
-    Private Sub insert_tablerow(ByVal strtable As String, ByVal strfldnamelist As String, ByVal fldvalues As List(Of Object))
+    Public Sub insert_tablerow(ByVal strtable As String, ByVal strfldnamelist As String, ByVal fldvalues As List(Of Object))
         Dim strparamlist As String = ""
         Dim cmd As New OleDbCommand()
         For Each fldvalue As Object In fldvalues
