@@ -1,4 +1,4 @@
-Imports cls = clsRegMain
+Imports cls = clsRegistration
 Imports System.Data.OleDb
 Public Class frmmain
 
@@ -20,7 +20,7 @@ Public Class frmmain
             DrApp.Read()
             ' No matching row makes DrApp(0) throw, shown in the message box.
             EncI = CStr(DrApp(0))
-            Dim clsReg As New cls.clsReg
+            Dim clsReg As New cls.RegistrationClass
             ' First character of the install path, e.g. C for C:\Sim.
             Dim Drive As String = My.Application.Info.DirectoryPath.Substring(0, 1)
             If clsReg.IsMainValid(EncI, AppPath, Drive) = True Then

@@ -117,36 +117,6 @@ Partial Module modcon
         sqldatareadr.Close()
     End Function
 
-    Function functocheck_waninterfaces(ByVal strtmpinterfacetype As String) As String
-        'check whether given string contains "WAN Slot"
-        'if contains then extract only interface index and return the modified string
-        'else retunr the same string without any modification
-        If InStr(strtmpinterfacetype, "WAN Slot") > 0 Then
-            Dim tmpstrp As Integer
-            tmpstrp = InStrRev(strtmpinterfacetype, "/")
-            Dim sp As String
-            sp = Mid(strtmpinterfacetype, tmpstrp - 1)
-            Dim parts() As String
-            parts = Split(sp, "/")
-            Dim intslotnumber As String = parts(0)
-            Dim intPortnumber As String = parts(1)
-            Dim strinterfaceindex As String
-            Dim strsubinterfacename As String
-            ' With a subinterface, the last three characters (digit, dot, digit) form the part
-            ' after "/". Otherwise only the last character does.
-            If InStr(intPortnumber, ".") > 0 Then
-                strinterfaceindex = Left(intPortnumber, Len(intPortnumber) - 3)
-                strsubinterfacename = Right(intPortnumber, 3)
-            Else
-                strinterfaceindex = Left(intPortnumber, Len(intPortnumber) - 1)
-                strsubinterfacename = Right(intPortnumber, 1)
-            End If
-            strtmpinterfacetype = strinterfaceindex & intslotnumber & "/" & strsubinterfacename
-            functocheck_waninterfaces = strtmpinterfacetype
-        Else : functocheck_waninterfaces = strtmpinterfacetype
-        End If
-    End Function
-
     ''' <summary>
     ''' Leaves the full running configuration, with a trailing newline, in the module field buffer1
     ''' instead of returning it.

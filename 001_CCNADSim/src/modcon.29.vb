@@ -604,7 +604,7 @@ chk_add_check_end:
         Dim tmp_add_cnt1 As String = ""
         Dim tmp_count As Integer
         Dim st_array() As String
-        Dim tmp_all_st, tmp_st_allbf_cln() As String
+        Dim tmp_all_st(), tmp_st_allbf_cln() As String
         Dim first_tmpstring, second_tmpstring As String
         Dim second_byte_append As String
         second_tmpstring = ""

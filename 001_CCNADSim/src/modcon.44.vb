@@ -19,8 +19,6 @@ Module modcon
     Public cmdfnd As Boolean
     Public response As String
     Public interface_type As String
-    Public scmds() As String
-    Private routvalues() As String
     Private Sub update_interface_tablefor_shtdown_command(ByVal dev_index As Integer, ByVal routvbles() As String, ByVal routlen As Integer)
         If (scmds(0) = "shutdown") Then
             For setcount = routlen To 0 Step -1

@@ -42,7 +42,7 @@ Public Class frmnetdgm
         procto_restoreformsettings()
 
         strformatcheck = InStrRev(ndgmpath, ".", -1)
-        picnetdgm.Load(ndgmpath)
+        picnetdgm.Load(Replace(ndgmpath, "\", "/"))
 
 
         proctoload_defconf()

@@ -150,7 +150,7 @@ Public Class frmnetsimmain
 
     End Sub
     Private Sub frmnetsimmain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-
+        mnusim.DropDownItems.Insert(2, New ToolStripMenuItem("GUI Lab Exercises", Nothing, AddressOf mnuguilabex_Click, "mnuguilabex"))
 
         checkfor_netdesandguifileexists()
 
@@ -211,14 +211,14 @@ Public Class frmnetsimmain
         Dim strApplicationPath As String = Application.ExecutablePath
 
 
-        strApplicationPath = strApplicationPath.Substring(0, strApplicationPath.LastIndexOf("\"))
+        strApplicationPath = App_path()
 
-        images.Add(System.Drawing.Bitmap.FromFile(strApplicationPath & "\netsimconsolesim.jpg"))
-        images.Add(System.Drawing.Bitmap.FromFile(strApplicationPath & "\netsimguibased.jpg"))
+        images.Add(System.Drawing.Bitmap.FromFile(strApplicationPath & "/netsimconsolesim.jpg"))
+        images.Add(System.Drawing.Bitmap.FromFile(strApplicationPath & "/netsimguibased.jpg"))
 
-        images.Add(System.Drawing.Bitmap.FromFile(strApplicationPath & "\netsimnetwdes.jpg"))
+        images.Add(System.Drawing.Bitmap.FromFile(strApplicationPath & "/netsimnetwdes.jpg"))
 
-        images.Add(System.Drawing.Bitmap.FromFile(strApplicationPath & "\netsimnetessmanual.jpg"))
+        images.Add(System.Drawing.Bitmap.FromFile(strApplicationPath & "/netsimnetessmanual.jpg"))
 
 
         'add the names

@@ -86,6 +86,10 @@ Module ModNwDes
             configstr = Nothing
         End Try
     End Function
+    'GDI+ takes the path as given, so a backslash joining folder and file name is turned into this system's separator.
+    Public Function localpath(ByVal strpath As String) As String
+        Return strpath.Replace("\", IO.Path.DirectorySeparatorChar)
+    End Function
     Public Function ScaleImage(ByVal OldImage As Image, ByVal TargetHeight As Integer, ByVal TargetWidth As Integer) As Image
 
         Dim NewHeight As Integer

@@ -376,7 +376,7 @@ Partial Public Class frmdesmain
                         Dim newbmp As Bitmap
                         ' The bitmap is loaded from its path and disposed after drawing, which
                         ' releases the file on every paint.
-                        newbmp = New Bitmap(useddev(4, i))
+                        newbmp = New Bitmap(localpath(useddev(4, i)))
                         Dim x, Y As Integer
                         x = useddev(0, i)
                         Y = useddev(1, i)
@@ -421,7 +421,7 @@ Partial Public Class frmdesmain
         For i = 0 To dv
             If useddev(0, i) <> "" And useddev(1, i) <> "" Then
                 Dim newbmp As Bitmap
-                newbmp = New Bitmap(useddev(4, i))
+                newbmp = New Bitmap(localpath(useddev(4, i)))
                 Dim dblX, dblY As Integer
                 dblX = useddev(0, i)
                 dblY = useddev(1, i)

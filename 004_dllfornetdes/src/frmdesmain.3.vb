@@ -613,10 +613,10 @@ Partial Public Class frmdesmain
         Dim myImageList As New ImageList
         ' The order of these four images sets the indexes used by every node below: 0 router, 1
         ' switch, 2 PC, 3 connector. Image.FromFile throws if an icon file is missing.
-        myImageList.Images.Add(Image.FromFile(gstrpath & "\router.ico"))
-        myImageList.Images.Add(Image.FromFile(gstrpath & "\switch.ico"))
-        myImageList.Images.Add(Image.FromFile(gstrpath & "\Pc04.ico"))
-        myImageList.Images.Add(Image.FromFile(gstrpath & "\serial.ico"))
+        myImageList.Images.Add(Image.FromFile(localpath(gstrpath & "\router.ico")))
+        myImageList.Images.Add(Image.FromFile(localpath(gstrpath & "\switch.ico")))
+        myImageList.Images.Add(Image.FromFile(localpath(gstrpath & "\Pc04.ico")))
+        myImageList.Images.Add(Image.FromFile(localpath(gstrpath & "\serial.ico")))
         treDevices.ImageList = myImageList
         treDevices.ImageIndex = 0
         treDevices.SelectedImageIndex = 0

@@ -101,7 +101,7 @@ Partial Public Class frmdesmain
 
                 ' A name found in none of the lists keeps the icon path from the previous drag.
                 ' Loading the bitmap can throw, which the Catch below reports.
-                bm = New Bitmap(strico)
+                bm = New Bitmap(localpath(strico))
                 ' strico is set before this call, so GiveFeedback draws the icon of the dragged
                 ' device while the drag runs.
                 tree.DoDragDrop(bm, DragDropEffects.Copy)

@@ -429,7 +429,7 @@ Partial Public Class frmdesmain
         If strintroimgpath <> "" Then
             ' The stored path is relative to gstrpath. Image.FromFile keeps the file open while
             ' the image exists.
-            picdevmodel.Image = ScaleImage(Image.FromFile(gstrpath & "\" & strintroimgpath), picdevmodel.Height, picdevmodel.Width)
+            picdevmodel.Image = ScaleImage(Image.FromFile(localpath(gstrpath & "\" & strintroimgpath)), picdevmodel.Height, picdevmodel.Width)
         End If
         If dv > 0 Then
             booldoinvoke = False

@@ -1,0 +1,24 @@
+Namespace My.Resources
+
+    'The project's resources (My Project/Resources.resx).
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute()> _
+    Friend Module Resources
+
+        Private resourceMan As Global.System.Resources.ResourceManager
+
+        Friend ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
+            Get
+                If resourceMan Is Nothing Then
+                    resourceMan = New Global.System.Resources.ResourceManager("CCNADSim.Resources", GetType(Resources).Assembly)
+                End If
+                Return resourceMan
+            End Get
+        End Property
+
+        Friend ReadOnly Property Hand() As Byte()
+            Get
+                Return CType(ResourceManager.GetObject("Hand"), Byte())
+            End Get
+        End Property
+    End Module
+End Namespace

@@ -1,0 +1,72 @@
+Imports System.Reflection
+Imports Xunit
+
+' The main program starts behind its licence check: frmmain ends it when the check refuses, and
+' the other tests create frmnetsimmain as frmmain does once the check holds.
+Public Class MainWindowTests
+
+    <Fact>
+    Public Sub StartEndsWhenLicenceIsRefused()
+        ' No pass file beside the program: frmmain reads CodeInfo, the check refuses and Application.Exit ends it.
+        ' A message box (no database, no CodeInfo row, a failing check) would keep it running.
+        Dim exe = IO.Path.Combine(CCNADSim.App_path(), "CCNADSim.exe")
+        Using p = Process.Start(New ProcessStartInfo("mono", """" & exe & """") With {.UseShellExecute = False})
+            Dim ended = p.WaitForExit(60000)
+            If Not ended Then p.Kill()
+            Assert.True(ended, "CCNADSim.exe is still running")
+            Assert.Equal(0, p.ExitCode)
+        End Using
+    End Sub
+
+    Private Shared Function OpenMainWindow() As CCNADSim.frmnetsimmain
+        CCNADSim.procto_accdatabase()
+        CCNADSim.blnisfrunning = False
+        Dim frm As New CCNADSim.frmnetsimmain
+        frm.Show()
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub MainWindowOpensWithPicturesStatusBarAndButtons()
+        For Each f In {"netsimconsolesim", "netsimguibased", "netsimnetwdes", "netsimnetessmanual", "certsim"}
+            Assert.True(IO.File.Exists(IO.Path.Combine(CCNADSim.App_path(), f & ".jpg")), f)
+        Next
+        Using frm = OpenMainWindow()
+            Assert.NotNull(frm.PictureBox2.Image)
+            ' Timer1 (the slideshow) starts once its four pictures have loaded.
+            Assert.True(frm.Timer1.Enabled)
+            Dim bar = frm.Controls.OfType(Of StatusBar)().Single()
+            GetType(ToolStripItem).GetMethod("OnMouseHover", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.mnunetsim, {EventArgs.Empty})
+            Assert.True(bar.Visible)
+            Assert.StartsWith("Opens a Network Simulator window", bar.Panels(0).Text)
+            Assert.True(frm.butopennetsimconsole.Visible And frm.butopennetsimgui.Visible And frm.butnetworkdes.Visible And frm.butnetworkess.Visible)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EssentialsButtonOpensNotesWhereTheReaderIsRegistered()
+        AxAcroPDFLib.AxAcroPDF.RegisterReader()
+        Using frm = OpenMainWindow()
+            frm.butnetworkess.PerformClick()
+            Application.OpenForms.OfType(Of CCNADSim.frmnetworkess)().Single().Dispose()
+            Assert.True(CCNADSim.blnisfrunning)
+        End Using
+        CCNADSim.blnisfrunning = False
+    End Sub
+
+    ' The designer and the GUI simulator mark themselves open with a flag file in labs/ (made beside the program by the build).
+    <Theory>
+    <InlineData("butnetworkdes", "netwdes.txt", "frmdesmain")>
+    <InlineData("butopennetsimgui", "netsimgui.txt", "frmciscocp")>
+    Public Sub ButtonOpensLibraryWindowAndFlagFile(button As String, flag As String, window As String)
+        AxAcroPDFLib.AxAcroPDF.RegisterReader()
+        Dim labs = IO.Path.Combine(CCNADSim.App_path(), "labs")
+        IO.Directory.CreateDirectory(labs)
+        Using frm = OpenMainWindow()
+            CType(frm.Controls.Find(button, True).Single(), Button).PerformClick()
+            Application.OpenForms.Cast(Of Form)().Single(Function(f) f.Name = window).Dispose()
+            Assert.True(IO.File.Exists(IO.Path.Combine(labs, flag)))
+            IO.File.Delete(IO.Path.Combine(labs, flag))
+        End Using
+    End Sub
+End Class
