@@ -199,8 +199,9 @@ Partial Public Class frmwirelesssimulator
             cbowlanid.SelectedIndex = 0
             txtwlanprofname.Text = ""
             txtwlanssid.Text = ""
-        ElseIf dgwlans.CurrentRow IsNot Nothing Then
-            ' The other choices act on the WLAN of the selected row; column 2 holds its profile name.
+        ElseIf cbowlans.SelectedIndex > 0 And dgwlans.CurrentRow IsNot Nothing Then
+            ' Disable, Enable and Remove act on the WLAN of the selected row; column 2 holds its
+            ' profile name.
             Dim cmd As OleDbCommand
             If cbowlans.Text = "Remove Selected" Then
                 cmd = New OleDbCommand("delete from tbl_wlans where wlanprofname=?", con)

@@ -1,7 +1,7 @@
 -- One lab of each kind (lists and lab files in 001_CCNADSim/labs). Console demo lab 1: "enable" on R1.
 INSERT INTO Lab_DemoExercises VALUES (1, 'Console Lab 1 Enable Mode', 'console', 'Enter privileged mode on R1', 0, 0, 0, 'NA', 0);
 INSERT INTO Lab_DemoAnswers VALUES (1, 'R1', 0);
-INSERT INTO LabDemoConsole_Answers VALUES (1, 'enable', 'R1', '', '', 0);
+INSERT INTO LabDemoConsole_Answers (labind, command, devname, prompt, response, userans) VALUES (1, 'enable', 'R1', '>', '', 0);
 -- GUI demo labs: 1 router GUI (ccp), 2 wireless controller (wlc), 3 JSON.
 INSERT INTO Lab_DemoGUIExercises VALUES (1, 'GUI Lab 1 Save Configuration', 'ccp', 'Save the running configuration of R1', 0, 0, 0, 'NA', 0);
 INSERT INTO Lab_DemoGUIExercises VALUES (2, 'Wireless Lab 1 Guest WLAN', 'wlc', 'Enable WLAN lab1 with WPA2 PSK', 0, 0, 0, 'NA', 0);
