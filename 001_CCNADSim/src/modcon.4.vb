@@ -405,12 +405,10 @@ Partial Module modcon
                         interface_type = "WAN Slot " & cmnd_val(0) & "/" & int_port
 
                     ElseIf InStr(sdr2.Item(1), "/") > 0 Then
-                        ' Both non-WAN branches compare against scmds(2) plus the whole argument,
-                        ' whichever token int_port was built from.
-                        interface_type = scmds(2) & cmndvalue
+                        interface_type = Left(int_port, Len(int_port) - Len(cmnd_val(1))) & cmndvalue
 
                     Else
-                        interface_type = scmds(2) & cmndvalue
+                        interface_type = Left(int_port, Len(int_port) - Len(cmnd_val(1))) & cmndvalue
                     End If
 
                     If StrComp(sdr2.Item(1), interface_type, CompareMethod.Text) = 0 Then

@@ -341,9 +341,9 @@ Partial Module modciscocp
                     ' above.
                     interface_type = "WAN Slot " & lstcmd(0) & "/" & int_port
                 ElseIf InStr(rdr_llopst_chk.Item(1), "/") > 0 Then
-                    interface_type = scmds(2) & cmndvalue
+                    interface_type = Left(int_port, Len(int_port) - Len(lstcmd(1))) & cmndvalue
                 Else
-                    interface_type = scmds(2) & cmndvalue
+                    interface_type = Left(int_port, Len(int_port) - Len(lstcmd(1))) & cmndvalue
                 End If
 
                 If StrComp(rdr_llopst_chk.Item(1), interface_type, CompareMethod.Text) = 0 Then
