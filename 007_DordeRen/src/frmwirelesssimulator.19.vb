@@ -370,6 +370,7 @@ Partial Public Class frmwirelesssimulator
         butcontrollerapply.Visible = False
         dgcontrollerinterface.Visible = True
         dgcontrollerinterface.Location = lblcontrollername.Location
+        dgcontrollerinterface.Size = New Size(445, 128)
     End Sub
 
     ''' <summary>

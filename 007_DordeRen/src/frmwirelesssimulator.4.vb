@@ -261,7 +261,7 @@ Partial Public Class frmwirelesssimulator
                     blnnetworkuser = False
                 End If
 
-                Dim cmd As New OleDbCommand("update tbl_radiusauthentication set networkuser=" & blnnetworkuser & " where serv_index=" & intserverindex, con)
+                Dim cmd As New OleDbCommand("update tbl_radiusaccounting set networkuser=" & blnnetworkuser & " where serv_index=" & intserverindex, con)
                 cmd.ExecuteNonQuery()
             Next
             display_radiusserver_detailsingridforaccounting()
