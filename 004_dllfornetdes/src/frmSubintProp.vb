@@ -43,7 +43,7 @@ Public Class frmSubintProp
             MsgBox("Please Select SubInterface to remove")
             Exit Sub
         End If
-        Dim frm As frmdesmain = New frmdesmain
+        Dim frm As frmdesmain = Application.OpenForms("frmdesmain")
         ' The list text must hold a dot followed by a number. The part after the first dot is the
         ' sub-interface number. Text without a dot raises an error here.
         strintindex = Split(lstintname.Text, ".")(1)
@@ -87,7 +87,7 @@ Public Class frmSubintProp
 
             ' Copies each following line's geometry and colour down one slot, so the drawn lines
             ' stay packed after the removed number.
-            For i As Integer = strlineno To ln - 1
+            For i As Integer = strlineno - 1 To ln - 2
                 Dim existno = strlineno + 1
                 Dim changeno = strlineno
                 'Move Connection from iptable
@@ -105,7 +105,7 @@ Public Class frmSubintProp
 
             Next
 
-            frm.Controls.Remove(frm.ShapeCon)
+            frm.ShapeCon.Shapes.Remove(frm.Line1(ln - 1))
             ' ln counts drawn lines; it drops only after the shift has read the last slot.
             ln -= 1
             'Move Connection from iptable

@@ -493,7 +493,7 @@ Partial Public Class frmdesmain
         ' DragEventArgs.X and Y are screen coordinates; localmouseposition holds the same point
         ' relative to the canvas.
         localmouseposition = picnetwork.PointToClient(Cursor.Position)
-        If condfor_picdragdrop(e.X, e.Y) = True Then
+        If condfor_picdragdrop(localmouseposition.X, localmouseposition.Y) = True Then
 
         Else
 
