@@ -1019,7 +1019,7 @@ Public Class frmnetsimmain
             System.IO.File.Delete(strpath1)
         End If
 
-        Dim aPath As String = "https://www.updates.example/CE-Updates/CE/netsims.xml"
+        Dim aPath As String = My.Settings.UpdateUrl
         Dim bPath As String = ""
         Dim currentversion As String = My.Application.Info.Version.ToString
 
@@ -1234,7 +1234,7 @@ Public Class frmnetsimmain
 
         'first for console labs
         strsourcepath = App_path() & "\user_conf\"
-        If Not IO.Directory.Exists(app_progdatapath() & "\userconf") Then
+        If Not IO.Directory.Exists(app_progdatapath() & "\user_conf") Then
             IO.Directory.CreateDirectory(app_progdatapath() & "\user_conf")
         End If
 
