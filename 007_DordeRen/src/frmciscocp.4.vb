@@ -197,7 +197,7 @@ Partial Public Class frmciscocp
                 Line = ""
 
                 ' A null field is turned into an empty line, so it still takes up its line.
-                If (IIf(IsDBNull(rs(Count)), "", rs(Count))) <> "" Then
+                If CStr(IIf(IsDBNull(rs(Count)), "", rs(Count))) <> "" Then
                     Line = rs(Count)
 
                 End If
@@ -241,7 +241,7 @@ Partial Public Class frmciscocp
             For Count = 2 To fld - 1
                 Line = ""
 
-                If (IIf(IsDBNull(rs(Count)), "", rs(Count))) <> "" Then
+                If CStr(IIf(IsDBNull(rs(Count)), "", rs(Count))) <> "" Then
                     Line = rs(Count)
 
                 End If
@@ -290,7 +290,7 @@ Partial Public Class frmciscocp
                 res = ""
                 ' Null and empty values both produce a blank line, which keeps the remaining
                 ' columns at their positions.
-                If (IIf(IsDBNull(rs(index)), "", rs(index))) <> "" Then
+                If CStr(IIf(IsDBNull(rs(index)), "", rs(index))) <> "" Then
                     res = rs(index)
 
                 End If
@@ -328,7 +328,7 @@ Partial Public Class frmciscocp
             Dim res As String
             For Count = 0 To fld - 1
                 res = ""
-                If (IIf(IsDBNull(rs(Count)), "", rs(Count))) <> "" Then
+                If CStr(IIf(IsDBNull(rs(Count)), "", rs(Count))) <> "" Then
                     res = rs(Count)
 
                 End If
@@ -365,7 +365,7 @@ Partial Public Class frmciscocp
             Dim res As String
             For Count = 0 To fld - 1
                 res = ""
-                If (IIf(IsDBNull(rs(Count)), "", rs(Count))) <> "" Then
+                If CStr(IIf(IsDBNull(rs(Count)), "", rs(Count))) <> "" Then
                     res = rs(Count)
 
                 End If
@@ -402,7 +402,7 @@ Partial Public Class frmciscocp
             Dim res As String
             For Count = 0 To fld - 1
                 res = ""
-                If (IIf(IsDBNull(rs(Count)), "", rs(Count))) <> "" Then
+                If CStr(IIf(IsDBNull(rs(Count)), "", rs(Count))) <> "" Then
                     res = rs(Count)
 
                 End If
@@ -439,7 +439,7 @@ Partial Public Class frmciscocp
             Dim res As String
             For Count = 0 To fld - 1
                 res = ""
-                If (IIf(IsDBNull(rs(Count)), "", rs(Count))) <> "" Then
+                If CStr(IIf(IsDBNull(rs(Count)), "", rs(Count))) <> "" Then
                     res = rs(Count)
 
                 End If
@@ -475,7 +475,7 @@ Partial Public Class frmciscocp
             Dim res As String
             For Count = 0 To fld - 1
                 res = ""
-                If (IIf(IsDBNull(rs(Count)), "", rs(Count))) <> "" Then
+                If CStr(IIf(IsDBNull(rs(Count)), "", rs(Count))) <> "" Then
                     res = rs(Count)
 
                 End If
@@ -516,7 +516,7 @@ Partial Public Class frmciscocp
             Dim res As String
             For Count = 0 To fld - 1
                 res = ""
-                If (IIf(IsDBNull(rs(Count)), "", rs(Count))) <> "" Then
+                If CStr(IIf(IsDBNull(rs(Count)), "", rs(Count))) <> "" Then
                     res = rs(Count)
 
                 End If
@@ -551,7 +551,7 @@ Partial Public Class frmciscocp
             Dim res As String
             For Count = 0 To fld - 1
                 res = ""
-                If (IIf(IsDBNull(rs(Count)), "", rs(Count))) <> "" Then
+                If CStr(IIf(IsDBNull(rs(Count)), "", rs(Count))) <> "" Then
                     res = rs(Count)
 
                 End If
@@ -583,7 +583,7 @@ Partial Public Class frmciscocp
             Dim res As String
             For Count = 0 To fld - 1
                 res = ""
-                If (IIf(IsDBNull(rs(Count)), "", rs(Count))) <> "" Then
+                If CStr(IIf(IsDBNull(rs(Count)), "", rs(Count))) <> "" Then
                     res = rs(Count)
 
                 End If
@@ -618,7 +618,7 @@ Partial Public Class frmciscocp
             Dim res As String
             For Count = 0 To fld - 1
                 res = ""
-                If (IIf(IsDBNull(rs(Count)), "", rs(Count))) <> "" Then
+                If CStr(IIf(IsDBNull(rs(Count)), "", rs(Count))) <> "" Then
                     res = rs(Count)
 
                 End If
@@ -653,7 +653,7 @@ Partial Public Class frmciscocp
             Dim res As String
             For Count = 0 To fld - 1
                 res = ""
-                If (IIf(IsDBNull(rs(Count)), "", rs(Count))) <> "" Then
+                If CStr(IIf(IsDBNull(rs(Count)), "", rs(Count))) <> "" Then
                     res = rs(Count)
 
                 End If
@@ -685,7 +685,7 @@ Partial Public Class frmciscocp
             Dim res As String
             For Count = 0 To fld - 1
                 res = ""
-                If (IIf(IsDBNull(rs(Count)), "", rs(Count))) <> "" Then
+                If CStr(IIf(IsDBNull(rs(Count)), "", rs(Count))) <> "" Then
                     res = rs(Count)
 
                 End If
@@ -720,7 +720,7 @@ Partial Public Class frmciscocp
             Dim res As String
             For Count = 0 To fld - 1
                 res = ""
-                If (IIf(IsDBNull(rs(Count)), "", rs(Count))) <> "" Then
+                If CStr(IIf(IsDBNull(rs(Count)), "", rs(Count))) <> "" Then
                     res = rs(Count)
 
                 End If
@@ -755,7 +755,7 @@ Partial Public Class frmciscocp
             Dim res As String
             For Count = 0 To fld - 1
                 res = ""
-                If (IIf(IsDBNull(rs(Count)), "", rs(Count))) <> "" Then
+                If CStr(IIf(IsDBNull(rs(Count)), "", rs(Count))) <> "" Then
                     res = rs(Count)
 
                 End If
@@ -791,7 +791,7 @@ Partial Public Class frmciscocp
             Dim res As String
             For Count = 0 To fld - 1
                 res = ""
-                If (IIf(IsDBNull(rs(Count)), "", rs(Count))) <> "" Then
+                If CStr(IIf(IsDBNull(rs(Count)), "", rs(Count))) <> "" Then
                     res = rs(Count)
 
                 End If
@@ -829,7 +829,7 @@ Partial Public Class frmciscocp
             Dim res As String
             For Count = 0 To fld - 1
                 res = ""
-                If (IIf(IsDBNull(rs(Count)), "", rs(Count))) <> "" Then
+                If CStr(IIf(IsDBNull(rs(Count)), "", rs(Count))) <> "" Then
                     res = rs(Count)
 
                 End If

@@ -519,7 +519,7 @@ skipnextiteration1:
         Dim recd() As String
         Dim retstring As String = ""
         recd = Split(showquery, " ")
-        If UBound(recd) = 3 AndAlso recd(2) = "interfaces" And (recd(3) = "serial" Or recd(3) = "ethernet") Then
+        If UBound(recd) = 3 AndAlso recd(2) = "interfaces" AndAlso (recd(3) = "serial" Or recd(3) = "ethernet") Then
             retstring = Split(query_rec, " ")(3)
 
         End If

@@ -18,6 +18,11 @@ INSERT INTO route_ip_def (rip_index,ref,int_name,ip,mask,next_hop_devname,next_h
 (5,2,'FastEthernet0/0','UA','UA','NA','NA','UA','UA','d','UA',0,0,-1,-1,0,0,'UA',0,0),
 (6,3,'Serial0/0','UA','UA','R2','Serial0/1','UA','UA','d','UA',0,0,-1,-1,0,0,'UA',0,0),
 (7,3,'FastEthernet0/0','UA','UA','NA','NA','UA','UA','d','UA',0,0,-1,-1,0,0,'UA',0,0);
+-- ospf and eigrp mirror the routers' interfaces, as a designer export does; a saved .con then holds these sections
+INSERT INTO ospf_dev_def (dev_no,dev_name,device_id,vlink_to_router) SELECT dev_no,dev_name,'UA','UA' FROM rout_dev_def;
+INSERT INTO ospf_ip_def (osip_index,nwnum,int_name,ip,mask,next_hop_devname,next_hop_intname,next_hopip,next_hopmask,nw_protocol,int_status,ref,metric,l2_frame,l2_isdn,int_area_num,int_area_type,nxt_int_area_num,nxt_int_area_type,con_to_backbone,nxt_con_to_backbone,nat_inside_int,in_acl_num,out_acl_num,nat_outside_int) SELECT rip_index,nwnum,int_name,ip,mask,next_hop_devname,next_hop_intname,next_hopip,next_hopmask,nw_protocol,int_status,ref,metric,l2_frame,l2_isdn,-1,'UA',-1,0,0,0,nat_inside_int,in_acl_num,out_acl_num,nat_outside_int FROM route_ip_def;
+INSERT INTO eigrp_dev_def SELECT dev_no,dev_name FROM rout_dev_def;
+INSERT INTO eigrp_ip_def SELECT rip_index,nwnum,int_name,ip,mask,next_hop_devname,next_hop_intname,next_hopip,next_hopmask,nw_protocol,int_status,ref,metric,l2_frame,l2_isdn,in_acl_num,out_acl_num,nat_inside_int,nat_outside_int FROM route_ip_def;
 INSERT INTO int_device_def (int_index,dev_name) VALUES
 (1,'R1'),
 (2,'R2'),
@@ -155,7 +160,6 @@ INSERT INTO routervariables_def (Config_Variable,R1_def,R1,R2_def,R2,R3_def,R3,S
 ('FastEthernet0/12_trunk_admode',NULL,NULL,NULL,NULL,NULL,NULL,'dynamic desirable','dynamic desirable'),
 ('FastEthernet0/12_trunk_opmode',NULL,NULL,NULL,NULL,NULL,NULL,'static access','static access');
 INSERT INTO config_template (Config_Variable,default_value) VALUES
-('HostName','nill'),
 ('lineconsole_pass','nill'),
 ('lineaux_pass','nill'),
 ('linevty_pass','nill'),
