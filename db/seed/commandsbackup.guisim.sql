@@ -51,3 +51,36 @@ INSERT INTO tblsublabcmds5 VALUES
 INSERT INTO tblsublabcmds6 VALUES
 (902,'<A.B.C.D>',0,0,NULL,NULL,NULL,0,NULL,'Inside global IP address',902,NULL),
 (903,'<A.B.C.D>',0,0,NULL,NULL,NULL,0,NULL,'Outside local IP address',903,NULL);
+-- 906 User Accounts: "username <name> privilege <level> secret <password>";
+-- 907 ACL Editor: "access-list <n> permit|deny <address> <wildcard>";
+-- 908 IPv6 dialogs: "ipv6 unicast-routing".
+INSERT INTO tblsublabcmds VALUES
+(906,1,'(config)#','username','(config)#',-1,0,NULL,NULL,0,NULL,NULL,NULL,-1,'nill','Establish User Name Authentication',NULL,NULL),
+(907,1,'(config)#','access-list','(config)#',-1,0,NULL,NULL,0,NULL,NULL,NULL,-1,'nill','Add an access list entry',NULL,NULL),
+(908,1,'(config)#','ipv6','(config)#',-1,0,NULL,NULL,0,NULL,NULL,NULL,-1,'nill','Global IPv6 configuration commands',NULL,NULL);
+INSERT INTO tblsublabcmds1 VALUES
+(906,'<WORD>',0,0,NULL,NULL,NULL,-1,NULL,'User name',906,NULL),
+(907,'<ANUM>',0,0,NULL,NULL,NULL,-1,NULL,'IP standard access list',907,NULL),
+(908,'unicast-routing',-1,0,NULL,NULL,NULL,0,NULL,'Enable unicast routing',908,NULL);
+INSERT INTO tblsublabcmds2 VALUES
+(906,'privilege',0,0,NULL,NULL,NULL,-1,NULL,'Set user privilege level',906,NULL),
+(907,'<PERMIT/DENY>',0,0,NULL,NULL,NULL,-1,NULL,'Permit or deny packets',907,NULL);
+INSERT INTO tblsublabcmds3 VALUES
+(906,'<LEVEL>',0,0,NULL,NULL,NULL,-1,NULL,'User privilege level',906,NULL),
+(907,'<A.B.C.D>',0,0,NULL,NULL,NULL,-1,NULL,'Address to match',907,NULL);
+INSERT INTO tblsublabcmds4 VALUES
+(906,'secret',0,0,NULL,NULL,NULL,-1,NULL,'Specify the secret for the user',906,NULL),
+(907,'<A.B.C.D>',0,0,NULL,NULL,NULL,0,NULL,'Wildcard bits',907,NULL);
+INSERT INTO tblsublabcmds5 VALUES
+(906,'<WORD>',0,0,NULL,NULL,NULL,0,NULL,'The UNENCRYPTED (cleartext) user secret',906,NULL);
+INSERT INTO tblevalsyntax (syntax_index,placeholder) VALUES (901,'<LEVEL>'),(902,'<ANUM>'),(903,'<PERMIT/DENY>');
+-- 909 VTP: "vtp server|client|transparent", "vtp domain <name>" in vlan database mode on a switch.
+INSERT INTO tblsublabcmds VALUES
+(909,2,'(vlan)#','vtp','(vlan)#',-1,0,NULL,NULL,0,NULL,NULL,NULL,-1,'nill','Configure VLAN database parameters',NULL,NULL);
+INSERT INTO tblsublabcmds1 VALUES
+(909,'server',0,0,NULL,NULL,NULL,0,NULL,'Set the device to server mode',909,NULL),
+(910,'client',0,0,NULL,NULL,NULL,0,NULL,'Set the device to client mode',909,NULL),
+(911,'transparent',0,0,NULL,NULL,NULL,0,NULL,'Set the device to transparent mode',909,NULL),
+(912,'domain',0,0,NULL,NULL,NULL,-1,NULL,'Set the name of the VTP administrative domain',909,NULL);
+INSERT INTO tblsublabcmds2 VALUES
+(912,'<WORD>',-1,1,'vtp_domain',NULL,NULL,0,NULL,'The ascii name for the VTP administrative domain',912,NULL);
