@@ -1,7 +1,6 @@
 ' Stand-in for Adobe Reader's ActiveX control AxAcroPDFLib.AxAcroPDF (a PDF renderer, not to be had here).
 ' It renders nothing: it shows which file and which named destination it was given.
 Imports System.ComponentModel
-Imports Microsoft.Win32
 
 Public Class AxAcroPDF
     Inherits Control
@@ -47,12 +46,5 @@ Public Class AxAcroPDF
     End Sub
 
     Public Sub EndInit() Implements ISupportInitialize.EndInit
-    End Sub
-
-    ' What an install of the reader does for the programs that look for it: HKLM\Software\Adobe\Acrobat Reader\<version>\InstallPath.
-    Public Shared Sub RegisterReader()
-        Using key As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\Adobe\Acrobat Reader\DC\InstallPath")
-            key.SetValue("", IO.Path.GetDirectoryName(GetType(AxAcroPDF).Assembly.Location))
-        End Using
     End Sub
 End Class

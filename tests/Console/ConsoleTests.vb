@@ -1,52 +1,29 @@
-Imports System.Reflection
 Imports Xunit
 
 ' The console router simulator (frmroutsim) on the default topology, typed into through its own key handler.
 Public Class ConsoleTests
 
-    Private Shared Function Open() As CCNADSim.frmroutsim
-        CCNADSim.procto_accdatabase()
-        Dim frm As New CCNADSim.frmroutsim
-        frm.Show()
-        Application.DoEvents()
-        Return frm
-    End Function
-
-    ' Types a line at the prompt and presses a key, as the text box does: the line stands before the
-    ' trailing newline, and after Enter the box adds its newline. Returns the text the key added.
-    Private Shared Function Type(frm As CCNADSim.frmroutsim, line As String, Optional key As Char = ChrW(13)) As String
-        Dim t = frm.txtconsole.Text
-        If t.EndsWith(vbCrLf) Then t = t.Substring(0, t.Length - 2)
-        frm.txtconsole.Text = t & line & vbCrLf
-        Dim before = frm.txtconsole.Text.Length
-        GetType(CCNADSim.frmroutsim).GetMethod("txtconsole_KeyPress", BindingFlags.NonPublic Or BindingFlags.Instance) _
-            .Invoke(frm, {frm.txtconsole, New KeyPressEventArgs(key)})
-        Application.DoEvents()
-        If key = ChrW(13) AndAlso Not frm.txtconsole.Text.EndsWith(vbCrLf) Then frm.txtconsole.AppendText(vbCrLf)
-        Return frm.txtconsole.Text.Substring(Math.Min(before, frm.txtconsole.Text.Length))
-    End Function
-
     <Fact>
     Public Sub TypedCommandsChangePromptsAndShowTheConfiguration()
-        Dim frm = Open()
+        Dim frm = Cli.Open()
         Try
-            Assert.Equal("R1>", Type(frm, "").Trim())
-            Assert.Equal("R1#", Type(frm, "enable").Trim())
-            Assert.EndsWith("R1(config)#", Type(frm, "configure terminal").Trim())
-            Assert.Equal("Core(config)#", Type(frm, "hostname Core").Trim())
-            Type(frm, "enable secret cisco")
-            Assert.Equal("Core(config)#", Type(frm, "ip route 10.9.0.0 255.255.0.0 10.1.1.2").Trim())
-            Assert.Equal("Core#", Type(frm, "end").Trim())
-            Dim run = Type(frm, "show running-config")
+            Assert.Equal("R1>", Cli.Line(frm, "").Trim())
+            Assert.Equal("R1#", Cli.Line(frm, "enable").Trim())
+            Assert.EndsWith("R1(config)#", Cli.Line(frm, "configure terminal").Trim())
+            Assert.Equal("Core(config)#", Cli.Line(frm, "hostname Core").Trim())
+            Cli.Line(frm, "enable secret cisco")
+            Assert.Equal("Core(config)#", Cli.Line(frm, "ip route 10.9.0.0 255.255.0.0 10.1.1.2").Trim())
+            Assert.Equal("Core#", Cli.Line(frm, "end").Trim())
+            Dim run = Cli.Line(frm, "show running-config")
             Assert.Contains("hostname Core", run)
             Assert.Contains("enable secret ", run)
             Assert.Contains("interface Serial0/0", run)
-            Assert.Contains("Gateway of last resort is 10.1.1.2 to network 10.9.0.0", Type(frm, "show ip route"))
-            Assert.Contains("FastEthernet0/0             UA", Type(frm, "show ip interface brief"))
-            Assert.Contains("% Destination unreachable", Type(frm, "ping 10.7.7.7"))
-            Assert.Contains("[OK]", Type(frm, "copy running-config startup-config"))
-            Assert.Equal("Core>", Type(frm, "disable").Trim())
-            Type(frm, "exit")
+            Assert.Contains("Gateway of last resort is 10.1.1.2 to network 10.9.0.0", Cli.Line(frm, "show ip route"))
+            Assert.Contains("FastEthernet0/0             UA", Cli.Line(frm, "show ip interface brief"))
+            Assert.Contains("% Destination unreachable", Cli.Line(frm, "ping 10.7.7.7"))
+            Assert.Contains("[OK]", Cli.Line(frm, "copy running-config startup-config"))
+            Assert.Equal("Core>", Cli.Line(frm, "disable").Trim())
+            Cli.Line(frm, "exit")
             Assert.StartsWith("Press ""Enter"" to start", frm.txtconsole.Text)
         Finally
             frm.Dispose()
@@ -55,18 +32,72 @@ Public Class ConsoleTests
 
     <Fact>
     Public Sub UnknownAmbiguousIncompleteHelpAndCompletion()
-        Dim frm = Open()
+        Dim frm = Cli.Open()
         Try
-            Type(frm, "")
-            Assert.StartsWith("Command Not Found", Type(frm, "xyz").Trim())
-            Type(frm, "en")
-            Assert.StartsWith("ambigious command", Type(frm, "c").Trim())
-            Assert.StartsWith("incomplete command", Type(frm, "show").Trim())
-            Assert.Contains("Show running system information", Type(frm, "sh", "?"c))
-            Type(frm, "conf", ChrW(9))
+            Cli.Line(frm, "")
+            Assert.StartsWith("Command Not Found", Cli.Line(frm, "xyz").Trim())
+            Cli.Line(frm, "en")
+            Assert.StartsWith("ambigious command", Cli.Line(frm, "c").Trim())
+            Assert.StartsWith("incomplete command", Cli.Line(frm, "show").Trim())
+            Cli.Line(frm, "conf", ChrW(9))
             Assert.EndsWith("R1#configure ", frm.txtconsole.Text)
+            Assert.EndsWith("R1(config)#", Cli.Line(frm, "terminal").Trim())
+            Assert.Contains("Set system's network name", Cli.Line(frm, "ho", "?"c))
+            ' The Up the help sends itself (it does not arrive under Xvfb) puts the typed word back at the prompt.
+            Assert.Equal("R1(config)#ho", Cli.Press(frm, Keys.Up))
         Finally
             frm.Dispose()
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub DemoRefusesInterfaceModeCtrlZLeavesConfigAndArrowsRecallHistory()
+        Dim frm = Cli.Open()
+        Cli.Line(frm, "")
+        Cli.Line(frm, "enable")
+        Cli.Line(frm, "configure terminal")
+        Dim reply As String = Nothing
+        Assert.Equal({"This command is not supported in demo version."}, Ui.Closing(Sub() reply = Cli.Line(frm, "interface FastEthernet0/0")))
+        Assert.EndsWith("R1(config)#", reply.Trim())
+        Assert.EndsWith("%SYS-5-CONFIG_I: Configured from console by console" & vbCrLf & "R1#", Cli.Line(frm, "", ChrW(26)))
+        ' Each reply sends itself an Up (SendKeys) that the handler swallows; under Xvfb it does not arrive, so it is pressed here.
+        Cli.Press(frm, Keys.Up)
+        Assert.Equal("R1#interface FastEthernet0/0", Cli.Press(frm, Keys.Up))
+        Assert.Equal("R1#configure terminal", Cli.Press(frm, Keys.Up))
+        Assert.Equal("R1#enable", Cli.Press(frm, Keys.Down))
+        frm.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub ExportedFileGivesAddressesThatPingAndSaveConfigLoadsBack()
+        Dim frm = Cli.Open()
+        Ui.Closing(Sub() frm.cmdexpfile.PerformClick(), Cli.FileName(Ui.Folder & "/defaultr.exp"))
+        Cli.Line(frm, "")
+        Assert.Contains("Success rate is 100 percent (5/5)", Cli.Line(frm, "ping 10.1.1.2"))
+        Dim con = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".con")
+        Assert.Equal({"", "Configuration saved"}, Ui.Closing(Sub() frm.cmdsaveconf.PerformClick(), Cli.FileName(con)))
+        frm = Cli.Open()
+        Cli.Line(frm, "")
+        Assert.Contains("% Destination unreachable", Cli.Line(frm, "ping 10.1.1.2"))
+        Ui.Closing(Sub() frm.cmdloadconfig.PerformClick(), Cli.FileName(con))
+        Assert.Contains("Success rate is 100 percent (5/5)", Cli.Line(frm, "ping 10.1.1.2"))
+        frm.Dispose()
+        IO.File.Delete(con)
+    End Sub
+
+    <Fact>
+    Public Sub NetworkDiagramPicksTheDeviceAndExitCloses()
+        Dim frm = Cli.Open()
+        Cli.Line(frm, "")
+        Ui.Closing(Sub() frm.cmdnetwdgm.PerformClick(), Sub(f)
+                                                            CType(f, CCNADSim.frmnetdgm).cmbodevlist.SelectedItem = "R2"
+                                                            CType(f, CCNADSim.frmnetdgm).butselandexit.PerformClick()
+                                                        End Sub)
+        Assert.EndsWith(vbCrLf & "R2>", Cli.Box(frm).Text)
+        Assert.Equal("R2#", Cli.Line(frm, "enable").Trim())
+        CCNADSim.modsave.blnisfrunning = True
+        frm.cmdexit.PerformClick()
+        Assert.True(frm.IsDisposed)
+        Assert.False(CCNADSim.modsave.blnisfrunning)
     End Sub
 End Class

@@ -1,21 +1,25 @@
-Imports System.Windows.Forms
 Imports DordeRen
 Imports Xunit
 
 Public Class RouterGuiTests
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Ui.CloseAll()
+    End Sub
+
     <Fact>
     Public Sub EntryClassShowsRouterGuiWithItsTree()
-        Dim cp As frmciscocp = OpenCiscoCP()
+        Dim cp As frmciscocp = Ui.OpenCp()
         Assert.NotNull(cp)
         Assert.True(cp.Visible)
-        Dim leaves = cp.trdevconf.Nodes.Cast(Of TreeNode).SelectMany(Function(n) n.Nodes.Cast(Of TreeNode)).Select(Function(n) n.Text).ToList()
+        Dim leaves = Ui.Nodes(cp.trdevconf.Nodes).Select(Function(n) n.Text).ToList()
         Assert.Contains("Static Routing", leaves)
         Assert.Contains("IPv6 Static Routing", leaves)
         ' The tree waits for Configure.
         Assert.False(cp.trdevconf.Enabled)
         cp.butconfigure.PerformClick()
         Assert.True(cp.trdevconf.Enabled)
-        CloseAll()
     End Sub
 
     <Theory>
@@ -24,30 +28,27 @@ Public Class RouterGuiTests
     <InlineData("butwirelsssimulator", "frmwirelesssimulator")>
     <InlineData("butlabmanual", "frmlabs")>
     Public Sub ButtonsOpenTheirWindows(button As String, window As String)
-        Dim cp As frmciscocp = OpenCiscoCP()
-        Dim texts = Closing(Sub() CType(cp.GetType().GetProperty(button, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(cp), Button).PerformClick())
+        Dim cp As frmciscocp = Ui.OpenCp()
+        Dim texts = Ui.Closing(Sub() CType(cp.GetType().GetProperty(button, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(cp), Button).PerformClick())
         Application.DoEvents()
         Assert.True(Application.OpenForms(window) IsNot Nothing, String.Join(" | ", texts))
-        CloseAll()
     End Sub
 
     <Fact>
     Public Sub NetworkDiagramOpensAsDialogAndExitCloses()
-        Dim cp As frmciscocp = OpenCiscoCP()
-        Dim texts = Closing(Sub() cp.cmdnetwdgm.PerformClick())
+        Dim cp As frmciscocp = Ui.OpenCp()
+        Dim texts = Ui.Closing(Sub() cp.cmdnetwdgm.PerformClick())
         Assert.Equal({"frmnetworkdgm"}, texts)
         cp.butexit.PerformClick()
         Application.DoEvents()
         Assert.Null(Application.OpenForms("frmciscocp"))
-        CloseAll()
     End Sub
 
     <Fact>
     Public Sub DeviceComboTakesNoTyping()
-        Dim cp As frmciscocp = OpenCiscoCP()
+        Dim cp As frmciscocp = Ui.OpenCp()
         Dim e As New KeyPressEventArgs("x"c)
-        Run(cp, "cbocomumember_KeyPress", cp.cbocomumember, e)
+        Ui.Run(cp, "cbocomumember_KeyPress", cp.cbocomumember, e)
         Assert.True(e.Handled)
-        CloseAll()
     End Sub
 End Class

@@ -2,44 +2,92 @@ Imports System.Windows.Forms
 Imports DordeRen
 Imports Xunit
 
-' Default Routing (frmdefaultroute), Router Options (frmadditionaltask, frmdevproperties) and DHCP Pools
-' (frmdhcppools, frmadddhcppool; a demo-blocked node, so opened directly).
+' Default Routing (frmdefaultroute), Router Options (frmadditionaltask, frmdevproperties), Basic NAT
+' (frmNATConfiguration, frmAddAddressTranslationrule), VLAN Database on the switch, the PC's IP
+' properties (frmpcipproperties, which no node opens) and DHCP Pools (a demo-blocked node, so its
+' pool dialog is opened directly).
 Public Class ConfigTests
     <Fact>
-    Public Sub DefaultRouteIsGradedAndLeadsToSummary()
+    Public Sub DefaultRouteIsGradedLandsAndLeadsToSummary()
         Dim cp = Open()
-        Expect("0.0.0.0#0.0.0.0#10.1.1.1")
+        Expect("0.0.0.0#0.0.0.0#10.1.1.2")
         Node(cp, "Default Routing")
         Dim d = Form(Of frmdefaultroute)()
-        d.txtipadd1.Text = "10" : d.txtipadd2.Text = "1" : d.txtipadd3.Text = "1" : d.txtipadd4.Text = "1"
+        d.txtipadd1.Text = "10" : d.txtipadd2.Text = "1" : d.txtipadd3.Text = "1" : d.txtipadd4.Text = "2"
         Assert.Empty(Click(d, "butnext"))
-        Assert.True(Graded("0.0.0.0#0.0.0.0#10.1.1.1"))
-        Assert.NotNull(Form(Of frminterfacesummary)())
+        Assert.True(Graded("0.0.0.0#0.0.0.0#10.1.1.2"))
+        Done(cp, Form(Of frminterfacesummary)())
+        Assert.Contains("Gateway of last resort is 10.1.1.2 to network 0.0.0.0", Show(cp, "show ip route"))
     End Sub
 
     <Fact>
-    Public Sub RouterOptionsHostnameIsGraded()
+    Public Sub RouterOptionsHostnameIsGradedAndSet()
         Dim cp = Open()
         Expect("Core")
         Exec("update LabDemoGUI_CorAnswers set cmdname = 'hostname' where labind = 901")
         Node(cp, "Router Options")
         Dim a = Form(Of frmadditionaltask)()
+        Assert.Equal("R1", a.dgdeviceprop.Rows(0).Cells(2).Value)
         a.dgdeviceprop.Rows(0).Selected = True
         Assert.Empty(Click(a, "butedit"))
         Dim p = Form(Of frmdevproperties)()
         p.txthostname.Text = "Core"
         Assert.Empty(Click(p, "butdevclose"))
         Assert.True(Graded("Core"))
+        Assert.Equal({"Core"}, Rows("select distinct R1 from routervariables where Config_Variable = 'HostName'"))
+    End Sub
+
+    <Fact>
+    Public Sub NatStaticRuleLandsInTranslations()
+        Dim cp = Open()
+        Node(cp, "Basic NAT")
+        Click(Form(Of frmNATConfiguration)(), "butadd")
+        Dim r = Form(Of frmAddAddressTranslationrule)()
+        r.txtinsipadd1.Text = "192" : r.txtinsipadd2.Text = "168" : r.txtinsipadd3.Text = "1" : r.txtinsipadd4.Text = "10"
+        r.txtoutsideipadd1.Text = "10" : r.txtoutsideipadd2.Text = "1" : r.txtoutsideipadd3.Text = "1" : r.txtoutsideipadd4.Text = "5"
+        r.cbodirection.Text = "From inside to outside"
+        Assert.Empty(Click(r, "butok"))
+        Assert.Equal({"192.168.1.10|10.1.1.5"}, Rows("select inside_local, inside_global from nat_inout"))
+    End Sub
+
+    <Fact>
+    Public Sub VlanDatabaseAddsTheSwitchVlan()
+        Dim cp = Open(2)
+        Assert.Equal("SW1", deviceused)
+        Node(cp, "VLAN Database")
+        Dim v = Form(Of frmvlanconfiguration)()
+        v.txtvlannumber.Text = "10" : v.txtvlanname.Text = "Sales"
+        Assert.Empty(Click(v, "butadd"))
+        Assert.Empty(Click(v, "butok"))
+        Assert.Equal({"10|Sales|3"}, Rows("select vlan_num, vlan_name, ref_dev from vlan_info"))
+        Assert.Contains("Sales", Show(cp, "show vlan"))
+    End Sub
+
+    <Fact>
+    Public Sub PcAddressIsSetAndReachable()
+        Dim cp = Open()
+        Assert.Contains("Destination unreachable", Ping(cp, "192.168.1.20"))
+        Pick(cp, 3)
+        Dim pc As New frmpcipproperties
+        pc.Show()
+        pc.optusefolloipadd.Checked = True
+        pc.txtstartipadd1.Text = "192" : pc.txtstartipadd2.Text = "168" : pc.txtstartipadd3.Text = "1" : pc.txtstartipadd4.Text = "20"
+        pc.txtsubnetmask1.Text = "255" : pc.txtsubnetmask2.Text = "255" : pc.txtsubnetmask3.Text = "255" : pc.txtsubnetmask4.Text = "0"
+        pc.txtdefgate1.Text = "192" : pc.txtdefgate2.Text = "168" : pc.txtdefgate3.Text = "1" : pc.txtdefgate4.Text = "1"
+        Assert.Empty(Click(pc, "butok"))
+        Assert.Equal({"192.168.1.20|255.255.255.0|192.168.1.1"}, Rows("select ipadd, maskadd, defgateway from pcipv4prop where hostname = 'PC1'"))
+        Assert.Equal({"192.168.1.20"}, Rows("select ip from route_ip where ref = 4"))
+        Pick(cp, 0)
+        Assert.Contains("Success rate is 100 percent", Ping(cp, "192.168.1.20"))
     End Sub
 
     <Fact>
     Public Sub DhcpPoolKeepsItsDemoNotice()
         Dim cp = Open()
-        Dim pools As New frmdhcppools
-        pools.Show()
-        Click(pools, "butadd")
-        Dim add = Form(Of frmadddhcppool)()
-        Assert.Equal({"This feature is not available in demo version"}, Click(add, "butok"))
-        Assert.Empty(Rows("select * from dhcp_info_tbl"))
+        Assert.Equal({Demo}, Node(cp, "DHCP Pools"))
+        Dim add As New frmadddhcppool("a")
+        add.Show()
+        Assert.Equal({Demo}, Click(add, "butok"))
+        Assert.Empty(Rows("select * from dhcp_info_tbl where pool_name <> 'UA'"))
     End Sub
 End Class

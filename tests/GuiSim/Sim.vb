@@ -6,6 +6,7 @@ Imports DordeRen
 ' files from the test output folder), picks a device and drives the task tree and its dialogs.
 Friend Module Sim
     Friend ReadOnly Folder As String = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c)
+    Friend Const Demo As String = "This feature is not available in demo version"
 
     Function Open(Optional dev As Integer = 0) As frmciscocp
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
@@ -18,15 +19,48 @@ Friend Module Sim
         cp.callingmainform()
         Application.DoEvents()
         Dim f1 = CType(Application.OpenForms("frmciscocp"), frmciscocp)
-        f1.cbocomumember.SelectedIndex = dev
-        f1.butconfigure.PerformClick()
+        Pick(f1, dev)
         Return f1
     End Function
+
+    ' Picks a device in the combo and configures it, as the user does.
+    Sub Pick(cp As frmciscocp, dev As Integer)
+        cp.cbocomumember.SelectedIndex = dev
+        cp.butconfigure.PerformClick()
+    End Sub
 
     ' Clicks a tree node by its text, as the user does; returns the texts of the message boxes it showed.
     Function Node(cp As frmciscocp, text As String) As List(Of String)
         Dim n = cp.trdevconf.Nodes.Cast(Of TreeNode).SelectMany(Function(p) p.Nodes.Cast(Of TreeNode)).First(Function(x) x.Text.Trim() = text)
         Return Modal(Sub() Call_(cp, "trdevconf_NodeMouseClick", cp.trdevconf, New TreeNodeMouseClickEventArgs(n, MouseButtons.Left, 1, 0, 0)))
+    End Function
+
+    ' Closes a dialog a node opened, so that the tree takes the next click.
+    Sub Done(cp As frmciscocp, f As Form)
+        f.Dispose()
+        blnisfrunning = False : cp.trdevconf.Enabled = True
+    End Sub
+
+    ' Pings (or traces, by the button) an address from the Ping and Traceroute dialog; returns its response.
+    Function Ping(cp As frmciscocp, address As String, Optional ByRef messages As List(Of String) = Nothing, Optional button As String = "butping") As String
+        Node(cp, "Ping and Traceroute")
+        Dim t = Form(Of frmtestconnectivity)()
+        t.txtdestination.Text = address
+        messages = Click(t, button)
+        Dim text = t.txtpingresponse.Text
+        Done(cp, t)
+        Return text
+    End Function
+
+    ' Runs a command of the IOS show commands dialog for the picked device; returns what it displays.
+    Function Show(cp As frmciscocp, command As String) As String
+        Node(cp, "IOS show commands")
+        Dim s = Form(Of frmiosshowcommands)()
+        s.cboshowcmd.Text = command
+        Click(s, "butshowcmd")
+        Dim text = s.txtshowcmd.Text
+        Done(cp, s)
+        Return text
     End Function
 
     Function Form(Of T As Form)() As T
@@ -47,7 +81,11 @@ Friend Module Sim
         Return Modal(Sub() Ctl(Of Button)(f, button).PerformClick())
     End Function
 
-    ' Runs action; each modal window it opens is closed from a timer. Returns the texts of those windows.
+    ' The path a file dialog opened during Modal is given (Nothing: the dialog is cancelled).
+    Friend FileAnswer As String
+
+    ' Runs action; each modal window it opens is closed from a timer (a file dialog is answered with
+    ' FileAnswer). Returns the texts of those windows.
     Function Modal(action As Action) As List(Of String)
         Dim seen As New HashSet(Of Form)
         Dim texts As New List(Of String)
@@ -57,8 +95,15 @@ Friend Module Sim
                                    If f.Modal AndAlso f.Visible AndAlso seen.Add(f) Then
                                        ' Mono's message box draws its text itself, from this field.
                                        Dim msg = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
-                                       texts.Add(If(msg IsNot Nothing, CStr(msg.GetValue(f)), f.Name))
-                                       f.BeginInvoke(Sub() f.Close())
+                                       texts.Add(If(msg IsNot Nothing, CStr(msg.GetValue(f)), f.Text))
+                                       Dim ok = Inner(f).OfType(Of Button).FirstOrDefault(Function(b) b.Text = "Open" Or b.Text = "Save")
+                                       If ok IsNot Nothing AndAlso FileAnswer IsNot Nothing Then
+                                           ' Mono's file dialog: its file name box is the editable combo.
+                                           Inner(f).OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = FileAnswer
+                                           f.BeginInvoke(Sub() ok.PerformClick())
+                                       Else
+                                           f.BeginInvoke(Sub() f.Close())
+                                       End If
                                        Exit For
                                    End If
                                Next
@@ -71,6 +116,10 @@ Friend Module Sim
         End Try
         Application.DoEvents()
         Return texts
+    End Function
+
+    Function Inner(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(Inner(x)))
     End Function
 
     ' Makes value the expected answer of a lab step for the picked device, as a loaded lab does.

@@ -17,12 +17,13 @@ Public Class TreeTests
             Dim f = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.GetType() Is n.Item2)
             Assert.True(f IsNot Nothing, n.Item1)
             Assert.False(cp.trdevconf.Enabled)
-            f.Dispose()
-            blnisfrunning = False
-            cp.trdevconf.Enabled = True
+            Done(cp, f)
         Next
-        ' The demo edition keeps its notice for the nodes it blocks.
-        Assert.Equal({"This feature is not available in demo version"}, Node(cp, "DHCP Pools"))
-        Assert.Null(Application.OpenForms("frmdhcppools"))
+        ' The demo edition keeps its notice for the nodes it blocks (those whose dialogs other tests open
+        ' directly are checked there).
+        For Each n In {"DHCP Bindings", "Frame-Relay Configuration", "Route Redistribution", "IPV6 Configuration",
+                       "RIP", "EIGRP", "OSPF", "HSRP", "Site-to-Site VPN"}
+            Assert.Equal({Demo}, Node(cp, n))
+        Next
     End Sub
 End Class

@@ -1,47 +1,48 @@
-Imports System.Reflection
-Imports System.Windows.Forms
 Imports Xunit
 
 ' The lab windows of the main program: GUI lab list, console demo lab, Networking Essentials, and the main window's GUI lab item.
 Public Class MainProgramLabTests
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Ui.CloseAll()
+    End Sub
 
     Private Shared Sub OpenDatabases()
-        CloseAll()
+        Ui.CloseAll()
         CCNADSim.procto_accdatabase()
-        DordeRen.modsave.gstrpath = Folder
+        DordeRen.modsave.gstrpath = Ui.Folder
         DordeRen.modciscocp.procto_accdatabase()
-        AxAcroPDFLib.AxAcroPDF.RegisterReader()
+        Db.Con = Function() DordeRen.modciscocp.con
     End Sub
 
     <Fact>
     Public Sub GuiLabListLoadsALabThroughTheEntryClassAndViewsIt()
         OpenDatabases()
-        Sql("update tempnetdes set statusof_netdes=0,statusof_ccp=0")
+        Db.Sql("update tempnetdes set statusof_netdes=0,statusof_ccp=0")
         Dim labs As New CCNADSim.frmguilabs
         labs.Show()
-        Dim lab = Node(labs.trlabexercise, "GUI Lab 1 Save Configuration")
-        Click(labs.trlabexercise, lab.Parent)
-        Assert.Equal("RoutingIOS", Dest(labs))
-        Click(labs.trlabexercise, lab)
+        Dim lab = Ui.Node(labs.trlabexercise, "GUI Lab 1 Save Configuration")
+        Ui.Click(labs.trlabexercise, lab.Parent)
+        Assert.Equal("RoutingIOS", LabManual.Dest(labs))
+        Ui.Click(labs.trlabexercise, lab)
         Dim view = Application.OpenForms.OfType(Of CCNADSim.frmguiviewandloadlab).Single()
-        Assert.Equal({"Lab has been Successfully loaded into the Simulator"}, Closing(Sub() view.butloadlab.PerformClick()))
+        Assert.Equal({"Lab has been Successfully loaded into the Simulator"}, Ui.Closing(Sub() view.butloadlab.PerformClick()))
         Assert.Single(Application.OpenForms.OfType(Of DordeRen.frmciscocp))
-        Assert.Equal(2L, Sql("select count(*) from device where Device_Name in ('R1','R2')"))
-        Assert.Equal("guilab1", Dest(Application.OpenForms.OfType(Of CCNADSim.frmguilabs).Last()))
-        CloseAll()
+        Assert.Equal(2, Db.Sql("select count(*) from device where Device_Name in ('R1','R2')"))
+        Assert.Equal("guilab1", LabManual.Dest(Application.OpenForms.OfType(Of CCNADSim.frmguilabs).Last()))
     End Sub
 
     <Fact>
     Public Sub MainWindowGuiLabItemOpensTheGuiSimulator()
         OpenDatabases()
-        Sql("update tempnetdes set statusof_netdes=0,statusof_ccp=0")
+        Db.Sql("update tempnetdes set statusof_netdes=0,statusof_ccp=0")
         Using frm As New CCNADSim.frmnetsimmain
             frm.Show()
             CType(frm.mnusim.DropDownItems("mnuguilabex"), ToolStripMenuItem).PerformClick()
             Assert.Single(Application.OpenForms.OfType(Of DordeRen.frmciscocp))
         End Using
-        IO.File.Delete(IO.Path.Combine(Folder, "labs", "netsimgui.txt"))
-        CloseAll()
+        IO.File.Delete(IO.Path.Combine(Ui.Folder, "labs", "netsimgui.txt"))
     End Sub
 
     <Fact>
@@ -49,29 +50,27 @@ Public Class MainProgramLabTests
         OpenDatabases()
         Dim ess As New CCNADSim.frmnetworkess
         ess.Show()
-        Click(ess.trlabexercise, Node(ess.trlabexercise, "Introduction"))
-        Assert.Equal("Introduction", Dest(ess))
-        Click(ess.trlabexercise, Node(ess.trlabexercise, "Network Basics"))
-        Assert.Equal("NetworkBasics", Dest(ess))
-        CloseAll()
+        Ui.Click(ess.trlabexercise, Ui.Node(ess.trlabexercise, "Introduction"))
+        Assert.Equal("Introduction", LabManual.Dest(ess))
+        Ui.Click(ess.trlabexercise, Ui.Node(ess.trlabexercise, "Network Basics"))
+        Assert.Equal("NetworkBasics", LabManual.Dest(ess))
     End Sub
 
     ' The console's own Lab Manual button sets mnulabmanual and from_exlabs; the lab then loads into the running console's tables.
     <Fact>
     Public Sub ConsoleDemoLabLoadsFromItsFile()
         OpenDatabases()
-        Sql("update Lab_DemoExercises set last_attempted=0,lab_completed=0,lab_reset=0,lab_conf_filename='NA'")
+        Db.Sql("update Lab_DemoExercises set last_attempted=0,lab_completed=0,lab_reset=0,lab_conf_filename='NA'")
         CCNADSim.lab_name = "Console Lab 1 Enable Mode"
         CCNADSim.gintlabind = 0
         CCNADSim.mnulabmanual = True
         CCNADSim.from_exlabs = True
         Dim view As New CCNADSim.frmviewandloadlab
         view.Show()
-        Assert.Equal({"Lab has been Successfully loaded into the Simulator"}, Closing(Sub() view.butloadlab.PerformClick()))
+        Assert.Equal({"Lab has been Successfully loaded into the Simulator"}, Ui.Closing(Sub() view.butloadlab.PerformClick()))
         Assert.Equal(1, CCNADSim.gintlabind)
         Assert.Equal("\labs\console_lab1.exp", CCNADSim.expfilepath)
-        Assert.Equal("R1", Sql("select Device_Name from device"))
-        Assert.Equal("R1", Sql("select R1 from routervariables where Config_Variable='HostName'"))
-        CloseAll()
+        Assert.Equal("R1", Db.Sql("select Device_Name from device"))
+        Assert.Equal("R1", Db.Sql("select R1 from routervariables where Config_Variable='HostName'"))
     End Sub
 End Class

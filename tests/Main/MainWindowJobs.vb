@@ -40,7 +40,6 @@ Public Class MainWindowJobs
         For Each d In {"labs", "user_conf", "user_guiconf"}
             IO.Directory.CreateDirectory(IO.Path.Combine(CCNADSim.App_path(), d))
         Next
-        AxAcroPDFLib.AxAcroPDF.RegisterReader()
         CCNADSim.procto_accdatabase()
         CCNADSim.blnisfrunning = False
         Dim frm As New CCNADSim.frmnetsimmain

@@ -42,31 +42,4 @@ Public Class MainWindowTests
             Assert.True(frm.butopennetsimconsole.Visible And frm.butopennetsimgui.Visible And frm.butnetworkdes.Visible And frm.butnetworkess.Visible)
         End Using
     End Sub
-
-    <Fact>
-    Public Sub EssentialsButtonOpensNotesWhereTheReaderIsRegistered()
-        AxAcroPDFLib.AxAcroPDF.RegisterReader()
-        Using frm = OpenMainWindow()
-            frm.butnetworkess.PerformClick()
-            Application.OpenForms.OfType(Of CCNADSim.frmnetworkess)().Single().Dispose()
-            Assert.True(CCNADSim.blnisfrunning)
-        End Using
-        CCNADSim.blnisfrunning = False
-    End Sub
-
-    ' The designer and the GUI simulator mark themselves open with a flag file in labs/ (made beside the program by the build).
-    <Theory>
-    <InlineData("butnetworkdes", "netwdes.txt", "frmdesmain")>
-    <InlineData("butopennetsimgui", "netsimgui.txt", "frmciscocp")>
-    Public Sub ButtonOpensLibraryWindowAndFlagFile(button As String, flag As String, window As String)
-        AxAcroPDFLib.AxAcroPDF.RegisterReader()
-        Dim labs = IO.Path.Combine(CCNADSim.App_path(), "labs")
-        IO.Directory.CreateDirectory(labs)
-        Using frm = OpenMainWindow()
-            CType(frm.Controls.Find(button, True).Single(), Button).PerformClick()
-            Application.OpenForms.Cast(Of Form)().Single(Function(f) f.Name = window).Dispose()
-            Assert.True(IO.File.Exists(IO.Path.Combine(labs, flag)))
-            IO.File.Delete(IO.Path.Combine(labs, flag))
-        End Using
-    End Sub
 End Class

@@ -1,8 +1,7 @@
-Imports System.Windows.Forms
 Imports DordeRen
 Imports Xunit
 
-Public Class WirelessTests
+Partial Public Class WirelessTests
     ' Each top-bar button shows its page and builds its tree; every node of every tree opens one
     ' page at a time, and some open the pages named here.
     <Fact>
@@ -21,8 +20,8 @@ Public Class WirelessTests
             c.Item1.PerformClick()
             Assert.Equal(c.Item1.Text, f.lbldisplay.Text)
             Assert.Equal(c.Item2, ShownPage(f))
-            For Each n In AllNodes(f.treDevices.Nodes).ToList()
-                RaiseOn(f.treDevices, "OnNodeMouseClick", New TreeNodeMouseClickEventArgs(n, MouseButtons.Left, 1, 0, 0))
+            For Each n In Ui.Nodes(f.treDevices.Nodes).ToList()
+                Ui.Click(f.treDevices, n)
                 Assert.DoesNotContain(",", ShownPage(f))
             Next
             c.Item1.PerformClick()
@@ -49,7 +48,7 @@ Public Class WirelessTests
         f.cbowlanid.Text = "2"
         f.butwlansapply.PerformClick()
         Assert.Equal("tblwlans", ShownPage(f))
-        Assert.Equal("guestnet", WlcQuery("select wlanSSID from tbl_wlans where wlanprofname='guest' and wlanid=2"))
+        Assert.Equal("guestnet", Db.Sql("select wlanSSID from tbl_wlans where wlanprofname='guest' and wlanid=2"))
         Assert.Equal("guest", f.dgwlans.Rows(0).Cells(2).Value)
 
         ClickCell(f.dgwlans, 0, 0)
@@ -66,8 +65,8 @@ Public Class WirelessTests
         f.txtpskformat.Text = "abc12345"
         f.chkwlanstatus.Checked = True
         f.butwlansapply.PerformClick()
-        Assert.Equal(1L, WlcQuery("select count(*) from tbl_wlans"))
-        Assert.Equal("abc12345", WlcQuery("select pskvalue from tbl_wlans where wlanprofname='guest' and authkeymgmt='PSK' and wlanstatus=-1"))
+        Assert.Equal(1, Db.Sql("select count(*) from tbl_wlans"))
+        Assert.Equal("abc12345", Db.Sql("select pskvalue from tbl_wlans where wlanprofname='guest' and authkeymgmt='PSK' and wlanstatus=-1"))
         ClickCell(f.dgwlans, 0, 0)
         Assert.Equal("abc12345", f.txtpskformat.Text)
         f.butwlansback.PerformClick()
@@ -79,7 +78,7 @@ Public Class WirelessTests
         Assert.Equal("Disabled", f.dgwlans.Rows(0).Cells(4).Value)
         f.cbowlans.Text = "Remove Selected"
         f.butgo.PerformClick()
-        Assert.Equal(0L, WlcQuery("select count(*) from tbl_wlans"))
+        Assert.Equal(0, Db.Sql("select count(*) from tbl_wlans"))
     End Sub
 
     ' QoS profiles: edit from the list, Apply writes tbl_qosprofile, Back returns to the list.
@@ -95,7 +94,7 @@ Public Class WirelessTests
         f.txtqosprofdescription.Text = "Video"
         f.cboqosprotocol.Text = "802.1p"
         f.butqosapply.PerformClick()
-        Assert.Equal("Video#802.1p", WlcQuery("select qos_description || '#' || qos_prottype from tbl_qosprofile where qos_profname='gold'"))
+        Assert.Equal("Video#802.1p", Db.Sql("select qos_description || '#' || qos_prottype from tbl_qosprofile where qos_profname='gold'"))
         Assert.True(f.dgqosprofile.Visible)
         ClickCell(f.dgqosprofile, 0, 0)
         f.butqosback.PerformClick()
@@ -116,7 +115,7 @@ Public Class WirelessTests
         Assert.Equal("192.168.1.1", f.txtinteditipadd.Text)
         f.txtinteditipadd.Text = "10.0.0.5"
         f.butcontrollerapply.PerformClick()
-        Assert.Equal("10.0.0.5", WlcQuery("select ip_add from tbl_controller_interfacedetails where int_name='management'"))
+        Assert.Equal("10.0.0.5", Db.Sql("select ip_add from tbl_controller_interfacedetails where int_name='management'"))
         Assert.True(f.dgcontrollerinterface.Visible)
         ClickCell(f.dgcontrollerinterface, 0, 0)
         f.ButcontrollerBack.PerformClick()
@@ -142,7 +141,7 @@ Public Class WirelessTests
             f.txtconfirmsharedsecret.Text = "secret1"
             f.txtuserobjecttype.Text = "person"
             ClickHidden(f.butradiusapply)
-            Assert.Equal(1L, WlcQuery("select count(*) from " & c.Item2 & " where server_address='10.1.1.1' and serv_index=1"))
+            Assert.Equal(1, Db.Sql("select count(*) from " & c.Item2 & " where server_address='10.1.1.1' and serv_index=1"))
             Assert.Equal(1, c.Item3.Rows(0).Cells(c.Item4).Value)
             ClickCell(c.Item3, 0, c.Item4, "OnCellClick")
             Assert.EndsWith("> Edit", f.lblradiusdescription.Text)
@@ -154,8 +153,8 @@ Public Class WirelessTests
         ClickNode(f, "AAA", "RADIUS", "Accounting")
         f.dgradiusacc.Rows(0).Cells(0).Value = False
         f.butradiusapply.PerformClick()
-        Assert.False(CBool(WlcQuery("select networkuser from tbl_radiusaccounting")))
-        Assert.True(CBool(WlcQuery("select networkuser from tbl_radiusauthentication")))
+        Assert.False(CBool(Db.Sql("select networkuser from tbl_radiusaccounting")))
+        Assert.True(CBool(Db.Sql("select networkuser from tbl_radiusauthentication")))
 
         ClickNode(f, "AAA", "TACACS+", "Authorization")
         f.buttacacsnew.PerformClick()
@@ -163,7 +162,7 @@ Public Class WirelessTests
         f.txttacacssharedsecret.Text = "key1"
         f.txttacacsconfirmsharedsecret.Text = "key1"
         f.buttacacsnew.PerformClick()
-        Assert.Equal("10.2.2.2", WlcQuery("select server_address from tbl_tacacsauthorization where serv_index=1"))
+        Assert.Equal("10.2.2.2", Db.Sql("select server_address from tbl_tacacsauthorization where serv_index=1"))
         ClickCell(f.dgtacacs, 0, 0, "OnCellClick")
         Assert.Equal("10.2.2.2", f.txttacacsserveradd.Text)
         f.buttacacsback.PerformClick()
@@ -181,7 +180,7 @@ Public Class WirelessTests
         f.txtnetpassword.Text = "pass1"
         f.txtnetconfirmpassword.Text = "pass1"
         f.butlocnetuserapply.PerformClick()
-        Assert.Equal("pass1", WlcQuery("select localnetpassword from tbl_localnetusers where localnetusername='user1'"))
+        Assert.Equal("pass1", Db.Sql("select localnetpassword from tbl_localnetusers where localnetusername='user1'"))
         f.butlocnetusernew.PerformClick()
         Assert.Equal("user1", f.dglocalnetusers.Rows(0).Cells(0).Value)
 
@@ -197,7 +196,7 @@ Public Class WirelessTests
         f.txttelnetlogintime.Text = "5"
         f.cbomaxtelnetsession.Text = "3"
         f.buttelnetsshapply.PerformClick()
-        Assert.Equal(5L, WlcQuery("select telnet_logintime from tbl_telnetssh where max_telnetsession=3"))
+        Assert.Equal(5, Db.Sql("select telnet_logintime from tbl_telnetssh where max_telnetsession=3"))
     End Sub
 
     ' A wlc lab: Flash Card and Show Answer list the lab's answer rows (the latter locks the apply
@@ -214,17 +213,17 @@ Public Class WirelessTests
         Assert.False(f.butwlansapply.Enabled)
 
         f = OpenLab()
-        WlcQuery("insert into tbl_wlans(wlanprofname, wlanSSID, wlanstatus, wpapolicy, wpa2policy, authkeymgmt, layer2security) values('guest', 'guestnet', 0, 0, -1, '802.1x', 'WPA+WPA2')")
+        Db.Sql("insert into tbl_wlans(wlanprofname, wlanSSID, wlanstatus, wpapolicy, wpa2policy, authkeymgmt, layer2security) values('guest', 'guestnet', 0, 0, -1, '802.1x', 'WPA+WPA2')")
         ClickHidden(f.butsaveandexit)
         Application.DoEvents()
         Assert.Null(Application.OpenForms("frmwirelesssimulator"))
         Assert.False(modciscocp.blnisfrunning)
-        Assert.True(CBool(WlcQuery("select userans from tbl_wirelesscontroller_corans where labind=9001")))
-        Assert.True(CBool(WlcQuery("select labsuccess from Lab_DemoGUIAnswers where labind=9001")))
-        Assert.Equal("wlcdemo_labex9001.con", WlcQuery("select lab_conf_filename from Lab_DemoGUIExercises where labind=9001"))
-        WlcQuery("delete from tbl_wlans")
+        Assert.True(CBool(Db.Sql("select userans from tbl_wirelesscontroller_corans where labind=9001")))
+        Assert.True(CBool(Db.Sql("select labsuccess from Lab_DemoGUIAnswers where labind=9001")))
+        Assert.Equal("wlcdemo_labex9001.con", Db.Sql("select lab_conf_filename from Lab_DemoGUIExercises where labind=9001"))
+        Db.Sql("delete from tbl_wlans")
         proctoloadwlc_lastattemptedconffile("wlcdemo_labex9001.con")
-        Assert.Equal("guestnet", WlcQuery("select wlanSSID from tbl_wlans where wlanprofname='guest'"))
+        Assert.Equal("guestnet", Db.Sql("select wlanSSID from tbl_wlans where wlanprofname='guest'"))
 
         f = OpenWlc()
         f.butcancelandexit.PerformClick()
@@ -236,10 +235,10 @@ Public Class WirelessTests
     ' Lab 9001 asks for a WLAN "guest" with SSID "guestnet".
     Private Shared Function OpenLab() As frmwirelesssimulator
         Dim f = OpenWlc(9001)
-        WlcQuery("insert into LabDemoGUI_CorAnswers(labind, devname, labconftype, corans) values(9001, 'wlccontroller', 'newwlan', 'guest#guestnet')")
-        WlcQuery("insert into tbl_wirelesscontroller_corans(qid, labind, tblname, fieldtype, corans) values(1, 9001, 'tbl_wlans', 'newwlan', 'guest#guestnet')")
-        WlcQuery("insert into Lab_DemoGUIAnswers(labind, devname) values(9001, 'wlccontroller')")
-        WlcQuery("insert into Lab_DemoGUIExercises(labind, labname) values(9001, 'wlc lab')")
+        Db.Sql("insert into LabDemoGUI_CorAnswers(labind, devname, labconftype, corans) values(9001, 'wlccontroller', 'newwlan', 'guest#guestnet')")
+        Db.Sql("insert into tbl_wirelesscontroller_corans(qid, labind, tblname, fieldtype, corans) values(1, 9001, 'tbl_wlans', 'newwlan', 'guest#guestnet')")
+        Db.Sql("insert into Lab_DemoGUIAnswers(labind, devname) values(9001, 'wlccontroller')")
+        Db.Sql("insert into Lab_DemoGUIExercises(labind, labname) values(9001, 'wlc lab')")
         Return f
     End Function
 
@@ -250,8 +249,8 @@ Public Class WirelessTests
         For Each cbo In {f.cboapfallback, f.cboapmulticastmode, f.cboauthkeymgmt, f.cbobroadcastforwarding, f.cbofastssidchange, f.cboflowcontrolmode, f.cbointeditaclname,
                          f.cbointerfacegroup, f.cbolayer2security, f.cbopskformat, f.cboqos, f.cboqosprotocol, f.cboradiopolicy, f.cbowebauthproxyredmode, f.cbowebradiusauth, f.cbowlanid, f.cbowlans, f.cbowlantype, f.cbowmmpolicy}
             Dim press As New KeyPressEventArgs("x"c), del As New KeyEventArgs(Keys.Delete)
-            RaiseOn(cbo, "OnKeyPress", press)
-            RaiseOn(cbo, "OnKeyDown", del)
+            Ui.Run(cbo, "OnKeyPress", press)
+            Ui.Run(cbo, "OnKeyDown", del)
             Assert.True(press.Handled And del.Handled, cbo.Name)
         Next
     End Sub

@@ -1,0 +1,43 @@
+Imports System.Windows.Forms
+Imports DordeRen
+Imports Xunit
+
+' Dialogs of the demo-blocked nodes, opened directly behind the node's notice: each keeps its own
+' demo notice and writes nothing but what the demo edition still sends.
+Public Class DemoTests
+    <Fact>
+    Public Sub BlockedDialogsShowTheNoticeAndSendOnlyUnicastRouting()
+        Dim cp = Open()
+        For Each f As Form In {New frmrouteredistribution, New frmframerelayconf, New frmhsrpconfiguration, New frmipv6ospfconfiguration}
+            f.Show()
+            Assert.Equal({Demo}, Click(f, "butok"))
+        Next
+        Dim b As New frmdhcpbindings
+        b.Show()
+        Assert.Equal({Demo}, Click(b, "butobt"))
+        Assert.Empty(Rows("select ref from redist_tbl union all select ref_dev from tbl_hsrpinfo"))
+        Dim v6 As New frmipv6configuration
+        v6.Show()
+        v6.chkipv6unicastrouting.Checked = True
+        Assert.Single(Click(v6, "butok"))
+        Assert.Equal({"enable"}, Rows("select R1 from routervariables where Config_Variable = 'unicast_routing'"))
+    End Sub
+
+    <Fact>
+    Public Sub VpnWizardMovesOnWithoutSaving()
+        Dim cp = Open()
+        Dim w1 As New frmvpnwizard1
+        w1.Show()
+        Click(w1, "butnext")
+        Dim w2 = Form(Of frmvpnwizard2)()
+        w2.txtpeeripadd.Text = "10.1.1.2" : w2.txtpresharekey.Text = "secret123"
+        Assert.Empty(Click(w2, "butnext"))
+        Assert.NotNull(Form(Of frmvpnwizard3)())
+        Dim w6 As New frmvpnwizard6
+        w6.Show()
+        w6.txtsourceipadd.Text = "192.168.1.0" : w6.txtdestipadd.Text = "192.168.2.0"
+        Assert.Empty(Click(w6, "butnext"))
+        Assert.NotNull(Form(Of frmvpnwizard5)())
+        Assert.Empty(Rows("select dev_ref from tbl_vpninfo union all select dev_ref from tbl_vpncryptomap_info"))
+    End Sub
+End Class

@@ -1,0 +1,56 @@
+Imports System.Windows.Forms
+Imports DordeRen
+Imports Xunit
+
+' Router Tasks beyond Router Options: User Accounts/View (frmadditionaltask "ua" → frmadduseraccount) and
+' ACL Editor ("acl" → frmaclrule); VTP on the switch, and two forms no node opens (frmdeviceinformation,
+' frmdeliverconftorouter).
+Public Class TaskTests
+    <Fact>
+    Public Sub UserAccountLandsInAaaTable()
+        Dim cp = Open()
+        Node(cp, "User Accounts/View")
+        Click(Form(Of frmadditionaltask)(), "butadd")
+        Dim u = Form(Of frmadduseraccount)()
+        u.txtusername.Text = "admin" : u.txtpassword.Text = "cisco" : u.txtconfirmpassword.Text = "cisco"
+        u.cboprevlevel.Text = "15"
+        Assert.Empty(Click(u, "butsave"))
+        Assert.Equal({"admin|cisco|15"}, Rows("select user_name, user_pass, previlege from aaaservtbl where dev_no = 1"))
+    End Sub
+
+    <Fact>
+    Public Sub AclRuleLandsAndIsListed()
+        Dim cp = Open()
+        Node(cp, "ACL Editor")
+        Click(Form(Of frmadditionaltask)(), "butadd")
+        Dim r = Form(Of frmaclrule)()
+        r.txtaclnum.Text = "10" : r.cboaction.Text = "deny" : r.txtsource.Text = "192.168.1.0" : r.txtsourcemask.Text = "0.0.0.255"
+        Assert.Empty(Click(r, "butok"))
+        Assert.Equal({"10|True|192.168.1.0|0.0.0.255|1"}, Rows("select accesslist_num, deny, ip, wildcard_mask, ref_devce from access_list"))
+        Dim a = Form(Of frmadditionaltask)()
+        Assert.Equal("10", Convert.ToString(a.dgdeviceprop.Rows(0).Cells(0).Value))
+    End Sub
+
+    <Fact>
+    Public Sub VtpModeAndDomainLandOnTheSwitch()
+        Dim cp = Open(2)
+        Dim v As New Frmvtpconfiguration
+        v.Show()
+        v.cbovtpmode.Text = "transparent" : v.txtdomainname.Text = "lab"
+        Assert.Empty(Click(v, "butok"))
+        Assert.Equal({"transparent", "lab"}, Rows("select SW1 from routervariables where Config_Variable in ('vtp_mode', 'vtp_domain') order by Config_Variable desc"))
+    End Sub
+
+    <Fact>
+    Public Sub DeviceInformationAndDeliverySaveToStartup()
+        Dim cp = Open()
+        Dim d As New frmdeviceinformation
+        d.Show()
+        Assert.Equal("R1", d.lblhostname.Text)
+        Assert.Equal("2621XM", d.lblmodeltype.Text)
+        Dim del As New frmdeliverconftorouter
+        del.Show()
+        del.chksaveruntostart.Checked = True
+        Assert.Contains("hostname R1", Rows("select R1 from routervariables where Config_Variable = 'startup-config'").Single())
+    End Sub
+End Class
