@@ -331,10 +331,9 @@ Partial Public Class frmroutsim
             blnanswer = False
             strtyped = dr(1)
             strdevnmae = dr(2)
-            ' The expected console line is column 3, then the device name, then the command,
-            ' compared case-insensitively against each trimmed console line. With column 3 "P",
-            ' device "R1" and command "enable" it is "PR1enable", which matches "pr1ENABLE " but
-            ' not "PR1 enable".
+            ' The expected console line is devname (column 3), prompt (column 2) and command,
+            ' compared case-insensitively against each trimmed console line: "R1", ">" and "enable"
+            ' give "R1>enable", which matches "r1>ENABLE " but not "R1> enable".
             strtmpdata = dr(3) & strdevnmae & strtyped
 
             strdevdetles = Split(strconsoleres1, vbNewLine)

@@ -98,4 +98,12 @@ Friend NotInheritable Class Ui
             Next
         Next
     End Sub
+
+    ' An answer to Mono's file dialog: the file name typed in and Save or Open pressed.
+    Shared Function FileName(path As String) As Action(Of Form)
+        Return Sub(f)
+                   f.Controls.OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso Not c.Text.Contains("(*.")).Text = path
+                   f.Controls.OfType(Of Button).First(Function(b) b.Text = "Save" Or b.Text = "Open").PerformClick()
+               End Sub
+    End Function
 End Class

@@ -35,12 +35,4 @@ Friend NotInheritable Class Cli
         Ui.Run(frm, "txtconsole_KeyDown", Box(frm), New KeyEventArgs(key))
         Return Box(frm).Text.TrimEnd().Split({vbCrLf}, StringSplitOptions.None).Last()
     End Function
-
-    ' An answer to a file dialog: the file name typed in and Save or Open pressed.
-    Shared Function FileName(path As String) As Action(Of Form)
-        Return Sub(f)
-                   f.Controls.OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso Not c.Text.Contains("(*.")).Text = path
-                   f.Controls.OfType(Of Button).First(Function(b) b.Text = "Save" Or b.Text = "Open").PerformClick()
-               End Sub
-    End Function
 End Class

@@ -70,13 +70,6 @@ Partial Public Class DesignerJobs
                End Sub
     End Function
 
-    Private Shared Function FileName(path As String) As Action(Of Form)
-        Return Sub(f)
-                   f.Controls.OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso Not c.Text.Contains("(*.")).Text = path
-                   f.Controls.OfType(Of Button).First(Function(b) b.Text = "Save" Or b.Text = "Open").PerformClick()
-               End Sub
-    End Function
-
     Private Shared Function Type(text As String) As Action(Of Form)
         Return Sub(f)
                    f.Controls.OfType(Of TextBox).First().Text = text

@@ -160,10 +160,10 @@ Partial Public Class DesignerJobs
         Dim dgm = IO.Path.Combine(IO.Path.GetTempPath(), "net" & Guid.NewGuid().ToString("N") & ".dgm")
         PlaceDevices(frm)
         Connect(frm, "Serial", 100, 100, "Serial0/0", 300, 100, "Serial0/0")
-        Answering(Sub() frm.cmdsaveconf.PerformClick(), FileName(dgm), Ui.Press(DialogResult.OK))
+        Answering(Sub() frm.cmdsaveconf.PerformClick(), Ui.FileName(dgm), Ui.Press(DialogResult.OK))
         frm.mnunew.PerformClick()
         Assert.Empty(Db.Rows("select * from devicenames"))
-        Answering(Sub() frm.cmdopenconffile.PerformClick(), FileName(dgm))
+        Answering(Sub() frm.cmdopenconffile.PerformClick(), Ui.FileName(dgm))
         Assert.Equal({"R1|100|100", "R2|300|100", "SW1|200|300"}, Db.Rows("select hostname, xpos, ypos from devicenames order by hostname"))
         Assert.Equal({"R1|Serial0/0|R2|1", "R2|Serial0/0|R1|1"}, Db.Rows("select hostname, interfacetype, todevice, lineno from ip where connected = true order by hostname"))
         Assert.Equal(1, ModNwDes.ln)
@@ -178,7 +178,7 @@ Partial Public Class DesignerJobs
         Connect(frm, "Serial", 100, 100, "Serial0/0", 300, 100, "Serial0/0")
         frm.txtnetlabel.Text = "Two routers"
         frm.txtnetdes.Text = "A serial link"
-        Answering(Sub() frm.cmdexpconf.PerformClick(), FileName(exp))
+        Answering(Sub() frm.cmdexpconf.PerformClick(), Ui.FileName(exp))
         Dim lines = IO.File.ReadAllLines(exp)
         Assert.Equal({"<2620XM>", "[R1]"}, lines.Take(2))
         Assert.Contains("hostname:R1", lines, StringComparer.OrdinalIgnoreCase)

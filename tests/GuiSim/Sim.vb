@@ -9,10 +9,8 @@ Friend Module Sim
     Friend Const Demo As String = "This feature is not available in demo version"
 
     Function Open(Optional dev As Integer = 0) As frmciscocp
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            f.Dispose()
-        Next
-        blnisfrunning = False : blnbutendis = False : gblnconsole = False
+        Ui.CloseAll()
+        blnbutendis = False
         Dim cp As New CalranexCP
         cp.getdatabase_path = Folder
         cp.getdatabase_path1 = IO.Path.Combine(IO.Path.GetTempPath(), "netsimwdesforccna")

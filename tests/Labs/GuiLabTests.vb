@@ -105,6 +105,35 @@ Public Class GuiLabTests
         Assert.Equal(1, Db.Sql("select count(*) from Lab_DemoGUIExercises where labind=3 and lab_completed<>0"))
     End Sub
 
+    ' The wireless lab is graded through the WLAN page's Apply: its WLAN left disabled is no answer; enabled with WPA2
+    ' it is, and leaving the lab records it completed with the attempt under user_guiconf.
+    <Fact>
+    Public Sub WirelessLabIsGradedThroughTheWlanApply()
+        Dim f = OpenGuiLabs()
+        Dim cp As New DordeRen.CalranexCP
+        cp.callingmainform()
+        Ui.Click(f.trlabexercise, Ui.Node(f.trlabexercise, "Wireless Lab 1 Guest WLAN"), MouseButtons.Right)
+        Ui.Closing(Sub() f.mnuloadlab.PerformClick())
+        Application.OpenForms.OfType(Of DordeRen.frmciscocp).Single().butwirelsssimulator.PerformClick()
+        Dim w = Application.OpenForms.OfType(Of DordeRen.frmwirelesssimulator).Single()
+        IO.File.Delete(IO.Path.Combine(Ui.Folder, "user_guiconf", "wlcdemo_labex2.con"))
+        w.butwlans.PerformClick()
+        w.dgwlans.CurrentCell = w.dgwlans.Rows(0).Cells(0)
+        Ui.Run(w.dgwlans, "OnCellContentClick", New DataGridViewCellEventArgs(0, 0))
+        w.butwlansapply.PerformClick()
+        Assert.Equal(0, Db.Sql("select count(*) from Lab_DemoGUIAnswers where labind=2 and labsuccess<>0"))
+        Ui.Run(w.dgwlans, "OnCellContentClick", New DataGridViewCellEventArgs(0, 0))
+        w.chkwlanstatus.Checked = True
+        w.cbolayer2security.Text = "WPA+WPA2"
+        w.chkwpa2policy.Checked = True
+        w.butwlansapply.PerformClick()
+        Assert.Equal(1, Db.Sql("select count(*) from Lab_DemoGUIAnswers where labind=2 and labsuccess<>0"))
+        f.mnuviewlab.PerformClick()
+        Assert.Equal(1, Db.Sql("select count(*) from Lab_DemoGUIExercises where labind=2 and lab_completed<>0"))
+        Assert.Equal("wlcdemo_labex2.con", Db.Sql("select lab_conf_filename from Lab_DemoGUIExercises where labind=2"))
+        Assert.True(IO.File.Exists(IO.Path.Combine(Ui.Folder, "user_guiconf", "wlcdemo_labex2.con")))
+    End Sub
+
     <Fact>
     Public Sub BookmarksAndResets()
         Dim f = OpenGuiLabs()

@@ -73,4 +73,38 @@ Public Class MainProgramLabTests
         Assert.Equal("R1", Db.Sql("select Device_Name from device"))
         Assert.Equal("R1", Db.Sql("select R1 from routervariables where Config_Variable='HostName'"))
     End Sub
+
+    ' The lab loaded into the open console is graded as commands are typed: one it does not ask for leaves it open;
+    ' "enable" on R1 completes it and the attempt is saved under user_conf.
+    <Fact>
+    Public Sub ConsoleDemoLabIsGradedAsTyped()
+        OpenDatabases()
+        Db.Sql("update Lab_DemoExercises set last_attempted=0,lab_completed=0,lab_reset=0,lab_conf_filename='NA'")
+        Db.Sql("update Lab_DemoAnswers set labsuccess=0")
+        Db.Sql("update LabDemoConsole_Answers set userans=0")
+        Dim con As New CCNADSim.frmroutsim
+        con.Show()
+        CCNADSim.lab_name = "Console Lab 1 Enable Mode"
+        CCNADSim.mnulabmanual = True
+        CCNADSim.from_exlabs = True
+        Dim view As New CCNADSim.frmviewandloadlab
+        view.Show()
+        Ui.Closing(Sub() view.butloadlab.PerformClick())
+        Ui.Run(con, "OnActivated", EventArgs.Empty)
+        Array.ForEach(IO.Directory.GetFiles(IO.Path.Combine(Ui.Folder, "user_conf"), "console_lab1_demo_1.*"), AddressOf IO.File.Delete)
+        Type(con, "show clock")
+        Assert.Equal(0, Db.Sql("select count(*) from Lab_DemoExercises where labind=1 and lab_completed<>0"))
+        Type(con, "enable")
+        Assert.Equal(-1L, CLng(Db.Sql("select userans from LabDemoConsole_Answers where labind=1")))
+        Assert.Equal(1, Db.Sql("select count(*) from Lab_DemoExercises where labind=1 and lab_completed<>0 and last_attempted<>0"))
+        Assert.Equal("R1>enable", IO.File.ReadAllLines(IO.Path.Combine(Ui.Folder, "user_conf", "console_lab1_demo_1.txt"))(0))
+        Assert.True(IO.File.Exists(IO.Path.Combine(Ui.Folder, "user_conf", "console_lab1_demo_1.con")))
+    End Sub
+
+    ' A line typed at the prompt and Enter pressed, as the console's text box gives them.
+    Private Shared Sub Type(con As CCNADSim.frmroutsim, text As String)
+        con.txtconsole.AppendText(text)
+        Ui.Run(con, "txtconsole_KeyPress", con.txtconsole, New KeyPressEventArgs(ChrW(13)))
+        Application.DoEvents()
+    End Sub
 End Class

@@ -36,7 +36,8 @@ Public Class MainWindowJobs
         Return Application.OpenForms.OfType(Of T)().Single()
     End Function
 
-    Private Shared Function MainWindow() As CCNADSim.frmnetsimmain
+    Friend Shared Function MainWindow() As CCNADSim.frmnetsimmain
+        Ui.CloseAll()
         For Each d In {"labs", "user_conf", "user_guiconf"}
             IO.Directory.CreateDirectory(IO.Path.Combine(CCNADSim.App_path(), d))
         Next

@@ -18,20 +18,12 @@ Public Class MainWindowTests
         End Using
     End Sub
 
-    Private Shared Function OpenMainWindow() As CCNADSim.frmnetsimmain
-        CCNADSim.procto_accdatabase()
-        CCNADSim.blnisfrunning = False
-        Dim frm As New CCNADSim.frmnetsimmain
-        frm.Show()
-        Return frm
-    End Function
-
     <Fact>
     Public Sub MainWindowOpensWithPicturesStatusBarAndButtons()
         For Each f In {"netsimconsolesim", "netsimguibased", "netsimnetwdes", "netsimnetessmanual", "certsim"}
             Assert.True(IO.File.Exists(IO.Path.Combine(CCNADSim.App_path(), f & ".jpg")), f)
         Next
-        Using frm = OpenMainWindow()
+        Using frm = MainWindowJobs.MainWindow()
             Assert.NotNull(frm.PictureBox2.Image)
             ' Timer1 (the slideshow) starts once its four pictures have loaded.
             Assert.True(frm.Timer1.Enabled)
