@@ -84,3 +84,23 @@ INSERT INTO tblsublabcmds1 VALUES
 (912,'domain',0,0,NULL,NULL,NULL,-1,NULL,'Set the name of the VTP administrative domain',909,NULL);
 INSERT INTO tblsublabcmds2 VALUES
 (912,'<WORD>',-1,1,'vtp_domain',NULL,NULL,0,NULL,'The ascii name for the VTP administrative domain',912,NULL);
+-- 913 MPLS (Router Options edit): "ip cef" under the router's "ip" (console row 16);
+-- 914 MPLS: "mpls label protocol ldp";
+-- 915 STP: "spanning-tree vlan <n> root" on a switch;
+-- 916 Switch Fundamentals: "ip default-gateway <a>" on a switch, which sets default_gateway.
+INSERT INTO tblsublabcmds VALUES
+(914,1,'(config)#','mpls','(config)#',-1,0,NULL,NULL,0,NULL,NULL,NULL,-1,'nill','Configure MPLS parameters',NULL,NULL),
+(915,2,'(config)#','spanning-tree','(config)#',-1,0,NULL,NULL,0,NULL,NULL,NULL,-1,'nill','Spanning Tree Subsystem',NULL,NULL),
+(916,2,'(config)#','ip','(config)#',-1,0,NULL,NULL,0,NULL,NULL,NULL,-1,'nill','Global IP configuration subcommands',NULL,NULL);
+INSERT INTO tblsublabcmds1 VALUES
+(913,'cef',-1,0,NULL,NULL,NULL,0,NULL,'Cisco Express Forwarding',16,NULL),
+(914,'label',0,0,NULL,NULL,NULL,-1,NULL,'Label properties',914,NULL),
+(915,'vlan',0,0,NULL,NULL,NULL,-1,NULL,'VLAN Switch Spanning Tree',915,NULL),
+(916,'default-gateway',0,0,NULL,NULL,NULL,-1,NULL,'Specify default gateway (if not routing IP)',916,NULL);
+INSERT INTO tblsublabcmds2 VALUES
+(914,'protocol',0,0,NULL,NULL,NULL,-1,NULL,'Set platform default label distribution protocol',914,NULL),
+(915,'<VLAN_NUM>',0,0,NULL,NULL,NULL,-1,NULL,'Spanning tree VLAN id',915,NULL),
+(916,'<A.B.C.D>',-1,1,'default_gateway',NULL,NULL,0,NULL,'IP address of default gateway',916,NULL);
+INSERT INTO tblsublabcmds3 VALUES
+(914,'ldp',0,0,NULL,NULL,NULL,0,NULL,'Use LDP (default)',914,NULL),
+(915,'root',0,0,NULL,NULL,NULL,0,NULL,'Configure switch as root',915,NULL);

@@ -3,7 +3,8 @@ Imports DordeRen
 Imports Xunit
 
 ' Dialogs of the demo-blocked nodes, opened directly behind the node's notice: each keeps its own
-' demo notice and writes nothing but what the demo edition still sends.
+' demo notice and writes nothing but what the demo edition still sends (the VPN wizard's IKE policy and
+' transform set pages close without saving).
 Public Class DemoTests
     <Fact>
     Public Sub BlockedDialogsShowTheNoticeAndSendOnlyUnicastRouting()
@@ -21,6 +22,12 @@ Public Class DemoTests
         v6.chkipv6unicastrouting.Checked = True
         Assert.Single(Click(v6, "butok"))
         Assert.Equal({"enable"}, Rows("select R1 from routervariables where Config_Variable = 'unicast_routing'"))
+        Dim rip As New frmipv6ripconfiguration, eigrp As New frmipv6eigrpconfiguration
+        For Each f As Form In {rip, eigrp}
+            f.Show()
+            Ctl(Of CheckBox)(f, "chkipv6unicastrouting").Checked = True
+            Assert.Equal({Demo}, Click(f, "butok"))
+        Next
     End Sub
 
     <Fact>
@@ -32,12 +39,22 @@ Public Class DemoTests
         Dim w2 = Form(Of frmvpnwizard2)()
         w2.txtpeeripadd.Text = "10.1.1.2" : w2.txtpresharekey.Text = "secret123"
         Assert.Empty(Click(w2, "butnext"))
-        Assert.NotNull(Form(Of frmvpnwizard3)())
+        Click(Form(Of frmvpnwizard3)(), "butadd")
+        Dim ike = Form(Of Frmaddikepolicy)()
+        ike.txtpriority.Text = "10" : ike.cboencryption.Text = "aes" : ike.cbohash.Text = "sha" : ike.txtlifetime.Text = "86400"
+        Assert.Empty(Click(ike, "butok"))
+        Click(Form(Of frmvpnwizard3)(), "butnext")
+        Click(Form(Of frmvpnwizard4)(), "butadd")
+        Dim ts = Form(Of Frmaddtransformset)()
+        ts.txttransformname.Text = "ts1" : ts.cboencryptionalgorithm.Text = "esp-aes"
+        Assert.Empty(Click(ts, "butok"))
+        Click(Form(Of frmvpnwizard4)(), "butnext")
+        Assert.NotNull(Form(Of frmvpnwizard6)())
         Dim w6 As New frmvpnwizard6
         w6.Show()
         w6.txtsourceipadd.Text = "192.168.1.0" : w6.txtdestipadd.Text = "192.168.2.0"
         Assert.Empty(Click(w6, "butnext"))
-        Assert.NotNull(Form(Of frmvpnwizard5)())
-        Assert.Empty(Rows("select dev_ref from tbl_vpninfo union all select dev_ref from tbl_vpncryptomap_info"))
+        Assert.StartsWith("Pre-shared key : " & vbCrLf & "IKE Policies", Form(Of frmvpnwizard5)().txtsummary.Text)
+        Assert.Empty(Rows("select dev_ref from tbl_vpninfo union all select dev_ref from tbl_vpncryptomap_info union all select dev_ref from tbl_vpntranformset_info"))
     End Sub
 End Class

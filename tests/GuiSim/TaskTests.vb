@@ -3,7 +3,7 @@ Imports DordeRen
 Imports Xunit
 
 ' Router Tasks beyond Router Options: User Accounts/View (frmadditionaltask "ua" → frmadduseraccount) and
-' ACL Editor ("acl" → frmaclrule); VTP on the switch, and two forms no node opens (frmdeviceinformation,
+' ACL Editor ("acl" → frmaclrule), MPLS ("mpls" → frmdevproperties); VTP on the switch, and two forms no node opens (frmdeviceinformation,
 ' frmdeliverconftorouter).
 Public Class TaskTests
     <Fact>
@@ -29,6 +29,21 @@ Public Class TaskTests
         Assert.Equal({"10|True|192.168.1.0|0.0.0.255|1"}, Rows("select accesslist_num, deny, ip, wildcard_mask, ref_devce from access_list"))
         Dim a = Form(Of frmadditionaltask)()
         Assert.Equal("10", Convert.ToString(a.dgdeviceprop.Rows(0).Cells(0).Value))
+    End Sub
+
+    <Fact>
+    Public Sub MplsSavesCefAndLdp()
+        Dim cp = Open()
+        Node(cp, "MPLS")
+        Dim a = Form(Of frmadditionaltask)()
+        a.dgdeviceprop.Rows(0).Selected = True
+        Click(a, "butedit")
+        Dim p = Form(Of frmdevproperties)()
+        p.TabControl1.SelectedTab = p.TabPage3
+        p.chkenipcef.Checked = True : p.chkenmplsprot.Checked = True
+        Assert.Empty(Click(p, "butsavempls"))
+        Assert.Equal({"enable"}, Rows("select R1 from routervariables where Config_Variable = 'ip_cef'"))
+        Assert.Contains("|ldp", String.Join(" ", Rows("select dev_num, mpls_protocol from mpls_prot_det where dev_num = 1")), StringComparison.OrdinalIgnoreCase)
     End Sub
 
     <Fact>
