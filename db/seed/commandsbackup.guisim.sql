@@ -104,3 +104,11 @@ INSERT INTO tblsublabcmds2 VALUES
 INSERT INTO tblsublabcmds3 VALUES
 (914,'ldp',0,0,NULL,NULL,NULL,0,NULL,'Use LDP (default)',914,NULL),
 (915,'root',0,0,NULL,NULL,NULL,0,NULL,'Configure switch as root',915,NULL);
+-- 917 IPv6 Static Routing: "ipv6 route <prefix>/<length> <next hop>" under "ipv6" (908).
+INSERT INTO tblsublabcmds1 VALUES
+(917,'route',0,0,NULL,NULL,NULL,-1,NULL,'Configure static routes',908,NULL);
+INSERT INTO tblsublabcmds2 VALUES
+(917,'<ipv6-prefix/prefixlength>',0,0,NULL,NULL,NULL,-1,NULL,'IPv6 prefix',917,NULL);
+INSERT INTO tblsublabcmds3 VALUES
+(917,'<ipv6-address>',0,0,NULL,NULL,NULL,0,NULL,'IPv6 address of next-hop',917,NULL);
+INSERT INTO tblevalsyntax (syntax_index,placeholder) VALUES (904,'<ipv6-prefix/prefixlength>'),(905,'<ipv6-address>');

@@ -91,7 +91,7 @@ Public Class MainProgramLabTests
         view.Show()
         Ui.Closing(Sub() view.butloadlab.PerformClick())
         Ui.Run(con, "OnActivated", EventArgs.Empty)
-        Array.ForEach(IO.Directory.GetFiles(IO.Path.Combine(Ui.Folder, "user_conf"), "console_lab1_demo_1.*"), AddressOf IO.File.Delete)
+        Array.ForEach(IO.Directory.GetFiles(IO.Directory.CreateDirectory(IO.Path.Combine(Ui.Folder, "user_conf")).FullName, "console_lab1_demo_1.*"), AddressOf IO.File.Delete)
         Type(con, "show clock")
         Assert.Equal(0, Db.Sql("select count(*) from Lab_DemoExercises where labind=1 and lab_completed<>0"))
         Type(con, "enable")
