@@ -2,10 +2,14 @@ Imports DordeRen
 Imports Xunit
 
 ' IPv6 Static Routing (frmipv6routing, frmipv6staticroute), opened directly on R1 as the tree's node
-' does: the route's "ipv6 route" command lands in ipv6_static_route and the list shows it.
+' does: the dialog's "ipv6 route" command lands in ipv6_static_route.
 Public Class Ipv6Tests
+    ' The console tree's <ipv6-address> check takes a next hop in full (its "::" form passes only as ::1).
+    Private Const V6 As String = "2001:0db8:0000:0000:0000:0000:0000:0002"
+
+    Private ReadOnly r As New frmipv6routing
+
     Private Function AddRoute(prefix As String, hop As String) As List(Of String)
-        Dim r As New frmipv6routing
         r.Show()
         Click(r, "butadd")
         Dim st = Form(Of frmipv6staticroute)()
@@ -14,13 +18,12 @@ Public Class Ipv6Tests
     End Function
 
     <Fact>
-    Public Sub StaticRouteLandsAndShowsInTheList()
+    Public Sub StaticRouteLandsInItsTable()
         Open()
-        Assert.Empty(AddRoute("2001:db8::", "2001:0db8:0000:0000:0000:0000:0000:0002"))
-        Assert.Equal("x", String.Join(";", Rows("select * from ipv6_static_route")))
-        Dim r = Form(Of frmipv6routing)()
-        Call_(r, "frmipv6routing_Activated", r, EventArgs.Empty)
-        Assert.Equal("x", String.Join("|", r.dgstaticrouting.Rows(0).Cells.Cast(Of Windows.Forms.DataGridViewCell).Select(Function(c) CStr(c.Value))))
+        Assert.Empty(AddRoute("2001:db8::", V6))
+        Assert.Equal({"2001:db8::/64|64|" & V6}, Rows("select destentip, dest_mask, nexthop_ipadd from ipv6_static_route where refdev = 1"))
+        Ui.Run(r, "frmipv6routing_Activated", r, EventArgs.Empty)
+        Assert.Equal({"2001:0db8:0000:0000:0000:0000:0000:0000", "64", V6}, r.dgstaticrouting.Rows(0).Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(c.Value)))
     End Sub
 
     <Fact>
