@@ -24,7 +24,7 @@ Public Class ConfigTests
     Public Sub RouterOptionsHostnameIsGradedAndSet()
         Dim cp = Open()
         Expect("Core")
-        Exec("update LabDemoGUI_CorAnswers set cmdname = 'hostname' where labind = 901")
+        Db.Sql("update LabDemoGUI_CorAnswers set cmdname = 'hostname' where labind = 901")
         Node(cp, "Router Options")
         Dim a = Form(Of frmadditionaltask)()
         Assert.Equal("R1", a.dgdeviceprop.Rows(0).Cells(2).Value)
@@ -34,7 +34,7 @@ Public Class ConfigTests
         p.txthostname.Text = "Core"
         Assert.Empty(Click(p, "butdevclose"))
         Assert.True(Graded("Core"))
-        Assert.Equal({"Core"}, Rows("select distinct R1 from routervariables where Config_Variable = 'HostName'"))
+        Assert.Equal({"Core"}, Db.Rows("select distinct R1 from routervariables where Config_Variable = 'HostName'"))
     End Sub
 
     <Fact>
@@ -47,7 +47,7 @@ Public Class ConfigTests
         r.txtoutsideipadd1.Text = "10" : r.txtoutsideipadd2.Text = "1" : r.txtoutsideipadd3.Text = "1" : r.txtoutsideipadd4.Text = "5"
         r.cbodirection.Text = "From inside to outside"
         Assert.Empty(Click(r, "butok"))
-        Assert.Equal({"192.168.1.10|10.1.1.5"}, Rows("select inside_local, inside_global from nat_inout"))
+        Assert.Equal({"192.168.1.10|10.1.1.5"}, Db.Rows("select inside_local, inside_global from nat_inout"))
     End Sub
 
     <Fact>
@@ -59,7 +59,7 @@ Public Class ConfigTests
         v.txtvlannumber.Text = "10" : v.txtvlanname.Text = "Sales"
         Assert.Empty(Click(v, "butadd"))
         Assert.Empty(Click(v, "butok"))
-        Assert.Equal({"10|Sales|3"}, Rows("select vlan_num, vlan_name, ref_dev from vlan_info"))
+        Assert.Equal({"10|Sales|3"}, Db.Rows("select vlan_num, vlan_name, ref_dev from vlan_info"))
         Assert.Contains("Sales", Show(cp, "show vlan"))
     End Sub
 
@@ -75,8 +75,8 @@ Public Class ConfigTests
         pc.txtsubnetmask1.Text = "255" : pc.txtsubnetmask2.Text = "255" : pc.txtsubnetmask3.Text = "255" : pc.txtsubnetmask4.Text = "0"
         pc.txtdefgate1.Text = "192" : pc.txtdefgate2.Text = "168" : pc.txtdefgate3.Text = "1" : pc.txtdefgate4.Text = "1"
         Assert.Empty(Click(pc, "butok"))
-        Assert.Equal({"192.168.1.20|255.255.255.0|192.168.1.1"}, Rows("select ipadd, maskadd, defgateway from pcipv4prop where hostname = 'PC1'"))
-        Assert.Equal({"192.168.1.20"}, Rows("select ip from route_ip where ref = 4"))
+        Assert.Equal({"192.168.1.20|255.255.255.0|192.168.1.1"}, Db.Rows("select ipadd, maskadd, defgateway from pcipv4prop where hostname = 'PC1'"))
+        Assert.Equal({"192.168.1.20"}, Db.Rows("select ip from route_ip where ref = 4"))
         Pick(cp, 0)
         Assert.Contains("Success rate is 100 percent", Ping(cp, "192.168.1.20"))
     End Sub
@@ -88,6 +88,6 @@ Public Class ConfigTests
         Dim add As New frmadddhcppool("a")
         add.Show()
         Assert.Equal({Demo}, Click(add, "butok"))
-        Assert.Empty(Rows("select * from dhcp_info_tbl where pool_name <> 'UA'"))
+        Assert.Empty(Db.Rows("select * from dhcp_info_tbl where pool_name <> 'UA'"))
     End Sub
 End Class

@@ -16,12 +16,12 @@ Public Class DemoTests
         Dim b As New frmdhcpbindings
         b.Show()
         Assert.Equal({Demo}, Click(b, "butobt"))
-        Assert.Empty(Rows("select ref from redist_tbl union all select ref_dev from tbl_hsrpinfo"))
+        Assert.Empty(Db.Rows("select ref from redist_tbl union all select ref_dev from tbl_hsrpinfo"))
         Dim v6 As New frmipv6configuration
         v6.Show()
         v6.chkipv6unicastrouting.Checked = True
         Assert.Single(Click(v6, "butok"))
-        Assert.Equal({"enable"}, Rows("select R1 from routervariables where Config_Variable = 'unicast_routing'"))
+        Assert.Equal({"enable"}, Db.Rows("select R1 from routervariables where Config_Variable = 'unicast_routing'"))
         Dim rip As New frmipv6ripconfiguration, eigrp As New frmipv6eigrpconfiguration
         For Each f As Form In {rip, eigrp}
             f.Show()
@@ -55,6 +55,6 @@ Public Class DemoTests
         w6.txtsourceipadd.Text = "192.168.1.0" : w6.txtdestipadd.Text = "192.168.2.0"
         Assert.Empty(Click(w6, "butnext"))
         Assert.StartsWith("Pre-shared key : " & vbCrLf & "IKE Policies", Form(Of frmvpnwizard5)().txtsummary.Text)
-        Assert.Empty(Rows("select dev_ref from tbl_vpninfo union all select dev_ref from tbl_vpncryptomap_info union all select dev_ref from tbl_vpntranformset_info"))
+        Assert.Empty(Db.Rows("select dev_ref from tbl_vpninfo union all select dev_ref from tbl_vpncryptomap_info union all select dev_ref from tbl_vpntranformset_info"))
     End Sub
 End Class

@@ -16,9 +16,9 @@ Public Class FileTests
         Try
             Assert.Equal({"Save Config As", "Configuration saved"}, Node(cp, "Save Configuration"))
             Assert.Contains("[PC1]", File.ReadAllText(FileAnswer))
-            Exec("update routervariables set R1 = 'Zed' where Config_Variable = 'HostName'")
+            Db.Sql("update routervariables set R1 = 'Zed' where Config_Variable = 'HostName'")
             Assert.Equal({"Load Config File", "Configuration loaded successfully"}, Node(cp, "Load Configuration"))
-            Assert.Equal({"R1"}, Rows("select distinct R1 from routervariables where Config_Variable = 'HostName'"))
+            Assert.Equal({"R1"}, Db.Rows("select distinct R1 from routervariables where Config_Variable = 'HostName'"))
         Finally
             File.Delete(FileAnswer)
             FileAnswer = Nothing
@@ -32,7 +32,7 @@ Public Class FileTests
         Try
             File.WriteAllLines(FileAnswer, {"<2621XM>", "[R9]", "HostName:R9"})
             Assert.Equal({"Open Exported File"}, Node(cp, "Open Exported File"))
-            Assert.Equal({"1|2621XM|R9"}, Rows("select * from device"))
+            Assert.Equal({"1|2621XM|R9"}, Db.Rows("select * from device"))
             Assert.Equal("R9", deviceused)
         Finally
             File.Delete(FileAnswer)

@@ -24,7 +24,7 @@ Public Class InterfaceTests
         Assert.Empty(Click(Form(Of frmdefaultroute)(), "butnext"))
         Click(Form(Of frminterfacesummary)(), "butfinish")
         Assert.EndsWith("Configuration delivered to router", Form(Of frmcomdel)().txtcomdel.Text)
-        Assert.Equal({"UA"}, Rows("select ip_address from int_det where ref = 1 and int_name = 'Serial0/1'"))
+        Assert.Equal({"UA"}, Db.Rows("select ip_address from int_det where ref = 1 and int_name = 'Serial0/1'"))
     End Sub
 
     <Fact>
@@ -39,6 +39,6 @@ Public Class InterfaceTests
         Assert.Equal("10", ed.txtipadd1.Text)
         ed.txtipadd4.Text = "9"
         Assert.Equal({Demo}, Click(ed, "butok"))
-        Assert.Equal({"10.1.1.1"}, Rows("select ip from route_ip where ref = 1 and int_name = 'Serial0/0'"))
+        Assert.Equal({"10.1.1.1"}, Db.Rows("select ip from route_ip where ref = 1 and int_name = 'Serial0/0'"))
     End Sub
 End Class

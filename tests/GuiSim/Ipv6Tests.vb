@@ -21,7 +21,7 @@ Public Class Ipv6Tests
     Public Sub StaticRouteLandsInItsTable()
         Open()
         Assert.Empty(AddRoute("2001:db8::", V6))
-        Assert.Equal({"2001:db8::/64|64|" & V6}, Rows("select destentip, dest_mask, nexthop_ipadd from ipv6_static_route where refdev = 1"))
+        Assert.Equal({"2001:db8::/64|64|" & V6}, Db.Rows("select destentip, dest_mask, nexthop_ipadd from ipv6_static_route where refdev = 1"))
         Ui.Run(r, "frmipv6routing_Activated", r, EventArgs.Empty)
         Assert.Equal({"2001:0db8:0000:0000:0000:0000:0000:0000", "64", V6}, r.dgstaticrouting.Rows(0).Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(c.Value)))
     End Sub
@@ -30,6 +30,6 @@ Public Class Ipv6Tests
     Public Sub BadAddressIsRefused()
         Open()
         Assert.Equal({"Enter valid ipv6 nexthop address"}, AddRoute("2001:db8::", "fe80::1"))
-        Assert.Empty(Rows("select * from ipv6_static_route"))
+        Assert.Empty(Db.Rows("select * from ipv6_static_route"))
     End Sub
 End Class

@@ -19,7 +19,7 @@ Public Class RoutingTests
         Dim cp = Open()
         Assert.Empty(AddRoute(cp, "10.9.0.0", "255.255.0.0", "10.1.1.2"))
         Assert.True(Graded("10.9.0.0#255.255.0.0#10.1.1.2"))
-        Assert.Equal({"10.9.0.0|255.255.0.0|10.1.1.2"}, Rows("select dest_ipadd, dest_mask, nexthop_ipadd from staticroutedet"))
+        Assert.Equal({"10.9.0.0|255.255.0.0|10.1.1.2"}, Db.Rows("select dest_ipadd, dest_mask, nexthop_ipadd from staticroutedet"))
         Done(cp, Form(Of frmrouting)())
         Assert.Contains("Gateway of last resort is 10.1.1.2 to network 10.9.0.0", Show(cp, "show ip route"))
     End Sub
@@ -28,7 +28,7 @@ Public Class RoutingTests
     Public Sub BadAddressIsRefused()
         Assert.Equal({"Enter the valid nexthop ip address"}, AddRoute(Open(), "10.9.0.0", "255.255.0.0", "10.1.1.300"))
         Assert.False(Graded("10.9.0.0#255.255.0.0#10.1.1.300"))
-        Assert.Empty(Rows("select * from staticroutedet"))
+        Assert.Empty(Db.Rows("select * from staticroutedet"))
     End Sub
 
     <Fact>
@@ -39,6 +39,6 @@ Public Class RoutingTests
         ed.Show()
         Click(ed, "butripadd")
         Assert.Equal({Demo}, Click(Form(Of frmaddnetwork)(), "butok"))
-        Assert.Empty(Rows("select * from route_ip where nw_protocol = 'r'"))
+        Assert.Empty(Db.Rows("select * from route_ip where nw_protocol = 'r'"))
     End Sub
 End Class

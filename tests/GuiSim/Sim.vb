@@ -5,18 +5,12 @@ Imports DordeRen
 ' Opens the router GUI through DordeRen's entry class as the main program does (database and lab
 ' files from the test output folder), picks a device and drives the task tree and its dialogs.
 Friend Module Sim
-    Friend ReadOnly Folder As String = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c)
     Friend Const Demo As String = "This feature is not available in demo version"
 
     Function Open(Optional dev As Integer = 0) As frmciscocp
-        Ui.CloseAll()
         blnbutendis = False
-        Dim cp As New CalranexCP
-        cp.getdatabase_path = Folder
-        cp.getdatabase_path1 = IO.Path.Combine(IO.Path.GetTempPath(), "netsimwdesforccna")
-        cp.callingmainform()
-        Application.DoEvents()
-        Dim f1 = CType(Application.OpenForms("frmciscocp"), frmciscocp)
+        Dim f1 = CType(Ui.OpenCp(), frmciscocp)
+        Db.Con = Function() con
         Pick(f1, dev)
         Return f1
     End Function
@@ -30,7 +24,7 @@ Friend Module Sim
     ' Clicks a tree node by its text, as the user does; returns the texts of the message boxes it showed.
     Function Node(cp As frmciscocp, text As String) As List(Of String)
         Dim n = cp.trdevconf.Nodes.Cast(Of TreeNode).SelectMany(Function(p) p.Nodes.Cast(Of TreeNode)).First(Function(x) x.Text.Trim() = text)
-        Return Modal(Sub() Call_(cp, "trdevconf_NodeMouseClick", cp.trdevconf, New TreeNodeMouseClickEventArgs(n, MouseButtons.Left, 1, 0, 0)))
+        Return Modal(Sub() Ui.Run(cp, "trdevconf_NodeMouseClick", cp.trdevconf, New TreeNodeMouseClickEventArgs(n, MouseButtons.Left, 1, 0, 0)))
     End Function
 
     ' Closes a dialog a node opened, so that the tree takes the next click.
@@ -69,10 +63,6 @@ Friend Module Sim
     Function Ctl(Of T As Control)(f As Form, name As String) As T
         Return CType(f.Controls.Find(name, True).First(), T)
     End Function
-
-    Sub Call_(target As Object, name As String, ParamArray args() As Object)
-        target.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(target, args)
-    End Sub
 
     ' Clicks a button of a form; returns the texts of the message boxes it showed.
     Function Click(f As Form, button As String) As List(Of String)
@@ -123,39 +113,12 @@ Friend Module Sim
     ' Makes value the expected answer of a lab step for the picked device, as a loaded lab does.
     Sub Expect(value As String)
         gintlabind = 901
-        Exec("delete from LabDemoGUI_CorAnswers where labind = 901")
-        Exec("insert into LabDemoGUI_CorAnswers (labind, devname, labconftype, corans, userans, cmdname) values (901, ?, 'gui', ?, 0, 'step')", deviceused, value)
+        Db.Sql("delete from LabDemoGUI_CorAnswers where labind = 901")
+        Db.Sql("insert into LabDemoGUI_CorAnswers (labind, devname, labconftype, corans, userans, cmdname) values (901, ?, 'gui', ?, 0, 'step')", deviceused, value)
     End Sub
 
     ' Whether the lab grading marked the expected answer as given.
     Function Graded(value As String) As Boolean
-        Return Rows("select userans from LabDemoGUI_CorAnswers where labind = 901 and corans = '" & value & "'").Single() = "True"
-    End Function
-
-    Sub Exec(sql As String, ParamArray values() As Object)
-        Using cmd As IDbCommand = con.Sqlite.CreateCommand()
-            cmd.CommandText = sql
-            For Each v In values
-                Dim p = cmd.CreateParameter()
-                p.Value = v
-                cmd.Parameters.Add(p)
-            Next
-            cmd.ExecuteNonQuery()
-        End Using
-    End Sub
-
-    ' Rows of a query on the program's own connection, each row joined with "|".
-    Function Rows(sql As String) As List(Of String)
-        Dim l As New List(Of String)
-        Using cmd As IDbCommand = con.Sqlite.CreateCommand()
-            cmd.CommandText = sql
-            Using r = cmd.ExecuteReader()
-                While r.Read()
-                    Dim rd = r
-                    l.Add(String.Join("|", Enumerable.Range(0, rd.FieldCount).Select(Function(i) Convert.ToString(rd(i)))))
-                End While
-            End Using
-        End Using
-        Return l
+        Return Db.Rows("select userans from LabDemoGUI_CorAnswers where labind = 901 and corans = '" & value & "'").Single() = "True"
     End Function
 End Module

@@ -12,7 +12,7 @@ Public Class SwitchTests
         f.txthostname.Text = "Access1"
         f.txtdefgate1.Text = "192" : f.txtdefgate2.Text = "168" : f.txtdefgate3.Text = "1" : f.txtdefgate4.Text = "1"
         Assert.Equal({"Demo version do not support all the features"}, Click(f, "butok"))
-        Assert.Equal({"192.168.1.1", "Access1"}, Rows("select SW1 from routervariables where Config_Variable in ('default_gateway', 'HostName') order by Config_Variable"))
+        Assert.Equal({"192.168.1.1", "Access1"}, Db.Rows("select SW1 from routervariables where Config_Variable in ('default_gateway', 'HostName') order by Config_Variable"))
     End Sub
 
     <Fact>
@@ -20,9 +20,9 @@ Public Class SwitchTests
         Dim cp = Open(2)
         Node(cp, "STP")
         Dim s = Form(Of frmstpconfiguration)()
-        Assert.Equal({"False"}, Rows("select root_switch from stp_info where devname = 'SW1'"))
+        Assert.Equal({"False"}, Db.Rows("select root_switch from stp_info where devname = 'SW1'"))
         s.chkrootswitch.Checked = True : s.txthellotime.Text = "2"
         Assert.Equal({Demo}, Click(s, "butok"))
-        Assert.Equal({"True"}, Rows("select root_switch from stp_info where devname = 'SW1'"))
+        Assert.Equal({"True"}, Db.Rows("select root_switch from stp_info where devname = 'SW1'"))
     End Sub
 End Class

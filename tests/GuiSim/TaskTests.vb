@@ -15,7 +15,7 @@ Public Class TaskTests
         u.txtusername.Text = "admin" : u.txtpassword.Text = "cisco" : u.txtconfirmpassword.Text = "cisco"
         u.cboprevlevel.Text = "15"
         Assert.Empty(Click(u, "butsave"))
-        Assert.Equal({"admin|cisco|15"}, Rows("select user_name, user_pass, previlege from aaaservtbl where dev_no = 1"))
+        Assert.Equal({"admin|cisco|15"}, Db.Rows("select user_name, user_pass, previlege from aaaservtbl where dev_no = 1"))
     End Sub
 
     <Fact>
@@ -26,7 +26,7 @@ Public Class TaskTests
         Dim r = Form(Of frmaclrule)()
         r.txtaclnum.Text = "10" : r.cboaction.Text = "deny" : r.txtsource.Text = "192.168.1.0" : r.txtsourcemask.Text = "0.0.0.255"
         Assert.Empty(Click(r, "butok"))
-        Assert.Equal({"10|True|192.168.1.0|0.0.0.255|1"}, Rows("select accesslist_num, deny, ip, wildcard_mask, ref_devce from access_list"))
+        Assert.Equal({"10|True|192.168.1.0|0.0.0.255|1"}, Db.Rows("select accesslist_num, deny, ip, wildcard_mask, ref_devce from access_list"))
         Dim a = Form(Of frmadditionaltask)()
         Assert.Equal("10", Convert.ToString(a.dgdeviceprop.Rows(0).Cells(0).Value))
     End Sub
@@ -42,8 +42,8 @@ Public Class TaskTests
         p.TabControl1.SelectedTab = p.TabPage3
         p.chkenipcef.Checked = True : p.chkenmplsprot.Checked = True
         Assert.Empty(Click(p, "butsavempls"))
-        Assert.Equal({"enable"}, Rows("select R1 from routervariables where Config_Variable = 'ip_cef'"))
-        Assert.Contains("|ldp", String.Join(" ", Rows("select dev_num, mpls_protocol from mpls_prot_det where dev_num = 1")), StringComparison.OrdinalIgnoreCase)
+        Assert.Equal({"enable"}, Db.Rows("select R1 from routervariables where Config_Variable = 'ip_cef'"))
+        Assert.Contains("|ldp", String.Join(" ", Db.Rows("select dev_num, mpls_protocol from mpls_prot_det where dev_num = 1")), StringComparison.OrdinalIgnoreCase)
     End Sub
 
     <Fact>
@@ -53,7 +53,7 @@ Public Class TaskTests
         v.Show()
         v.cbovtpmode.Text = "transparent" : v.txtdomainname.Text = "lab"
         Assert.Empty(Click(v, "butok"))
-        Assert.Equal({"transparent", "lab"}, Rows("select SW1 from routervariables where Config_Variable in ('vtp_mode', 'vtp_domain') order by Config_Variable desc"))
+        Assert.Equal({"transparent", "lab"}, Db.Rows("select SW1 from routervariables where Config_Variable in ('vtp_mode', 'vtp_domain') order by Config_Variable desc"))
     End Sub
 
     <Fact>
@@ -66,6 +66,6 @@ Public Class TaskTests
         Dim del As New frmdeliverconftorouter
         del.Show()
         del.chksaveruntostart.Checked = True
-        Assert.Contains("hostname R1", Rows("select R1 from routervariables where Config_Variable = 'startup-config'").Single())
+        Assert.Contains("hostname R1", Db.Rows("select R1 from routervariables where Config_Variable = 'startup-config'").Single())
     End Sub
 End Class
