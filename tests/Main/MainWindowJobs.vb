@@ -25,13 +25,6 @@ Public Class MainWindowJobs
         Return seen
     End Function
 
-    Private Shared Function Scalar(sql As String) As Object
-        Using cmd = CCNADSim.con.Sqlite.CreateCommand()
-            cmd.CommandText = sql
-            Return cmd.ExecuteScalar()
-        End Using
-    End Function
-
     Private Shared Function Opened(Of T As Form)() As T
         Return Application.OpenForms.OfType(Of T)().Single()
     End Function
@@ -42,6 +35,7 @@ Public Class MainWindowJobs
             IO.Directory.CreateDirectory(IO.Path.Combine(CCNADSim.App_path(), d))
         Next
         CCNADSim.procto_accdatabase()
+        Db.Con = Function() CCNADSim.con
         CCNADSim.blnisfrunning = False
         Dim frm As New CCNADSim.frmnetsimmain
         frm.Show()
@@ -103,19 +97,19 @@ Public Class MainWindowJobs
         Dim conf = IO.Path.Combine(CCNADSim.App_path(), "user_conf", "lab1_demo_1.con")
         Dim backup = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "user_backup", "ce-CCNADNetSim")
         Try
-            Scalar("update Lab_DemoExercises set last_attempted = -1 where labind = 1")
+            Db.Sql("update Lab_DemoExercises set last_attempted = -1 where labind = 1")
             IO.File.WriteAllText(conf, "saved")
             Assert.StartsWith("Backedup successfuly", Answering(Sub() frm.butbackuplabconf.PerformClick()).Single())
             Assert.True(IO.File.Exists(IO.Path.Combine(backup, "backup.xml")))
             Assert.Equal("saved", IO.File.ReadAllText(IO.Path.Combine(backup, "user_conf", "lab1_demo_1.con")))
 
-            Scalar("update Lab_DemoExercises set last_attempted = 0 where labind = 1")
+            Db.Sql("update Lab_DemoExercises set last_attempted = 0 where labind = 1")
             IO.File.WriteAllText(conf, "changed")
             Assert.Equal({"Lab configuration restored successfuly"}, Answering(Sub() frm.mnurestorelabconf.PerformClick()))
-            Assert.True(CBool(Scalar("select last_attempted from Lab_DemoExercises where labind = 1")))
+            Assert.True(CBool(Db.Sql("select last_attempted from Lab_DemoExercises where labind = 1")))
             Assert.Equal("saved", IO.File.ReadAllText(conf))
         Finally
-            Scalar("update Lab_DemoExercises set last_attempted = 0 where labind = 1")
+            Db.Sql("update Lab_DemoExercises set last_attempted = 0 where labind = 1")
             IO.File.Delete(conf)
             frm.Dispose()
         End Try
