@@ -296,6 +296,7 @@ Public Class frmswitchfundamentals
                     txthostname.Focus()
                     Exit Sub
                 Else
+                    ifacetype = "nill"
                     prompt = "(config)#"
                     query_rec = "hostname " & txthostname.Text
                     multicmdlevelcheck2()
