@@ -99,11 +99,19 @@ Friend NotInheritable Class Ui
         Next
     End Sub
 
-    ' An answer to Mono's file dialog: the file name typed in and Save or Open pressed.
+    ' An answer to Mono's file dialog: the home folder entered by its place button, the file name typed in and Save or
+    ' Open pressed. Mono's dialog refuses a save while the folder it shows does not exist (one that another dialog left,
+    ' or a Desktop folder the machine lacks).
     Shared Function FileName(path As String) As Action(Of Form)
         Return Sub(f)
+                   Run(Inner(f).First(Function(c) c.Text = "Personal"), "OnClick", EventArgs.Empty)
                    f.Controls.OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso Not c.Text.Contains("(*.")).Text = path
                    f.Controls.OfType(Of Button).First(Function(b) b.Text = "Save" Or b.Text = "Open").PerformClick()
                End Sub
+    End Function
+
+    ' A control and all the controls inside it.
+    Shared Function Inner(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(Inner(x)))
     End Function
 End Class

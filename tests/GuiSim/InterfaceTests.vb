@@ -11,7 +11,7 @@ Public Class InterfaceTests
         Assert.Equal({Demo}, Node(cp, "Interface and Connections"))
         Dim ic As New frminterfacesandconnections
         ic.Show()
-        Dim pick = Inner(ic).OfType(Of RadioButton).Single()
+        Dim pick = Ui.Inner(ic).OfType(Of RadioButton).Single()
         Assert.Equal("Serial0/1", pick.Text)
         pick.Checked = True
         Click(ic, "butcreatenewconn")

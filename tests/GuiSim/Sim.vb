@@ -84,11 +84,9 @@ Friend Module Sim
                                        ' Mono's message box draws its text itself, from this field.
                                        Dim msg = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
                                        texts.Add(If(msg IsNot Nothing, CStr(msg.GetValue(f)), f.Text))
-                                       Dim ok = Inner(f).OfType(Of Button).FirstOrDefault(Function(b) b.Text = "Open" Or b.Text = "Save")
+                                       Dim ok = Ui.Inner(f).OfType(Of Button).FirstOrDefault(Function(b) b.Text = "Open" Or b.Text = "Save")
                                        If ok IsNot Nothing AndAlso FileAnswer IsNot Nothing Then
-                                           ' Mono's file dialog: its file name box is the editable combo.
-                                           Inner(f).OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = FileAnswer
-                                           f.BeginInvoke(Sub() ok.PerformClick())
+                                           f.BeginInvoke(Sub() Ui.FileName(FileAnswer)(f))
                                        Else
                                            f.BeginInvoke(Sub() f.Close())
                                        End If
@@ -104,10 +102,6 @@ Friend Module Sim
         End Try
         Application.DoEvents()
         Return texts
-    End Function
-
-    Function Inner(c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(Inner(x)))
     End Function
 
     ' Makes value the expected answer of a lab step for the picked device, as a loaded lab does.
