@@ -41,7 +41,7 @@ Public Class DatabaseTests
 
         ' Jet keeps true as -1, so a comparison with 1 finds nothing.
         Assert.False(Db.Cmd("select * from ip where connected = 1").ExecuteReader.HasRows)
-        Dim rd = Db.Cmd("SELECT * FROM ip where hostname = ? and connected = yes", "r1").ExecuteReader
+        Dim rd = Db.Cmd("SELECT * FROM ip where hostname = ? and connected = yes and interfacetype = 'Serial0'", "r1").ExecuteReader
         Assert.True(rd.Read())
         Assert.Equal("System.Boolean", rd.GetFieldType(4).ToString)
         Assert.Equal(True, rd(4))

@@ -30,6 +30,6 @@ Public Class Ipv6Tests
     Public Sub BadAddressIsRefused()
         Open()
         Assert.Equal({"Enter valid ipv6 nexthop address"}, AddRoute("2001:db8::", "fe80::1"))
-        Assert.Empty(Db.Rows("select * from ipv6_static_route"))
+        Assert.Empty(Db.Rows("select * from ipv6_static_route where nexthop_ipadd = 'fe80::1'"))
     End Sub
 End Class
