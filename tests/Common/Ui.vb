@@ -9,6 +9,11 @@ Friend NotInheritable Class Ui
     ' texts: a message box's own text (Mono's box keeps it in msgbox_text), else the window's name. Fails when an
     ' answer is left over (a window that should have come did not) or throws.
     Shared Function Closing(action As Action, ParamArray answers() As Action(Of Form)) As List(Of String)
+        Return Closing(action, Function(f) f.Name, answers)
+    End Function
+
+    ' The same, with title giving the text of a window other than a message box.
+    Shared Function Closing(action As Action, title As Func(Of Form, String), ParamArray answers() As Action(Of Form)) As List(Of String)
         Dim queue As New Queue(Of Action(Of Form))(answers)
         Dim seen As New HashSet(Of Form)
         Dim texts As New List(Of String)
@@ -18,7 +23,7 @@ Friend NotInheritable Class Ui
                                For Each f As Form In Application.OpenForms
                                    If f.Modal AndAlso f.Visible AndAlso seen.Add(f) Then
                                        Dim msg = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
-                                       texts.Add(If(msg IsNot Nothing, CStr(msg.GetValue(f)), f.Name))
+                                       texts.Add(If(msg IsNot Nothing, CStr(msg.GetValue(f)), title(f)))
                                        Dim answer As Action(Of Form) = If(queue.Count > 0, queue.Dequeue(), Sub(x) x.Close())
                                        f.BeginInvoke(Sub()
                                                          Try

@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports System.Windows.Forms
 Imports DordeRen
 
@@ -72,34 +71,10 @@ Friend Module Sim
     ' The path a file dialog opened during Modal is given (Nothing: the dialog is cancelled).
     Friend FileAnswer As String
 
-    ' Runs action; each modal window it opens is closed from a timer (a file dialog is answered with
-    ' FileAnswer). Returns the texts of those windows.
+    ' Runs action; each modal window it opens is closed (a file dialog, the first window, is answered with
+    ' FileAnswer). Returns the texts of those windows: a message box's text, else the window's title.
     Function Modal(action As Action) As List(Of String)
-        Dim seen As New HashSet(Of Form)
-        Dim texts As New List(Of String)
-        Dim t As New Timer With {.Interval = 100}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms
-                                   If f.Modal AndAlso f.Visible AndAlso seen.Add(f) Then
-                                       ' Mono's message box draws its text itself, from this field.
-                                       Dim msg = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
-                                       texts.Add(If(msg IsNot Nothing, CStr(msg.GetValue(f)), f.Text))
-                                       Dim ok = Ui.Inner(f).OfType(Of Button).FirstOrDefault(Function(b) b.Text = "Open" Or b.Text = "Save")
-                                       If ok IsNot Nothing AndAlso FileAnswer IsNot Nothing Then
-                                           f.BeginInvoke(Sub() Ui.FileName(FileAnswer)(f))
-                                       Else
-                                           f.BeginInvoke(Sub() f.Close())
-                                       End If
-                                       Exit For
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
-        Try
-            action()
-        Finally
-            t.Dispose()
-        End Try
+        Dim texts = Ui.Closing(action, Function(f) f.Text, If(FileAnswer Is Nothing, New Action(Of Form)() {}, {Ui.FileName(FileAnswer)}))
         Application.DoEvents()
         Return texts
     End Function
