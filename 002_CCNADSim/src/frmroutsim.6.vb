@@ -109,8 +109,10 @@ Partial Public Class frmroutsim
             .SelectionStart = 0
             .SelectionLength = Len(txtconsole.Text)
             .SelectedText = buffer
+            ' SendKeys goes to whatever has focus. Under Mono a message box shown on the way leaves no
+            ' control focused, so the console takes the focus back here.
+            .Focus()
         End With
-        ' SendKeys goes to whatever has focus, so the console must still be focused here.
         SendKeys.Send("{UP}")
         SendKeys.Send("{END}")
         query_rec = " "
@@ -589,8 +591,9 @@ Partial Public Class frmroutsim
         SendKeys.Send("{UP}")
     End Sub
     Private Sub txtconsole_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtconsole.Click
-        ' Keeps the caret at the end of the text so input always lands after the prompt.
-        Me.txtconsole.SelectionStart = Me.txtconsole.TextLength - 1 'The mouse cursor is always in the end of the test area
+        ' Keeps the caret at the end of the text so input always lands after the prompt: before the closing
+        ' CR LF, not inside it, where Mono's box would take TextLength - 1.
+        Me.txtconsole.SelectionStart = Len(Me.txtconsole.Text.TrimEnd(ControlChars.Cr, ControlChars.Lf)) 'The mouse cursor is always in the end of the test area
         SendKeys.Send("{END}")
     End Sub
     Private Sub txtconsole_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtconsole.DoubleClick
@@ -616,6 +619,9 @@ Partial Public Class frmroutsim
         ' Editing is re-enabled on every key, except Delete, which makes the box read-only so
         ' earlier output cannot be removed.
         txtconsole.ReadOnly = False
+        ' Mono's box keeps the last SelectionLength set and joins it to the next SelectionStart, which can make
+        ' the handlers' select-all (Start 0, then Length of the text) select nothing; a zero length clears it.
+        txtconsole.SelectionLength = 0
         If e.KeyCode = Keys.Left Then
             condfor_moredisp_inkeydown(intAsc)
         ElseIf e.KeyCode = Keys.Right Then
@@ -626,6 +632,10 @@ Partial Public Class frmroutsim
             txtconsole.ReadOnly = True
         ElseIf e.KeyCode = Keys.Up Then
             condfor_moredisp_inkeydown_forupkey()
+        ElseIf e.KeyCode = Keys.Z And e.Control Then
+            ' Mono's box undoes on Ctrl+Z's KeyDown, Windows's only on its KeyPress, which the
+            ' KeyPress handler marks handled; so the box keeps the console's text here too.
+            e.Handled = True
         End If
     End Sub
 #End Region

@@ -305,6 +305,10 @@ Partial Public Class frmroutsim
         ' (13), Backspace (8), Space (32) and Tab (9).
         If keycode = Keys.Enter Then
             procfor_keyasci13()
+            ' The box's own newline would follow this handler: CR LF on Windows but a bare LF under
+            ' Mono, which the console's vbCrLf splits miss. So the CR LF is put at the caret here.
+            txtconsole.SelectedText = vbCrLf
+            e.Handled = True
 
         ElseIf keycode = Keys.Back Then
             procforkeyascii8(keycode)

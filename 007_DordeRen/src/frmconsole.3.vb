@@ -106,7 +106,8 @@ cont:
         dread.Close()
     End Sub
     Private Sub txtconsole_Click(sender As Object, e As EventArgs) Handles txtconsole.Click
-        txtconsole.SelectionStart = txtconsole.TextLength - 1
+        ' Before the closing CR LF, not inside it, where Mono's box would take TextLength - 1.
+        txtconsole.SelectionStart = Len(txtconsole.Text.TrimEnd(ControlChars.Cr, ControlChars.Lf))
         SendKeys.Send("{END}")
     End Sub
 
@@ -125,6 +126,9 @@ cont:
         ' the arrow handlers depend only on moredisp.
         intkey = Asc(Chr(e.KeyCode))
         txtconsole.ReadOnly = False
+        ' Mono's box keeps the last SelectionLength set and joins it to the next SelectionStart, which can make
+        ' the handlers' select-all (Start 0, then Length of the text) select nothing; a zero length clears it.
+        txtconsole.SelectionLength = 0
         If e.KeyCode = Keys.Left Then
             condfor_moredisp_inkeydown(intkey)
 
@@ -146,6 +150,10 @@ cont:
             ' Down handler absorbs in the same way.
             condfor_moredisp_inkeydown_forupkey()
 
+        ElseIf e.KeyCode = Keys.Z And e.Control Then
+            ' Mono's box undoes on Ctrl+Z's KeyDown, Windows's only on its KeyPress, which the
+            ' KeyPress handler marks handled; so the box keeps the console's text here too.
+            e.Handled = True
         End If
     End Sub
     Private Sub condition_progressbarcheckfor_consolelab()
@@ -443,6 +451,10 @@ cont:
         Select Case intkey
             Case 13
                 procfor_keyasci13()
+                ' The box's own newline would follow this handler: CR LF on Windows but a bare LF
+                ' under Mono, which the console's vbCrLf splits miss. So the CR LF is put at the caret here.
+                txtconsole.SelectedText = vbCrLf
+                e.Handled = True
 
             Case 8
                 procforkeyascii8(intkey)

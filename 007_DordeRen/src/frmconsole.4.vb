@@ -368,8 +368,9 @@ Partial Public Class frmconsole
         txtconsole.SelectionStart = 0
         txtconsole.SelectionLength = Len(txtconsole.Text)
         txtconsole.SelectedText = buffer
-        ' SendKeys goes to the control with focus, so the console box must have focus for the
-        ' caret to move.
+        ' SendKeys goes to the control with focus. Under Mono a message box shown on the way leaves no
+        ' control focused, so the console takes the focus back here.
+        txtconsole.Focus()
         SendKeys.Send("{UP}")
         SendKeys.Send("{END}")
         modciscocp.query_rec = " "

@@ -1,6 +1,6 @@
 Imports Xunit
 
-' The console router simulator (frmroutsim) on the default topology, typed into through its own key handler.
+' The console router simulator (frmroutsim) on the default topology, typed into through the keyboard.
 Public Class ConsoleTests
 
     <Fact>
@@ -9,6 +9,7 @@ Public Class ConsoleTests
         Try
             Assert.Equal("R1>", Cli.Line(frm, "").Trim())
             Assert.Equal("R1#", Cli.Line(frm, "enable").Trim())
+            Assert.Equal("Command Not Found" & vbCrLf & "R1#", Cli.Line(frm, "enabel").Trim())
             Assert.EndsWith("R1(config)#", Cli.Line(frm, "configure terminal").Trim())
             Assert.Equal("Core(config)#", Cli.Line(frm, "hostname Core").Trim())
             Cli.Line(frm, "enable secret cisco")
@@ -31,20 +32,20 @@ Public Class ConsoleTests
     End Sub
 
     <Fact>
-    Public Sub UnknownAmbiguousIncompleteHelpAndCompletion()
+    Public Sub AmbiguousIncompleteHelpAndCompletion()
         Dim frm = Cli.Open()
         Try
             Cli.Line(frm, "")
-            Assert.StartsWith("Command Not Found", Cli.Line(frm, "xyz").Trim())
             Cli.Line(frm, "en")
             Assert.StartsWith("ambigious command", Cli.Line(frm, "c").Trim())
             Assert.StartsWith("incomplete command", Cli.Line(frm, "show").Trim())
-            Cli.Line(frm, "conf", ChrW(9))
+            Cli.Line(frm, "conf", " "c)
             Assert.EndsWith("R1#configure ", frm.txtconsole.Text)
             Assert.EndsWith("R1(config)#", Cli.Line(frm, "terminal").Trim())
-            Assert.Contains("Set system's network name", Cli.Line(frm, "ho", "?"c))
-            ' The Up the help sends itself (it does not arrive under Xvfb) puts the typed word back at the prompt.
-            Assert.Equal("R1(config)#ho", Cli.Press(frm, Keys.Up))
+            ' The help lists what fits and gives the typed word back at the prompt.
+            Dim help = Cli.Line(frm, "ho", "?"c).TrimEnd()
+            Assert.Contains("Set system's network name", help)
+            Assert.EndsWith(vbCrLf & "R1(config)#ho", help)
         Finally
             frm.Dispose()
         End Try
@@ -60,8 +61,6 @@ Public Class ConsoleTests
         Assert.Equal({"This command is not supported in demo version."}, Ui.Closing(Sub() reply = Cli.Line(frm, "interface FastEthernet0/0")))
         Assert.EndsWith("R1(config)#", reply.Trim())
         Assert.EndsWith("%SYS-5-CONFIG_I: Configured from console by console" & vbCrLf & "R1#", Cli.Line(frm, "", ChrW(26)))
-        ' Each reply sends itself an Up (SendKeys) that the handler swallows; under Xvfb it does not arrive, so it is pressed here.
-        Cli.Press(frm, Keys.Up)
         Assert.Equal("R1#interface FastEthernet0/0", Cli.Press(frm, Keys.Up))
         Assert.Equal("R1#configure terminal", Cli.Press(frm, Keys.Up))
         Assert.Equal("R1#enable", Cli.Press(frm, Keys.Down))

@@ -18,6 +18,7 @@ Public Class DordeRenConsoleTests
         Dim c = OpenConsole()
         Assert.Equal("R1>", Cli.Line(c, "").Trim())
         Assert.Equal("R1#", Cli.Line(c, "enable").Trim())
+        Assert.Equal("Command Not Found" & vbCrLf & "R1#", Cli.Line(c, "enabel").Trim())
         Cli.Line(c, "configure terminal")
         Assert.Equal("Edge(config)#", Cli.Line(c, "hostname Edge").Trim())
         Assert.Equal({"This command is not supported in demo version."}, Ui.Closing(Sub() Cli.Line(c, "interface Serial0/0")))
