@@ -92,19 +92,12 @@ Public Class MainProgramLabTests
         Ui.Closing(Sub() view.butloadlab.PerformClick())
         Ui.Run(con, "OnActivated", EventArgs.Empty)
         Array.ForEach(IO.Directory.GetFiles(IO.Directory.CreateDirectory(IO.Path.Combine(Ui.Folder, "user_conf")).FullName, "console_lab1_demo_1.*"), AddressOf IO.File.Delete)
-        Type(con, "show clock")
+        Cli.Line(con, "show clock")
         Assert.Equal(0, Db.Sql("select count(*) from Lab_DemoExercises where labind=1 and lab_completed<>0"))
-        Type(con, "enable")
+        Cli.Line(con, "enable")
         Assert.Equal(-1L, CLng(Db.Sql("select userans from LabDemoConsole_Answers where labind=1")))
         Assert.Equal(1, Db.Sql("select count(*) from Lab_DemoExercises where labind=1 and lab_completed<>0 and last_attempted<>0"))
         Assert.Equal("R1>enable", IO.File.ReadAllLines(IO.Path.Combine(Ui.Folder, "user_conf", "console_lab1_demo_1.txt"))(0))
         Assert.True(IO.File.Exists(IO.Path.Combine(Ui.Folder, "user_conf", "console_lab1_demo_1.con")))
-    End Sub
-
-    ' A line typed at the prompt and Enter pressed, as the console's text box gives them.
-    Private Shared Sub Type(con As CCNADSim.frmroutsim, text As String)
-        con.txtconsole.AppendText(text)
-        Ui.Run(con, "txtconsole_KeyPress", con.txtconsole, New KeyPressEventArgs(ChrW(13)))
-        Application.DoEvents()
     End Sub
 End Class
