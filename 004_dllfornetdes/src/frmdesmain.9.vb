@@ -517,7 +517,7 @@ Partial Public Class frmdesmain
 
             ' Only bitmap data is accepted; with Effect None the drop is refused and DragDrop does
             ' not fire.
-            If e.Data.GetDataPresent(DataFormats.Bitmap) Then
+            If e.Data.GetDataPresent(GetType(Bitmap)) Then
                 e.Effect = DragDropEffects.Copy
             Else
                 e.Effect = DragDropEffects.None

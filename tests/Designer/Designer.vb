@@ -27,13 +27,17 @@ Partial Public Class DesignerJobs
         Assert.True(texts.Count = answers.Length, "windows answered: " & String.Join(" | ", texts))
     End Sub
 
-    ' Drops a tree item (a device model or a connector) on picnetwork at x, y.
+    ' Drops a tree item (a device model or a connector) on picnetwork at x, y. treDevices_MouseDown drags a bitmap:
+    ' DoDragDrop hands the target a data object that holds it under its type's name, and the drop lands only when
+    ' DragEnter takes it.
     Private Shared Sub Drop(frm As frmdesmain, item As String, x As Integer, y As Integer, ParamArray answers() As Action(Of Form))
         frm.GetType().GetField("seldev", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(frm, item)
         ModNwDes.seldevcat = item
         Dim pt As Point = frm.picnetwork.PointToScreen(New Point(x, y))
         Cursor.Position = pt
-        Dim e As New DragEventArgs(New DataObject(DataFormats.Bitmap, New Bitmap(1, 1)), 0, pt.X, pt.Y, DragDropEffects.Copy, DragDropEffects.Copy)
+        Dim e As New DragEventArgs(New DataObject(New Bitmap(1, 1)), 0, pt.X, pt.Y, DragDropEffects.Copy, DragDropEffects.None)
+        Ui.Run(frm, "picnetwork_DragEnter", frm.picnetwork, e)
+        Assert.Equal(DragDropEffects.Copy, e.Effect)
         Answering(Sub() Ui.Run(frm, "picnetwork_DragDrop", frm.picnetwork, e), answers)
     End Sub
 
