@@ -1,0 +1,31 @@
+Imports Xunit
+
+' A shipped lab's diagram: the picture named after its lab file, beside it in labs/.
+Public Class DiagramTests
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Ui.CloseAll()
+    End Sub
+
+    ' The console opens the lab as an exported file; N/W Diagram shows the lab's picture and devices, and a pick
+    ' gives that device's prompt.
+    <Fact>
+    Public Sub ConsoleLabOpensItsDiagramAndADeviceIsPicked()
+        Ui.CloseAll()
+        CCNADSim.procto_accdatabase()
+        Dim con As New CCNADSim.frmroutsim
+        con.Show()
+        Ui.Closing(Sub() con.cmdexpfile.PerformClick(), Ui.FileName(Ui.Folder & "/labs/console_lab1.exp"))
+        Dim devices As String() = Nothing
+        Ui.Closing(Sub() con.cmdnetwdgm.PerformClick(), Sub(f)
+                                                            Dim dgm = CType(f, CCNADSim.frmnetdgm)
+                                                            Assert.EndsWith("/labs/console_lab1.jpg", dgm.picnetdgm.ImageLocation)
+                                                            devices = dgm.cmbodevlist.Items.Cast(Of String).ToArray()
+                                                            dgm.cmbodevlist.SelectedItem = "R1"
+                                                            dgm.butselandexit.PerformClick()
+                                                        End Sub)
+        Assert.Equal({"R1"}, devices)
+        Assert.EndsWith(vbCrLf & "R1>", con.txtconsole.Text)
+    End Sub
+End Class
