@@ -1,7 +1,7 @@
 ' Stand-in for the update server that Check for Updates asks (frmnetsimmain.CheckExamEngineUpdates, which
 ' reads netsims.xml at the address in the setting UpdateUrl, and frmdownload, which fetches the file it names).
 ' It serves the files under a folder over HTTP on 127.0.0.1: the path of the address is the path under the folder.
-' Run: mono UpdateServer.exe <folder> <port>
+' Run: mono UpdateServer.exe <folder> <port>; it serves until stopped (Ctrl+C, or kill).
 Imports System.Net
 
 Public Class UpdateServer
@@ -40,8 +40,7 @@ Public Class UpdateServer
 
     Public Shared Sub Main(args As String())
         Dim server As New UpdateServer(args(0), CInt(args(1)))
-        Console.WriteLine("Serving " & args(0) & " on http://127.0.0.1:" & args(1) & "/ (Enter stops)")
-        Console.ReadLine()
-        server.Stop()
+        Console.WriteLine("Serving " & args(0) & " on http://127.0.0.1:" & args(1) & "/ (Ctrl+C or kill stops)")
+        Threading.Thread.Sleep(Threading.Timeout.Infinite)
     End Sub
 End Class

@@ -126,7 +126,13 @@ Public Class MainWindowJobs
         Dim xml = Sub(version As String) IO.File.WriteAllText(IO.Path.Combine(folder, "netsims.xml"),
             "<product><productinfo><name>CCNADNetSim</name><version>" & version & "</version><date/><file>netsim.exe</file><link>" & url & "netsim.exe</link></productinfo></product>")
         IO.File.WriteAllText(IO.Path.Combine(folder, "netsim.exe"), "the new version")
-        CCNADSim.My.Settings.UpdateUrl = url & "netsims.xml"
+        ' The program's address comes from its config, here the test host's.
+        Dim config = AppDomain.CurrentDomain.SetupInformation.ConfigurationFile
+        Dim doc = XDocument.Load(config)
+        doc.Descendants("value").Single().Value = url & "netsims.xml"
+        doc.Save(config)
+        CCNADSim.My.Settings.Reload()
+        Assert.Equal(url & "netsims.xml", CCNADSim.My.Settings.UpdateUrl) ' so that no click asks the code's own address
         Dim frm = MainWindow()
         Dim latest = "You have latest Network Simulator with Designer for CCNA"
         Try
@@ -150,7 +156,6 @@ Public Class MainWindowJobs
                 server.Stop()
             End Try
         Finally
-            CCNADSim.My.Settings.Reset()
             frm.Dispose()
         End Try
     End Sub
