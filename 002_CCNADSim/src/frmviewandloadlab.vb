@@ -67,6 +67,7 @@ Public Class frmviewandloadlab
             End While
             strm.Close()
         End If
+        CType(Owner, frmlabs).adobereader.setNamedDest(sendtext)
         Me.Dispose()
 
     End Sub
