@@ -1,5 +1,6 @@
 -- Rows the router GUI (frmciscocp and its dialogs) needs beyond the console's.
--- The switch port settings its running-config reads for ports 1 to 12 (modciscocp fetch_switchportdet).
+-- The switch port settings its running-config reads for ports 1 to 12 (modciscocp fetch_switchportdet), and the
+-- user account the User Accounts list reads (frmadditionaltask fetch_username, fetch_secret_password).
 INSERT INTO config_template (Config_Variable,default_value) VALUES
 ('FastEthernet0/1_security','disable'),('FastEthernet0/1_sec_max','1'),('FastEthernet0/1_sec_violat_mode','shutdown'),('FastEthernet0/1_speed','auto'),('FastEthernet0/1_dtype','auto'),
 ('FastEthernet0/2_security','disable'),('FastEthernet0/2_sec_max','1'),('FastEthernet0/2_sec_violat_mode','shutdown'),('FastEthernet0/2_speed','auto'),('FastEthernet0/2_dtype','auto'),
@@ -12,7 +13,8 @@ INSERT INTO config_template (Config_Variable,default_value) VALUES
 ('FastEthernet0/9_security','disable'),('FastEthernet0/9_sec_max','1'),('FastEthernet0/9_sec_violat_mode','shutdown'),('FastEthernet0/9_speed','auto'),('FastEthernet0/9_dtype','auto'),
 ('FastEthernet0/10_security','disable'),('FastEthernet0/10_sec_max','1'),('FastEthernet0/10_sec_violat_mode','shutdown'),('FastEthernet0/10_speed','auto'),('FastEthernet0/10_dtype','auto'),
 ('FastEthernet0/11_security','disable'),('FastEthernet0/11_sec_max','1'),('FastEthernet0/11_sec_violat_mode','shutdown'),('FastEthernet0/11_speed','auto'),('FastEthernet0/11_dtype','auto'),
-('FastEthernet0/12_security','disable'),('FastEthernet0/12_sec_max','1'),('FastEthernet0/12_sec_violat_mode','shutdown'),('FastEthernet0/12_speed','auto'),('FastEthernet0/12_dtype','auto');
+('FastEthernet0/12_security','disable'),('FastEthernet0/12_sec_max','1'),('FastEthernet0/12_sec_violat_mode','shutdown'),('FastEthernet0/12_speed','auto'),('FastEthernet0/12_dtype','auto'),
+('user_name','nill'),('user_pass','nill');
 -- Commands the dialogs send that the console tree lacks, in its layout (tblsublabcmds: index, class, prompt,
 -- word, next prompt, executable, has arguments, ., ., argument count, arguments 1-3, needs more words, response,
 -- help, ., .; tblsublabcmdsN: index, word, executable, argument count, arguments 1-3, has a next word, response,
@@ -51,7 +53,7 @@ INSERT INTO tblsublabcmds5 VALUES
 INSERT INTO tblsublabcmds6 VALUES
 (902,'<A.B.C.D>',0,0,NULL,NULL,NULL,0,NULL,'Inside global IP address',902,NULL),
 (903,'<A.B.C.D>',0,0,NULL,NULL,NULL,0,NULL,'Outside local IP address',903,NULL);
--- 906 User Accounts: "username <name> privilege <level> secret <password>";
+-- 906 User Accounts: "username <name> privilege <level> secret <password>", which sets user_name and user_pass;
 -- 907 ACL Editor: "access-list <n> permit|deny <address> <wildcard>";
 -- 908 IPv6 dialogs: "ipv6 unicast-routing".
 INSERT INTO tblsublabcmds VALUES
@@ -72,7 +74,7 @@ INSERT INTO tblsublabcmds4 VALUES
 (906,'secret',0,0,NULL,NULL,NULL,-1,NULL,'Specify the secret for the user',906,NULL),
 (907,'<A.B.C.D>',0,0,NULL,NULL,NULL,0,NULL,'Wildcard bits',907,NULL);
 INSERT INTO tblsublabcmds5 VALUES
-(906,'<WORD>',0,0,NULL,NULL,NULL,0,NULL,'The UNENCRYPTED (cleartext) user secret',906,NULL);
+(906,'<WORD>',-1,2,'user_name','user_pass',NULL,0,NULL,'The UNENCRYPTED (cleartext) user secret',906,NULL);
 INSERT INTO tblevalsyntax (syntax_index,placeholder) VALUES (901,'<LEVEL>'),(902,'<ANUM>'),(903,'<PERMIT/DENY>');
 -- 909 VTP: "vtp server|client|transparent", "vtp domain <name>" in vlan database mode on a switch.
 INSERT INTO tblsublabcmds VALUES

@@ -6,16 +6,25 @@ Imports Xunit
 ' ACL Editor ("acl" → frmaclrule), MPLS ("mpls" → frmdevproperties); VTP on the switch, and two forms no node opens (frmdeviceinformation,
 ' frmdeliverconftorouter).
 Public Class TaskTests
+    ' The list holds the device's one account (a second replaces the first); Add stays disabled after one use, so the
+    ' second account is added from the list opened again, as a user does.
     <Fact>
-    Public Sub UserAccountLandsInAaaTable()
+    Public Sub UserAccountLandsAndIsListed()
         Dim cp = Open()
-        Node(cp, "User Accounts/View")
-        Click(Form(Of frmadditionaltask)(), "butadd")
-        Dim u = Form(Of frmadduseraccount)()
-        u.txtusername.Text = "admin" : u.txtpassword.Text = "cisco" : u.txtconfirmpassword.Text = "cisco"
-        u.cboprevlevel.Text = "15"
-        Assert.Empty(Click(u, "butsave"))
-        Assert.Equal({"admin|cisco|15"}, Db.Rows("select user_name, user_pass, previlege from aaaservtbl where dev_no = 1"))
+        For Each account In {"admin|cisco|15", "guest|guest1|1"}
+            Dim v = account.Split("|"c)
+            Node(cp, "User Accounts/View")
+            Dim a = Form(Of frmadditionaltask)()
+            Click(a, "butadd")
+            Dim u = Form(Of frmadduseraccount)()
+            u.txtusername.Text = v(0) : u.txtpassword.Text = v(1) : u.txtconfirmpassword.Text = v(1)
+            u.cboprevlevel.Text = v(2)
+            Assert.Empty(Click(u, "butsave"))
+            Assert.Equal({account}, Db.Rows("select user_name, user_pass, previlege from aaaservtbl where dev_no = 1"))
+            Ui.Run(a, "frmadditionaltask_Activated", a, EventArgs.Empty)
+            Assert.Equal(account & "|None", String.Join("|", a.dgdeviceprop.Rows(0).Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value)))
+            Done(cp, a)
+        Next
     End Sub
 
     <Fact>
