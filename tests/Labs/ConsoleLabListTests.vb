@@ -9,7 +9,8 @@ Public Class ConsoleLabListTests
     End Sub
 
     ' The list shows the shipped lab and the manual at its section; View Lab moves the manual to the lab, Load Lab loads it
-    ' into the console, and the command the lab asks for completes it, which the list shows when it is active again.
+    ' into the console. A command the lab does not ask for leaves it open; the one it asks for completes it, the attempt
+    ' is saved under user_conf, and the list shows it completed when it is active again.
     <Fact>
     Public Sub LabManualListsViewsLoadsAndShowsTheGradedLab()
         Dim con = Cli.Open()
@@ -32,8 +33,13 @@ Public Class ConsoleLabListTests
         Assert.Equal({"Lab has been Successfully loaded into the Simulator"}, Ui.Closing(Sub() view.butloadlab.PerformClick()))
         Assert.Equal("R1", Db.Sql("select Device_Name from device"))
         Ui.Run(con, "OnActivated", EventArgs.Empty)
+        Array.ForEach(IO.Directory.GetFiles(IO.Path.Combine(Ui.Folder, "user_conf"), "console_lab1_demo_1.*"), AddressOf IO.File.Delete)
         Cli.Line(con, "")
+        Cli.Line(con, "show clock")
+        Assert.Equal(0, Db.Sql("select count(*) from Lab_DemoExercises where labind=1 and lab_completed<>0"))
         Cli.Line(con, "enable")
+        Assert.Equal("R1>enable", IO.File.ReadAllLines(IO.Path.Combine(Ui.Folder, "user_conf", "console_lab1_demo_1.txt"))(0))
+        Assert.True(IO.File.Exists(IO.Path.Combine(Ui.Folder, "user_conf", "console_lab1_demo_1.con")))
         Ui.Run(labs, "OnActivated", EventArgs.Empty)
         Assert.Equal(Color.LightGreen, lab.ForeColor)
         Assert.Single(Application.OpenForms.OfType(Of CCNADSim.frmroutsim))
