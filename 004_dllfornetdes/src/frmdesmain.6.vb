@@ -116,7 +116,7 @@ Partial Public Class frmdesmain
         Dim img2 As New Bitmap(picnetwork.Width, picnetwork.Height)
         picnetwork.DrawToBitmap(img2, picnetwork.ClientRectangle)
         picnetwork.Image = img2
-        picnetwork.Image.Save(netfile, System.Drawing.Imaging.ImageFormat.Jpeg)
+        picnetwork.Image.Save(localpath(netfile), System.Drawing.Imaging.ImageFormat.Jpeg)
         picnetwork.Refresh()
 
 

@@ -104,12 +104,13 @@ Friend NotInheritable Class Ui
         Next
     End Sub
 
-    ' An answer to Mono's file dialog: the home folder entered by its place button, the file name typed in and Save or
-    ' Open pressed. Mono's dialog refuses a save while the folder it shows does not exist (one that another dialog left,
-    ' or a Desktop folder the machine lacks).
+    ' An answer to Mono's file dialog: the file name typed in and Save or Open pressed. A bare name is typed in the folder
+    ' the dialog opens in, as a user types it; for a full path the home folder is entered first by its place button, as
+    ' Mono's dialog refuses a save while the folder it shows does not exist (one that another dialog left, or a Desktop
+    ' folder the machine lacks).
     Shared Function FileName(path As String) As Action(Of Form)
         Return Sub(f)
-                   Run(Inner(f).First(Function(c) c.Text = "Personal"), "OnClick", EventArgs.Empty)
+                   If IO.Path.IsPathRooted(path) Then Run(Inner(f).First(Function(c) c.Text = "Personal"), "OnClick", EventArgs.Empty)
                    f.Controls.OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso Not c.Text.Contains("(*.")).Text = path
                    f.Controls.OfType(Of Button).First(Function(b) b.Text = "Save" Or b.Text = "Open").PerformClick()
                End Sub

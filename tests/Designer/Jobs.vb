@@ -173,17 +173,18 @@ Partial Public Class DesignerJobs
 
     <Fact>
     Public Sub ExportsToExpAndJpg()
-        Dim exp = IO.Path.Combine(IO.Path.GetTempPath(), "lab" & Guid.NewGuid().ToString("N") & ".exp")
+        Dim name = "lab" & Guid.NewGuid().ToString("N")
+        Dim conf = IO.Directory.CreateDirectory(IO.Path.Combine(Ui.Folder, "user_conf")).FullName
         PlaceDevices(frm)
         Connect(frm, "Serial", 100, 100, "Serial0/0", 300, 100, "Serial0/0")
         frm.txtnetlabel.Text = "Two routers"
         frm.txtnetdes.Text = "A serial link"
-        Answering(Sub() frm.cmdexpconf.PerformClick(), Ui.FileName(exp))
-        Dim lines = IO.File.ReadAllLines(exp)
+        Answering(Sub() frm.cmdexpconf.PerformClick(), Ui.FileName(name))
+        Dim lines = IO.File.ReadAllLines(IO.Path.Combine(conf, name & ".exp"))
         Assert.Equal({"<2620XM>", "[R1]"}, lines.Take(2))
         Assert.Contains("hostname:R1", lines, StringComparer.OrdinalIgnoreCase)
         Assert.Contains("A serial link#Two routers", lines)
-        Assert.True(IO.File.Exists(IO.Path.ChangeExtension(exp, ".jpg")))
+        Assert.True(IO.File.Exists(IO.Path.Combine(conf, name & ".jpg")))
     End Sub
 
     <Fact>
