@@ -43,6 +43,7 @@ Public Class frmnetdgm
 
         strformatcheck = InStrRev(ndgmpath, ".", -1)
         picnetdgm.Load(Replace(ndgmpath, "\", "/"))
+        picnetdgm.Image = New Bitmap(picnetdgm.Image)
 
 
         proctoload_defconf()

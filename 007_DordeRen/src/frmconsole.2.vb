@@ -458,6 +458,7 @@ Partial Public Class frmconsole
         exptypestr = ""
         exptypestr = InStrRev(ndgmpath, ".")
         picnetdgm.Load(Replace(ndgmpath, "\", "/"))
+        picnetdgm.Image = New Bitmap(picnetdgm.Image)
         ' Device coordinates are reloaded from the export file only when gblnopenexp is False and
         ' an export path is set.
         If gblnopenexp = False Then

@@ -168,6 +168,7 @@ Public Class frminterfacesandconnections
         Dim typpos As Integer
         typpos = InStrRev(ndgmpath, ".")
         picrouterdgm.Load(Replace(ndgmpath, "\", "/"))
+        picrouterdgm.Image = New Bitmap(picrouterdgm.Image)
     End Sub
 
     Private Sub checkfor_device_interfaceconfigured()

@@ -40,6 +40,7 @@ Public Class frmnetworkdgm
         procto_restoreformsettings()
         Dim loc As Integer = InStrRev(ndgmpath, ".", -1, CompareMethod.Binary)
         picnetdgm.Load(Replace(ndgmpath, "\", "/"))
+        picnetdgm.Image = New Bitmap(picnetdgm.Image)
 
         proctoload_defconf()
         If gblnopenexp = False Then
