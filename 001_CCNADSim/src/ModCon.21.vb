@@ -63,7 +63,7 @@ ext:
             add = rs(1)
             ' Pads each host name to 27 characters so the addresses start in one column, e.g. "R1"
             ' gets 25 spaces.
-            line = line & vbCrLf & name & Space(27 - Len(name)) & add
+            line = line & vbCrLf & name & Space(Math.Max(0, 27 - Len(name))) & add
         Loop
         rs.Close()
         line1 = line1 & line
@@ -247,8 +247,8 @@ ext:
             vbCrLf & "0 input errors, 0 CRC, 0 frame, 0 overrun, 0 ignored, 0 abort" & vbCrLf & "0 packets output, 0 bytes, 0 underruns" & _
             vbCrLf & "0 output errors, 0 collisions, 13 interface resets" & vbCrLf & "0 output buffer failures, 0 output buffers swapped out" & _
             vbCrLf & "0 carrier(transitions)" & vbCrLf & "DCD=up  DSR=up  DTR=down  RTS=down  CTS=up"
-            rs.Close()
         End If
+        rs.Close()
         linebuffer = line
         buffer1 = linebuffer & vbCrLf
     End Sub
@@ -313,7 +313,7 @@ ext:
         "Current configuration:" & vbCrLf & "!" & vbCrLf & " Version 12.0" & _
         vbCrLf & "service timestamps debug uptime" &
         vbCrLf & "service timestamps log uptime" &
-        vbCrLf & "no service password-encryption" &
+        vbCrLf & If(check_passwordencryption_enabled(), "service password-encryption", "no service password-encryption") &
         vbCrLf & "!" & vbCrLf & "hostname " &
         device & vbCrLf & "!" & vbCrLf & encry_enable_pass & _
         vbCrLf & "!" & vbCrLf & "ip subnet - zero" & vbCrLf & "!" _
@@ -324,7 +324,7 @@ ext:
         vbCrLf & "!" & vbCrLf & "!"
         line = line & vbCrLf & "ip classless" & vbCrLf & _
         "no ip http server" & vbCrLf & "!" & vbCrLf & link & vbCrLf & "!" & vbCrLf & _
-        "no scheduler allocate" & vbCrLf & "End"
+        "no scheduler allocate"
 
 
         line_con_pass = fetchlineconsolpass()
@@ -366,6 +366,7 @@ ext:
         line = line & vbCrLf & functoret_eigrpprotdet()
         line = line & vbCrLf & functoret_ospfprotdet()
         line = line & vbCrLf & functoret_AAAdet()
+        line = line & vbCrLf & "End"
 
         linebuffer = line
         buffer1 = linebuffer & vbCrLf
@@ -449,6 +450,7 @@ ext:
         rs_nw = comm_nw.ExecuteReader
         If rs_nw.HasRows() Then
             rs_nw.Read()
+            rs_nw.Close()
             reqstring = "router rip" & vbCrLf
             comm_ntwadd = New OleDbCommand("SELECT [" & riptbl _
                                            & "].[ip],[" & riptbl _
@@ -477,6 +479,7 @@ ext:
             rs_ntwadd.Close()
 
         End If
+        rs_nw.Close()
         functoret_ripprotdet = reqstring
     End Function
 
@@ -519,6 +522,7 @@ ext:
         If rs_nw.HasRows() Then
             Dim as_num As Integer
             rs_nw.Read()
+            rs_nw.Close()
             ' Returns 0 when eigrp_asnum has no row for the device, giving "router eigrp 0".
             as_num = functoret_eiasnum(rsdevid)
             reqstring = "router eigrp " & as_num & vbCrLf
@@ -549,6 +553,7 @@ ext:
             rs_ntwadd.Close()
 
         End If
+        rs_nw.Close()
         functoret_eigrpprotdet = reqstring
     End Function
 
