@@ -87,6 +87,7 @@ Partial Module modcon
                 "Tracing route to  " & des_ip & " " & "1000 msec 8 msec 4 msec"
 
                 found_path = True
+                startdevreader.Close()
                 Return found_path
 
             ElseIf des_ip = "::1" Or des_ip = "0000:0000:0000:0000:0000:0000:0000:0001" Or des_ip = "0:0:0:0:0:0:0:1" Then
@@ -95,6 +96,7 @@ Partial Module modcon
                 "Tracing route to  " & des_ip & " " & "1000 msec 8 msec 4 msec"
 
                 found_path = True
+                startdevreader.Close()
 
                 Return found_path
 
@@ -325,8 +327,7 @@ Partial Module modcon
                             If UBound(ip_of_dev_of_dev) > 0 Then
 
                                 For j = 1 To UBound(ip_of_dev_of_dev)
-                                    destname = ip_of_dev_of_dev(j)
-                                    ping_success = route_telnet(destname)
+                                    ping_success = route_telnet(ip_of_dev_of_dev(j))
                                     If ping_success Then
                                         Exit For
                                     End If
@@ -512,8 +513,7 @@ Partial Module modcon
                         If UBound(ip_of_sw_of_sw) > 0 Then
 
                             For j = 1 To UBound(ip_of_sw_of_sw)
-                                switchipaddress = ip_of_sw_of_sw(j)
-                                ping_success = route_telnet(switchipaddress)
+                                ping_success = route_telnet(ip_of_sw_of_sw(j))
                                 If ping_success Then
                                     Exit For
                                 End If
@@ -734,8 +734,7 @@ Partial Module modcon
                     If UBound(ip_of_dev_of_dev) > 0 Then
 
                         For j = 1 To UBound(ip_of_dev_of_dev)
-                            ip_add = ip_of_dev_of_dev(j)
-                            ping_success = route_telnet(ip_add)
+                            ping_success = route_telnet(ip_of_dev_of_dev(j))
                             If ping_success Then
                                 Exit For
                             End If
@@ -749,7 +748,13 @@ Partial Module modcon
                     End If
                 Next
             Else
-                Exit Sub
+                ping_success = False
+            End If
+            If Not ping_success Then
+                response = "% Unrecognized host or address, or protocol not running."
+                If dev_used_ind = 3 Then
+                    prompt = ":"
+                End If
             End If
         Else
             procfor_telnet_whenipaddresstyped_forrouter(ip_add)
@@ -823,6 +828,7 @@ Partial Module modcon
                 startdevreader.Item(1) <> "UA" And startdevreader.Item(2) = True Then
 
                 route_telnet = True
+                startdevreader.Close()
                 resolve_telneted_device()
 
                 Exit Function
@@ -842,7 +848,7 @@ Partial Module modcon
         While startdevreader.Read
 
             If startdevreader.Item(0) = src_dev And
-                (startdevreader.Item(1) <> "UA" Or startdevreader.Item(1) <> "") Then
+                (startdevreader.Item(1) <> "UA" And startdevreader.Item(1) <> "") Then
                 ind = ind + 1
 
             End If
@@ -864,7 +870,7 @@ Partial Module modcon
         While startdevreader.Read
 
             If startdevreader.Item(0) = src_dev And
-                (startdevreader.Item(1) <> "UA" Or startdevreader.Item(1) <> "") Then
+                (startdevreader.Item(1) <> "UA" And startdevreader.Item(1) <> "") Then
 
                 source_dev_int(ind) = startdevreader.Item(1)
                 ind = ind + 1
