@@ -56,8 +56,7 @@ Partial Module modcon
                     ipaddr2 = ipsplit(1)
                     next_hop_devname = CStr(rdr_bgpint(3))
                     ' This lookup leaves out rows pointing back at the first row's next-hop
-                    ' device. next_hop_intname and next_hopip are declared outside the loop, so if
-                    ' nothing matches they keep the values from an earlier route.
+                    ' device. If nothing matches, no route is printed for this entry.
                     Dim cmd1_temp As New OleDbCommand("select int_name,ip from " & riptbl & " where ref=" & sta_por_ref & " and ip<>'UA' and next_hop_devname<>?", con)
                     cmd1_temp.Parameters.AddWithValue("@next_hop_devname", next_hop_devname)
                     Dim rdr_temp As OleDbDataReader = cmd1_temp.ExecuteReader
@@ -66,15 +65,15 @@ Partial Module modcon
                         rdr_temp.Read()
                         next_hop_intname = rdr_temp(0)
                         next_hopip = rdr_temp(1)
+                        If CDbl(ipadd1) > 0 And CDbl(ipadd1) < 128 Then
+                            strret = strret & Space(6) & ipadd1 & ".0.0.0 is subnetted, 1 subnets " & vbCrLf & "O E2      " & networkadd & " [170/284160] via " & next_hopip & " " & next_hop_intname
+                        ElseIf CDbl(ipadd1) > 127 And CDbl(ipadd1) < 192 Then
+                            strret = strret & Space(6) & ipadd1 & "." & ipaddr2 & ".0.0 is subnetted, 1 subnets " & vbCrLf & "O E2      " & networkadd & " [170/284160] via " & next_hopip & " " & next_hop_intname
+                        ElseIf CDbl(ipadd1) > 191 And CDbl(ipadd1) < 224 Then
+                            strret = strret & Space(6) & networkadd & " is subnetted, 1 subnets " & vbCrLf & "O E2      " & networkadd & " [170/284160] via " & next_hopip & " " & next_hop_intname
+                        End If
                     End If
                     rdr_temp.Close()
-                    If CDbl(ipadd1) > 0 And CDbl(ipadd1) < 128 Then
-                        strret = strret & Space(6) & ipadd1 & ".0.0.0 is subnetted, 1 subnets " & vbCrLf & "O E2      " & networkadd & " [170/284160] via " & next_hopip & " " & next_hop_intname
-                    ElseIf CDbl(ipadd1) > 127 And CDbl(ipadd1) < 192 Then
-                        strret = strret & Space(6) & ipadd1 & "." & ipaddr2 & ".0.0 is subnetted, 1 subnets " & vbCrLf & "O E2      " & networkadd & " [170/284160] via " & next_hopip & " " & next_hop_intname
-                    ElseIf CDbl(ipadd1) > 191 And CDbl(ipadd1) < 224 Then
-                        strret = strret & Space(6) & networkadd & " is subnetted, 1 subnets " & vbCrLf & "O E2      " & networkadd & " [170/284160] via " & next_hopip & " " & next_hop_intname
-                    End If
                 End If
                 rdr_bgpint.Close()
             ElseIf iseigrp = True Then
@@ -97,15 +96,15 @@ Partial Module modcon
                         rdr_temp.Read()
                         next_hop_intname = rdr_temp(0)
                         next_hopip = rdr_temp(1)
+                        If CDbl(ipadd1) > 0 And CDbl(ipadd1) < 128 Then
+                            strret = strret & Space(6) & ipadd1 & ".0.0.0 is subnetted, 1 subnets " & vbCrLf & "O E2      " & networkadd & " [170/284160] via " & next_hopip & " " & next_hop_intname
+                        ElseIf CDbl(ipadd1) > 127 And CDbl(ipadd1) < 192 Then
+                            strret = strret & Space(6) & ipadd1 & "." & ipaddr2 & ".0.0 is subnetted, 1 subnets " & vbCrLf & "O E2      " & networkadd & " [170/284160] via " & next_hopip & " " & next_hop_intname
+                        ElseIf CDbl(ipadd1) > 191 And CDbl(ipadd1) < 224 Then
+                            strret = strret & Space(6) & networkadd & " is subnetted, 1 subnets " & vbCrLf & "O E2      " & networkadd & " [170/284160] via " & next_hopip & " " & next_hop_intname
+                        End If
                     End If
                     rdr_temp.Close()
-                    If CDbl(ipadd1) > 0 And CDbl(ipadd1) < 128 Then
-                        strret = strret & Space(6) & ipadd1 & ".0.0.0 is subnetted, 1 subnets " & vbCrLf & "O E2      " & networkadd & " [170/284160] via " & next_hopip & " " & next_hop_intname
-                    ElseIf CDbl(ipadd1) > 127 And CDbl(ipadd1) < 192 Then
-                        strret = strret & Space(6) & ipadd1 & "." & ipaddr2 & ".0.0 is subnetted, 1 subnets " & vbCrLf & "O E2      " & networkadd & " [170/284160] via " & next_hopip & " " & next_hop_intname
-                    ElseIf CDbl(ipadd1) > 191 And CDbl(ipadd1) < 224 Then
-                        strret = strret & Space(6) & networkadd & " is subnetted, 1 subnets " & vbCrLf & "O E2      " & networkadd & " [170/284160] via " & next_hopip & " " & next_hop_intname
-                    End If
                 End If
                 rdr_bgpint.Close()
             End If
@@ -219,10 +218,10 @@ Partial Module modcon
 
 
                 If CDbl(newcount1) > 0 And CDbl(newcount1) < 128 Then
-                    strret = condfor_classAipadd(networkadd2, ippaddr, nextdevname, intname, newcount1, strtmp)
+                    strret = strret & vbCrLf & condfor_classAipadd(networkadd2, ippaddr, nextdevname, intname, newcount1, strtmp)
                 ElseIf CDbl(newcount1) > 127 And CDbl(newcount1) < 192 Then
                     newcount1 = masksplit2(0) & "." & masksplit2(1)
-                    strret = condfor_classBipadd(networkadd2, ippaddr, nextdevname, intname, newcount1, strtmp)
+                    strret = strret & vbCrLf & condfor_classBipadd(networkadd2, ippaddr, nextdevname, intname, newcount1, strtmp)
                 ElseIf CDbl(newcount1) > 191 And CDbl(newcount1) < 224 Then
                     newcount1 = masksplit2(0) & "." & masksplit2(1) & "." & masksplit2(2)
 
@@ -339,10 +338,10 @@ Partial Module modcon
                 ' newcount1 is an Integer here, so the string octet is converted on assignment.
                 newcount1 = masksplit2(0)
                 If newcount1 > 0 And newcount1 < 128 Then
-                    strret = condfor_classAipadd(networkadd2, ippaddr, nextdevname, intname, newcount1, strtmp)
+                    strret = strret & vbCrLf & condfor_classAipadd(networkadd2, ippaddr, nextdevname, intname, newcount1, strtmp)
                 ElseIf newcount1 > 127 And newcount1 < 192 Then
-                    newcount1 = masksplit2(0) & "." & masksplit2(1)
-                    strret = condfor_classBipadd(networkadd2, ippaddr, nextdevname, intname, newcount1, strtmp)
+                    Dim newcount2 As String = masksplit2(0) & "." & masksplit2(1)
+                    strret = strret & vbCrLf & condfor_classBipadd(networkadd2, ippaddr, nextdevname, intname, newcount2, strtmp)
                 ElseIf newcount1 > 191 And newcount1 < 224 Then
                     ' The three-octet prefix is kept in its own string because newcount1 is an
                     ' Integer.
