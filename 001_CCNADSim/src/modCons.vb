@@ -211,7 +211,7 @@ Partial Module modcon
             ' is flagged as not found.
             cmdfnd = False
 
-        ElseIf scmds(0) = "no" And scmds(1) = "frame" And scmds(2) = "map" And int_type = "serial" Then
+        ElseIf scmds(0) = "no" And (scmds(1) = "frame-relay" Or scmds(1) = "frame") And scmds(2) = "map" And int_type = "serial" Then
             'Deleting frame-relay map from the table
             Call frame_map_remove(query_rec)
 
