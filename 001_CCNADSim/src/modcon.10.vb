@@ -280,8 +280,8 @@ Partial Module modcon
                 If dr1.HasRows Then
                     dr1.Read()
                     tunnel = dr1(2)
-                    ' Column 3 is not checked for DBNull here, unlike in mpls_interface_det.
-                    tmplocstring = dr1(3)
+                    ' Column 3 is checked for DBNull here, as in mpls_interface_det.
+                    tmplocstring = IIf(IsDBNull(dr1(3)), "", dr1(3))
                     If tunnel = True And tmplocstring = "ldp" Then
                         ires = True
                     Else
@@ -418,6 +418,7 @@ Partial Module modcon
             dr1.Close()
         Else
             strbuffer1 = "MPLS is not configured on the interface or MPLS protocol LDP is not configured"
+            dr1.Close()
         End If
         buffer1 = strbuffer1 + vbCrLf
     End Sub
@@ -469,9 +470,9 @@ Partial Module modcon
                 Else
                     fdsub1 = strintname1 + "." & strsubintnum1 & " Point-to-Point"
                 End If
-                strdevip1 = "Unassigned"
-                strdevmask1 = "Unassigned"
-                strdesc1 = "Unassigned"
+                If strdevip1 = "UA" Then strdevip1 = "Unassigned"
+                If strdevmask1 = "UA" Then strdevmask1 = "Unassigned"
+                If strdesc1 = "UA" Then strdesc1 = "Unassigned"
                 If strdevip1 <> "UA" Then
                     strdevip1 = strdevip1
                 End If
