@@ -83,6 +83,7 @@ found1:
             rs = cmd.ExecuteReader
             rs.Read()
             vlannum = rs(0)
+            rs.Close()
         End If
         Dim vtpdomain, vtprunval As String
         vtpdomain = fetch_vtpdomainname(deviceused)
@@ -99,7 +100,7 @@ found1:
                     & "VTP V2 Mode" & Space(21) & ": " & "Disabled" & vbCrLf _
                     & "VTP Traps Generation" & Space(12) & ": " & "Disabled" & vbCrLf _
                     & "MD5 digest" & Space(22) & ": " & "<removed>" & vbCrLf _
-                    & "Configuration last modified by 0.0.0.0 at " & Date.Now.ToString("dd-MM-yy") & " " & Date.Now.ToString("hh:mm:ss") & vbCrLf
+                    & "Configuration last modified by 0.0.0.0 at " & Date.Now.ToString("dd-MM-yy") & " " & Date.Now.ToString("HH:mm:ss") & vbCrLf
 
     End Sub
     Private Function fetch_vtp_prun() As String
@@ -490,8 +491,9 @@ found1:
             End If
             vlanstr = vlanstr & vbCrLf & vlannum & Space(6 - Len(CStr(vlannum))) & vlanname & Space(36 - Len(vlanname)) & "active  " & strvlan & vbCrLf
             vlanstr = vlanstr & vbCrLf
-            ' Clears the port list so the next VLAN row starts empty.
+            ' Clears the port list and port count so the next VLAN row starts empty.
             strvlan = ""
+            portcntr = 0
 
         Loop
         rs.Close()
