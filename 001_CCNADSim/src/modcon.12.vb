@@ -29,6 +29,7 @@ Partial Module modcon
                 End While
                 vlan_name = "VLAN" & vlan_name
             End If
+            num_c = 0
             loop_cnt = 1
             Do
                 vlan_dis = "FastEthernet0/" & loop_cnt & "_vlan"
@@ -252,6 +253,7 @@ nextstep:
             '********3/3/2009 Devices with no interfaces or not adding to switch table
             Dim cmd7 As New OleDb.OleDbCommand("select * from device where Device_Name = ?", con)
             cmd7.Parameters.AddWithValue("?", If(deviceused, ""))
+            rd.Close()
             rd = cmd7.ExecuteReader()
             If rd.HasRows Then
                 rd.Read()
@@ -549,6 +551,7 @@ nextst:
             ' With no voice VLAN row the result is "none (Inactive)". The same text is used when
             ' the VLAN number has no vlan_info row for this switch.
             functoret_voicevlan = "none (Inactive)"
+            rd3.Close()
             Exit Function
         End If
         rd3.Close()
