@@ -140,6 +140,7 @@ Partial Module modcon
         Dim status As String = ""
         Dim ins As Integer
         Dim sns As String = ""
+        Dim routerid As String = ""
 
         cmd = New OleDbCommand("SELECT * FROM int_device INNER JOIN int_det ON int_device.int_index = int_det.ref where int_device.dev_name = ?", con)
         cmd.Parameters.AddWithValue("@dev_name", If(deviceused, ""))
@@ -160,11 +161,12 @@ Partial Module modcon
                 ipaddress = myrd1(2)
                 status = myrd1(10)
                 areanum = myrd1(22)
+                routerid = myrd1("device_id")
             End If
             myrd1.Close()
 
             added = added & sns & " is " & myrd(7) & " , line protocol is " & myrd(8) & vbCrLf & _
-                 "Internet address is " & status & vbCrLf & "Area is " & areanum & vbCrLf & "Process ID is 1, Router Id is $device_id , Network type is POINT_TO_POINT, Cost:1562" & vbCrLf
+                 "Internet address is " & status & vbCrLf & "Area is " & areanum & vbCrLf & "Process ID is 1, Router Id is " & routerid & " , Network type is POINT_TO_POINT, Cost:1562" & vbCrLf
 
         Loop
         myrd.Close()
@@ -192,6 +194,8 @@ Partial Module modcon
             If myrd(2) <> "UA" And myrd(2) <> "" Then
                 refdev = myrd(0)
                 refdevint = myrd(1)
+            Else
+                Continue Do
             End If
 
             ' A neighbor is listed only when the peer's own interface is also OSPF and up.
@@ -212,6 +216,7 @@ Partial Module modcon
                     added = added & vbCrLf & myrd1(0) & Space(18 - Len(myrd1(0))) & "1      " & "FULL     " & "00:00:36     " & myrd1(1) & Space(18 - Len(myrd1(1))) & invalidated & vbCrLf
                 End If
             End If
+            myrd1.Close()
         Loop
         myrd.Close()
         buffer1 = added
@@ -246,6 +251,7 @@ Partial Module modcon
                 added = added & vbCrLf & fetch_lsatypedet(interarea, deviceid)
 
             Loop
+            myrd.Close()
         End If
         buffer1 = added & vbCrLf
     End Sub
@@ -276,7 +282,7 @@ Partial Module modcon
         Do While myrd.Read()
             ss = myrd(0)
             tt = myrd(1)
-            If InStr(tt, "Ethernet") = 0 Then
+            If InStr(tt, "Ethernet") <> 0 Then
                 cmd1 = New OleDbCommand("SELECT [" & osdevtble & "].[device_id] FROM " & osdevtble & " INNER JOIN " & osiptbl & " ON [" & osdevtble & "].[dev_no]=[" & osiptbl & "].[ref] where [" & osdevtble & "].[dev_name]= ? and [" & osiptbl & "].[int_name] = ? and [" & osiptbl & "].[int_area_num] = " & area_num & " and [" & osiptbl & "].[int_status] = yes and [" & osiptbl & "].[nw_protocol] = 'o' and [" & osiptbl & "].[int_name] like '" & wanjunk & "' ", con)
                 cmd1.Parameters.AddWithValue("@dev_name", ss)
                 cmd1.Parameters.AddWithValue("@int_name", tt)
@@ -299,10 +305,12 @@ Partial Module modcon
                             count = count + 1
                         End If
                     Loop
+                    myrd2.Close()
                     added = added & vbCrLf & vv & Space(22 - Len(vv)) & vv & Space(22 - Len(vv)) & "128   0x80000007    0XCEFF         " & count
                 End If
             End If
         Loop
+        myrd.Close()
         Return added
     End Function
 
@@ -352,6 +360,7 @@ Partial Module modcon
                                 count = count + 1
                             End If
                         Loop
+                        myrd1.Close()
                         added = added & vbCrLf & invalue & Space(22 - Len(invalue)) & invalue & Space(22 - Len(invalue)) & "128   0x80000007    0XCEFF         " & count
 
                     End If
