@@ -45,6 +45,7 @@ Partial Module modcon
             staticvar = rdr.Item(0)
             nextHopInt = rdr.Item(2)
         End If
+        rdr.Close()
         ' These sentinel spellings all mean "no gateway". The comparison is case-sensitive, so
         ' only the two spellings of Unassigned are recognised.
         If defgatewayfortab <> "UA" And defgatewayfortab <> "NA" And defgatewayfortab <> "" And defgatewayfortab <> "Unassigned" And defgatewayfortab <> "unassigned" Then
@@ -184,11 +185,11 @@ Partial Module modcon
                 firstoc = strmer1(0)
 
                 If (firstoc > 0 And firstoc < 128) Then
-                    tmpstr = condfor_classAipadd(ipad, classfull, devip, mskip, CInt(firstoc), strtmp)
+                    tmpstr = tmpstr & vbNewLine & condfor_classAipadd(ipad, classfull, devip, mskip, CInt(firstoc), strtmp)
 
                 ElseIf (firstoc > 127 And firstoc < 192) Then
                     firstoc = strmer1(0) & "." & strmer1(1)
-                    tmpstr = condfor_classBipadd(ipad, classfull, devip, mskip, CInt(firstoc), strtmp)
+                    tmpstr = tmpstr & vbNewLine & condfor_classBipadd(ipad, classfull, devip, mskip, CInt(firstoc), strtmp)
 
                 ElseIf (firstoc > 191 And firstoc < 224) Then
                     firstoc = strmer1(0) & "." & strmer1(1) & "." & strmer1(2)
@@ -368,6 +369,7 @@ Partial Module modcon
             ReDim Preserve classfull(UBound(classfull) + 1)
 
         Loop
+        rdr.Close()
         Dim cmd1 As OleDbCommand = New OleDbCommand("SELECT [" & osiptbl & "].[int_name],[" & osiptbl & "].[next_hop_devname],[" & osiptbl & "].[next_hop_intname],[" & osiptbl & "].[next_hopip] FROM " & osdevtble & " INNER JOIN " & osiptbl & " ON [" & osdevtble & "].[dev_no]=[" & osiptbl & "].[ref] where [" & osdevtble & "].[dev_name] = ? and [" & osiptbl & "].[nw_protocol] = 'o' ", con)
         cmd1.Parameters.AddWithValue("@dev_name", If(deviceused, ""))
         rdr = cmd1.ExecuteReader()
@@ -417,11 +419,11 @@ Partial Module modcon
                 firstoc = strmer1(0)
 
                 If (firstoc > 0 And firstoc < 128) Then
-                    tmpstr = condfor_classAipadd(ipad, classfull, devip, mskip, CInt(firstoc), strtmp)
+                    tmpstr = tmpstr & vbNewLine & condfor_classAipadd(ipad, classfull, devip, mskip, CInt(firstoc), strtmp)
 
                 ElseIf (firstoc > 127 And firstoc < 192) Then
                     firstoc = strmer1(0) & "." & strmer1(1)
-                    tmpstr = condfor_classBipadd(ipad, classfull, devip, mskip, CInt(firstoc), strtmp)
+                    tmpstr = tmpstr & vbNewLine & condfor_classBipadd(ipad, classfull, devip, mskip, CInt(firstoc), strtmp)
 
                 ElseIf (firstoc > 191 And firstoc < 224) Then
                     firstoc = strmer1(0) & "." & strmer1(1) & "." & strmer1(2)
