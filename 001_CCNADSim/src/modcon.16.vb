@@ -99,7 +99,7 @@ Partial Module modcon
                     ElseIf (first > 127) And (first < 192) Then
                         strout = strout & Space(6) & first & "." & second & ".0.0 is subnetted, 1 subnets " & vbNewLine & "R       " & print_succ & " [170/284160] via " & firstoctate & " " & out_interface
                     ElseIf (first > 191) And (first < 224) Then
-                        strout = strout & Space(6) & print_succ & " is subnetted, 1 subnets " & vbNewLine & "D EX      " & print_succ & " [170/284160] via " & firstoctate & " " & out_interface
+                        strout = strout & Space(6) & print_succ & " is subnetted, 1 subnets " & vbNewLine & "R       " & print_succ & " [170/284160] via " & firstoctate & " " & out_interface
                     End If
                 End If
                 tmpdr1.Close()
@@ -203,7 +203,7 @@ Partial Module modcon
                         End If
                     Else
                         If via_ip(i) = "NA" Then
-                            strout = strout & vbNewLine & "C      is directly connected, " & out_interface(i)
+                            strout = strout & vbNewLine & "C      is directly connected, " & temp_out_interface
                         Else
                             strout = strout & vbNewLine & strtmp & "                                   [110/324] via " & via_ip(i) & ", 00:00:08, " & temp_out_interface
                         End If
@@ -249,7 +249,7 @@ Partial Module modcon
                         End If
                     Else
                         If via_ip(i) = "NA" Then
-                            strout = strout & vbNewLine & "C          is directly connected, " & out_interface(i)
+                            strout = strout & vbNewLine & "C          is directly connected, " & temp_out_interface
                         Else
                             strout = strout & vbNewLine & strtmp & "                                   [110/324] via " & via_ip(i) & ", 00:00:08, " & temp_out_interface
                         End If
@@ -323,6 +323,7 @@ Partial Module modcon
                 Dim reader2 As OleDbDataReader = c2.ExecuteReader()
                 reader2.Read()
                 n = reader2.Item(0)
+                reader2.Close()
                 tmpstr = tmpstr & vbNewLine & "P " & nw_addr_temp & " " & reter & ", " & n & " successors, FD is - " & vbNewLine & "via " & out_interface & ", " & print_succ & vbNewLine
             End If
         End While
@@ -428,6 +429,7 @@ Partial Module modcon
             End While
             r2.Close()
         End If
+        r1.Close()
         tmp1 = tmpstr
         Return tmp1
     End Function
@@ -485,7 +487,9 @@ Partial Module modcon
                 subnet = temp_arr(0) & "." & temp_arr(1) & "." & temp_arr(2) & "." & temp_arr(3)
                 tmpstr = tmpstr & subnet & vbNewLine
             End While
+            r2.Close()
         End If
+        r1.Close()
         tmp1 = tmpstr
         Return tmp1
     End Function
