@@ -63,9 +63,9 @@ Partial Module modcon
                     For sind = 0 To UBound(templocalip)
                         temipeigrpadd(sind) = templocalip(sind) And templocalmask(sind)
                     Next
+                    eigrpadd = temipeigrpadd(0) & "." & temipeigrpadd(1) & "." & temipeigrpadd(2) & "." & temipeigrpadd(3)
+                    buffer = buffer & eigrpadd & vbCrLf
                 End If
-                eigrpadd = temipeigrpadd(0) & "." & temipeigrpadd(1) & "." & temipeigrpadd(2) & "." & temipeigrpadd(3)
-                buffer = buffer & eigrpadd & vbCrLf
             End While
         End If
         eigrpdr.Close()
@@ -118,7 +118,7 @@ Partial Module modcon
 
         If asnum <> 0 Then
             buffer = "BGP currently operating :" & vbCrLf & "AS: " & asnum & vbCrLf & "Router ID: " & routid
-            buffer = "Neighbor           V  AS      MsgRcvd  MsgSent  Up/Down  State/PfxRcd"
+            buffer = buffer & vbCrLf & "Neighbor           V  AS      MsgRcvd  MsgSent  Up/Down  State/PfxRcd"
             bgpcomm1 = New OleDb.OleDbCommand("select ip_add from " & bgpdevtbl & " inner join " & bgpiptbl & " on " & bgpdevtbl & ".dev_no=" & bgpiptbl & ".ref where " & bgpdevtbl & ".dev_name=? and " & bgpiptbl & ".nw_protocol='b' " & _
                                               "and " & bgpiptbl & ".int_status=yes", con)
             bgpcomm1.Parameters.AddWithValue("@dev_name", If(deviceused, ""))
@@ -133,6 +133,7 @@ Partial Module modcon
                 If bgpdr1.HasRows = True Then
                     bgpdr1.Read()
                     nexthopip = bgpdr1.Item(0)
+                    bgpdr1.Close()
                     bgpcomm2 = New OleDb.OleDbCommand("select neg_asnum,neg_conn,shutdown from bgp_negtbl where " & _
                                                       "neg_ip=? and ref=" & devnum, con)
                     bgpcomm2.Parameters.AddWithValue("@neg_ip", nexthopip)
@@ -147,8 +148,10 @@ Partial Module modcon
                     If hasdata = True And shutdown = False Then
                         ' The next hop is padded to 19 columns and must not be longer.
                         buffer = buffer & vbCrLf & nexthopip & Space(19 - Len(nexthopip)) & "4  " & neighborasnum & _
-                        Space(8 - Len(CStr(asnum))) & "-        -        never    estab"
+                        Space(8 - Len(CStr(neighborasnum))) & "-        -        never    estab"
                     End If
+                Else
+                    bgpdr1.Close()
                 End If
             End While
             bgpdr.Close()
@@ -416,7 +419,7 @@ Partial Module modcon
         Space(7) & "U - Per-user Static route" & vbCrLf & _
 Space(7) & "I1 - ISIS L1, I2 - ISIS L2, IA - ISIS interarea" & vbCrLf & _
 Space(7) & "O - OSPF intra, OI - OSPF inter, OE1 - OSPF ext 1, OE2 - OSPF ext 2"
-        buffer = vbCrLf
+        buffer = buffer & vbCrLf
         If flag = "enable" Then
             comm1 = New OleDb.OleDbCommand("select int_name,ip_fulladd,ip_entadd,subnet_mask,interface_id from IPV_Info where ref=" & tempdev & _
                                                                       " and  ip_fulladd<>'UA'", con)
