@@ -49,10 +49,11 @@ Partial Module modcon
         cmd = New OleDb.OleDbCommand("select count(int_area_num) from IPV6_OSPF_Info where ref=" & rou_ref, con)
         rsos = cmd.ExecuteReader()
         rsos.Read()
+        ospfid = rsos.Item(0)
+        rsos.Close()
         ' The area lines are built only when the router has at least one area row. Otherwise only
         ' the process line, if any, is output.
-        If rsos.Item(0) <> 0 Then
-            ospfid = rsos.Item(0)
+        If ospfid <> 0 Then
             pname = pname & vbCrLf & _
                     "Number of areas in this router is " & ospfid & ". 1 normal 0 stub 0 nssa"
             cmd = New OleDb.OleDbCommand("select int_area_num from IPV6_OSPF_Info where ref=" & rou_ref, con)
@@ -167,6 +168,7 @@ Partial Module modcon
                     ind_pname = ind_pname & vbCrLf & Space(5) & intname
                 End If
             Loop
+            rsos.Close()
             ' The trailing note is added only when a header or at least one interface was
             ' produced.
             If ind_pname <> "" Then
