@@ -103,7 +103,8 @@ Partial Module modcon
                 interface_number = CStr(rreader5(0))
             End If
             rreader5.Close()
-            shs = functocheck_waninterfaces(CStr(rreader4(1))) & " (" & interface_number & ") : ip " & rreader4(2) & " " & "dlci " & rreader4(3) & ", Dynamic,"
+            If shs <> "" Then shs = shs & vbCrLf
+            shs = shs & functocheck_waninterfaces(CStr(rreader4(1))) & " (" & interface_number & ") : ip " & rreader4(2) & " " & "dlci " & rreader4(3) & ", Dynamic,"
             If rreader4(4) = True Then
                 shs = shs + " Broadcast,"
             End If
@@ -142,7 +143,8 @@ Partial Module modcon
             ' Only interfaces in the framerelay state produce output. Column 15 supplies the LMI
             ' type, and every counter is fixed text.
             If connstate = "framerelay" Then
-                frdetail = "LMI Statistics for interface " & interface_type & " (Frame Relay DTE) LMI TYPE= " & frlmitype & vbCrLf & "Invalid Unnumbered info" & Space(1) & "0     Invalid Prot Disc" & Space(5) & "0" & vbCrLf & "Invalid dummy call ref" & Space(2) & "0     Invalid Msg Type" & Space(6) & "0" & vbCrLf & "Invalid Status Message" & Space(2) & "0     Invalid Lock Shift" & Space(4) & "0" & vbCrLf & "Invalid Information ID" & Space(2) & "0     Invalid Report IE Len 0" & vbCrLf & "Invalid Report Request  0     Invalid Keep IE Len" & Space(3) & "0" & vbCrLf & "Num Status Enq. Sent" & Space(4) & "9     Num Status msgs Rcvd  0" & vbCrLf & "Num Update Status Rcvd" & Space(2) & "0     Num Status Timeouts" & Space(3) & "9"
+                If frdetail <> "" Then frdetail = frdetail & vbCrLf
+                frdetail = frdetail & "LMI Statistics for interface " & interface_type & " (Frame Relay DTE) LMI TYPE= " & frlmitype & vbCrLf & "Invalid Unnumbered info" & Space(1) & "0     Invalid Prot Disc" & Space(5) & "0" & vbCrLf & "Invalid dummy call ref" & Space(2) & "0     Invalid Msg Type" & Space(6) & "0" & vbCrLf & "Invalid Status Message" & Space(2) & "0     Invalid Lock Shift" & Space(4) & "0" & vbCrLf & "Invalid Information ID" & Space(2) & "0     Invalid Report IE Len 0" & vbCrLf & "Invalid Report Request  0     Invalid Keep IE Len" & Space(3) & "0" & vbCrLf & "Num Status Enq. Sent" & Space(4) & "9     Num Status msgs Rcvd  0" & vbCrLf & "Num Update Status Rcvd" & Space(2) & "0     Num Status Timeouts" & Space(3) & "9"
             End If
         End While
         rreader4.Close()
@@ -373,6 +375,7 @@ Partial Module modcon
                 address = rreader3(0)
                 rreader3.Close()
             Else
+                rreader3.Close()
                 Dim cmd89 As New System.Data.OleDb.OleDbCommand("select beg_in_global from nat_pool", con)
                 rreader3 = cmd89.ExecuteReader()
                 If rreader3.HasRows Then
@@ -381,6 +384,7 @@ Partial Module modcon
                 Else
                     address = nhdevname
                 End If
+                rreader3.Close()
             End If
             ' prevdevused is padded to width 10, so a longer name makes Space throw.
             showfile1 = "*2 vty 0" & Space(5) & prevdevused & Space(10 - Len(prevdevused)) & "idle       00:00:00    " & address & vbCrLf
