@@ -59,8 +59,14 @@ Partial Module modcon
                     scmds(1) = cmdrec(1)
                     cmdrec.Close()
 
-                    ' This expects cmdtypedsplit to hold at least three words.
-                    checkthecommand_inthirdlevel(cmdtypedsplit(2), prompttemp, strdocmd, docmdpmt) 'function call for checking the third level of commands, since the device found in the 2nd level itself
+                    ' The third word, when one was typed, is checked at the next level.
+                    If UBound(cmdtypedsplit) > 1 Then
+                        checkthecommand_inthirdlevel(cmdtypedsplit(2), prompttemp, strdocmd, docmdpmt) 'function call for checking the third level of commands, since the device found in the 2nd level itself
+                    Else
+                        cmdfnd = True
+                        cmdstatus = True
+                        incompcmd = True
+                    End If
                 End If
             ElseIf cmdcount = 1 Then  'When it goes to the end of device tree it is crossing this else condition and doing the function call of thirdlevel
 
@@ -445,6 +451,7 @@ Partial Module modcon
 
 
                         checkthecommand_inthirdlevel(cmdtypedsplit(2), prompttemp, strdocmd, docmdpmt)
+                        Exit While
                     End If
                 End If
             End If
