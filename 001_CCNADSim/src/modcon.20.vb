@@ -69,10 +69,11 @@ Partial Module modcon
         If (namd_acclists <> "") Then
             output = output & vbCrLf & namd_acclists
         End If
-        ' When nothing is found, buffer1 is not written and keeps the previous command's text.
+        ' When nothing is found, buffer1 is set to an empty string.
         If Trim(output) <> "" Then
             buffer1 = output & vbCrLf
-
+        Else
+            buffer1 = ""
         End If
     End Sub
     Private Function fetchextendedacclistdet(ByVal dev_id As Integer) As String
@@ -97,14 +98,14 @@ Partial Module modcon
             strsrc_ip = rs.GetValue(4)
             source_wildmask = rs.GetValue(5)
             Dim srcportopt As String
+            Dim srcportno As Integer
             srcportopt = rs.GetValue(6)
-            portno = rs.GetValue(7)
+            srcportno = rs.GetValue(7)
             strdest_ip = rs.GetValue(8)
             destination_wildmask = rs.GetValue(9)
             Dim dstportopt As String
             dstportopt = rs.GetValue(10)
-            ' Columns 7 and 11 both land in portno, so the port printed is always the one from
-            ' column 11.
+            ' Column 7 holds the source port and column 11 the destination port.
             portno = rs.GetValue(11)
             If config_enabled = True Then
                 permopt = "permit"
@@ -115,38 +116,38 @@ Partial Module modcon
 
             If strsrc_ip = "0.0.0.0" And source_wildmask = "255.255.255.255" And strdest_ip = "0.0.0.0" And destination_wildmask = "255.255.255.255" Then
                 'permit ip any any
-                output = output & vbCrLf & "Extended IP access-list " & acclist_no & vbCrLf & permopt & " " & permit_que & " any any"
+                output = output & vbCrLf & "Extended IP access-list " & acclist_no & vbCrLf & permopt & " " & permit_que & " any" & fmtaclport(srcportopt, CStr(srcportno)) & " any"
 
             ElseIf strsrc_ip = "0.0.0.0" And source_wildmask = "255.255.255.255" And destination_wildmask = "0.0.0.0" Then
                 'permit ip any host ip
                 If dstportopt <> "UA" Then
-                    output = output & vbCrLf & "Extended IP access-list " & acclist_no & vbCrLf & permopt & " " & permit_que & " any host " & strdest_ip & " " & dstportopt & " " & portno
+                    output = output & vbCrLf & "Extended IP access-list " & acclist_no & vbCrLf & permopt & " " & permit_que & " any" & fmtaclport(srcportopt, CStr(srcportno)) & " host " & strdest_ip & " " & dstportopt & " " & portno
                 ElseIf dstportopt = "UA" Then
-                    output = output & vbCrLf & "Extended IP access-list " & acclist_no & vbCrLf & permopt & " " & permit_que & " any host " & strdest_ip
+                    output = output & vbCrLf & "Extended IP access-list " & acclist_no & vbCrLf & permopt & " " & permit_que & " any" & fmtaclport(srcportopt, CStr(srcportno)) & " host " & strdest_ip
                 End If
 
             ElseIf strdest_ip = "0.0.0.0" And destination_wildmask = "255.255.255.255" And source_wildmask = "0.0.0.0" Then
                 'permit ip host srcip any
                 If dstportopt <> "UA" Then
-                    output = output & vbCrLf & "Extended IP access-list " & acclist_no & vbCrLf & permopt & " " & permit_que & " host " & strsrc_ip & " any " & dstportopt & " " & portno
+                    output = output & vbCrLf & "Extended IP access-list " & acclist_no & vbCrLf & permopt & " " & permit_que & " host " & strsrc_ip & fmtaclport(srcportopt, CStr(srcportno)) & " any " & dstportopt & " " & portno
                 ElseIf dstportopt = "UA" Then
-                    output = output & vbCrLf & "Extended IP access-list " & acclist_no & vbCrLf & permopt & " " & permit_que & " host " & strsrc_ip & " any"
+                    output = output & vbCrLf & "Extended IP access-list " & acclist_no & vbCrLf & permopt & " " & permit_que & " host " & strsrc_ip & fmtaclport(srcportopt, CStr(srcportno)) & " any"
                 End If
 
             ElseIf strdest_ip = "0.0.0.0" And destination_wildmask = "255.255.255.255" And source_wildmask <> "0.0.0.0" Then
 
                 'permit ip wcdbtsrc any
                 If dstportopt <> "UA" Then
-                    output = output & vbCrLf & "Extended IP access-list " & acclist_no & vbCrLf & permopt & " " & permit_que & " " & strsrc_ip & " " & source_wildmask & " any " & dstportopt & " " & portno
+                    output = output & vbCrLf & "Extended IP access-list " & acclist_no & vbCrLf & permopt & " " & permit_que & " " & strsrc_ip & " " & source_wildmask & fmtaclport(srcportopt, CStr(srcportno)) & " any " & dstportopt & " " & portno
                 ElseIf dstportopt = "UA" Then
-                    output = output & vbCrLf & "Extended IP access-list " & acclist_no & vbCrLf & permopt & " " & permit_que & " " & strsrc_ip & " " & source_wildmask & " any"
+                    output = output & vbCrLf & "Extended IP access-list " & acclist_no & vbCrLf & permopt & " " & permit_que & " " & strsrc_ip & " " & source_wildmask & fmtaclport(srcportopt, CStr(srcportno)) & " any"
                 End If
 
             Else
                 If dstportopt <> "UA" Then
-                    output = output & vbCrLf & "Extended IP access-list " & acclist_no & vbCrLf & permopt & " " & permit_que & " " & strsrc_ip & " " & source_wildmask & " " & strdest_ip & " " & destination_wildmask & " " & dstportopt & " " & portno
+                    output = output & vbCrLf & "Extended IP access-list " & acclist_no & vbCrLf & permopt & " " & permit_que & " " & strsrc_ip & " " & source_wildmask & fmtaclport(srcportopt, CStr(srcportno)) & " " & strdest_ip & " " & destination_wildmask & " " & dstportopt & " " & portno
                 ElseIf dstportopt = "UA" Then
-                    output = output & vbCrLf & "Extended IP access-list " & acclist_no & vbCrLf & permopt & " " & permit_que & " " & strsrc_ip & " " & source_wildmask & " " & strdest_ip & " " & destination_wildmask
+                    output = output & vbCrLf & "Extended IP access-list " & acclist_no & vbCrLf & permopt & " " & permit_que & " " & strsrc_ip & " " & source_wildmask & fmtaclport(srcportopt, CStr(srcportno)) & " " & strdest_ip & " " & destination_wildmask
                 End If
 
             End If
@@ -161,6 +162,7 @@ Partial Module modcon
     Private Function fetchnamedacclistdet(ByVal dev_id As Integer) As String
         Dim output, strsrc_ip, source_wildmask, strdest_ip, destination_wildmask, permopt As String
         Dim portno As String
+        Dim srcportno As String
         Dim acclist_no As Integer
         Dim permit_que As String
         output = ""
@@ -193,7 +195,7 @@ Partial Module modcon
             strsrc_ip = rs.GetValue(3)
             source_wildmask = rs.GetValue(4)
             srcportopt = rs.GetValue(5)
-            portno = rs.GetValue(6)
+            srcportno = rs.GetValue(6)
             strdest_ip = rs.GetValue(7)
             destination_wildmask = rs.GetValue(8)
             dstportopt = rs.GetValue(9)
@@ -207,7 +209,7 @@ Partial Module modcon
                 'permit ip any any
                 output = output & vbCrLf & "Extended IP access list " & accessname & vbCrLf & permopt & " " & permit_que & " any any"
             Else
-                output = output & vbCrLf & "Extended IP access list " & accessname & vbCrLf & permopt & " " & permit_que & " host " & strsrc_ip & " " & strdest_ip & " " & destination_wildmask
+                output = output & vbCrLf & "Extended IP access list " & accessname & vbCrLf & permopt & " " & permit_que & " " & If(source_wildmask = "0.0.0.0", "host " & strsrc_ip, If(strsrc_ip = "0.0.0.0" And source_wildmask = "255.255.255.255", "any", strsrc_ip & " " & source_wildmask)) & fmtaclport(srcportopt, srcportno) & " " & strdest_ip & " " & destination_wildmask & fmtaclport(dstportopt, portno)
 
 
             End If
@@ -217,6 +219,13 @@ Partial Module modcon
         rs.Close()
 
         fetchnamedacclistdet = output
+    End Function
+    Private Function fmtaclport(ByVal portopt As String, ByVal port As String) As String
+        If portopt <> "UA" Then
+            fmtaclport = " " & portopt & " " & port
+        Else
+            fmtaclport = ""
+        End If
     End Function
 #End Region
 
@@ -270,6 +279,7 @@ Partial Module modcon
                 tmpmac_addr = rs1.GetValue(2)
 
             End If
+            rs1.Close()
             out1 = out1 & vbCrLf & "Internet   " & tmpip_addr & Space(18 - Len(tmpip_addr)) & "120        " & tmpmac_addr & Space(18 - Len(tmpmac_addr)) & "ARPA   " & arpintname
         End While
         rs.Close()
@@ -317,12 +327,14 @@ Partial Module modcon
                 rs = cmd.ExecuteReader
                 rs.Read()
                 dev_id = rs.GetValue(0)
+                rs.Close()
                 Dim cmd2 As OleDbCommand
                 cmd2 = New OleDbCommand("select int_status from " & riptbl & " where int_name = ? and ref=" & dev_id, con)
                 cmd2.Parameters.AddWithValue("?", If(interface_type, ""))
                 rs2 = cmd2.ExecuteReader
                 rs2.Read()
                 int_stat = rs2.GetValue(0)
+                rs2.Close()
                 If Len(strtmpdevname) >= Len("Device ID") Then
                     Dim wdtcnt1 As Integer
                     wdtcnt1 = Len(strtmpdevname) - Len("Device ID") + 2
@@ -338,10 +350,10 @@ Partial Module modcon
                     wdtcnt2 = Len("Local Intrfce") - Len(interface_type) + Len("Local Intrfce") - Len(interface_type)
                 End If
                 ' A neighbour appears only when its own end of the link is up. Columns are padded
-                ' to 15, 22, 11 and 11 characters, and Space throws if a value is longer.
+                ' to 15, 22, 11 and 11 characters, and Space throws if an interface or holdtime is longer.
                 ' Capability is always R, and each entry ends with a blank line.
                 If int_stat = True Then
-                    out1 = out1 & vbCrLf & strtmpdevname & Space(15 - Len(strtmpdevname)) & validintname & Space(22 - Len(validintname)) & holdtime & Space(11 - Len(holdtime)) & "R             " & strtmpplatform & Space(11 - Len(strtmpplatform)) & finalintname & vbCrLf
+                    out1 = out1 & vbCrLf & strtmpdevname & Space(Math.Max(0, 15 - Len(strtmpdevname))) & validintname & Space(22 - Len(validintname)) & holdtime & Space(11 - Len(holdtime)) & "R             " & strtmpplatform & Space(Math.Max(0, 11 - Len(strtmpplatform))) & finalintname & vbCrLf
                 End If
             End If
 
