@@ -110,6 +110,7 @@ Partial Module modcon
                 ipv6addpresent = "Not Set"
                 ipv6mask = "Not Set"
             End If
+            ipv6datareadr.Close()
             functoret_ipintdet = functoret_ipintdet & "interface " & interface_type & vbNewLine & "ip address " & ipadd & _
             vbNewLine & "mask address " & subnet_mask & vbNewLine & "ipv6 address " & ipv6addpresent & vbNewLine & "ipv6 mask address " & ipv6mask _
                 & vbNewLine & "description " & intdesc & vbNewLine
@@ -316,7 +317,7 @@ Partial Module modcon
         Next
         If strvar1 = "enable" Then
             If strIntinterfaceinfo = "" Then
-                strIntinterfaceinfo = "Switchport port-security"
+                strIntinterfaceinfo = "switchport port-security"
             Else : strIntinterfaceinfo = strIntinterfaceinfo & vbNewLine & "switchport port-security"
 
             End If
