@@ -199,6 +199,7 @@ Partial Module modcon
             ' width makes Space throw.
             intf_dets = intf_dets & vbCrLf & ipadd & Space(28 - Len(ipadd)) & intname & Space(15 - Len(intname)) & "YES   Manual     " & ipadd1 & Space(10 - Len(ipadd1)) & ipadd2
         Loop
+        dbrcdread62.Close()
         buffer1 = intf_dets & vbCrLf
 
 
@@ -235,7 +236,7 @@ Partial Module modcon
         Next
         dtbl.Rows.Clear()
 
-        Dim dadpt As New OleDbDataAdapter("select * from " & rvblestble & " where Config_Variable= 'FastEthernet1_line ' ", con)
+        Dim dadpt As New OleDbDataAdapter("select * from " & rvblestble & " where Config_Variable= 'FastEthernet1_line' ", con)
         dadpt.Fill(dtbl)
         For Each dtrow As DataRow In dtbl.Rows
             For Each dtcol As DataColumn In dtbl.Columns
@@ -247,7 +248,7 @@ Partial Module modcon
             Exit For
         Next
         dtbl.Rows.Clear()
-        Dim dadpt1 As New OleDbDataAdapter("select * from " & rvblestble & " where Config_Variable= 'FastEthernet1_prot ' ", con)
+        Dim dadpt1 As New OleDbDataAdapter("select * from " & rvblestble & " where Config_Variable= 'FastEthernet1_prot' ", con)
         dadpt1.Fill(dtbl)
         For Each dtrow As DataRow In dtbl.Rows
             For Each dtcol As DataColumn In dtbl.Columns
@@ -259,7 +260,7 @@ Partial Module modcon
             Exit For
         Next
         dtbl.Rows.Clear()
-        ips = "vlan 1                " & vln1t & Space(22 - Len(vln1t)) & "YES     Manual       " & vlan_GETdet & Space(11 - Len(vlan_GETdet)) & sptp
+        ips = "vlan 1                " & vln1t & Space(22 - Len(vln1t)) & "YES     Manual       " & vlan_GETdet & Space(Math.Max(1, 11 - Len(vlan_GETdet))) & sptp
 
 
         P = P & vbCrLf & ips
