@@ -551,7 +551,7 @@ Partial Module modcon
                         ctxtstr = ctxtstr & vbNewLine & "line vty 0 4"
                     End If
 
-                    ipintdet = ipintdet & vbNewLine & "hostname " & device & vbNewLine & "interface " & interface_type & vbNewLine & "ip address " & ipaddress & vbNewLine & "mask address " & ipmask & vbNewLine & "ipv6 address " & ipv6add & vbNewLine & "ipv6 mask address " & ipv6mask & vbNewLine & "description " & ACLtoretstr
+                    ipintdet = vbNewLine & "hostname " & device & vbNewLine & "interface " & interface_type & vbNewLine & "ip address " & ipaddress & vbNewLine & "mask address " & ipmask & vbNewLine & "ipv6 address " & ipv6add & vbNewLine & "ipv6 mask address " & ipv6mask & vbNewLine & "description " & ACLtoretstr
                     strb4editimplintdetail = strb4editimplintdetail & vbNewLine & ipintdet
                 Loop
                 rdr2.Close()
