@@ -299,11 +299,13 @@ Partial Module modcon
         Dim mast_lst_ip(0) As String
         If dev_used_ind <> 1 Then
             mast_lst_outdev = mast_rout_lookup()
+            ping_success = False
+            jp_temp = ip_add
             If UBound(mast_lst_outdev) > 0 Then
                 For y = 1 To UBound(mast_lst_outdev)
                     src_dev = mast_lst_outdev(y)
                     start_dev = mast_lst_outdev(y)
-                    jp_temp = ip_add
+                    ip_add = jp_temp
                     ' jp_temp keeps the typed address for the success reply, because ip_add is
                     ' overwritten by each candidate. The failure reply shows the last address
                     ' tried.
@@ -505,6 +507,7 @@ Partial Module modcon
             ' Column 0 is dev_name, 1 is ip and 2 is int_status. An address of "UA" never matches
             ' here.
             If rs(1) = des_ip And rs(0) = start_dev And rs(1) <> "UA" And rs(2) = True Then
+                rs.Close()
                 If checkforsubinterface() = True Then
                     response = vbCrLf & "Type escape sequence to abort." & vbCrLf & _
                                        "Sending 5,100-byte ICMP Echos to  " & ip_add & " ," & vbCrLf & _
@@ -611,6 +614,7 @@ Partial Module modcon
         While rs.Read()
 
             If rs.Item(1) = des_ip And rs.Item(0) = start_dev And rs.Item(1) <> "UA" And rs.Item(2) = True Then
+                rs.Close()
 
 
                 If checkforsubinterface() = True Then
