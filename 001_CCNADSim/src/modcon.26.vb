@@ -27,8 +27,10 @@ Partial Module modcon
         'Checks whether the vlan is enabled for trunking
         ch_vlaninfo = New OleDbCommand("select * from vlan_info", con)
         Dim data_check_vlan As OleDbDataReader = ch_vlaninfo.ExecuteReader()
+        Dim vlan_has_rows As Boolean = data_check_vlan.HasRows
+        data_check_vlan.Close()
         ' When vlan_info has no rows, no check is done and the result is True.
-        If data_check_vlan.HasRows Then
+        If vlan_has_rows Then
             retrivevlan = New OleDbCommand("SELECT next_hop_devname,next_hop_intname,next_hopip,dev_no FROM " + rdevtble + " INNER JOIN " + riptbl + " ON [" + rdevtble + "].[dev_no]=[" + riptbl + "].[ref] where [" + rdevtble + "].[dev_name] = ? and next_hop_devname <>'UA' ", con)
             retrivevlan.Parameters.AddWithValue("?", If(deviceused, ""))
             dr = retrivevlan.ExecuteReader
@@ -54,7 +56,7 @@ Partial Module modcon
                 devnoforinterface1 = dr.Item(3)
                 varfromvlan = varvlan_num & "_vlan"
                 Dim varvlan_trunkmod As String = varvlan_num & "_trunk_opmode"
-                If fetch_deviceid(nxtdev_used) = 2 Then
+                If fetch_deviceid(nxtdev_used1) = 2 Then
                     getvlan1 = srcvlan_numfor_switch(varfromvlan, nxtdev_used1)
                 End If
             End While
@@ -497,6 +499,7 @@ Partial Module modcon
         ReDim sourcedev(0)
         ReDim arraylist(0)
         If dev_used_ind <> 1 Then
+            ping_success = False
             sourcedev = mast_rout_lookup()
             If (UBound(sourcedev)) > 0 Then
                 For i As Integer = 1 To (UBound(sourcedev))
@@ -548,8 +551,8 @@ Partial Module modcon
                     End If
                 Next
             End If
-            ' If mast_rout_lookup returns no sources, ping_success keeps its value from the
-            ' previous command.
+            ' If mast_rout_lookup returns no sources, ping_success stays False and the
+            ' unreachable message is written.
             If ping_success = False Then
                 response = vbNewLine & "Trying " + sender_ip + vbCrLf + "% Destination unreachable; gateway or host down"
             End If
@@ -608,7 +611,7 @@ Partial Module modcon
             dr = check1.ExecuteReader()
             Dim check As Integer = 0
             While dr.Read()
-                If dr.Item(0) = src_dev And (dr.Item(1) <> "UA" Or dr.Item(1) <> "") Then
+                If dr.Item(0) = src_dev And (dr.Item(1) <> "UA" And dr.Item(1) <> "") Then
                     check = check + 1
                 End If
             End While
@@ -623,7 +626,7 @@ Partial Module modcon
             check1 = New OleDbCommand("SELECT [" + rdevtble + "].[dev_name], [" + riptbl + "].[ip],[" + riptbl + "].[int_status] FROM " + rdevtble + " INNER JOIN " + riptbl + " ON [" + rdevtble + "].[dev_no]=[" + riptbl + "].[ref]", con)
             dr = check1.ExecuteReader()
             While dr.Read()
-                If dr.Item(0) = src_dev And (dr.Item(1) <> "UA" Or dr.Item(1) <> "") Then
+                If dr.Item(0) = src_dev And (dr.Item(1) <> "UA" And dr.Item(1) <> "") Then
                     source_dev_int(check) = dr.Item(1)
                     check = check + 1
                 End If
