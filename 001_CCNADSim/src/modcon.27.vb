@@ -24,9 +24,9 @@ Partial Module modcon
             ' checking the result of Read.
             For inde = new_st_ind To new_end_ind Step 2
                 tmpip = all_paths(inde)
-                ' The first path's metrics come from route_ip, while later paths use the table
-                ' named in rout_tabl.
-                cmd_get_metric = New OleDbCommand("SELECT metric from route_ip where ip = ? ", con)
+                ' The first path's metrics come from the table named in rout_tabl, as for later
+                ' paths, or from route_ip while no table has been named yet.
+                cmd_get_metric = New OleDbCommand("SELECT metric from " & If(rout_tabl, "route_ip") & " where ip = ? ", con)
                 cmd_get_metric.Parameters.AddWithValue("@ip", If(tmpip, ""))
                 read = cmd_get_metric.ExecuteReader
                 read.Read()
@@ -82,6 +82,7 @@ Partial Module modcon
                 Exit While
             End If
         End While
+        read.Close()
         Return found_Status
     End Function
     Private Function checkforipv6_ping() As Boolean
@@ -143,8 +144,9 @@ Partial Module modcon
                 response = tmp_res
                 starflg = True
                 checkforipv6_ping = True
-                ' The jump skips read.Close, the path search and the clearing of ip_next, ip_prev
-                ' and ip_current.
+                ' The jump skips the path search and the clearing of ip_next, ip_prev and
+                ' ip_current.
+                read.Close()
                 GoTo skip5
             End If
 
@@ -156,6 +158,7 @@ Partial Module modcon
                 response = tmp_res
                 starflg = True
                 checkforipv6_ping = True
+                read.Close()
                 GoTo skip5
             End If
         End While
@@ -456,6 +459,7 @@ skip5:
                 If read_nexthop(1) = des_ip And routemode = "enable" And nwstatmentfound = True Then
                     calculatepath()
                     find_otherips = True
+                    read_nexthop.Close()
                     Exit Function
                 End If
             End If
