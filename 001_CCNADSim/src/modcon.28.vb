@@ -18,14 +18,17 @@ Partial Module modcon
         '5. explore path using all other ip's of this devices (rip or eigrp)
         Dim dl As New Data.OleDb.OleDbCommand(strsql, con)
         intrw = dl.ExecuteReader
+        intrw.Close()
         ' With l = 0 this makes ipadd an empty array (UBound -1).
         ReDim Preserve ipadd(l - 1)
         i = 0
 
         Dim dll As New Data.OleDb.OleDbCommand(strsql, con)
         intrw = dll.ExecuteReader
+        If l <= 0 Then intrw.Close()
         If l > 0 Then
             Do While intrw.Read
+                valid_ipadd = False
                 If intrw(1) <> "" And intrw(1) <> "UA" Then
                     other_ip = intrw(1)
                     Dim nexthopdev_intname As String = intrw(2)
@@ -44,8 +47,8 @@ Partial Module modcon
                     End If
                 End If
 
-                ' valid_ipadd is not reset per row, so once one row passes a protocol check, every
-                ' later row with a usable address is accepted. l must be at least the number of
+                ' valid_ipadd is reset per row, so a row is accepted only when its own protocol
+                ' check passes. l must be at least the number of
                 ' rows accepted here, or ipadd(i) goes out of range.
                 If intrw(1) <> nexthop_ip And intrw(1) <> "UA" And intrw(1) <> "" And StrComp(intrw(1), "Unassigned", CompareMethod.Text) <> 0 And routemode = "enable" And valid_ipadd = True Then
                     ipadd(i) = intrw(1)
@@ -136,7 +139,7 @@ Partial Module modcon
                 ' k below 0 means every remaining candidate was already used.
                 If k < 0 Then Exit Do
                 Call condforpathfind_for_nexthopip(src1_ip, routemode, src_ipaddress, strSrcIFaceProt, uip_index, uip_index1, used_ip, k, ipaddress)
-                ReDim ipaddress(0)
+                ReDim Preserve ipaddress(k)
                 uip_index = uip_index + 1
             Loop
 
@@ -220,7 +223,7 @@ Partial Module modcon
             path(CInt(path_index)) = nexthop_ip
 
             '8. if not used, check if next hop is the destination = > stop algo 
-            If nexthop_ip = des_ip And rval3 = True And rval2 = True And rval1 = True Then
+            If nexthop_ip = des_ip And (rval1 Or rval2 Or rval3) = True Then
 
                 '9. if found print the path (else go to 9)
                 Call calculatepath()
@@ -235,7 +238,11 @@ Partial Module modcon
                 k = k - 1
                 Dim path_index As String
                 path_index = CStr(UBound(path) - 1)
-                ReDim Preserve path(CInt(path_index))
+                If CInt(path_index) >= 0 Then
+                    ReDim Preserve path(CInt(path_index))
+                Else
+                    ReDim path(0)
+                End If
             End If
         End If
     End Sub
@@ -270,8 +277,9 @@ Partial Module modcon
             strNxtHop = int_rw1(2)
             strExtIFace = int_rw1(3)
 
-            ' route_exist is not reset per row; once one route's next hop is in used_ip, no later
-            ' route can qualify.
+            ' route_exist is reset per row, so only a route whose own next hop is in used_ip is
+            ' rejected.
+            route_exist = False
             For j = 0 To UBound(used_ip)
                 If strNxtHop = used_ip(j) Then
                     route_exist = True
@@ -327,8 +335,8 @@ Partial Module modcon
                 Do While int_rw2.Read
                     Dim str_ip_fulladd As String = int_rw2(1)
                     ' strnextintname takes next_hopip (column 4) and strnext_hopip takes
-                    ' next_hop_intname (column 3), so the exit interface below is compared with
-                    ' the neighbour's interface name, ignoring case.
+                    ' next_hop_intname (column 3). The exit interface below is compared with this
+                    ' device's int_name (column 0), ignoring case.
                     strnextintname = int_rw2(4)
                     strnext_hopip = int_rw2(3)
                     ' sta_dev is overwritten on every row; after the loop it holds the matching
@@ -336,8 +344,9 @@ Partial Module modcon
                     sta_dev = int_rw2(2)
 
                     If str_ip_fulladd <> "UA" And strnextintname <> "UA" Then
-                        If StrComp(UCase(strnext_hopip), UCase(strExtIFace)) = 0 Then
+                        If StrComp(UCase(CStr(int_rw2(0))), UCase(strExtIFace)) = 0 Then
                             route_nexthop_UA = True
+                            stnxthopip = strnextintname
                             Exit Do
                         End If
                     End If
@@ -354,8 +363,8 @@ Partial Module modcon
                 End If
             End If
 
-            ' stnxthopip is module-level; for an exit-interface route it still holds the value
-            ' from an earlier next-hop route or call. The "UA" test ignores case. stnxthopip and
+            ' stnxthopip is module-level; for an exit-interface route it holds the matched
+            ' interface's next_hopip. The "UA" test ignores case. stnxthopip and
             ' sta_dev stay set for the caller.
             If StrComp(stnxthopip, "UA", CompareMethod.Text) <> 0 And route_exist = False And notfixedrouteused = False And routemode = "enable" And route_subnet_good = True And nexthop_subnet_good = True And route_nexthop_UA = True Then
                 staticroute_exist = True
@@ -474,6 +483,7 @@ Partial Module modcon
             ' check to have passed on this or an earlier row.
             If intrw(1) = des_ip And valid_ipadd = True Then
                 ' present nexthop ip is the destination
+                intrw.Close()
                 Call calculatepath()
                 Exit Sub
             End If
@@ -550,7 +560,7 @@ Partial Module modcon
             End If
 
             'completely explored the nexthop device => then remove the ip from path and go backwards
-            pathtemp = ipaddress(combinenext1)
+            pathtemp = nexthop_ip1
             combinenext1 = combinenext1 - 1
             For i = 0 To UBound(path)
                 'remove the current ip and remove all the ips after it
