@@ -38,7 +38,7 @@ Partial Module modcon
                 ' mind.
                 i = i + 1
                 For k = 1 To UBound(temp_path)
-                    If (temp_path(k) = all_paths(i)) Then
+                    If (i <= UBound(all_paths) AndAlso temp_path(k) = all_paths(i)) Then
                         path_exists = True
                         i = i + 1
                     Else
@@ -503,34 +503,34 @@ chk_add_check_end:
                 Do
                     tmp_cng_stn = Left(tmp_stn, 1)
                     Select Case tmp_cng_stn
-                        Case 0
+                        Case "0"
                             tmp_cng_stn = "0000"
                             str_bi_ipadd = str_bi_ipadd & tmp_cng_stn
-                        Case 1
+                        Case "1"
                             tmp_cng_stn = "0001"
                             str_bi_ipadd = str_bi_ipadd & tmp_cng_stn
-                        Case 2
+                        Case "2"
                             tmp_cng_stn = "0010"
                             str_bi_ipadd = str_bi_ipadd & tmp_cng_stn
-                        Case 3
+                        Case "3"
                             tmp_cng_stn = "0011"
                             str_bi_ipadd = str_bi_ipadd & tmp_cng_stn
-                        Case 4
+                        Case "4"
                             tmp_cng_stn = "0100"
                             str_bi_ipadd = str_bi_ipadd & tmp_cng_stn
-                        Case 5
+                        Case "5"
                             tmp_cng_stn = "0101"
                             str_bi_ipadd = str_bi_ipadd & tmp_cng_stn
-                        Case 6
+                        Case "6"
                             tmp_cng_stn = "0110"
                             str_bi_ipadd = str_bi_ipadd & tmp_cng_stn
-                        Case 7
+                        Case "7"
                             tmp_cng_stn = "0111"
                             str_bi_ipadd = str_bi_ipadd & tmp_cng_stn
-                        Case 8
+                        Case "8"
                             tmp_cng_stn = "1000"
                             str_bi_ipadd = str_bi_ipadd & tmp_cng_stn
-                        Case 9
+                        Case "9"
                             tmp_cng_stn = "1001"
                             str_bi_ipadd = str_bi_ipadd & tmp_cng_stn
                         Case "A", "a"
@@ -627,12 +627,20 @@ chk_add_check_end:
                         tmp_add_cnt1 = tmp_add_cnt1 + st_array(count_i) + ":"
                     Next
                 End If
-                If Len(tmp_add_cnt1) > 0 And Len(tmp_add_cnt1) = 4 Then
-                    tmp_add_cnt1 = tmp_add_cnt1 + ":0000:0000:0000"
-                ElseIf Len(tmp_add_cnt1) > 0 And Len(tmp_add_cnt1) = 9 Then
-                    tmp_add_cnt1 = tmp_add_cnt1 + ":0000:0000"
-                ElseIf Len(tmp_add_cnt1) > 0 And Len(tmp_add_cnt1) = 14 Then
-                    tmp_add_cnt1 = tmp_add_cnt1 + ":0000"
+                If Len(tmp_add_cnt1) > 0 And Len(tmp_add_cnt1) = 5 Then
+                    tmp_add_cnt1 = tmp_add_cnt1 + "0000:0000:0000:0000:0000:0000:0000:"
+                ElseIf Len(tmp_add_cnt1) > 0 And Len(tmp_add_cnt1) = 10 Then
+                    tmp_add_cnt1 = tmp_add_cnt1 + "0000:0000:0000:0000:0000:0000:"
+                ElseIf Len(tmp_add_cnt1) > 0 And Len(tmp_add_cnt1) = 15 Then
+                    tmp_add_cnt1 = tmp_add_cnt1 + "0000:0000:0000:0000:0000:"
+                ElseIf Len(tmp_add_cnt1) > 0 And Len(tmp_add_cnt1) = 20 Then
+                    tmp_add_cnt1 = tmp_add_cnt1 + "0000:0000:0000:0000:"
+                ElseIf Len(tmp_add_cnt1) > 0 And Len(tmp_add_cnt1) = 25 Then
+                    tmp_add_cnt1 = tmp_add_cnt1 + "0000:0000:0000:"
+                ElseIf Len(tmp_add_cnt1) > 0 And Len(tmp_add_cnt1) = 30 Then
+                    tmp_add_cnt1 = tmp_add_cnt1 + "0000:0000:"
+                ElseIf Len(tmp_add_cnt1) > 0 And Len(tmp_add_cnt1) = 35 Then
+                    tmp_add_cnt1 = tmp_add_cnt1 + "0000:"
                 End If
                 ' Trims the trailing colon added after the last group.
                 formatipv6add = Left(tmp_add_cnt1, Len(tmp_add_cnt1) - 1)
@@ -654,7 +662,9 @@ chk_add_check_end:
                 ' A length of 9 means two four-digit groups and a colon, and each further group
                 ' adds 5. The padding brings the total to eight groups: 9 gets six zero groups and
                 ' 34 (seven groups) gets one.
-                If Len(combine_str) = 9 Then
+                If Len(combine_str) = 4 Then
+                    second_byte_append = ":0000:0000:0000:0000:0000:0000:0000:"
+                ElseIf Len(combine_str) = 9 Then
                     second_byte_append = ":0000:0000:0000:0000:0000:0000:"
                 ElseIf Len(combine_str) = 14 Then
                     second_byte_append = ":0000:0000:0000:0000:0000:"
