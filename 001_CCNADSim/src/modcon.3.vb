@@ -18,6 +18,7 @@ Partial Module modcon
         ' open, because ExecuteReader throws on a closed connection.
         Dim cmd57 As New OleDbCommand("select * from tblevalsyntax", con)
         Dim dr27 As OleDbDataReader = cmd57.ExecuteReader
+        Try
 
         ' Rows are read in table order, and in most cases the first matching row decides, because
         ' nearly every branch leaves with Exit Function. Branches that do not exit let the scan
@@ -1197,7 +1198,9 @@ Partial Module modcon
         ' Reached only when no branch exited: no row matched, the placeholder is not handled by
         ' the Select, or a branch without Exit Function ran. The function then returns the last
         ' value set, or False if none was set.
-        dr27.Close()
+        Finally
+            dr27.Close()
+        End Try
 
     End Function
 End Module
