@@ -341,7 +341,7 @@ jmp:
         Else
             n = n + 1
         End If
-        lnkaddr = "FE80:0000:0000:0000:0000:FEFF:FE00:000" & n
+        lnkaddr = "FE80:0000:0000:0000:0000:FEFF:FE00:" & n.ToString("X4")
         cmd = New OleDbCommand("update IPV_Info set ipv6_enable=1 , link_localaddr=? where int_name=? and ref=?", con)
         cmd.Parameters.AddWithValue("@link_localaddr", lnkaddr)
         cmd.Parameters.AddWithValue("@int_name", If(interface_type, ""))
