@@ -19,6 +19,7 @@ Partial Module modcon
         If Not readerhere.HasRows Then
             readerhere.Read()
             response = "This Vlan number doesn't exist,so you cant assign this no. to a port"
+            readerhere.Close()
             Exit Sub
         End If
         readerhere.Close()
@@ -75,6 +76,7 @@ Partial Module modcon
                     readerhere.Close()
                 Else
                     response = "This Vlan number doesn't exist,so you cant assign this number,first create a vlan number"
+                    readerhere.Close()
                     Exit Sub
                 End If
             ElseIf intvlanNo = 1 Then
@@ -183,9 +185,10 @@ Partial Module modcon
                 readerhere.Close()
             End If
         ElseIf UBound(sr) = 5 Then
-            ' Existence is tested for the device as a whole, not for this interface, before
-            ' choosing between insert and update.
-            command = New OleDbCommand("select * from tbl_dhcpsnooping where ref_device=" & intdevid, con)
+            ' Existence is tested for this interface on the device before choosing between
+            ' insert and update.
+            command = New OleDbCommand("select * from tbl_dhcpsnooping where ref_device=" & intdevid & " and interface_name=?", con)
+            command.Parameters.AddWithValue("?", If(interface_type, ""))
             readerhere = command.ExecuteReader
             If Not readerhere.HasRows Then
                 command = New OleDbCommand("insert into tbl_dhcpsnooping (rate_limit,interface_name,ref_device) values(?,?," & intdevid & ")", con)
@@ -215,8 +218,7 @@ Partial Module modcon
         ' The second word selects master or server and the third word is the value. Other second
         ' words change nothing. Nothing is echoed to the console.
         If sr(1) = "master" Then
-            command = New OleDbCommand("select * from tbl_ntp where ntp_master=? and ref=" & intdevid, con)
-            command.Parameters.AddWithValue("?", sr(2))
+            command = New OleDbCommand("select * from tbl_ntp where ref=" & intdevid, con)
             reader = command.ExecuteReader
             If reader.HasRows Then
                 command = New OleDbCommand("update tbl_ntp set ntp_master=? where ref=" & intdevid, con)
@@ -227,6 +229,7 @@ Partial Module modcon
                 command.Parameters.AddWithValue("?", sr(2))
                 command.ExecuteNonQuery()
             End If
+            reader.Close()
         ElseIf sr(1) = "server" Then
             command = New OleDbCommand("select * from tbl_ntp where ntp_server=? and ref=" & intdevid, con)
             command.Parameters.AddWithValue("?", sr(2))
@@ -240,6 +243,7 @@ Partial Module modcon
                 command.Parameters.AddWithValue("?", sr(2))
                 command.ExecuteNonQuery()
             End If
+            reader.Close()
         End If
     End Sub
 #End Region
@@ -447,7 +451,9 @@ Partial Module modcon
                 strgainpaddr = strgainpaddr & ":0000"
             End If
             ' This removes the trailing colon left by the loop.
-            strgainpaddr = Left(strgainpaddr, Len(strgainpaddr) - 1)
+            If Len(strgainpaddr) > 0 Then
+                strgainpaddr = Left(strgainpaddr, Len(strgainpaddr) - 1)
+            End If
         ElseIf tempint > 0 Then
             'with "::" splits them in 2 parts, fills the 1st part with zeros
             'and saves in strarrfirst and then the later part saves in strarrlast.
@@ -469,7 +475,9 @@ Partial Module modcon
             ' groups. Each group is four characters plus a colon, so 9 means two groups and gets
             ' six zero groups, 34 means seven groups and gets one. Any other length leaves remlen
             ' empty and inserts nothing.
-            If Len(tempstrmain) = 9 Then
+            If Len(tempstrmain) = 4 Then
+                remlen = ":0000:0000:0000:0000:0000:0000:0000:"
+            ElseIf Len(tempstrmain) = 9 Then
                 remlen = ":0000:0000:0000:0000:0000:0000:"
             ElseIf Len(tempstrmain) = 14 Then
                 remlen = ":0000:0000:0000:0000:0000:"
