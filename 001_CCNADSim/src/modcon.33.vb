@@ -54,6 +54,7 @@ Partial Module modcon
                     cmd = New OleDbCommand("update tbl_passwd_limit set secpass_encryption = false where ref=" & intdevnum, con)
                     cmd.ExecuteNonQuery()
                 End If
+                reader.Close()
 
             ElseIf strcmds(0) = "no" And strcmds(1) = "security" Then
 
@@ -64,6 +65,7 @@ Partial Module modcon
                     cmd = New OleDbCommand("update tbl_passwd_limit set secpass_minlength = -1 where ref=" & intdevnum, con)
                     cmd.ExecuteNonQuery()
                 End If
+                reader.Close()
             End If
         End If
     End Sub
@@ -88,12 +90,14 @@ Partial Module modcon
                 strtmpdevname = reader(5)
             Else
                 response = "Host device is not configured with this ip address"
+                reader.Close()
                 Exit Sub
             End If
             Dim intremoteid As Integer
             intremoteid = functoret_devnumfrom_routdevtable(strtmpdevname)
             If Not check_hostname_matches(strcmds(2), strtmpdevname) Then
                 response = "Host name doesnot match, please check"
+                reader.Close()
                 Exit Sub
             Else
                 If Not check_hostnameandipaddress_existsinhosttable(intdevnum, strcmds(2), strcmds(3)) Then
@@ -337,8 +341,10 @@ Partial Module modcon
         cmd.Parameters.AddWithValue("?", If(strtrname, ""))
         reader = cmd.ExecuteReader()
         If reader.HasRows Then
+            reader.Close()
             Return True
         Else
+            reader.Close()
             Return False
         End If
     End Function
