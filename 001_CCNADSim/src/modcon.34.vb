@@ -38,10 +38,10 @@ Partial Module modcon
         rec = Split(query_rec, " ")
 
         ' The expected line is "standby <group> <keyword> [value]". For example, "standby 1
-        ' priority 110" gives rec(1)=1, rec(2)="priority" and rec(3)=110. This test only
-        ' guarantees rec(1), yet rec(2) is read right after it, so the line needs at least three
+        ' priority 110" gives rec(1)=1, rec(2)="priority" and rec(3)=110. This test
+        ' guarantees rec(2), so the line needs at least three
         ' words. The ip, priority and delay branches also require exactly four.
-        If UBound(rec) > 0 Then
+        If UBound(rec) > 1 Then
             If rec(2) = "ip" And UBound(rec) = 3 Then
                 ' This is a three-way upsert keyed on device, interface and group. The first two
                 ' branches insert the same row and the third updates it, so each group on an
@@ -163,7 +163,9 @@ Partial Module modcon
         cmdcheck.Parameters.AddWithValue("?", strintname)
         Dim drchk As OleDbDataReader
         drchk = cmdcheck.ExecuteReader()
-        If drchk.HasRows = True Then
+        Dim blhasrows As Boolean = drchk.HasRows
+        drchk.Close()
+        If blhasrows = True Then
             Return True
         Else
             Return False
@@ -178,7 +180,9 @@ Partial Module modcon
         cmdcheck.Parameters.AddWithValue("?", strintname)
         Dim drchk As OleDbDataReader
         drchk = cmdcheck.ExecuteReader()
-        If drchk.HasRows = True Then
+        Dim blhasrows As Boolean = drchk.HasRows
+        drchk.Close()
+        If blhasrows = True Then
             Return True
         Else
             Return False
@@ -439,7 +443,9 @@ Partial Module modcon
         cmdinsertmplsprot.Parameters.AddWithValue("?", strintname)
         Dim drchk As OleDbDataReader
         drchk = cmdinsertmplsprot.ExecuteReader
-        If drchk.HasRows = True Then
+        Dim blhasrows As Boolean = drchk.HasRows
+        drchk.Close()
+        If blhasrows = True Then
             Return True
         Else
             Return False
@@ -587,7 +593,7 @@ Partial Module modcon
             If aut_sysnum = numaccsys Then
                 ' "clear ip bgp *" removes every neighbour row of the device. Any other fourth
                 ' word is taken as a single neighbour address.
-                If rec(3) = "*" Then
+                If UBound(rec) < 3 OrElse rec(3) = "*" Then
                     Dim cmdinsert As New OleDbCommand("delete * from bgp_negtbl where ref=" & devbgpneg, con)
                     cmdinsert.ExecuteNonQuery()
                 Else
