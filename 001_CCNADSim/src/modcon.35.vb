@@ -44,7 +44,9 @@ Partial Module modcon
                 sqlnegcmd = New OleDbCommand("select * from bgp_negtbl where peer_grpname=? and ref=" & dev_num, con)
                 sqlnegcmd.Parameters.AddWithValue("@peer_grpname", arr(1))
                 sqliprrdr = sqlnegcmd.ExecuteReader()
-                If sqliprrdr.HasRows Then
+                Dim grpexists As Boolean = sqliprrdr.HasRows
+                sqliprrdr.Close()
+                If grpexists Then
                     Dim sqlupcmd As OleDbCommand
                     sqlupcmd = New OleDbCommand("update bgp_negtbl set shutdown=1 where ref=" & dev_num & " and peer_grpname=?", con)
                     sqlupcmd.Parameters.AddWithValue("@peer_grpname", arr(1))
@@ -172,6 +174,8 @@ Partial Module modcon
                 condtocheckremoteas = False
             End If
 
+        Else
+            sqlbgpdatard.Close()
         End If
 
 
@@ -225,7 +229,7 @@ Partial Module modcon
     End Function
     ''' <summary>
     ''' Returns the next hop device name only when the stored AS equals aut_sysnum. Otherwise it
-    ''' returns message text and sets response. Only the first matching row is read.
+    ''' returns "" and sets response. Only the first matching row is read.
     ''' </summary>
     Private Function checkbgpnegipexists(ByVal ipadd As String, ByVal dev_num As Integer) As String
 
@@ -239,14 +243,15 @@ Partial Module modcon
             If CLng(sqlbgpdatard(1)) = aut_sysnum Then
                 checkbgpnegipexists = sqlbgpdatard(0)
             Else
-                checkbgpnegipexists = "Please check the AS number of this router"
+                checkbgpnegipexists = ""
                 response = "Please check the AS number of this router"
             End If
 
         Else
-            checkbgpnegipexists = "Please check the AS number of this router"
+            checkbgpnegipexists = ""
             response = "Neighbor ip doesn't match"
         End If
+        sqlbgpdatard.Close()
 
     End Function
     Private Sub procto_clear_clientadd(ByVal strquery As String)
@@ -336,6 +341,7 @@ Partial Module modcon
                         End While
 
                     End If
+                    sqldatard.Close()
                 End If
             End If
 
@@ -413,7 +419,9 @@ Partial Module modcon
         sqlcmd = New OleDbCommand("select ip from " & riptbl & " where ref=" & devnum & " and int_name=? and ip<>'UA'", con)
         sqlcmd.Parameters.AddWithValue("@int_name", If(interface_type, ""))
         sqldatard = sqlcmd.ExecuteReader
-        If sqldatard.HasRows Then
+        Dim ipassigned As Boolean = sqldatard.HasRows
+        sqldatard.Close()
+        If ipassigned Then
             response = "Address is already assigned to this interface,remove that address using no ip address command"
             Exit Sub
         End If
@@ -440,6 +448,7 @@ Partial Module modcon
 
             srvipadd = sqldatard(4)
             straddmask = sqldatard(5)
+            sqldatard.Close()
 
             If tempstr = "UA" Then
                 response = "IP address of a DNS server that is available to a DHCP client is not specified"
@@ -480,6 +489,10 @@ Partial Module modcon
                     Exit For
                 End If
             Next i
+            If i > endrange Then
+                response = "There is no free address left in the dhcp pool"
+                Exit Sub
+            End If
             ' ipaddarr always keeps one empty slot at the end: the address goes into the current
             ' last slot, then the array grows by one. It must hold at least one element before the
             ' first lease. Slots cleared to "" elsewhere are not reused.
@@ -496,6 +509,7 @@ Partial Module modcon
             sqlupcmd.Parameters.AddWithValue("@int_name", If(interface_type, ""))
             sqlupcmd.ExecuteNonQuery()
         Else
+            sqldatard.Close()
             ' check_dhcp_relayagent may lease an address itself through a helper. The message is
             ' set only when it returns False.
             If check_dhcp_relayagent(devnum) = False Then
@@ -514,8 +528,8 @@ Partial Module modcon
         check_dhcp_relayagent = False
         sqlriptcmd = New OleDbCommand("select * from " & riptbl & " where ref=" & dev_num, con)
         sqlriptrd = sqlriptcmd.ExecuteReader
-        ' The result comes from the last interface row that has a next hop set, so a later row can
-        ' replace an earlier True with False. Each row that reaches True has already leased an
+        ' The search stops at the first interface row with a next hop set that reaches True, so
+        ' that True is kept. Each row that reaches True has already leased an
         ' address through assign_ipadressto_host.
         While (sqlriptrd.Read())
             nxthopdev = sqlriptrd("next_hop_devname")
@@ -525,6 +539,7 @@ Partial Module modcon
                 If strhelperadd <> "" And strhelperadd <> "UA" Then
                     If check_iphelperadddeviceisserver(strhelperadd) = True Then
                         check_dhcp_relayagent = True
+                        Exit While
                     Else
                         check_dhcp_relayagent = False
                     End If
@@ -602,7 +617,7 @@ Partial Module modcon
             strbinarystdsrcip = strbinarystdsrcip & "." & (CLng(dotipaddarr(i)) And CLng(dotmaskarr(i)))
         Next
         dotdestipaddarr = Split(dip, ".")
-        dotmaskarr = Split(strsubmask, ".")
+        dotmaskarr = Split(stdmask, ".")
         strbinarystddestip = CLng(dotdestipaddarr(0)) And CLng(dotmaskarr(0))
         For i = 1 To 3
             strbinarystddestip = strbinarystddestip & "." & (CLng(dotdestipaddarr(i)) And CLng(dotmaskarr(i)))
@@ -658,6 +673,7 @@ Partial Module modcon
             tempstr = sqldatard(3)
             srvipadd = sqldatard(4)
             straddmask = sqldatard(5)
+            sqldatard.Close()
 
             If tempstr = "UA" Then
                 response = "IP address of a DNS server that is available to a DHCP client is not specified"
@@ -697,6 +713,10 @@ Partial Module modcon
                     Exit For
                 End If
             Next i
+            If i > endrange Then
+                response = "There is no free address left in the dhcp pool"
+                Exit Sub
+            End If
             If checkiparr(modipadd) = False Then
 
                 newserverarrsize = UBound(ipaddarr)
