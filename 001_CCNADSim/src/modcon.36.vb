@@ -186,8 +186,10 @@ Partial Module modcon
                 dr = cmd2.ExecuteReader
                 If dr.HasRows Then
                     dr.Read()
-                    cmd = New OleDbCommand("update IPV6_OSPF_Info set router_id='" & tmpscmds(1) & "' where int_name='" & dr(0) & "' and ref=" & dr(1))
+                    cmd = New OleDbCommand("update IPV6_OSPF_Info set router_id='" & tmpscmds(1) & "' where int_name='" & dr(0) & "' and ref=" & dr(1), con)
+                    cmd.ExecuteNonQuery()
                 End If
+                dr.Close()
                 Exit Sub
             End If
 
@@ -350,6 +352,7 @@ Partial Module modcon
                     cmd.Parameters.AddWithValue("?", ripname)
                     cmd.ExecuteNonQuery()
                 End If
+                dr.Close()
                 strconsoleres1 = strconsoleres1 & vbCrLf & deviceused & prompt & interface_type & "#" & query_rec
                 Exit Sub
             End If
@@ -402,6 +405,7 @@ Partial Module modcon
         If dr.HasRows Then
             dr.Read()
             response = "Address is already assigned to this interface through DHCP server,first remove that address using no ip address dhcp command"
+            dr.Close()
             Exit Sub
         End If
         dr.Close()
@@ -415,10 +419,13 @@ Partial Module modcon
             cmd = New OleDbCommand("select count(int_index) from IPV_Info where ip_fulladd<>'UA'", con)
             dr = cmd.ExecuteReader()
             dr.Read()
-            ' In both branches int_index ends as the number of addressed rows plus one.
+            ' int_index ends as the highest stored index plus one, or 1 when no row is addressed.
             int_index = dr.Item(0)
             If int_index <> 0 Then
                 cmd = New OleDbCommand("select max(int_index) from IPV_Info", con)
+                dr.Close()
+                dr = cmd.ExecuteReader()
+                dr.Read()
                 int_index = dr.Item(0)
                 int_index = int_index + 1
             Else
@@ -426,8 +433,8 @@ Partial Module modcon
             End If
             ' For example, prefix 2001:DB8:1:1 with int_index 2 becomes
             ' 2001:DB8:1:1:0000:FEFF:FE00:0002.
-            straddr = straddr & ":0000:FEFF:FE00:000" & int_index
-            ipv6_ifid = "0000:FEFF:FE00:000" & int_index
+            straddr = straddr & ":0000:FEFF:FE00:" & int_index.ToString("D4")
+            ipv6_ifid = "0000:FEFF:FE00:" & int_index.ToString("D4")
             dr.Close()
         ElseIf UBound(tmparr) > 0 And UBound(tmparr) = 7 Then
             ' 'UA' is stored as the interface id when the user typed the whole address.
@@ -437,8 +444,10 @@ Partial Module modcon
             dr = cmd.ExecuteReader
             If dr.HasRows Then
                 response = "This address is already assigned.Please choose another address"
+                dr.Close()
                 Exit Sub
             End If
+            dr.Close()
         End If
         ' Nothing is written unless one of the two address forms above matched.
         If ipv6_ifid <> "" Then
