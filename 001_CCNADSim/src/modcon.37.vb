@@ -249,6 +249,21 @@ Partial Module modcon
             End If
 
 
+        Else
+            Dim int_dev As Integer
+            Dim com_nat_dev1 As OleDb.OleDbCommand = new_sqlcmd("SELECT [" & rdevtble & "].[dev_no]  FROM " & rdevtble & " where [" & rdevtble & "].[dev_name] = ? ", deviceused)
+            dr_nat_dev = com_nat_dev1.ExecuteReader()
+            If dr_nat_dev.HasRows Then
+                dr_nat_dev.Read()
+                int_dev = dr_nat_dev.Item(0)
+            End If
+            dr_nat_dev.Close()
+            If cmd_type = "inside" Or cmd_type = "outside" Then
+                For Each tbl As String In New String() {riptbl, osiptbl, eiiptbl}
+                    Dim nat_status_clear As OleDb.OleDbCommand = new_sqlcmd("UPDATE " & tbl & " SET  nat_" & cmd_type & "_int  = 0 where ref = " & int_dev & " and int_name = ? ", int_type)
+                    nat_status_clear.ExecuteNonQuery()
+                Next
+            End If
         End If
         Dim com_nat_devstatus As New OleDb.OleDbCommand("UPDATE " & tbl_nat_dev & " SET  nat_status  = 0 where dev_no = " & ref_dev & "", con)
         com_nat_devstatus.ExecuteNonQuery()
@@ -495,7 +510,7 @@ Partial Module modcon
             saddr = name_aclist(3)
             daddr = name_aclist(4) ' in this packettracer we need not to check the destination address in the extended acl.
             swcmask = "0.0.0.0"
-            dwcmask = name_aclist(5)
+            If UBound(name_aclist) >= 5 Then dwcmask = name_aclist(5) Else dwcmask = "0.0.0.0"
             ' The Booleans are concatenated into the SQL text as True/False, which Access SQL
             ' reads as Boolean literals.
             Dim com_pop_named_acclist As OleDb.OleDbCommand = new_sqlcmd("insert into Namd_Aclist_Det(acl_pmt,acl_deny,prot_type,saddr,swcmask,daddr,dwcmask,ref_dev) values(" & acl_pmt & "," & acl_deny & ",?,?,?,?,?," & devno & ")", acl_protocol, saddr, swcmask, daddr, dwcmask)
@@ -560,7 +575,7 @@ Partial Module modcon
 
         ElseIf UBound(name_aclist) = 2 Then
             ' Exactly three tokens means "permit S W". Any other count takes the single-address
-            ' branch below, which stores an all-ones wildcard.
+            ' branch below, which stores an all-zeros wildcard.
             saddr = name_aclist(1)
 
             swcmask = name_aclist(2)
@@ -569,7 +584,7 @@ Partial Module modcon
         Else
             saddr = name_aclist(1)
 
-            swcmask = "255.255.255.255"
+            swcmask = "0.0.0.0"
             Dim com_pop_named_acclist As OleDb.OleDbCommand = new_sqlcmd("insert into Namd_Aclist_Det(acl_pmt,acl_deny,saddr,swcmask,ref_dev) values(" & acl_pmt & "," & acl_deny & ",?,?," & devno & ")", saddr, swcmask)
             com_pop_named_acclist.ExecuteNonQuery()
         End If
@@ -636,9 +651,11 @@ Partial Module modcon
         End If
 
         dr.Read()
+        Dim bound_acl As Object = dr.Item(0)
+        dr.Close()
         ' The binding is cleared only when the stored number equals the one named, so "no ip
         ' access-group 20 in" leaves list 10 bound.
-        If dr.Item(0) = accgrpno Then
+        If bound_acl = accgrpno Then
             If rout_cmd(4) = "in" Then
                 ' A value of -1 marks no list bound. All three interface tables are updated so
                 ' they stay consistent.
