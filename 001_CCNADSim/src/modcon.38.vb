@@ -314,6 +314,7 @@ Partial Module modcon
                         dr.Read()
                         pro_typ = dr(0)
                     Else
+                        dr.Close()
                         pro_typ = source_array(7)
                     End If
                 End If
@@ -348,6 +349,7 @@ Partial Module modcon
                     dr.Read()
                     pro_typ = dr(0)
                 Else
+                    dr.Close()
                     pro_typ = source_array(8)
                 End If
 
@@ -368,7 +370,9 @@ Partial Module modcon
             src_wk = "0.0.0.0"
             dst_wk = "0.0.0.0"
             If UBound(source_array) > 6 Then
-                If (source_array(7)) <> "log" Then
+                If source_array(6) = "host" Then
+                    dst_addr = source_array(7)
+                ElseIf (source_array(7)) <> "log" Then
                     dst_wk = source_array(7)
                 End If
             End If
@@ -390,6 +394,7 @@ Partial Module modcon
                         dr.Read()
                         pro_typ = dr(0)
                     Else
+                        dr.Close()
                         pro_typ = source_array(9)
                     End If
                     dr.Close()
@@ -409,18 +414,21 @@ Partial Module modcon
             src_wk = "255.255.255.255"
             dst_addr = source_array(6)
             dst_wk = "0.0.0.0"
-            prt_opr = source_array(7)
-            pro_string = source_array(8)
-            Dim objcmd4 As New OleDbCommand("select Prot_num from Protocols where Prot_name =?", con)
-            objcmd4.Parameters.AddWithValue("?", UCase(pro_string))
-            dr = objcmd4.ExecuteReader
-            If dr.HasRows Then
-                dr.Read()
-                pro_typ = dr(0)
-            Else
-                pro_typ = source_array(8)
+            If UBound(source_array) > 7 Then
+                prt_opr = source_array(7)
+                pro_string = source_array(8)
+                Dim objcmd4 As New OleDbCommand("select Prot_num from Protocols where Prot_name =?", con)
+                objcmd4.Parameters.AddWithValue("?", UCase(pro_string))
+                dr = objcmd4.ExecuteReader
+                If dr.HasRows Then
+                    dr.Read()
+                    pro_typ = dr(0)
+                Else
+                    dr.Close()
+                    pro_typ = source_array(8)
+                End If
+                dr.Close()
             End If
-            dr.Close()
             Dim inscmd As New OleDbCommand("insert into Ext_Aclist(acl_num,acl_pmt,acl_deny,prot_type,saddr,swcmask,daddr,dwcmask,doptr,dportno,ref_device)values(" & acc_num & "," & acc_pmt & "," & acc_deny & ",?,?,?,?,?,?," & pro_typ & "," & refval & ")", con)
             inscmd.Parameters.AddWithValue("?", prot_type)
             inscmd.Parameters.AddWithValue("?", src_addr)
@@ -459,6 +467,7 @@ Partial Module modcon
                     dr.Read()
                     pro_typ = dr(0)
                 Else
+                    dr.Close()
                     pro_typ = source_array(8)
                 End If
                 dr.Close()
