@@ -19,7 +19,8 @@ Partial Module modcon
                 cmd_insert.ExecuteNonQuery()
             Else
 
-                Dim cmd_update As OleDbCommand = New OleDbCommand("update port_security set port=?,port_security=True where ref=" + CStr(intdevnum), con)
+                Dim cmd_update As OleDbCommand = New OleDbCommand("update port_security set port=?,port_security=True where ref=" + CStr(intdevnum) + " and port=?", con)
+                cmd_update.Parameters.AddWithValue("?", portno)
                 cmd_update.Parameters.AddWithValue("?", portno)
                 cmd_update.ExecuteNonQuery()
 
@@ -32,9 +33,10 @@ Partial Module modcon
                 cmd_insert.Parameters.AddWithValue("?", tokencmd(3))
                 cmd_insert.ExecuteNonQuery()
             Else
-                Dim cmd_update As OleDbCommand = New OleDbCommand("update port_security set port=?,violation_mode=? where ref=" + CStr(intdevnum), con)
+                Dim cmd_update As OleDbCommand = New OleDbCommand("update port_security set port=?,violation_mode=? where ref=" + CStr(intdevnum) + " and port=?", con)
                 cmd_update.Parameters.AddWithValue("?", portno)
                 cmd_update.Parameters.AddWithValue("?", tokencmd(3))
+                cmd_update.Parameters.AddWithValue("?", portno)
                 cmd_update.ExecuteNonQuery()
             End If
 
@@ -48,9 +50,10 @@ Partial Module modcon
 
             Else
 
-                Dim cmd_update As OleDbCommand = New OleDbCommand("update port_security set port=?,mac_addr=? where ref=" + CStr(intdevnum), con)
+                Dim cmd_update As OleDbCommand = New OleDbCommand("update port_security set port=?,mac_addr=? where ref=" + CStr(intdevnum) + " and port=?", con)
                 cmd_update.Parameters.AddWithValue("?", portno)
                 cmd_update.Parameters.AddWithValue("?", tokencmd(3))
+                cmd_update.Parameters.AddWithValue("?", portno)
                 cmd_update.ExecuteNonQuery()
             End If
 
@@ -62,13 +65,14 @@ Partial Module modcon
                 cmd_insert.Parameters.AddWithValue("?", tokencmd(3))
                 cmd_insert.ExecuteNonQuery()
             Else
-                Dim cmd_update As OleDbCommand = New OleDbCommand("update port_security set port=?,max_macaddr=? where ref=" + CStr(intdevnum), con)
+                Dim cmd_update As OleDbCommand = New OleDbCommand("update port_security set port=?,max_macaddr=? where ref=" + CStr(intdevnum) + " and port=?", con)
                 cmd_update.Parameters.AddWithValue("?", portno)
                 cmd_update.Parameters.AddWithValue("?", tokencmd(3))
+                cmd_update.Parameters.AddWithValue("?", portno)
                 cmd_update.ExecuteNonQuery()
             End If
 
-        ElseIf tokencmd(0) = "switchport" And tokencmd(1) = "port-security" And tokencmd(2) = "mac-address" And tokencmd(3) = "sticky" And UBound(tokencmd) = 4 Then
+        ElseIf tokencmd(0) = "switchport" And tokencmd(1) = "port-security" And tokencmd(2) = "mac-address" And UBound(tokencmd) = 4 AndAlso tokencmd(3) = "sticky" Then
 
             If check_portsecuritydetails_exists(intdevnum) = False Then
                 Dim cmd_insert As OleDbCommand = New OleDbCommand("INSERT INTO port_security (port,sticky_macaddr,ref) VALUES (?,?," + CStr(intdevnum) + ")", con)
@@ -76,12 +80,13 @@ Partial Module modcon
                 cmd_insert.Parameters.AddWithValue("?", tokencmd(4))
                 cmd_insert.ExecuteNonQuery()
             Else
-                Dim cmd_update As OleDbCommand = New OleDbCommand("update port_security set port=?,sticky_macaddr=? where ref=" + CStr(intdevnum), con)
+                Dim cmd_update As OleDbCommand = New OleDbCommand("update port_security set port=?,sticky_macaddr=? where ref=" + CStr(intdevnum) + " and port=?", con)
                 cmd_update.Parameters.AddWithValue("?", portno)
                 cmd_update.Parameters.AddWithValue("?", tokencmd(4))
+                cmd_update.Parameters.AddWithValue("?", portno)
                 cmd_update.ExecuteNonQuery()
             End If
-        ElseIf tokencmd(0) = "switchport" And tokencmd(1) = "port-security" And tokencmd(2) = "aging" And tokencmd(3) = "time" And UBound(tokencmd) = 4 Then
+        ElseIf tokencmd(0) = "switchport" And tokencmd(1) = "port-security" And tokencmd(2) = "aging" And UBound(tokencmd) = 4 AndAlso tokencmd(3) = "time" Then
 
             If check_portsecuritydetails_exists(intdevnum) = False Then
                 Dim cmd_insert As OleDbCommand = New OleDbCommand("INSERT INTO port_security (port,aging_time,ref) VALUES (?,?," + CStr(intdevnum) + ")", con)
@@ -89,9 +94,10 @@ Partial Module modcon
                 cmd_insert.Parameters.AddWithValue("?", tokencmd(4))
                 cmd_insert.ExecuteNonQuery()
             Else
-                Dim cmd_update As OleDbCommand = New OleDbCommand("update port_security set port=?,aging_time =? where ref=" + CStr(intdevnum), con)
+                Dim cmd_update As OleDbCommand = New OleDbCommand("update port_security set port=?,aging_time =? where ref=" + CStr(intdevnum) + " and port=?", con)
                 cmd_update.Parameters.AddWithValue("?", portno)
                 cmd_update.Parameters.AddWithValue("?", tokencmd(4))
+                cmd_update.Parameters.AddWithValue("?", portno)
                 cmd_update.ExecuteNonQuery()
             End If
 
@@ -246,7 +252,7 @@ Partial Module modcon
         Dim flag1 As Boolean = False
         Dim token_ip() As String
         Dim token_desip() As String
-        Dim smallip As Integer
+        Dim smallip As Long
         Dim bigip As String
         Dim dest_rep As String = ""
 
@@ -274,6 +280,7 @@ Partial Module modcon
 
 
         '--------------Region to check if the source router ospf is enabled for the transit area------------------------
+        If virtual_link_check <> "" Then Exit Function
         flag1 = False
         ' The source router needs at least one interface in the transit area before the
         ' destination is even searched for.
@@ -431,7 +438,7 @@ Partial Module modcon
                     While data_reader.Read()
                         ' Keeps rows of the two link routers except those of dest_rep, the router
                         ' found with an interface in area 0.
-                        If data_reader(0) <> dest_rep And (data_reader(0) = deviceused Or data_reader(0) = dest_rep) Then
+                        If data_reader(0) <> dest_rep And (data_reader(0) = deviceused Or data_reader(0) = dest_router) Then
                             need_area_no = data_reader(1)
                             need_nexthop_devname = data_reader(2)
                             need_nextinterface = data_reader(3)
@@ -482,12 +489,15 @@ Partial Module modcon
                     cmd_update3.ExecuteNonQuery()
 
                     ' Closes the gap left by the matched pair by shifting later entries left, then
-                    ' drops the last slot. A one-element array is never shrunk below one slot.
+                    ' drops the last slot. A one-element array is never shrunk below one slot; its
+                    ' only slot is emptied instead.
                     For t As Integer = i To UBound(virt_link_pair) - 1
                         virt_link_pair(t) = virt_link_pair(t + 1)
                     Next
                     If UBound(virt_link_pair) > 0 Then
                         ReDim Preserve virt_link_pair(UBound(virt_link_pair) - 1)
+                    Else
+                        virt_link_pair(0) = ""
                     End If
 
                     Exit For
