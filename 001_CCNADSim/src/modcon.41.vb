@@ -61,6 +61,7 @@ Partial Module modcon
             datar.Read()
             devno = datar(0)
         End If
+        datar.Close()
         Dim tkns() As String
         tkns = Split(qrec)
         If UBound(tkns) > 0 Then
@@ -122,6 +123,7 @@ Partial Module modcon
             dataserr.Read()
             devno = dataserr(0)
         End If
+        dataserr.Close()
         Dim cmdstrrr = New OleDb.OleDbCommand("insert into eigrp_asnum(dev_no,As_Num) values (" & devno & ",?)", con)
         cmdstrrr.Parameters.AddWithValue("@As_Num", tkns(2))
         cmdstrrr.ExecuteNonQuery()
@@ -146,7 +148,7 @@ Partial Module modcon
             protocol_enable(network_num, 0, 0)
             Exit Sub
         ElseIf prot_used = "o" Then
-            If UBound(tkns) <= 1 Then
+            If UBound(tkns) < 4 Then
                 cmdfnd = False
 
                 Exit Sub
@@ -218,6 +220,7 @@ Partial Module modcon
                 End If
             End If
         End While
+        datar.Close()
 
 
     End Sub
@@ -431,6 +434,7 @@ Partial Module modcon
 
             Dim cmdstrr = New OleDb.OleDbCommand("select * from device where Device_Name = ?", con)
             cmdstrr.Parameters.AddWithValue("@Device_Name", If(deviceused, ""))
+            datar.Close()
             datar = cmdstrr.ExecuteReader
             If datar.HasRows Then
                 datar.Read()
@@ -527,15 +531,15 @@ Partial Module modcon
                 Dim vexi As Boolean = False
 
                 While datavr.Read
-                    If vlan_num = datavr(0) Then
+                    If vlan_num = datavr(0) And devno = datavr(2) Then
                         vexi = True
                         Exit While
                     End If
                 End While
                 datavr.Close()
                 If vexi = True Then
-                    ' Existence is checked and rows deleted by number alone, across all devices.
-                    Dim strcmdr1 = New OleDb.OleDbCommand("DELETE * from vlan_info where vlan_num = " & vlan_num, con)
+                    ' Existence is checked and rows deleted by number on this device only.
+                    Dim strcmdr1 = New OleDb.OleDbCommand("DELETE * from vlan_info where vlan_num = " & vlan_num & " and ref_dev = " & devno, con)
                     strcmdr1.ExecuteNonQuery()
                 End If
 
