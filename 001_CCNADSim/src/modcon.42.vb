@@ -39,6 +39,9 @@ Partial Module modcon
             ElseIf UBound(vlancmdsplit) = 3 Then 'if name parameter is given i.e. format is vlan <vlan num> name <vlan name>
                 vnum = vlancmdsplit(1)
                 vname = vlancmdsplit(3)
+            Else
+                cmdfnd = False
+                Exit Sub
             End If
 
             Dim vlanstr As String = "SELECT * from vlan_info"
@@ -74,14 +77,14 @@ Partial Module modcon
             Dim vlrd As OleDbDataReader = vlanselcmd.ExecuteReader()
             flag = False
             While vlrd.Read 'Check if the vlan entered exists?
-                If vnum = vlrd.Item(0) Then
+                If vnum = vlrd.Item(0) And did1 = vlrd.Item(2) Then
                     flag = True
                     Exit While
                 End If
             End While
             vlrd.Close()
             If flag = True Then 'If exists then carry out the deletion operation
-                Dim vlandelcmd As OleDbCommand = New OleDbCommand("DELETE * from vlan_info where vlan_num = " & vnum, con)
+                Dim vlandelcmd As OleDbCommand = New OleDbCommand("DELETE * from vlan_info where vlan_num = " & vnum & " and ref_dev = " & did1, con)
                 vlandelcmd.ExecuteNonQuery()
             End If
             ' This runs whether or not a row was deleted. Each port FastEthernet0/1 to 0/12 whose
@@ -153,7 +156,7 @@ outforvtp:
             ' of the device for the protocol as 'd'.
             Call protocol_disable() 'calling delete routing entry function
         ElseIf prot_used = "o" Then
-            If UBound(nwvspl) <= 2 Then
+            If UBound(nwvspl) < 5 Then
                 cmdfnd = False
                 Exit Sub
             End If
@@ -249,6 +252,7 @@ outforvtp:
         Else
             Dim stpqcmd1 As OleDbCommand = New OleDbCommand("select * from device where Device_Name = ?", con)
             stpqcmd1.Parameters.AddWithValue("@Device_Name", deviceused)
+            stpdr.Close()
             stpdr = stpqcmd1.ExecuteReader
             If stpdr.HasRows Then
                 stpdr.Read()
@@ -296,9 +300,9 @@ outforvtp:
             ElseIf UBound(spa) = 3 Then
                 If spa(0) = "no" And spa(1) = "spanning-tree" And spa(2) = "vlan" Then 'no spanning-tree vlan 2
                     If CInt(spa(3)) = 1 Then
-                        ' "no spanning-tree vlan 1" removes the device's stp_info row rather than
-                        ' clearing sp_endis.
-                        Dim stpenbl As OleDbCommand = New OleDbCommand("delete from stp_info where devnum=" & did1, con)
+                        ' "no spanning-tree vlan 1" clears sp_endis and keeps the device's stp_info
+                        ' row.
+                        Dim stpenbl As OleDbCommand = New OleDbCommand("update stp_info set sp_endis=false where devnum=" & did1, con)
                         stpenbl.ExecuteNonQuery()
                     Else
                         response = "Vlan number 1 only allowed"
@@ -492,6 +496,7 @@ outforvtp:
             dr1.Read()
             Dim netip As String = dr1.Item(5)
             Dim netmask As String = dr1.Item(6)
+            dr1.Close()
             Dim qry7 As OleDbCommand = New OleDbCommand("INSERT into " & riptbl & " (nwnum,int_name,next_hop_devname,next_hop_intname,int_status,ref) values('UA',?,?,?,Yes, " & did & ")  ", con)
             qry7.Parameters.AddWithValue("@int_name", ifaceused)
             qry7.Parameters.AddWithValue("@next_hop_devname", netip)
