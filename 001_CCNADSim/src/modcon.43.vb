@@ -66,8 +66,8 @@ Partial Module modcon
             If dr(0) = "ppp" Then
                 chkvaltble = True
             End If
-            dr.Close()
         End If
+        dr.Close()
         Return chkvaltble
 
     End Function
@@ -355,11 +355,16 @@ Partial Module modcon
             ' An exact "ip", "dial" or "dialer" is looked up by equality so the prefix match
             ' cannot pick a longer command. The second word is then checked under that row.
             If cmdtyped = "ip" Or cmdtyped = "dial" Or cmdtyped = "dialer" Then
-                Dim comcheckcmd As OleDbCommand = New OleDbCommand("SELECT * From tblsublabcmds WHERE command = '" & cmdtyped & "' and commandprompt = '" & prompt & "' And ref = " & dev_used_ind & " ", con)
+                Dim comcheckcmd As OleDbCommand = New OleDbCommand("SELECT * From tblsublabcmds WHERE command = '" & cmdtyped & "' and commandprompt = '" & doprompt & "' And ref = " & dev_used_ind & " ", con)
                 drcmnd1 = comcheckcmd.ExecuteReader
-                drcmnd1.Read()
+                If Not drcmnd1.Read() Then
+                    drcmnd1.Close()
+                    cmd_left = "Ambigiuos Command"
+                    Exit Sub
+                End If
                 scmds(0) = drcmnd1(3)
                 tblind(0) = drcmnd1(0)
+                drcmnd1.Close()
                 If cmd_len >= 0 Then
                     check_commandin_secondlevel(cmdtypedsplit(1), tblind(0), cmd_len)
                     Exit Sub
@@ -375,9 +380,11 @@ Partial Module modcon
                 drcmnd.Read()
                 scmds(0) = drcmnd(3)
                 tblind(0) = drcmnd(0)
+                Dim takesmore As Boolean = drcmnd(13)
+                drcmnd.Close()
                 ' Column 13 marks a first-level command that takes further words. Without it the
                 ' second word is never checked.
-                If drcmnd(13) = True And cmd_len >= 0 Then
+                If takesmore = True And cmd_len >= 0 Then
                     check_commandin_secondlevel(cmdtypedsplit(1), tblind(0), cmd_len)
                 End If
 
@@ -441,6 +448,7 @@ Partial Module modcon
                 drcmnd1.Read()
                 scmds(1) = drcmnd1(1)
                 tblind(1) = drcmnd1(0)
+                drcmnd1.Close()
                 If cmdlevels >= 1 Then
                     check_commandin_thirdlevel(cmdtypedsplit(2), cmdlevels)
 
