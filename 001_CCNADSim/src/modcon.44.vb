@@ -39,6 +39,8 @@ Module modcon
                 Dim rec4 As Integer = com4.ExecuteNonQuery()
                 Dim com5 As OleDbCommand = paramcommand("UPDATE " & eiiptbl & " SET int_status = 0  where int_name = ? and ref = ? ", interface_type, dev_index)
                 Dim rec5 As Integer = com5.ExecuteNonQuery()
+                Dim com6 As OleDbCommand = paramcommand("UPDATE " & bgpiptbl & " SET int_status = 0  where int_name = ? and ref = ? ", interface_type, dev_index)
+                Dim rec6 As Integer = com6.ExecuteNonQuery()
             End If
         End If
         ' VB And evaluates both sides, so scmds needs at least two entries even for a plain
@@ -115,9 +117,11 @@ Module modcon
             ' else is changed.
             If (rec3.HasRows) Then
                 rec3.Read()
+                rec3.Close()
                 response = "Address is already assigned to this interface through DHCP server,first remove that address using no ip address dhcp command"
                 Exit Sub
             Else
+                rec3.Close()
                 rout_ipadd(ip_add, mask_add, deviceused, interface_type)
             End If
         End If
@@ -214,6 +218,7 @@ Module modcon
             End If
             Dim nextdev As String
             nextdev = rec1(0)
+            rec1.Close()
             ' ind5 now refers to the next hop, and it is reset from the device table on the next
             ' pass.
             ind5 = find_devind_fornexthopdev(nextdev)
@@ -316,7 +321,7 @@ vhf:
         condfor_nextroutercheck(next_router_check, next_hop_dev, master_ip, sub_ip, master_mask, sub_mask)
     End Sub
     ''' <summary>
-    ''' Runs only when a router was already found one hop away. It searches the next-hop chain from
+    ''' Runs only when no router was found one hop away. It searches the next-hop chain from
     ''' next_hop_dev, keeping visited names in next_hop_devarr and pending names in tobeck.
     ''' </summary>
     Private Sub condfor_nextroutercheck(ByVal next_router_check As Boolean, ByVal next_hop_dev As String, ByVal master_ip As String, ByVal sub_ip As String, ByVal master_mask As String, ByVal sub_mask As String)
@@ -330,7 +335,7 @@ vhf:
         Dim next_dev_name As String
         Dim falg As Boolean = False
         Dim ip_already_so As Boolean = False
-        If (next_router_check = True) Then
+        If (next_router_check = False) Then
             ReDim next_hop_devarr(0)
             next_hop_devarr(UBound(next_hop_devarr)) = next_hop_dev
             ReDim Preserve next_hop_devarr(UBound(next_hop_devarr) + 1)
@@ -426,6 +431,8 @@ vhf:
                             tobeck(UBound(tobeck)) = rec5(0)
                             ReDim Preserve tobeck(UBound(tobeck) + 1)
                         End While
+                        rec5.Close()
+                        itran = UBound(tobeck)
                     End If
                 End If
                 itran = itran - 1
