@@ -16,7 +16,7 @@ Partial Module modcon
             End If
         End While
         rdr4.Close()
-        If master_ip <> "UA" And master_mask <> "UA" Then
+        If master_ip <> "UA" And master_ip <> "NA" And master_mask <> "UA" Then
             Dim ar_ipv4 As String() = Split(master_ip, ".")
             Dim ar_subnetv4 As String() = Split(master_mask, ".")
             Dim ip_add As String = ar_ipv4(0) And ar_subnetv4(0)
@@ -66,7 +66,7 @@ Partial Module modcon
     Private Function fetch_ipaddressfor_devind2(ByVal dev_name As String) As String
         Dim ip_add As String = ""
         Dim dt1 As New DataTable()
-        Dim da2 As New OleDbDataAdapter("SELECT * from " + rvblestble + " where Config_Variable = 'FastEthernet1_ip_address' or Config_Variable = 'FastEthernet1_dec_mask' ", con)
+        Dim da2 As New OleDbDataAdapter("SELECT * from " + rvblestble + " where Config_Variable = 'FastEthernet1_ip_address' ", con)
         da2.Fill(dt1)
         For Each row6 As DataRow In dt1.Rows
             For Each column5 As DataColumn In dt1.Columns
@@ -75,8 +75,7 @@ Partial Module modcon
                     Exit For
                 End If
             Next
-            ' Only the first returned row is read. The query can return both the address and the
-            ' mask row, so which value comes back depends on row order. The result is "" when no
+            ' Only the first returned row is read. The result is "" when no
             ' column is named dev_name.
             Exit For
         Next
@@ -140,9 +139,8 @@ Partial Module modcon
             End If
         End While
         rdr7.Close()
-        ' The joined-table test counts as a clash only when exactly one such row was found. The
-        ' other two tests count on any match.
-        If ip_equ = 1 Or confequ = True Or fmap_equal = True Then
+        ' Each of the three tests counts as a clash on any match.
+        If ip_equ >= 1 Or confequ = True Or fmap_equal = True Then
             Return True
         Else
             Return False
@@ -371,7 +369,7 @@ Partial Module modcon
             End If
         ElseIf StrComp(strCmdTyped, "no switchport port-security", CompareMethod.Text) = 0 Then
             update_confvariablefor_noswitchportsecurity(routvbles)
-        ElseIf StrComp(strCmdTyped, "no ip routing", CompareMethod.Text) = 0 Or StrComp(strCmdTyped, "no ip domain-lookup", CompareMethod.Text) = 0 Or StrComp(strCmdTyped, "ipx routing", CompareMethod.Text) = 0 Or StrComp(strCmdTyped, "no cdp run", CompareMethod.Text) = 0 Or StrComp(strCmdTyped, "no cdp run", CompareMethod.Text) = 0 And ifacetype = "loopback0" Then
+        ElseIf StrComp(strCmdTyped, "no ip routing", CompareMethod.Text) = 0 Or StrComp(strCmdTyped, "no ip domain-lookup", CompareMethod.Text) = 0 Or StrComp(strCmdTyped, "no ipx routing", CompareMethod.Text) = 0 Or StrComp(strCmdTyped, "no cdp run", CompareMethod.Text) = 0 Or StrComp(strCmdTyped, "no cdp run", CompareMethod.Text) = 0 And ifacetype = "loopback0" Then
             update_confvariable_noiproutingandothercommand(cmd_len, routvbles)
         ElseIf StrComp(strCmdTyped, "no ip route", CompareMethod.Text) = 0 Or StrComp(strCmdTyped, "no banner motd", CompareMethod.Text) = 0 Or StrComp(strCmdTyped, "no ip address", CompareMethod.Text) = 0 Then
             update_confvariable_noiprouteandnobanner(cmd_len, routvbles, strCmdTyped)
