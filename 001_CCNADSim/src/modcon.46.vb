@@ -209,6 +209,7 @@ strl1:
                     devnum = dr_dev(0)
 
                 Else
+                    dr_dev.Close()
                     Dim dcmddev As OleDbCommand = cmd_withparams("select * from device where Device_Name = ?", deviceused)
                     dr_dev = dcmddev.ExecuteReader
                     If dr_dev.HasRows Then
@@ -228,6 +229,7 @@ strl1:
                     dr_dev.Read()
                     response = "This Vlan number doesn't exist," _
                     & "so you cant assign this no. to a port"
+                    dr_dev.Close()
                     Exit Sub
                 End If
                 dr_dev.Close()
@@ -322,8 +324,8 @@ strl:
                 End If
             End If
         End If
-        dr_pwd.Close()
 strl:
+        dr_pwd.Close()
     End Function
 
     Private Function functtoret_switchportmode() As String
@@ -502,7 +504,7 @@ strl:
                 ' The address is read here, before the 'unassigned' update below overwrites it,
                 ' because the eth_iplist row is found by that value. tmprow is not cleared between
                 ' passes, so later passes still take the first row read.
-                Dim dadapter As New OleDbDataAdapter("SELECT * from " & rvblestble & " where Config_Variable = 'FastEthernet1_ip_address' ", con)
+                Dim dadapter As New OleDbDataAdapter(cmd_withparams("SELECT * from " & rvblestble & " where Config_Variable = ? ", If(dev_used_ind = 2, "FastEthernet1", ifacetype) & "_ip_address"))
                 dadapter.Fill(tmprow)
                 For Each drow In tmprow.Rows
 
@@ -546,9 +548,10 @@ strl1:
             Next
         Next
 
-        ' This runs on every call whatever strcmdtyped is, and deletes all static routes of the
-        ' device.
-        static_route_remove(deviceused)
+        ' This runs only for 'no ip route', and deletes all static routes of the device.
+        If StrComp(strcmdtyped, "no ip route", vbTextCompare) = 0 Then
+            static_route_remove(deviceused)
+        End If
     End Sub
 
     Sub static_route_remove(ByVal dev_use As String)
