@@ -171,7 +171,9 @@ Partial Module modcon
                 For Each c As DataColumn In dt2.Columns
                     If StrComp(c.ColumnName, deviceused, vbTextCompare) = 0 Then
                         Dim condcolname As String = c.ColumnName
-                        Dim cmdroutloginvbles As New OleDbCommand("UPDATE " & rvblestble & " SET " & condcolname & " = 'down' where Config_Variable = '" & routvbles(ind) & "' ", con)
+                        Dim cmdroutloginvbles As New OleDbCommand("UPDATE " & rvblestble & " SET " & condcolname & " = 'down' where Config_Variable = ? ", con)
+                        cmdroutloginvbles.Parameters.AddWithValue("?", If(routvbles(ind), ""))
+                        cmdroutloginvbles.ExecuteNonQuery()
                         Exit For
                     End If
                 Next
@@ -288,7 +290,7 @@ Partial Module modcon
                     For Each c As DataColumn In dt.Columns
                         ' The column is chosen by value, not by name. The first cell in the row
                         ' equal to strmes1 is set to 'nill', whichever device column holds it.
-                        If t(c) = strmes1 Then
+                        If Not IsDBNull(t(c)) AndAlso t(c) = strmes1 Then
                             Dim condcolname As String = c.ColumnName
                             Dim cmdroutloginvbles As New OleDbCommand("UPDATE " & rvblestble & " SET " & condcolname & " = 'nill' where Config_Variable = ? ", con)
                             cmdroutloginvbles.Parameters.AddWithValue("?", If(routvbles(ind), ""))
