@@ -54,6 +54,7 @@ Partial Module modcon
                         While contable9.Read
                             mast_dev_name = contable9(3)
                             sub_devid = fetch_deviceid(mast_dev_name)
+                            If sub_devid = 0 Then sub_devid = 1
                             If sub_devid <> 1 Then
 
 
@@ -222,9 +223,9 @@ Partial Module modcon
 
                 End If
             ElseIf i = 1 Then
-                ' Without a trailing %, this LIKE matches only the whole command name.
+                ' With the trailing %, this LIKE finds the single prefix match counted above.
                 Dim kp2 As New OleDbCommand("SELECT * From tblsublabcmds WHERE command like ? and commandprompt = ? and ref = " & dev_used_ind & " order by command ", con)
-                kp2.Parameters.AddWithValue("@command", cmds(0))
+                kp2.Parameters.AddWithValue("@command", tst)
                 kp2.Parameters.AddWithValue("@commandprompt", If(prompt, ""))
                 contable = kp2.ExecuteReader
                 contable.Read()
