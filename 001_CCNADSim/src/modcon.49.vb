@@ -94,6 +94,7 @@ Private Sub insertdatato_devtblfromfile(fname As String)
         ' objread stays open after the device loop. The RIP, OSPF and EIGRP readers carry on from
         ' the same position, so their call order must follow the section order in the file.
         objread = New StreamReader(fs)
+        Try
         While objread.Peek() <> -1
             fld = objread.ReadLine
             fld = Trim(fld)
@@ -109,6 +110,8 @@ Private Sub insertdatato_devtblfromfile(fname As String)
             If snt_match = 1 Then
                 fld_val = Left(fld, Len(fld) - 1)
                 fld_val = Right(fld_val, Len(fld_val) - 1)
+                dev_cat = 0
+                dev_cat_type = ""
                 If fld_val = "2501" Or fld_val = "2503" Or fld_val = "2610" Or fld_val = "2620" Or fld_val = "2621" Or fld_val = "805" Or fld_val = "806" Or fld_val = "1710" Or fld_val = "1720" Or fld_val = "3620" Or fld_val = "3640" Or fld_val = "2610XM" Or fld_val = "2620XM" Or fld_val = "1905" Or fld_val = "1921" Or fld_val = "1941" Or fld_val = "2611XM" Or fld_val = "2621XM" Then
                     dev_cat = 1
                     dev_cat_type = fld_val
@@ -125,7 +128,7 @@ Private Sub insertdatato_devtblfromfile(fname As String)
                 fld = Trim(fld)
                 fld_val = Left(fld, Len(fld) - 1)
                 fld_val = Right(fld_val, Len(fld_val) - 1)
-                ' "UA" is used only while no listed model has matched in this file yet.
+                ' "UA" is used when the model is not one of the listed ones.
                 If dev_cat_type = "" Then
                 dev_cat_type = "UA"
                 End If
@@ -168,10 +171,14 @@ Private Sub insertdatato_devtblfromfile(fname As String)
         End While
         'When loop is exited due to the existing of routing informationin the file, the object is on the
         'Line which contains "rounting information". Insert data to rip table is executed.
-        insertdatato_riptablefromfile(fname)
+        If fld <> "<ospf information>" Then
+            insertdatato_riptablefromfile(fname)
+        End If
         insertdatato_ospftablefromfile(fname)
         insertdatato_eigrptablefromfile(fname)
+        Finally
         objread.Close()
+        End Try
     End If
 End Sub
 
@@ -218,11 +225,13 @@ Private Sub insertdatato_riptablefromfile(fname As String)
         rem_line = Trim(rem_line)
         ' "<ospf information>" itself contains "<". It is tested first so the last row is flushed
         ' and the stream is left on the OSPF section.
-        If rem_line = "<ospf information>" And Trim(str_values) <> "" Then
-            str_values = Left(str_values, Len(str_values) - 1)
-            objcmd =
-                New OleDbCommand("insert into " & riptbl & "(" & str_value & ") values(" & str_values & ")", con)
-            objcmd.ExecuteNonQuery()
+        If rem_line = "<ospf information>" Then
+            If Trim(str_values) <> "" Then
+                str_values = Left(str_values, Len(str_values) - 1)
+                objcmd =
+                    New OleDbCommand("insert into " & riptbl & "(" & str_value & ") values(" & str_values & ")", con)
+                objcmd.ExecuteNonQuery()
+            End If
             str_values = ""
             cnt_indx = 0
             Exit While
@@ -448,11 +457,13 @@ Private Sub insertdatato_ospftablefromfile(fname As String)
         rem_line = Trim(rem_line)
         ' Same layout as the RIP section. "<eigrp information>" ends it and leaves the stream on
         ' the EIGRP section.
-        If rem_line = "<eigrp information>" And Trim(str_values) <> "" Then
-            str_values = Left(str_values, Len(str_values) - 1)
-            objcmd1 =
-                New OleDbCommand("insert into " & osiptbl & "(" & str_value & ") values(" & str_values & ")", con)
-            objcmd1.ExecuteNonQuery()
+        If rem_line = "<eigrp information>" Then
+            If Trim(str_values) <> "" Then
+                str_values = Left(str_values, Len(str_values) - 1)
+                objcmd1 =
+                    New OleDbCommand("insert into " & osiptbl & "(" & str_value & ") values(" & str_values & ")", con)
+                objcmd1.ExecuteNonQuery()
+            End If
             str_values = ""
             cnt_indx = 0
             Exit While
