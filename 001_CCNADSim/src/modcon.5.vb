@@ -90,7 +90,7 @@ Partial Module modcon
         tempvalue1 = Split(cmndvalue, ":")
         tmptime = False
         If (UBound(tempvalue1) = 2) Then
-            checkform = Asc(tempvalue1(0))
+            checkform = If(tempvalue1(0) <> "", Asc(tempvalue1(0)), 0)
             ' The leading digit is checked before CDbl so an obviously non-numeric part is turned
             ' away before conversion.
             If (checkform >= 48 And checkform <= 57) Then
@@ -106,7 +106,7 @@ Partial Module modcon
                 End If
             End If
             Dim tmptime2 As Boolean = False
-            If (tempvalue1(2) <> "") Then checkform = Asc(tempvalue1(2))
+            If (tempvalue1(2) <> "") Then checkform = Asc(tempvalue1(2)) Else checkform = 0
             If (checkform >= 48 And checkform <= 57) Then
                 If (CDbl(tempvalue1(2)) >= 0 And CDbl(tempvalue1(2)) <= 59) Then
                     tmptime2 = True
@@ -161,8 +161,8 @@ Partial Module modcon
         End If
     End Function
     ''' <summary>
-    ''' Checks the end of a port range. The start port is read from the three characters after the
-    ''' first "0" in query_rec, so query_rec must contain "0/". For example, "0/3" with cmndvalue
+    ''' Checks the end of a port range. The start port is read from up to two digits after the
+    ''' first "0/" in query_rec, so query_rec must contain "0/". For example, "0/3" with cmndvalue
     ''' "8" gives scmds(2) &amp; "0/3-8".
     ''' </summary>
     Private Function condfor_portnumcheck1(ByVal cmndvalue As String) As Boolean
@@ -171,10 +171,10 @@ Partial Module modcon
         If (condtocheck_numeric(cmndvalue) = True) Then
             Dim reccopy As String = query_rec
             Dim inst As Integer
-            inst = InStr(1, reccopy, "0", CompareMethod.Binary)
-            tmpsplit = Split(Mid(reccopy, inst, 3), "/")
+            inst = InStr(1, reccopy, "0/", CompareMethod.Binary)
+            tmpsplit = Split(Mid(reccopy, inst, 4), "/")
             tmpsplit(0) = Trim(tmpsplit(0))
-            tmpsplit(1) = Trim(tmpsplit(1))
+            tmpsplit(1) = CStr(Val(tmpsplit(1)))
             Dim tmpD As Integer
             Dim tmpD1 As Integer
             tmpD = CInt(tmpsplit(1))
@@ -208,6 +208,7 @@ Partial Module modcon
             Dim command20 As OleDb.OleDbCommand
             command20 = New OleDb.OleDbCommand("select * from device where Device_Name = ?", con)
             command20.Parameters.AddWithValue("?", If(deviceused, ""))
+            rdevno.Close()
             rdevno = command20.ExecuteReader
             If rdevno.HasRows Then
                 rdevno.Read()
@@ -393,7 +394,7 @@ last:
         Dim tmpvalue As String()
         tmpvalue = Split(cmdvalue, "-")
         If (UBound(tmpvalue) > 0) Then
-            If (tmpvalue(0) <> "" And tmpvalue(1) <> "") Then
+            If (tmpvalue(0) <> "" AndAlso tmpvalue(1) <> "" AndAlso IsNumeric(tmpvalue(0)) AndAlso IsNumeric(tmpvalue(1))) Then
                 Dim val As Integer
                 Dim val1 As Integer
                 val = CInt(tmpvalue(0))
@@ -449,6 +450,7 @@ last:
             tmpval1 = Left(tmpval1, smalm - 1)
             tmpval1 = LTrim(tmpval1)
             tmpval1 = RTrim(tmpval1)
+            tmp2 = Len(tmpval1)
             If (tmp2 <= 255) Then
                 condfor_bannercommand = True
                 routvalues(rval) = tmpval1
