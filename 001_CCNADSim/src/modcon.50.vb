@@ -271,6 +271,7 @@ Partial Module modcon
         If File.Exists(fname) = True Then
             Dim fobjread1 As FileStream = New FileStream(fname, FileMode.Open, FileAccess.Read)
             Dim objread1 As StreamReader = New StreamReader(fobjread1)
+            Try
             While objread1.Peek <> -1
                 str = objread1.ReadLine
                 str = Trim(str)
@@ -339,6 +340,9 @@ Partial Module modcon
             objread1.Close()
             myconc = New OleDbCommand("ALTER TABLE " & frmaptble & " DROP COLUMN rec_index ", con)
             myconc.ExecuteNonQuery()
+            Finally
+                objread1.Close()
+            End Try
         End If
     End Sub
 
