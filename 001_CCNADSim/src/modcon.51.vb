@@ -75,7 +75,7 @@ Partial Module modcon
         read = cmd.ExecuteReader()
         While read.Read()
             Dim read2 As OleDbDataReader
-            Dim device_type As Integer
+            Dim device_type As Integer = 0
             Dim cmd2 As OleDbCommand
             dev_name = read(0)
             int_name = read(3)
