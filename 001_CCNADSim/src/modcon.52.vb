@@ -179,13 +179,21 @@ Partial Module modcon
 
                     For K1 = 0 To UBound(path, 1)
                         If path(K1) = nexthop_ip11 Then
-                            ReDim Preserve path(K1 - 1)
+                            If K1 = 0 Then
+                                ReDim path(0)
+                            Else
+                                ReDim Preserve path(K1 - 1)
+                            End If
                             Exit For
                         End If
                     Next
 
                     no_of_records = no_of_records - 1
                 Else
+                    out_check = in_out_bound_check(nexthop_ip11, "outbound_check")
+                    out_check1 = in_out_bound_check1(nexthop_ip11, des_ip, "outbound_check")
+                    outcheckforname = inoutboundcheckfornamedaclist(nexthop_ip11, des_ip, "outbound_check")
+                    l2_route_checking = l2_routechecking1(nexthop_ip11)
                     uip_index = uip_index + 1
                     ' An empty last slot is filled rather than appended to. A path reset to {""}
                     ' therefore gets its first hop at index 0, while {A} gets the next hop at
@@ -277,7 +285,10 @@ Partial Module modcon
 
         ' This reads the row where the loop stopped. The reader is still open only when the loop
         ' ended through Exit For.
-        v_last4cha2 = dr_cat6500.Item(0)
+        If Not dr_cat6500.IsClosed Then
+            v_last4cha2 = dr_cat6500.Item(0)
+            dr_cat6500.Close()
+        End If
         Dim check = condtocheck_defaultgateway1(used_ip, v_nexthop_devname3, v_last4cha2, v_nxtdev2, nexthop_dev)
         If check Then
             ping_success = False

@@ -245,7 +245,10 @@ Namespace Global.System.Data.OleDb
             End Get
         End Property
 
+        Public ReadOnly Property IsClosed As Boolean
+
         Public Sub Close()
+            _IsClosed = True
         End Sub
     End Class
 
