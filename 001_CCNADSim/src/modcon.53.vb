@@ -28,6 +28,8 @@ Partial Module modcon
                     defgateip_add = row(col)
                     retvalue = False
                     defgateway_used = False
+                Else
+                    Continue For
                 End If
                 For i As Integer = 0 To UBound(used_ip)
                     If defgateip_add = used_ip(i) Then
@@ -271,6 +273,8 @@ Partial Module modcon
 
         While readerdance1.Read()
             Dim nexthop_ip1 As String
+            equals_protocol = False
+            interface_status = False
             If readerdance1(1) <> "" And readerdance1(1) <> "UA" And readerdance1(1) <> "NA" Then
                 nexthop_ip1 = readerdance1(1)
                 ' next_hop_devid is a module field rewritten for each row, so the branch taken by
@@ -319,6 +323,7 @@ Partial Module modcon
             ' A destination on a loopback interface (name containing "LOOPBACK" in any case) is
             ' accepted without the protocol, interface, area and flag checks.
             If readerdance1(1) = des_ip AndAlso InStr(UCase(functoret_destipintname(des_ip)), "LOOPBACK") > 0 Then
+                readerdance1.Close()
                 calculatepath()
                 Return True
             End If
@@ -326,6 +331,7 @@ Partial Module modcon
             ' NAT enabled, or when the row is des_ip and out_glob_des is set. In every case all
             ' the remaining checks must also pass.
             If ((readerdance1(1) = des_ip And dest_nat = False And src_nat = False) Or (dest_nat = True And insertnatgate = True) Or (readerdance1(1) = des_ip And out_glob_des = True)) And equals_protocol = True And interface_status = True And nxtinarea = True And in_check And in_check1 And incheckforname And tmpnxtasdest = nxtdevasnum And ipsectunnel Then
+                readerdance1.Close()
                 calculatepath()
                 Return True
             End If
