@@ -71,6 +71,7 @@ Partial Module modcon
                         ' separately once rs1 is closed.
                         Exit Do
                     End If
+                    rs2.Close()
                 Loop
                 rs1.Close()
                 If nat_found Then Exit Do
@@ -129,7 +130,7 @@ Partial Module modcon
                 noip = noip & "." & CStr(CLng(ipadds(i)) And CLng(masks(i)))
             Next
             'If Not next hop ip of serial then there is need to decide the subnet no based on the next hop 
-            If (rs(1) <> "" Or rs(2) <> "") And (rs(1) <> "UA" Or rs(2) <> "UA") And (rs(1) <> "NA" Or rs(2) <> "NA") Then
+            If (rs(1) <> "" And rs(2) <> "") And (rs(1) <> "UA" And rs(2) <> "UA") And (rs(1) <> "NA" And rs(2) <> "NA") Then
                 nextht = rs(1)
                 masknextht = rs(2)
                 'convert the ip and mask into octets
