@@ -33,39 +33,47 @@ Partial Module modcon
             rd = nincmd.ExecuteReader()
             ' If the list applies but has no entries, the traffic is blocked.
             If rd.HasRows Then
+                Dim matched As Boolean = False
+                Dim prt As String = ""
+                Dim permitentry As Object = Nothing
+                Dim denyentry As Object = Nothing
                 While rd.Read()
                     If ip_wildmask_check1(source_ip, ipadd1, CStr(rd.Item(3)), CStr(rd.Item(7)), CStr(rd.Item(4)), CStr(rd.Item(8))) Then
-                        Dim nt As Boolean
-                        Dim prt As String = rd.Item(2)
-                        Dim frotcmd As New OleDbCommand("select * from Protocol_match where trans_prot=?", con)
-                        frotcmd.Parameters.AddWithValue("?", If(prt, ""))
-                        Dim frotrd As OleDbDataReader = frotcmd.ExecuteReader
-                        ' An "ip" entry with no Protocol_match rows matches any command; other
-                        ' protocols must list scmds(0) in column 2.
-                        If (frotrd.HasRows = False) And CStr(prt) = CStr("ip") Then
-                            nt = True
-                        End If
-                        While frotrd.Read()
-                            If scmds(0) = frotrd.Item(2) Then
-                                nt = True
-                                Exit While
-                            End If
-                        End While
-                        frotrd.Close()
-                        ' With Option Strict Off these columns are compared as Booleans: column 0
-                        ' with a protocol match passes, and column 1 blocks.
-                        If rd.Item(0) = True And nt Then
-                            nxt = True
-                            Exit While
-                        ElseIf rd.Item(1) = True Then
-                            nxt = False
-                            Exit While
-                        End If
+                        matched = True
+                        prt = rd.Item(2)
+                        permitentry = rd.Item(0)
+                        denyentry = rd.Item(1)
                         ' Only the first entry matching the addresses decides. If that entry
                         ' matches neither rule, the result stays False.
                         Exit While
                     End If
                 End While
+                rd.Close()
+                If matched Then
+                    Dim nt As Boolean
+                    Dim frotcmd As New OleDbCommand("select * from Protocol_match where trans_prot=?", con)
+                    frotcmd.Parameters.AddWithValue("?", If(prt, ""))
+                    Dim frotrd As OleDbDataReader = frotcmd.ExecuteReader
+                    ' An "ip" entry with no Protocol_match rows matches any command; other
+                    ' protocols must list scmds(0) in column 2.
+                    If (frotrd.HasRows = False) And CStr(prt) = CStr("ip") Then
+                        nt = True
+                    End If
+                    While frotrd.Read()
+                        If scmds(0) = frotrd.Item(2) Then
+                            nt = True
+                            Exit While
+                        End If
+                    End While
+                    frotrd.Close()
+                    ' With Option Strict Off these columns are compared as Booleans: column 0
+                    ' with a protocol match passes, and column 1 blocks.
+                    If permitentry = True And nt Then
+                        nxt = True
+                    ElseIf denyentry = True Then
+                        nxt = False
+                    End If
+                End If
             Else
                 nxt = False
             End If
@@ -80,7 +88,9 @@ Partial Module modcon
         Dim trnssetcmd As New OleDbCommand("select * from tbl_vpntranformset_info where dev_ref=" & srcdevid & " and transformset_name=?", con)
         trnssetcmd.Parameters.AddWithValue("?", If(strsrctrnssetname, ""))
         Dim trnssetrd As OleDbDataReader = trnssetcmd.ExecuteReader()
-        If trnssetrd.HasRows = True Then
+        Dim hasset As Boolean = trnssetrd.HasRows
+        trnssetrd.Close()
+        If hasset = True Then
             Return True
         Else
             Return False
@@ -90,7 +100,9 @@ Partial Module modcon
         Dim strpeerdddcmd As New OleDbCommand("select * from tbl_vpninfo where dev_ref=" & srcdevid & " and crypto_peeraddress =?", con)
         strpeerdddcmd.Parameters.AddWithValue("?", If(strsrcpeeradd, ""))
         Dim strpeerdddrd As OleDbDataReader = strpeerdddcmd.ExecuteReader()
-        If strpeerdddrd.HasRows Then
+        Dim haspeer As Boolean = strpeerdddrd.HasRows
+        strpeerdddrd.Close()
+        If haspeer Then
             Return True
         Else
             Return False
@@ -144,9 +156,11 @@ Partial Module modcon
         rd.Close()
         Dim namstaticcmd As New OleDbCommand("select * from Namd_Aclist_Det where ref_dev=" & staticid & " and saddr<>'UA'", con)
         rd = namstaticcmd.ExecuteReader()
+        Dim hasnamedrows As Boolean = rd.HasRows
+        If Not hasnamedrows Then rd.Close()
         ' The extended list is consulted only when the device has no named entries. If named
         ' entries exist but none match, the extended list is never checked.
-        If rd.HasRows Then
+        If hasnamedrows Then
             While rd.Read()
                 If ip_wildmask_check1(source_ip, dip, CStr(rd.Item(3)), CStr(rd.Item(7)), CStr(rd.Item(4)), CStr(rd.Item(8))) Then
                     nt = True
@@ -205,10 +219,12 @@ Partial Module modcon
                 counter = True
             Else
                 counter = True
+                rd.Close()
                 Return counter
             End If
         Else
             counter = True
+            rd.Close()
             Return counter
         End If
         rd.Close()
@@ -237,6 +253,7 @@ Partial Module modcon
             Dim strsrcpeeradd As String = CStr(miscrd.Item(2))
             Dim strsrctrnssetname As String = CStr(miscrd.Item(3))
             Dim strintname As String = CStr(miscrd.Item(5))
+            miscrd.Close()
             Dim boolaclnamematch As Boolean = check_aclname_match(straclname, strsrcaclname, srcdevid)
             Dim boolsrcmapnamematch As Boolean
             If (strsrctrnssetname <> CStr("") And strsrctrnssetname <> CStr("UA")) Then
@@ -282,9 +299,11 @@ Partial Module modcon
         Dim nxt As Boolean = False
         Dim frotcmd As New OleDbCommand("select * from Namd_Aclist_Det where ref_dev=" & desdevid & " and saddr<>'UA'", con)
         Dim frotrd As OleDbDataReader = frotcmd.ExecuteReader()
+        Dim hasnamedrows As Boolean = frotrd.HasRows
+        If Not hasnamedrows Then frotrd.Close()
         ' As on the source side, the extended list is tried only when there are no named entries.
         ' Here, though, named entries that all miss give False, because nxt stays False.
-        If frotrd.HasRows Then
+        If hasnamedrows Then
             While frotrd.Read()
                 If ip_wildmask_check1(desmapdefdestip, strsrcip, CStr(frotrd.Item(3)), CStr(frotrd.Item(7)), CStr(frotrd.Item(4)), CStr(frotrd.Item(8))) Then
                     nxt = True
@@ -310,6 +329,7 @@ Partial Module modcon
                 desttransformset = CStr(trnsrd.Item(3))
                 Dim ipaddress As String = CStr(trnsrd.Item(5))
                 Dim destkeepalivemapname As String = CStr(trnsrd.Item(9))
+                trnsrd.Close()
                 ' The destination map is used only when its map_name equals column 9. If they
                 ' differ, the tunnel is rejected.
                 If destvpnmapname = CStr(destkeepalivemapname) Then
@@ -325,6 +345,7 @@ Partial Module modcon
                     Return nxt
                 End If
             Else
+                trnsrd.Close()
                 nxt = False
                 Return nxt
             End If
@@ -353,23 +374,23 @@ Partial Module modcon
         Dim rd As OleDbDataReader
         Dim cmd As New OleDbCommand("select ip,int_name from " & riptbl & " where next_hopip<>? and ref=" & devid, con)
         cmd.Parameters.AddWithValue("?", If(source_ip, ""))
-        rd = cmd.ExecuteReader()
         Dim rdip As String
         Dim rdintcmd As String
         ' If the device has no crypto map row, this stays "" and only rows with an empty int_name
         ' can match.
         Dim vpnintname As String = ""
         Dim counter As Boolean = False
+        Dim frotcmd As New OleDbCommand("select int_name from tbl_vpncryptomap_info where dev_ref=" & devid, con)
+        Dim frotrd As OleDbDataReader = frotcmd.ExecuteReader()
+        If frotrd.HasRows Then
+            frotrd.Read()
+            vpnintname = CStr(frotrd.Item(0))
+        End If
+        frotrd.Close()
+        rd = cmd.ExecuteReader()
         While rd.Read()
             rdip = CStr(rd.Item(0))
             rdintcmd = CStr(rd.Item(1))
-            Dim frotcmd As New OleDbCommand("select int_name from tbl_vpncryptomap_info where dev_ref=" & devid, con)
-            Dim frotrd As OleDbDataReader = frotcmd.ExecuteReader()
-            If frotrd.HasRows Then
-                frotrd.Read()
-                vpnintname = CStr(frotrd.Item(0))
-            End If
-            frotrd.Close()
             If strpeeradd = CStr(rdip) And UCase(rdintcmd) = UCase(vpnintname) Then
                 counter = True
                 Exit While
@@ -385,21 +406,21 @@ Partial Module modcon
         Dim rd As OleDbDataReader
         Dim cmd As New OleDbCommand("select ip,int_name from " & riptbl & " where next_hopip<>? and ref=" & devid, con)
         cmd.Parameters.AddWithValue("?", If(des_ip1, ""))
-        rd = cmd.ExecuteReader()
         Dim rdip As String
         Dim rdintcmd As String
         Dim vpnintname As String = ""
         Dim counter As Boolean = False
+        Dim frotcmd As New OleDbCommand("select int_name from tbl_vpncryptomap_info where dev_ref=" & devid, con)
+        Dim frotrd As OleDbDataReader = frotcmd.ExecuteReader()
+        If frotrd.HasRows Then
+            frotrd.Read()
+            vpnintname = CStr(frotrd.Item(0))
+        End If
+        frotrd.Close()
+        rd = cmd.ExecuteReader()
         While rd.Read()
             rdip = CStr(rd.Item(0))
             rdintcmd = CStr(rd.Item(1))
-            Dim frotcmd As New OleDbCommand("select int_name from tbl_vpncryptomap_info where dev_ref=" & devid, con)
-            Dim frotrd As OleDbDataReader = frotcmd.ExecuteReader()
-            If frotrd.HasRows Then
-                frotrd.Read()
-                vpnintname = CStr(frotrd.Item(0))
-            End If
-            frotrd.Close()
             If strpeeradd = CStr(rdip) And UCase(rdintcmd) = UCase(vpnintname) Then
                 counter = True
                 Exit While
@@ -469,25 +490,30 @@ Partial Module modcon
             crypto_policyno1 = frotrd.Item(1)
             isakmp_auth1 = CStr(frotrd.Item(2))
             If isakmp_auth1 = "" Or isakmp_auth1 = "UA" Then
+                frotrd.Close()
                 Return False
             Else
                 isakmp_auth1ipadd = CStr(frotrd.Item(3))
                 If isakmp_auth1ipadd = "" Or isakmp_auth1ipadd = "UA" Then
+                    frotrd.Close()
                     Return False
                 Else
                     tu_peeraddress = CStr(frotrd.Item(4))
                     lt_peeraddress = CStr(frotrd.Item(5))
                     If lt_peeraddress = "" Or lt_peeraddress = "UA" Then
+                        frotrd.Close()
                         Return False
                     Else
                         ex_peeraddress = CStr(frotrd.Item(7))
                         If ex_peeraddress = "" Or ex_peeraddress = "UA" Then
+                            frotrd.Close()
                             Return False
                         End If
                     End If
                 End If
             End If
         Else
+            frotrd.Close()
             Return False
         End If
         frotrd.Close()
@@ -498,15 +524,18 @@ Partial Module modcon
             crypto_policyno2 = frotrd1.Item(1)
             isakmp_auth2 = CStr(frotrd1.Item(2))
             If isakmp_auth2 = "" Or isakmp_auth2 = "UA" Then
+                frotrd1.Close()
                 Return False
             Else
                 isakmp_auth1ipadd2 = CStr(frotrd1.Item(3))
                 If isakmp_auth1ipadd2 = "" Or isakmp_auth1ipadd2 = "UA" Then
+                    frotrd1.Close()
                     Return False
                 Else
                     tu_peeraddress1 = CStr(frotrd1.Item(4))
                     lt_peeraddress1 = CStr(frotrd1.Item(5))
                     If lt_peeraddress1 = "" Or lt_peeraddress1 = "UA" Then
+                        frotrd1.Close()
                         Return False
                     Else
                         ex_peeraddress1 = CStr(frotrd1.Item(7))
@@ -517,6 +546,7 @@ Partial Module modcon
                 End If
             End If
         Else
+            frotrd1.Close()
             Return False
         End If
         frotrd1.Close()
