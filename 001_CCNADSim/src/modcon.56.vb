@@ -420,8 +420,8 @@ Partial Module modcon
         Return inter_cnt
     End Function
     ''' <summary>
-    ''' True only if the first nw_protocol row for ipadd equals prot. The reader is used without a
-    ''' row check, so ipadd must have a row in rout_tabl.
+    ''' True only if the first nw_protocol row for ipadd equals prot. An ipadd with no row in
+    ''' rout_tabl gives False.
     ''' </summary>
     Public Function check_routing(ByVal prot As String, ByVal ipadd As String) As Boolean
         Dim cmd_routing As New OleDb.OleDbCommand("SELECT nw_protocol from " & rout_tabl & " where ip = ? ", con)
@@ -429,8 +429,7 @@ Partial Module modcon
         Dim dr_routing As OleDb.OleDbDataReader
         dr_routing = cmd_routing.ExecuteReader
         Dim ret_val As Boolean
-        dr_routing.Read()
-        If dr_routing(0) = prot Then
+        If dr_routing.Read() AndAlso dr_routing(0) = prot Then
             ret_val = True
         End If
         dr_routing.Close()
@@ -493,9 +492,9 @@ Partial Module modcon
                             Dim nw_add_str As String
                             dev_network_ip = nat_mapped_ipadd
                             nt_network_addesss = Split(nat_out_ip, ".")
-                            nw_add_str = nt_network_addesss(0)
+                            nw_add_str = nt_network_addesss(0).PadLeft(3, "0"c)
                             For i As Integer = 1 To 3
-                                nw_add_str = nw_add_str & nt_network_addesss(i)
+                                nw_add_str = nw_add_str & nt_network_addesss(i).PadLeft(3, "0"c)
                             Next
                             Dim fi_flag As Boolean
                             fi_flag = True
@@ -505,8 +504,11 @@ Partial Module modcon
                                 If fi_flag = False Then
                                     Dim nwnxt() As String = Split(dev_network_ip, ".")
                                     If (nwnxt(3) + 1) > 255 Then
+                                        nwnxt(3) = "0"
                                         If (nwnxt(2) + 1) > 255 Then
+                                            nwnxt(2) = "0"
                                             If (nwnxt(1) + 1) > 255 Then
+                                                nwnxt(1) = "0"
                                                 nwnxt(0) = nwnxt(0) + 1
                                             Else
                                                 nwnxt(1) = nwnxt(1) + 1
@@ -519,9 +521,9 @@ Partial Module modcon
                                     End If
 
                                     Dim con_check As String
-                                    con_check = nwnxt(0)
+                                    con_check = nwnxt(0).PadLeft(3, "0"c)
                                     For j As Integer = 1 To 3
-                                        con_check = con_check & nwnxt(j)
+                                        con_check = con_check & nwnxt(j).PadLeft(3, "0"c)
                                     Next j
                                     If con_check > nw_add_str Then
                                         Exit While
@@ -555,6 +557,7 @@ Partial Module modcon
                                     If dr_outside_interfaces(2) = all_ip And all_ip <> "d" Then
                                         nat_mapped_ip(UBound(nat_mapped_ip)) = nat_outside_ip
                                         ReDim Preserve nat_mapped_ip(UBound(nat_mapped_ip) + 1)
+                                        Exit While
                                     End If
                                 End If
                             End While
