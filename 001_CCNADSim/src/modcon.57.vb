@@ -47,8 +47,7 @@ Partial Module modcon
             in_global = CStr(rtr_access_list.Item(2))
             in_glob_protoc = CStr(rtr_access_list.Item(3))
 
-            Dim cmdd1 As OleDbCommand = New OleDbCommand("SELECT ip,wildcard_mask FROM access_list where ref_devce = " & dev_id & " and deny = 0 and accesslist_num = " & aclnumb & " and ip = ? ", con)
-            cmdd1.Parameters.AddWithValue("@ip", If(inside_local, ""))
+            Dim cmdd1 As OleDbCommand = New OleDbCommand("SELECT ip,wildcard_mask FROM access_list where ref_devce = " & dev_id & " and deny = 0 and accesslist_num = " & aclnumb, con)
             rtr_access_list1 = cmdd1.ExecuteReader()
 
             While rtr_access_list1.Read
@@ -57,6 +56,10 @@ Partial Module modcon
                 elemnt_to_match_accli_spltd = Split(elemnt_to_match_accli, ".")
 
                 Dim elemnt_to_match_wildm_spltd() As String = Split(elemnt_to_match_wildm, ".")
+                wildc1 = False
+                wildc2 = False
+                wildc3 = False
+                wildc4 = False
 
                 If elemnt_to_match_wildm_spltd(0) = 0 Then
                     wildc1 = True
@@ -144,6 +147,7 @@ Partial Module modcon
             If routtbl_recd.HasRows Then
                 routtbl_recd.Read()
                 mv_nxt_cnd = True
+                routtbl_recd.Close()
                 Exit While
             End If
             routtbl_recd.Close()
@@ -212,8 +216,10 @@ Partial Module modcon
                 End While
                 iplistrecd.Close()
             End If
+            routtbl_recd_nat_dev.Close()
 
         End While
+        routtbl_recd.Close()
 
 
         fetch_interface_iponnatdev = source_dev_int1
@@ -284,6 +290,8 @@ Partial Module modcon
             End While
             routtbl_recd.Close()
 
+        Else
+            routtbl_recd.Close()
         End If
 
         master_ipcheckfor_natdevice = source_dev_int1
