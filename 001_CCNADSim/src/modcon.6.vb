@@ -89,6 +89,7 @@ Partial Module modcon
                             ipv6aclboolval = False
                             Exit For
                         End If
+                        If ipv6aclboolval = False Then Exit For
                     Next colnindex
                 End If
             End If
@@ -134,7 +135,7 @@ Partial Module modcon
                         partstr = Left(colonparts(0), 1)
                         ' Late binding compares the group numerically with 0, so "0", "00" and
                         ' "0000" all count as zero. The last group must equal 1.
-                        If colonparts(indval) = 0 And colonparts(7) = 1 Then
+                        If IsNumeric(colonparts(indval)) AndAlso IsNumeric(colonparts(7)) AndAlso colonparts(indval) = 0 AndAlso colonparts(7) = 1 Then
                             ipvboolval = True
                         ElseIf CBool(partstr Like "[2-9 a-e A-E]") Then
                             ipvboolval = checkforipv6_hexenry(straddr)
@@ -214,6 +215,7 @@ Partial Module modcon
                                     chkboolval = False
                                     Exit For
                                 End If
+                                If chkboolval = False Then Exit For
                             Next indvalm
                         End If
                     End If
@@ -629,6 +631,8 @@ Partial Module modcon
                             validateipaddandmask = False
                             Exit For
                         End If
+                    Else
+                        Exit For
                     End If
                 Next j
             End If
