@@ -209,9 +209,9 @@ Partial Module modcon
             display_switchipintdet()
 
         ElseIf showquery = "show clock" Then
-            ' "h:m:s" gives an unpadded 12-hour time with no AM/PM marker, such as "3:5:9". Day
+            ' "HH:mm:ss" gives a zero-padded 24-hour time, such as "15:05:09". Day
             ' and month names follow the current culture.
-            buffer1 = Date.Now.ToString("h:m:s dddd, dd MMMM yyyy") & vbCrLf
+            buffer1 = Date.Now.ToString("HH:mm:ss dddd, dd MMMM yyyy") & vbCrLf
 
         ElseIf showquery = "show Router running-config" Then
             disp_routerrunningconfigdet()
@@ -458,8 +458,8 @@ escapepc:
         ' For port "0/1" this gives "FastEthernet0/1", which is the form the interface_name column
         ' is matched against.
         Dim intName As String = "FastEthernet" + intportnum
-        functoret_finddeviceid()
-        Dim cmd As New OleDbCommand("select * from tbl_arpinspection where interface_name=?", con)
+        Dim refdevice As Integer = functoret_finddeviceid()
+        Dim cmd As New OleDbCommand("select * from tbl_arpinspection where ref_device=" & CStr(refdevice) & " and interface_name=?", con)
         ' OLE DB parameters bind by position to the "?" placeholders. The name given here is not
         ' used for matching.
         cmd.Parameters.AddWithValue("@interface_name", intName)
