@@ -365,7 +365,7 @@ Partial Module modcon
         Dim dr As OleDbDataReader
         Dim stickymacaddress As Integer = 0
         devnum = functoret_finddeviceid()
-        cmd = New OleDbCommand("select * from port_security where ref_dev=" & devnum & " and port='" & strport & "'", con)
+        cmd = New OleDbCommand("select * from port_security where ref=" & devnum & " and port='" & strport & "'", con)
         dr = cmd.ExecuteReader()
         If dr.HasRows Then
             dr.Read()
@@ -390,7 +390,7 @@ Partial Module modcon
         Dim configaddress As Integer = 0
         Dim devnum As Integer
         devnum = functoret_finddeviceid()
-        cmd = New OleDbCommand("select * from port_security where ref_dev=" & devnum & " and port='" & strport & "'", con)
+        cmd = New OleDbCommand("select * from port_security where ref=" & devnum & " and port='" & strport & "'", con)
         dr = cmd.ExecuteReader()
         If dr.HasRows Then
             dr.Read()
@@ -420,7 +420,7 @@ Partial Module modcon
         Dim dr As OleDbDataReader
         Dim devnum As Integer
         devnum = functoret_finddeviceid()
-        cmd = New OleDbCommand("select * from port_security where ref_dev=" & devnum & " and port='" & strport & "'", con)
+        cmd = New OleDbCommand("select * from port_security where ref=" & devnum & " and port='" & strport & "'", con)
         dr = cmd.ExecuteReader()
         If dr.HasRows Then
             dr.Read()
