@@ -224,6 +224,13 @@ Partial Module modcon
         Return (strrtnvalue)
 
     End Function
+    Private Function functoipnum(ByVal strip As String) As Long
+        Dim lngval As Long = 0
+        For Each stroct As String In strip.Split("."c)
+            lngval = lngval * 256 + CLng(Val(stroct))
+        Next
+        Return lngval
+    End Function
     Private Function hsrp_routerstate(ByVal intdevno As Integer, ByVal intpriority1 As Integer, ByVal strdevip As String, ByVal intgrpno As Integer, ByVal strdevip1 As String) As String
         Dim strstate As String = "Active"
         Dim cmdhsrp As OleDbCommand
@@ -252,9 +259,9 @@ Partial Module modcon
 
                     ' If either IP is empty or "UA", a tie leaves the state as it already is.
                     If strdevip <> "" And strdevip <> "UA" And strdevip1 <> "" And strdevip1 <> "UA" Then
-                        If strdevip.CompareTo(strdevip1) = 1 Then
+                        If functoipnum(strdevip) > functoipnum(strdevip1) Then
                             strstate = "Active"
-                        ElseIf strdevip.CompareTo(strdevip1) = -1 Then
+                        ElseIf functoipnum(strdevip) < functoipnum(strdevip1) Then
                             strstate = "Standby"
                         End If
                     End If
@@ -337,9 +344,9 @@ Partial Module modcon
                 End If
                 blnpreempt = rdr123(4)
                 If blnpreempt = True Then
-                    strpreempt = "Active"
+                    strpreempt = "P"
                 ElseIf blnpreempt = False Then
-                    strpreempt = "Standby"
+                    strpreempt = ""
 
                 End If
                 intgrp = rdr123(3)
@@ -370,9 +377,9 @@ Partial Module modcon
                 End If
                 If intgrp <> 0 And strvip <> "UA" Then
 
-                    ' Widths 28, 13 and 22 line up with the header. A field longer than its width
+                    ' Widths 28, 2, 11 and 22 line up with the header. A field longer than its width
                     ' gives Space a negative count, which throws.
-                    strop = strop & vbCrLf & strint & Space(28 - Len(strint)) & intgrp & Space(3) & intprio & Space(3) & strpreempt & Space(13 - Len(strpreempt)) & strlocals1pr & Space(22 - Len(strlocals1pr)) & strremotes1pr & Space(22 - Len(strremotes1pr)) & strvip
+                    strop = strop & vbCrLf & strint & Space(28 - Len(strint)) & intgrp & Space(3) & intprio & Space(3) & strpreempt & Space(2 - Len(strpreempt)) & strstate1 & Space(11 - Len(strstate1)) & strlocals1pr & Space(22 - Len(strlocals1pr)) & strremotes1pr & Space(22 - Len(strremotes1pr)) & strvip
 
                 End If
             End While
@@ -391,6 +398,7 @@ Partial Module modcon
         Dim cmdgendet2, cmdgendet1 As OleDbCommand
         Dim strdevintname As String
         Dim strop21 As String = ""
+        Dim blnmplsint As Boolean = False
 
         Dim strop2 As String = ""
 
@@ -408,15 +416,16 @@ Partial Module modcon
 
             strdevintname = rdr1(0)
             If checkmplsenabled(rdr1(0), intdevno, deviceused) Then
+                blnmplsint = True
                 strdevname = rdr1(1)
                 strnexthopip = rdr1(2)
                 strop2 = strop2 & fetch_negipnetworkaddrdet1(strdevname, strnexthopip, strdevintname)
             Else
-                strop2 = ""
+                ' Interfaces without MPLS add no entries.
             End If
         End While
         rdr1.Close()
-        If strop2 <> "" Then
+        If blnmplsint Then
             ' Each own IP is ANDed with its mask, so the array gets network addresses alongside
             ' the neighbour prefixes.
             cmdgendet1 = New OleDbCommand("select ip,mask from " & riptbl & " where ref=" & intdevno & " and ip<>" & "'UA'", con)
@@ -535,6 +544,7 @@ Partial Module modcon
         Dim strdevintname, strop2 As String
 
         Dim strop21 As String = ""
+        Dim blnmplsint As Boolean = False
 
         ReDim stripaddarr(0)
         ReDim deviceinfoarr(0)
@@ -547,15 +557,16 @@ Partial Module modcon
         While (rdr1.Read())
             strdevintname = rdr1(0)
             If checkmplsenabled(rdr1(0), intdevno, deviceused) Then
+                blnmplsint = True
                 strdevname = rdr1(1)
                 strnexthopip = rdr1(2)
                 strop2 = strop2 & fetch_negipnetworkaddrdet(strdevname, strnexthopip, strdevintname)
             Else
-                strop2 = ""
+                ' Interfaces without MPLS add no entries.
             End If
         End While
         rdr1.Close()
-        If strop2 <> "" Then
+        If blnmplsint Then
             cmdgendet1 = New OleDbCommand("select ip,mask from " & riptbl & " where ref=" & intdevno & " and ip<>" & "'UA'", con)
             rdr1 = cmdgendet1.ExecuteReader()
             While (rdr1.Read())
