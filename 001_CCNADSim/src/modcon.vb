@@ -217,6 +217,7 @@ Partial Module modcon
                 End If
             Else
                 cmdfnd = False
+                cmdrecordset.Close()
                 Exit Sub
             End If
             cmdrecordset.Close()
@@ -249,6 +250,7 @@ Partial Module modcon
                 incompcmd = True
                 cmdind = rs(0)
                 cmdstatus = True
+                rs.Close()
                 checkcondfor_incompcommand(tmpcmd, cmdind)
                 Exit Sub
             Else
@@ -443,6 +445,7 @@ Partial Module modcon
             If selec_incomp(13) Then
                 incompcmd = True
                 tblind(0) = selec_incomp(0)
+                selec_incomp.Close()
                 Dim selectremcmds As New OleDbCommand("SELECT * From tblsublabcmds1 WHERE tblsublabcmds1.command like " _
                         & "'" & tmpcmd & "'" & " and ref in" & "(select tblsublabcmds.tbl_index from " _
                         & "tblsublabcmds where tblsublabcmds.tbl_index like " _
@@ -495,7 +498,7 @@ Partial Module modcon
                         commcounter = 0
                         For counter = 0 To numofargs - 1
                             If argcounter > 12 Then
-                                argsarray(commcounter) = selec_incomp(17)
+                                argsarray(commcounter) = selec_incomp(7)
                                 Exit For
                             Else
                                 argsarray(commcounter) = selec_incomp(argcounter)
@@ -510,8 +513,8 @@ Partial Module modcon
                             Call ConfigureDevice(argsarray, incompcmdstring)
                         End If
                     End If
-                    selec_incomp.Close()
                 End If
+                selec_incomp.Close()
             End If
         End If
     End Sub
@@ -566,6 +569,9 @@ Partial Module modcon
         ' first-level routine instead.
         If UBound(cmdtypedsplit) = 0 Then
             Call condtocheck_docommandinfirstlevel()
+            If strpmtinifn = "do" Then
+                prompt = prevpmtlevel1
+            End If
             Exit Sub
         End If
         checkthecommand_infirstlevel(cmdtypedsplit(0), docmdpmt, _
@@ -686,6 +692,8 @@ Partial Module modcon
                     selec_incomp.Close()
                     Call checkthecommand_inseclevel(cmdtypedsplit(1), tblind(0), _
                                             temporary_prompt, strdocmd, docmdpmt)
+                Else
+                    selec_incomp.Close()
                 End If
             Else
                 incompcmd = False
