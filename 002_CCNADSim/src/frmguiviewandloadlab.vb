@@ -9,7 +9,6 @@ Public Class frmguiviewandloadlab
 
     Private Sub butviewlab_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butviewlab.Click
         view_labmanual()
-        Me.Dispose(False)
     End Sub
     Private Sub frmguiviewandloadlab_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' The lab list reopens only when the user closes the dialog, not on other close reasons.
@@ -73,7 +72,7 @@ Public Class frmguiviewandloadlab
             End If
         Next
         objlab.adobereader.setNamedDest(varpath)
-        Me.Dispose(False)
+        Me.Dispose()
     End Sub
 
     Private Sub butloadlab_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butloadlab.Click
