@@ -10,6 +10,19 @@ Public Class frmnetdgm
 
     Private strnetlabel As String
     Private strnetdes As String
+    Private handcursor As Cursor
+
+    ''' <summary>
+    ''' Builds the hand cursor from My.Resources.Hand once and reuses it afterwards.
+    ''' </summary>
+    Private Function functoget_handcursor() As Cursor
+        If handcursor Is Nothing Then
+            Using stream As New MemoryStream(My.Resources.Hand)
+                handcursor = New Cursor(stream)
+            End Using
+        End If
+        Return handcursor
+    End Function
 
     ''' <summary>
     ''' The two flags tell how the form is closing. If neither is set (for example, the title bar
@@ -231,10 +244,10 @@ Public Class frmnetdgm
                     Else
                         confipA = dr1(1)
                     End If
-                    ' When the address is unassigned and mystring contains ETHERNET, the
+                    ' When the address is unassigned and the interface name contains ETHERNET, the
                     ' DHCP-leased address is used instead. A lookup result of 'UA' still shows as
                     ' Unassigned.
-                    If InStr(UCase(mystring), "ETHERNET") > 0 Then
+                    If InStr(UCase(myintname), "ETHERNET") > 0 Then
                         If confipA = "Unassigned" Then
                             confipA = modcon.fnd_dhcp_add(myintname, dev_sel)
                         End If
@@ -253,7 +266,7 @@ Public Class frmnetdgm
                         confsubnetA = dr1(2)
                     End If
 
-                    If InStr(UCase(mystring), "ETHERNET") > 0 Then
+                    If InStr(UCase(myintname), "ETHERNET") > 0 Then
                         If confsubnetA = "Unassigned" Then
                             confsubnetA = fnd_dhcp_maskadd(myintname, dev_sel)
                         End If
@@ -993,8 +1006,7 @@ Public Class frmnetdgm
                 coord_height1 = dr1("CtlHeight")
                 coord_width1 = dr1("CtlWidth")
                 If currentX >= coord_left1 And currentX <= coord_left1 + coord_width1 And currentY >= coord_top1 And currentY <= coord_top1 + coord_height1 Then
-                    Dim stream As New MemoryStream(My.Resources.Hand)
-                    picnetdgm.Cursor = New Cursor(stream)
+                    picnetdgm.Cursor = functoget_handcursor()
                     Exit While
                 Else
                     picnetdgm.Cursor = Cursors.Default
@@ -1022,8 +1034,7 @@ Public Class frmnetdgm
             ctlleft = dr1(2)
             ctltop = dr1(3)
             If clickx >= ctlleft And clickx <= ctlleft + 30 And clicky >= ctltop And clicky <= ctltop + 30 Then
-                Dim stream As New MemoryStream(My.Resources.Hand)
-                picnetdgm.Cursor = New Cursor(stream)
+                picnetdgm.Cursor = functoget_handcursor()
                 Exit While
             Else
                 picnetdgm.Cursor = Cursors.Default
@@ -1050,6 +1061,7 @@ Public Class frmnetdgm
         If File.Exists(tmp) = True Then
             Dim fs As New FileStream(tmp, FileMode.Open, FileAccess.Read)
             Dim sr As StreamReader = New StreamReader(fs)
+            Try
             Dim buff As String
             While sr.Peek <> -1
                 buff = sr.ReadLine
@@ -1072,6 +1084,7 @@ Public Class frmnetdgm
                 fldstr = fldstr & dr.GetName(i) & ","
                 fldtyp(i) = dr.GetFieldType(i).ToString
             Next
+            dr.Close()
             fldstr = Microsoft.VisualBasic.Left(fldstr, Len(fldstr) - 1)
             i = 0
             ' Old coordinates are deleted before any insert, so a record that fails leaves the
@@ -1105,7 +1118,9 @@ Public Class frmnetdgm
                     i = i + 1
                 End If
             End While
-            sr.Close()
+            Finally
+                sr.Close()
+            End Try
 
         End If
     End Sub
