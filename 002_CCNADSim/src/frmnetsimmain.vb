@@ -17,6 +17,7 @@ Public Class frmnetsimmain
     Dim intind As Integer
     Dim cmdsel As New OleDbCommand
     Dim ds As New DataSet
+    Dim blnupdatecheckfailed As Boolean
 
     Private Sub mnuabout_Click(sender As Object, e As EventArgs) Handles mnuabout.Click
         Dim objfrm As New frmabout
@@ -180,7 +181,8 @@ Public Class frmnetsimmain
 
             Using stream = File.OpenRead(App_path() & "\" & strimgpath)
                 Dim newImage = Image.FromStream(stream)
-                PictureBox2.Image = newImage
+                PictureBox2.Image = New Bitmap(newImage)
+                newImage.Dispose()
             End Using
         Catch ex As Exception
             MsgBox(ex.Message, , "Image missing error")
@@ -990,7 +992,7 @@ Public Class frmnetsimmain
                 End If
             End If
 
-        Else
+        ElseIf Not blnupdatecheckfailed Then
             MsgBox("You have latest Network Simulator with Designer for CCNA", MsgBoxStyle.Information, "Check For Updates")
         End If
     End Sub
@@ -1013,6 +1015,7 @@ Public Class frmnetsimmain
 
         Dim strpath1 As String
 
+        blnupdatecheckfailed = False
         strpath1 = App_path() & "\netsims.xml"
 
         If System.IO.File.Exists(strpath1) Then
@@ -1052,6 +1055,9 @@ Public Class frmnetsimmain
                         System.IO.File.Delete(strpath1)
                     End If
 
+                Else
+                    blnupdatecheckfailed = True
+                    Return False
                 End If
 
                 Dim oldversion, strcur As String
@@ -1059,10 +1065,10 @@ Public Class frmnetsimmain
                 src = Split(Trim(bPath), ".")
                 cntsrc = Split(Trim(currentversion), ".")
 
-                strcur = Trim(src(0)) & Trim(src(1)) & Trim(src(2))
-                oldversion = Trim(cntsrc(0)) & Trim(cntsrc(1)) & Trim(cntsrc(2))
+                strcur = Trim(src(0)) & "." & Trim(src(1)) & "." & Trim(src(2))
+                oldversion = Trim(cntsrc(0)) & "." & Trim(cntsrc(1)) & "." & Trim(cntsrc(2))
 
-                If strcur > oldversion Then
+                If New Version(strcur) > New Version(oldversion) Then
                     Return True
                 Else
                     Return False
@@ -1081,8 +1087,9 @@ Public Class frmnetsimmain
         ' returns true on success 
         System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Tls11 Or System.Net.SecurityProtocolType.Tls12
         Dim request As System.Net.HttpWebRequest
-        Dim reader As System.IO.Stream
-        Dim file As System.IO.FileStream
+        Dim response As System.Net.HttpWebResponse = Nothing
+        Dim reader As System.IO.Stream = Nothing
+        Dim file As System.IO.FileStream = Nothing
         Dim buffer(1000000) As Byte
         Dim bytesRead As Integer
         Dim totalBytesRead As Integer
@@ -1093,7 +1100,8 @@ Public Class frmnetsimmain
         request = System.Net.WebRequest.Create(filename)
         Try
             ' Get Response
-            reader = DirectCast(request.GetResponse(), System.Net.HttpWebResponse).GetResponseStream()
+            response = DirectCast(request.GetResponse(), System.Net.HttpWebResponse)
+            reader = response.GetResponseStream()
 
             bytesLeft = buffer.Length
             totalBytesRead = 0
@@ -1117,7 +1125,12 @@ Public Class frmnetsimmain
             ' it worked!
             Return True
         Catch ex As Exception
+            MsgBox(ex.Message, , "Check For Updates")
             Return False
+        Finally
+            If file IsNot Nothing Then file.Close()
+            If reader IsNot Nothing Then reader.Close()
+            If response IsNot Nothing Then response.Close()
         End Try
 
     End Function
@@ -1842,7 +1855,7 @@ Public Class frmnetsimmain
                 End If
             End If
 
-        Else
+        ElseIf Not blnupdatecheckfailed Then
             MsgBox("You have latest Network Simulator with Designer for CCNA", MsgBoxStyle.Information, "Check For Updates")
         End If
     End Sub

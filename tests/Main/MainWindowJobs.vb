@@ -136,8 +136,10 @@ Public Class MainWindowJobs
         Dim frm = MainWindow()
         Dim latest = "You have latest Network Simulator with Designer for CCNA"
         Try
-            ' No server: the code's own messages.
-            Assert.Equal({"Index was outside the bounds of the array.", latest}, Answering(Sub() frm.mnucheckforupdates.PerformClick()))
+            ' No server: the download's error alone, and no word that the program is up to date.
+            Dim noServer = Answering(Sub() frm.mnucheckforupdates.PerformClick())
+            Assert.Single(noServer)
+            Assert.NotEqual(latest, noServer(0))
 
             Dim server As New UpdateServer.UpdateServer(folder, New Uri(url).Port)
             Try
