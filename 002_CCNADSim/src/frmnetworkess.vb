@@ -23,8 +23,8 @@ Public Class frmnetworkess
         Dim intsectionindex As Integer = 0
         strtoopenfile = App_path() & "\" & strconffilename
         If File.Exists(strtoopenfile) Then
-            Dim fs As New FileStream(strtoopenfile, FileMode.Open, FileAccess.Read)
-            Dim sr As New StreamReader(fs)
+            Using fs As New FileStream(strtoopenfile, FileMode.Open, FileAccess.Read)
+            Using sr As New StreamReader(fs)
             While sr.Peek <> -1
                 ' Only the whole line is trimmed, so node text can keep a leading space. The click
                 ' handler trims it before lookup.
@@ -47,6 +47,8 @@ Public Class frmnetworkess
                 End If
             End While
             sr.Close()
+            End Using
+            End Using
         End If
 
     End Sub
@@ -63,6 +65,11 @@ Public Class frmnetworkess
             adobereader.Refresh()
         Catch ex As System.Runtime.InteropServices.COMException
             MsgBox(ex.Message)
+            If adobereader IsNot Nothing AndAlso Not adobereader.Created Then
+                Me.paneladobereader.Controls.Remove(adobereader)
+                adobereader.Dispose()
+                adobereader = Nothing
+            End If
         End Try
     End Sub
     ''' <summary>
@@ -102,8 +109,8 @@ Public Class frmnetworkess
         Dim strconffilename As String = "lab_basic_network.txt"
         strtoopenfile = App_path() & "\" & strconffilename
         If File.Exists(strtoopenfile) Then
-            Dim fs As New FileStream(strtoopenfile, FileMode.Open, FileAccess.Read)
-            Dim sr As New StreamReader(fs)
+            Using fs As New FileStream(strtoopenfile, FileMode.Open, FileAccess.Read)
+            Using sr As New StreamReader(fs)
             While sr.Peek <> -1
                 param = Strings.Split(Trim(sr.ReadLine()), "=")
                 ' Only lines with exactly one "=" are considered. Blank or malformed lines are
@@ -133,6 +140,8 @@ Public Class frmnetworkess
                 End If
             End While
             sr.Close()
+            End Using
+            End Using
 
         End If
         ' Returns "" when the file is missing or no matching labpath is found.
@@ -146,6 +155,7 @@ Public Class frmnetworkess
         Dim strtopic As String = ""
         Dim strlabname As String
         Dim strlabpath As String = ""
+        If adobereader Is Nothing Then Exit Sub
         ' Child nodes are labs resolved through the settings file. Root nodes are sections mapped
         ' to fixed bookmarks.
         If e.Node.Parent IsNot Nothing Then
