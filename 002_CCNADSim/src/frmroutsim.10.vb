@@ -281,6 +281,7 @@ Partial Public Class frmroutsim
                 dtareader2.Read()
                 cmdfnd1 = True
                 tblind(0) = dtareader2(0)
+                dtareader2.Close()
                 checkthe_commandforhelp_inseclevel_withoutspace()
                 Exit Sub
             Else
@@ -300,9 +301,11 @@ Partial Public Class frmroutsim
             ' deeper level decides whether a command was found.
             If dtareader(13) = True And cmdlevel > 0 Then
                 cmdfnd1 = False
+                dtareader.Close()
                 checkthe_commandforhelp_inseclevel_withoutspace()
                 Exit Sub
             ElseIf dtareader(13) = False And cmdlevel > 0 Then
+                dtareader.Close()
 
             ElseIf cmdlevel = 0 Then
 
@@ -352,7 +355,6 @@ Partial Public Class frmroutsim
                 cmds20.Parameters.AddWithValue("@command", strgcmdtyp)
 
                 dtareader = cmds20.ExecuteReader
-                dtareader.Read()
                 While dtareader.Read()
                     supcmds = supcmds & vbCrLf & dtareader(1) & Space(40 - Len(dtareader(1))) & dtareader(9)
                 End While
@@ -377,9 +379,11 @@ Partial Public Class frmroutsim
             ' filters on it.
             If dtareader(7) = True And cmdlevel > 1 Then
                 cmdfnd1 = False
+                dtareader.Close()
                 checkthe_commandforhelp_inthirdlevel_withoutspace()
                 Exit Sub
             ElseIf dtareader(7) = False And cmdlevel > 1 Then
+                dtareader.Close()
 
             ElseIf cmdlevel = 1 Then
                 cmdfnd1 = True
@@ -443,6 +447,7 @@ Partial Public Class frmroutsim
 
             End If
         End While
+        dtareader.Close()
 
 
     End Sub
@@ -484,7 +489,6 @@ Partial Public Class frmroutsim
                 cmds1p3 = New OleDbCommand(strsel, con)
                 cmds1p3.Parameters.AddWithValue("@command", strgcmdtyp)
                 dtareader = cmds1p3.ExecuteReader
-                dtareader.Read()
                 While dtareader.Read()
                     supcmds = supcmds & vbCrLf & dtareader(1) & Space(40 - Len(dtareader(1))) & dtareader(9)
                 End While
@@ -512,9 +516,11 @@ Partial Public Class frmroutsim
             ' When more words follow, tblind(2) has already been stored for the level-4 query.
             If dtareader(7) = True And cmdlevel > 2 Then
                 cmdfnd1 = False
+                dtareader.Close()
                 checkthe_commandforhelp_infourthlevel_withoutspace()
                 Exit Sub
             ElseIf dtareader(7) = False And cmdlevel > 2 Then
+                dtareader.Close()
 
             ElseIf cmdlevel = 2 Then
                 cmdfnd1 = True
