@@ -56,11 +56,13 @@ Partial Public Class frmroutsim
 
                 End If
                 ' Only the first accepted placeholder row, in command order, is used.
+                scanthirdcmdoptdtbanglebrac.Close()
                 Exit Sub
             End If
 
 
         Loop
+        scanthirdcmdoptdtbanglebrac.Close()
     End Sub
     ''' <summary>
     ''' Matches the fourth word as a prefix of the command names under the current third-level
@@ -104,7 +106,6 @@ Partial Public Class frmroutsim
                 fourthcmdoptqrytblsublabcmdyes1 = New OleDbCommand(scanfourthcmdoptqrytblsublabcmdno, con)
                 fourthcmdoptqrytblsublabcmdyes1.Parameters.AddWithValue("?", cmd4)
                 scanfourthcmdoptdtbyes1 = fourthcmdoptqrytblsublabcmdyes1.ExecuteReader
-                scanfourthcmdoptdtbyes1.Read()
                 Do While scanfourthcmdoptdtbyes1.Read
                     supcmds = supcmds & vbCrLf & scanfourthcmdoptdtbyes1(1) & Space(40 - Len(scanfourthcmdoptdtbyes1(1))) & scanfourthcmdoptdtbyes1(9)
                 Loop
@@ -148,6 +149,7 @@ Partial Public Class frmroutsim
                 End If
 
             End If
+            scanfourthcmdoptdtbyes2.Close()
         End If
     End Sub
     ''' <summary>
@@ -191,11 +193,13 @@ Partial Public Class frmroutsim
                 End If
                 ' The first accepted row ends the search, so the ordering by command decides which
                 ' placeholder wins.
+                scanfourthcmdoptdtbanglebrac.Close()
                 Exit Sub
             End If
 
 
         Loop
+        scanfourthcmdoptdtbanglebrac.Close()
     End Sub
     ''' <summary>
     ''' Matches the fifth word against names under the recorded fourth-level entry, following the
@@ -227,7 +231,6 @@ Partial Public Class frmroutsim
                 fifthcmdoptqrytblsublabcmdyes1 = New OleDbCommand(scanfifthcmdoptqrytblsublabcmdno, con)
                 fifthcmdoptqrytblsublabcmdyes1.Parameters.AddWithValue("?", cmd5)
                 scanfifthcmdoptdtbyes1 = fifthcmdoptqrytblsublabcmdyes1.ExecuteReader
-                scanfifthcmdoptdtbyes1.Read()
                 Do While scanfifthcmdoptdtbyes1.Read
                     supcmds = supcmds & vbCrLf & scanfifthcmdoptdtbyes1(1) & Space(40 - Len(scanfifthcmdoptdtbyes1(1))) & scanfifthcmdoptdtbyes1(9)
                 Loop
@@ -265,6 +268,7 @@ Partial Public Class frmroutsim
                 End If
 
             End If
+            scanfifthcmdoptdtbyes2.Close()
         End If
     End Sub
     ''' <summary>
@@ -302,11 +306,13 @@ Partial Public Class frmroutsim
 
 
                 End If
+                scanfifthcmdoptdtbanglebrac.Close()
                 Exit Sub
             End If
 
 
         Loop
+        scanfifthcmdoptdtbanglebrac.Close()
     End Sub
     ''' <summary>
     ''' Matches the sixth word under the recorded fifth-level entry, using the same
@@ -338,7 +344,6 @@ Partial Public Class frmroutsim
                 sixthcmdoptqrytblsublabcmdyes1 = New OleDbCommand(scansixthcmdoptqrytblsublabcmdno, con)
                 sixthcmdoptqrytblsublabcmdyes1.Parameters.AddWithValue("?", cmd6)
                 scansixthcmdoptdtbyes1 = sixthcmdoptqrytblsublabcmdyes1.ExecuteReader
-                scansixthcmdoptdtbyes1.Read()
                 Do While scansixthcmdoptdtbyes1.Read
                     supcmds = supcmds & vbCrLf & scansixthcmdoptdtbyes1(1) & Space(40 - Len(scansixthcmdoptdtbyes1(1))) & scansixthcmdoptdtbyes1(9)
                 Loop
@@ -374,6 +379,7 @@ Partial Public Class frmroutsim
                 End If
 
             End If
+            scansixthcmdoptdtbyes2.Close()
         End If
     End Sub
 
@@ -412,11 +418,13 @@ Partial Public Class frmroutsim
 
 
                 End If
+                scansixthcmdoptdtbanglebrac.Close()
                 Exit Sub
             End If
 
 
         Loop
+        scansixthcmdoptdtbanglebrac.Close()
     End Sub
     ''' <summary>
     ''' Matches the seventh word under the recorded sixth-level entry. The IN chain here needs
@@ -448,7 +456,6 @@ Partial Public Class frmroutsim
                 seventhcmdoptqrytblsublabcmdyes1 = New OleDbCommand(scanseventhcmdoptqrytblsublabcmdno, con)
                 seventhcmdoptqrytblsublabcmdyes1.Parameters.AddWithValue("?", cmd7)
                 scanseventhcmdoptdtbyes1 = seventhcmdoptqrytblsublabcmdyes1.ExecuteReader
-                scanseventhcmdoptdtbyes1.Read()
                 Do While scanseventhcmdoptdtbyes1.Read
                     supcmds = supcmds & vbCrLf & scanseventhcmdoptdtbyes1(1) & Space(40 - Len(scanseventhcmdoptdtbyes1(1))) & scanseventhcmdoptdtbyes1(9)
                 Loop
@@ -484,6 +491,7 @@ Partial Public Class frmroutsim
                 End If
 
             End If
+            scanseventhcmdoptdtbyes2.Close()
         End If
     End Sub
 End Class
