@@ -50,11 +50,13 @@ Partial Public Class frmroutsim
 
                 End If
 
+                rd.Close()
                 Exit Sub
 
 
             End If
         End While
+        rd.Close()
 
     End Sub
     ''' <summary>
@@ -93,7 +95,6 @@ Partial Public Class frmroutsim
                 cmd = New OleDb.OleDbCommand(strcmd, con)
                 cmd.Parameters.AddWithValue("?", cmdlev7)
                 rd = cmd.ExecuteReader
-                rd.Read()
                 While rd.Read
 
 
@@ -118,6 +119,7 @@ Partial Public Class frmroutsim
             ' The descent happens only for column 7 True with more words after this one. Otherwise
             ' the level either adds help (last word) or stops.
             If rd(7) = True And cmdlevel > 7 Then
+                rd.Close()
                 cmdfnd1 = False
                 checkthe_commandforhelp_inninethlevel_withoutspace()
 
@@ -131,6 +133,7 @@ Partial Public Class frmroutsim
                 rd.Close()
 
             End If
+            rd.Close()
 
         End If
 
@@ -175,11 +178,13 @@ Partial Public Class frmroutsim
 
                 End If
 
+                rd.Close()
                 Exit Sub
 
 
             End If
         End While
+        rd.Close()
 
     End Sub
     ''' <summary>
@@ -213,7 +218,6 @@ Partial Public Class frmroutsim
                 cmd = New OleDb.OleDbCommand(strcmd, con)
                 cmd.Parameters.AddWithValue("?", cmdlev8)
                 rd = cmd.ExecuteReader
-                rd.Read()
                 While rd.Read
 
 
@@ -235,6 +239,7 @@ Partial Public Class frmroutsim
             scmds(8) = rd(1)
             tblind(8) = rd(0)
             If rd(7) = True And cmdlevel > 8 Then
+                rd.Close()
                 cmdfnd1 = False
                 checkthe_commandforhelp_intenthlevel_withoutspace()
 
@@ -248,6 +253,7 @@ Partial Public Class frmroutsim
                 rd.Close()
 
             End If
+            rd.Close()
 
         End If
     End Sub
@@ -290,11 +296,13 @@ Partial Public Class frmroutsim
 
                 End If
 
+                rd.Close()
                 Exit Sub
 
 
             End If
         End While
+        rd.Close()
 
     End Sub
     ''' <summary>
@@ -341,6 +349,7 @@ Partial Public Class frmroutsim
         ElseIf trc = 1 Then
 
 
+            cmdfnd1 = True
             ' A single match produces help only when word 9 is the last word. For longer input
             ' nothing further is done here.
             If cmdlevel = 9 Then
