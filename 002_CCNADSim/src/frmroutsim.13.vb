@@ -156,11 +156,11 @@ Partial Public Class frmroutsim
                     If UBound(arr_cur_base_ip) = 3 And UBound(arr_work_base_ip) = 3 Then
                         Dim str_cur_ip, str_work_ip As String
                         Dim thecount As Integer
-                        str_cur_ip = arr_cur_base_ip(0)
-                        str_work_ip = arr_work_base_ip(0)
+                        str_cur_ip = arr_cur_base_ip(0).PadLeft(3, "0"c)
+                        str_work_ip = arr_work_base_ip(0).PadLeft(3, "0"c)
                         For thecount = 1 To 3
-                            str_cur_ip = str_cur_ip & arr_cur_base_ip(thecount)
-                            str_work_ip = str_work_ip & arr_work_base_ip(thecount)
+                            str_cur_ip = str_cur_ip & arr_cur_base_ip(thecount).PadLeft(3, "0"c)
+                            str_work_ip = str_work_ip & arr_work_base_ip(thecount).PadLeft(3, "0"c)
                         Next
                         If str_cur_ip < str_work_ip Then
                             work_base_ip = oledbdr2.Item(0)
@@ -308,6 +308,7 @@ Partial Public Class frmroutsim
 
             ' This constructor overwrites an existing file rather than appending to it.
             sw = New StreamWriter(con_file)
+            Try
             ' Sections are written in this order, each opened by its own marker line, and the
             ' layout of the file follows this order.
             save_deviceinfotofile(sw)
@@ -345,7 +346,9 @@ Partial Public Class frmroutsim
             save_crypto_mapinfo_tofile(sw)
             save_hsrptblinfo(sw)
             save_natpooltblinfotofile(sw)
-            sw.Close()
+            Finally
+                sw.Close()
+            End Try
             MsgBox("Configuration saved")
             txtconsole.Focus()
         End If
@@ -477,7 +480,7 @@ Partial Public Class frmroutsim
             sw.WriteLine(tstr)
             For rloop = 2 To count - 1
                 tstr = ""
-                If Not CStr(oleDbdr.Item(rloop)) = "" Then
+                If Not CStr(IIf(IsDBNull(oleDbdr.Item(rloop)) = True, "", oleDbdr.Item(rloop))) = "" Then
                     tstr = oleDbdr.Item(rloop)
                 End If
                 sw.WriteLine(tstr)
@@ -505,7 +508,7 @@ Partial Public Class frmroutsim
             sw.WriteLine(tstr)
             For rloop = 2 To count - 1
                 tstr = ""
-                If Not CStr(oleDbdr.Item(rloop)) = "" Then
+                If Not CStr(IIf(IsDBNull(oleDbdr.Item(rloop)) = True, "", oleDbdr.Item(rloop))) = "" Then
                     tstr = oleDbdr.Item(rloop)
                 End If
                 sw.WriteLine(tstr)
