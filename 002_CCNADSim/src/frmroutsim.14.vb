@@ -272,14 +272,14 @@ Partial Public Class frmroutsim
         While drbgptbl.Read
             Dim cols As Integer = drbgptbl.FieldCount
             Dim a As Integer = 0
-            ' Item(0) and Item(1) are read without the DBNull check used for the other fields.
-            tempstr = drbgptbl.Item(0)
+            ' Item(0) and Item(1) use the same DBNull check as the other fields.
+            tempstr = CStr(IIf(IsDBNull(drbgptbl.Item(0)), "", drbgptbl.Item(0)))
             ' The bracketed lines mark where each row starts, because no end marker is written.
             ' For example, 3 device columns plus 4 address columns give 2 bracketed lines and 5
             ' plain lines per row.
             tempstr = "<" & tempstr & ">"
             sw.WriteLine(tempstr)
-            tempstr = drbgptbl.Item(1)
+            tempstr = CStr(IIf(IsDBNull(drbgptbl.Item(1)), "", drbgptbl.Item(1)))
             tempstr = "<" & tempstr & ">"
             sw.WriteLine(tempstr)
             ' The loop starts at 2 because the first two columns were already written in brackets.
