@@ -271,17 +271,17 @@ Partial Module modcon
                         rdr2.Read()
                         intname = rdr2.Item(0)
                         connect1 = rdr2.Item(1)
+                        If ipclassa > 0 And ipclassa < 128 Then
+                            ' 170 is the EIGRP external administrative distance. The metric 284160 is
+                            ' fixed for every redistributed route.
+                            strtemp = strtemp & Space(6) & ipclassa & ".0.0.0 is subnetted, 1 subnets " & vbNewLine & "D EX      " & connectedip & " [170/284160] via " & connect1 & " " & intname
+                        ElseIf ipclassa > 127 And ipclassa < 192 Then
+                            strtemp = strtemp & Space(6) & ipclassa & "." & ipclassb & ".0.0 is subnetted, 1 subnets " & vbNewLine & "D EX      " & connectedip & " [170/284160] via " & connect1 & " " & intname
+                        ElseIf ipclassa > 191 And ipclassa < 224 Then
+                            strtemp = strtemp & Space(6) & connectedip & " is subnetted, 1 subnets " & vbNewLine & "D EX      " & connectedip & " [170/284160] via " & connect1 & " " & intname
+                        End If
                     End If
                     rdr2.Close()
-                    If ipclassa > 0 And ipclassa < 128 Then
-                        ' 170 is the EIGRP external administrative distance. The metric 284160 is
-                        ' fixed for every redistributed route.
-                        strtemp = strtemp & Space(6) & ipclassa & ".0.0.0 is subnetted, 1 subnets " & vbNewLine & "D EX      " & connectedip & " [170/284160] via " & connect1 & " " & intname
-                    ElseIf ipclassa > 127 And ipclassa < 192 Then
-                        strtemp = strtemp & Space(6) & ipclassa & "." & ipclassb & ".0.0 is subnetted, 1 subnets " & vbNewLine & "D EX      " & connectedip & " [170/284160] via " & connect1 & " " & intname
-                    ElseIf ipclassa > 191 And ipclassa < 224 Then
-                        strtemp = strtemp & Space(6) & connectedip & " is subnetted, 1 subnets " & vbNewLine & "D EX      " & connectedip & " [170/284160] via " & connect1 & " " & intname
-                    End If
                 End If
                 rdr1.Close()
             ElseIf rediprotocol1 Then
@@ -307,15 +307,15 @@ Partial Module modcon
                         rdr2.Read()
                         intname = rdr2.Item(0)
                         connect1 = rdr2.Item(1)
+                        If ipclassa > 0 And ipclassa < 128 Then
+                            strtemp = strtemp & Space(6) & ipclassa & ".0.0.0 is subnetted, 1 subnets " & vbNewLine & "D EX      " & connectedip & " [170/284160] via " & connect1 & " " & intname
+                        ElseIf ipclassa > 127 And ipclassa < 192 Then
+                            strtemp = strtemp & Space(6) & ipclassa & "." & ipclassb & ".0.0 is subnetted, 1 subnets " & vbNewLine & "D EX      " & connectedip & " [170/284160] via " & connect1 & " " & intname
+                        ElseIf ipclassa > 191 And ipclassa < 224 Then
+                            strtemp = strtemp & Space(6) & connectedip & " is subnetted, 1 subnets " & vbNewLine & "D EX      " & connectedip & " [170/284160] via " & connect1 & " " & intname
+                        End If
                     End If
                     rdr2.Close()
-                    If ipclassa > 0 And ipclassa < 128 Then
-                        strtemp = strtemp & Space(6) & ipclassa & ".0.0.0 is subnetted, 1 subnets " & vbNewLine & "D EX      " & connectedip & " [170/284160] via " & connect1 & " " & intname
-                    ElseIf ipclassa > 127 And ipclassa < 192 Then
-                        strtemp = strtemp & Space(6) & ipclassa & "." & ipclassb & ".0.0 is subnetted, 1 subnets " & vbNewLine & "D EX      " & connectedip & " [170/284160] via " & connect1 & " " & intname
-                    ElseIf ipclassa > 191 And ipclassa < 224 Then
-                        strtemp = strtemp & Space(6) & connectedip & " is subnetted, 1 subnets " & vbNewLine & "D EX      " & connectedip & " [170/284160] via " & connect1 & " " & intname
-                    End If
                 End If
                 rdr1.Close()
             End If
