@@ -649,9 +649,8 @@ Partial Module modciscocp
         While (tdt2.Read())
             thostname = tdt2(0)
             tipadd = tdt2(1)
-            ' Host names are padded to column 27 to line up under "Host Address". A name longer
-            ' than 27 characters makes Space throw.
-            ri = ri & vbCrLf & thostname & Space(27 - Len(thostname)) & tipadd
+            ' Host names are padded to column 27 to line up under "Host Address".
+            ri = ri & vbCrLf & thostname & Space(Math.Max(0, 27 - Len(thostname))) & tipadd
         End While
         tdt2.Close()
         rh = rh & ri
