@@ -541,7 +541,7 @@ Partial Module modciscocp
                     ' Columns are read by position, so the column order of MPLS_prot_det must stay
                     ' fixed. A null flag fails the Boolean conversion.
                     mplsenabled = dbread(2)
-                    tunnelingprotocol = dbread(3)
+                    tunnelingprotocol = IIf(IsDBNull(dbread(3)), "", dbread(3))
                     If mplsenabled = True And tunnelingprotocol = "ldp" Then
                         ldpenabled = True
                     Else
