@@ -109,6 +109,7 @@ Partial Module modciscocp
 
         Else
             temp = "MPLS is not configured on the interface or MPLS protocol LDP is not configured"
+            dr.Close()
         End If
         ' buffer1 is replaced, not appended, so only this report remains for display.
         buffer1 = temp + vbCrLf
@@ -198,10 +199,10 @@ Partial Module modciscocp
                 End If
 
 
-                int_ipadd = "Unassigned"
-                int_subnet = "Unassigned"
+                If int_ipadd = "UA" Then int_ipadd = "Unassigned"
+                If int_subnet = "UA" Then int_subnet = "Unassigned"
 
-                int_dsc = "Unassigned"
+                If int_dsc = "UA" Then int_dsc = "Unassigned"
 
 
                 If int_ipadd <> "UA" Then
