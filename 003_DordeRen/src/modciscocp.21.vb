@@ -235,13 +235,14 @@ Partial Module modciscocp
             rdr8 = cmd8.ExecuteReader
             rdr8.Read()
             vcount = rdr8(0)
+            rdr8.Close()
         End If
         ' Despite its name, vtppassw holds the domain name and is printed as the domain.
         vtppassw = fetch_vtpdomainname(deviceused)
         vtppru = fetch_vtp_prun()
         ' Labels are padded to 32 characters so the colons line up, e.g. "VTP Version" is 11 + 21.
         ' The time uses the 12-hour "hh" without an AM/PM marker.
-        vtp_stat = "VTP Version" + Space(21) + ": 2" + vbCrLf + "Configuration Revision" + Space(10) + ": " + CStr(conf_Rev) + vbCrLf + "Maximum VLANs supported locally" + Space(1) + ": 1005" + vbCrLf + "Number of existing VLANs" + Space(8) + ": " + CStr(vcount) + vbCrLf + "VTP Operating Mode" + Space(14) + ": " + vtpmode + vbCrLf + "VTP Domain Name" + Space(17) + ": " + vtppassw + vbCrLf + "VTP Pruning Mode" + Space(16) + ": " + vtppru + vbCrLf + "VTP V2 Mode" + Space(21) + ": Disabled" + vbCrLf + "VTP Traps Generation" + Space(12) + ": Disabled" + vbCrLf + "MD5 digest" + Space(22) + ": <removed>" + vbCrLf + "Configuration last modified by 0.0.0.0 at " + Date.Now.ToString("dd-MM-yy") + " " + Date.Now.ToString("hh:mm:ss")
+        vtp_stat = "VTP Version" + Space(21) + ": 2" + vbCrLf + "Configuration Revision" + Space(10) + ": " + CStr(conf_Rev) + vbCrLf + "Maximum VLANs supported locally" + Space(1) + ": 1005" + vbCrLf + "Number of existing VLANs" + Space(8) + ": " + CStr(vcount) + vbCrLf + "VTP Operating Mode" + Space(14) + ": " + vtpmode + vbCrLf + "VTP Domain Name" + Space(17) + ": " + vtppassw + vbCrLf + "VTP Pruning Mode" + Space(16) + ": " + vtppru + vbCrLf + "VTP V2 Mode" + Space(21) + ": Disabled" + vbCrLf + "VTP Traps Generation" + Space(12) + ": Disabled" + vbCrLf + "MD5 digest" + Space(22) + ": <removed>" + vbCrLf + "Configuration last modified by 0.0.0.0 at " + Date.Now.ToString("dd-MM-yy") + " " + Date.Now.ToString("HH:mm:ss")
         buffer1 = vtp_stat + vbCrLf
     End Sub
 
@@ -409,7 +410,7 @@ Partial Module modciscocp
                             If vmem = vnum Then
                                 ' The port added when vint is 5, 9, 13 and so on starts a new
                                 ' line. The 50-space indent lines it up under the ports column (6
-                                ' + 36 + 8). vint runs across every VLAN in this listing.
+                                ' + 36 + 8). vint counts the ports of this VLAN only.
                                 If vint Mod 4 = 1 And vint > 4 Then
                                     vconf_list = vconf_list + "," + vbCrLf + Space(50) + "fa0/" + CStr(i)
                                 Else
@@ -437,6 +438,7 @@ Partial Module modciscocp
             allstring = allstring + vbCrLf + CStr(vnum) + Space(6 - Len(CStr(vnum))) + vlan_name + Space(36 - Len(vlan_name)) + "active  " + vconf_list + vbCrLf
             allstring = allstring + vbCrLf
             vconf_list = ""
+            vint = 0
         Loop
 
         rdr7.Close()
@@ -499,6 +501,7 @@ Partial Module modciscocp
 
             allstring = allstring + vbCrLf + CStr(vnum) + Space(6 - Len(CStr(vnum))) + vlan_name + Space(36 - Len(vlan_name)) + "active  " + vconf_list + vbCrLf
             vconf_list = ""
+            vint = 0
         Loop
 
         rdr7.Close()
