@@ -52,6 +52,7 @@ Partial Module modciscocp
         Else
             comm = New OleDbCommand("select * from device where Device_Name = ?", con)
             comm.Parameters.AddWithValue("?", If(deviceused, ""))
+            read.Close()
             read = comm.ExecuteReader
             If read.HasRows Then
                 read.Read()
@@ -355,6 +356,7 @@ Partial Module modciscocp
         Dim int_ip As String = ""
         Dim retstr As String = ""
         Dim retstring As String = ""
+        Dim routerid As String = ""
         ' This local hides the module-level int_area_num, so this routine leaves the module field
         ' unchanged.
         Dim int_area_num As Integer
@@ -376,6 +378,7 @@ Partial Module modciscocp
             If reader2.HasRows Then
                 reader2.Read()
                 int_ip = reader2(2)
+                routerid = reader2("device_id")
                 retstr = reader2(10)
                 int_area_num = reader2(22)
             End If
@@ -383,7 +386,7 @@ Partial Module modciscocp
             ' Status and protocol come from the joined interface row. Process ID, router ID text,
             ' network type and cost are fixed.
             retstring = retstring + int_name + " is " & reader1(7) & " , line protocol is " & reader1(8) & vbCrLf & _
-            "Internet address is " & retstr & vbCrLf & "Area is " & int_area_num & vbCrLf & "Process ID is 1, Router Id is $device_id , Network type is POINT_TO_POINT, Cost:1562" & vbCrLf
+            "Internet address is " & retstr & vbCrLf & "Area is " & int_area_num & vbCrLf & "Process ID is 1, Router Id is " & routerid & " , Network type is POINT_TO_POINT, Cost:1562" & vbCrLf
         End While
         reader1.Close()
         buffer1 = retstring
@@ -406,6 +409,8 @@ Partial Module modciscocp
             If readerf(2) <> "UA" And readerf(2) <> "" Then
                 nhopnam = CStr(readerf(0))
                 nhopints = CStr(readerf(1))
+            Else
+                Continue While
             End If
             ' This looks up the neighbour's side of the link: its device_id, its address and its
             ' own next-hop interface, which is printed in the Interface column.
@@ -423,6 +428,7 @@ Partial Module modciscocp
                     "FULL     " & "00:00:36     " & readersec(1) & Space(18 - Len(readersec(1))) & readersec(2) & vbCrLf
                 End If
             End If
+            readersec.Close()
         End While
         readerf.Close()
         buffer1 = restied
@@ -455,6 +461,7 @@ Partial Module modciscocp
                 ospf_buffer = ospf_buffer + vbCrLf + fetch_ospfinterfacedet(ospf_area_num, ospfrouterid)
                 ospf_buffer = ospf_buffer + vbCrLf + fetch_lsatypedet(ospf_area_num, ospfrouterid)
             End While
+            readerf.Close()
 
         End If
         buffer1 = ospf_buffer & vbCrLf
