@@ -37,9 +37,9 @@ Partial Module modciscocp
             ' A null next-hop column raises a cast error when assigned to String.
             nexthopdevname = cmdrd1(0)
             nexthopintname = cmdrd1(1)
-            ' Only neighbours reached over an interface whose name lacks "Ethernet" get their own
+            ' Only neighbours reached over an interface whose name has "Ethernet" get their own
             ' row.
-            If InStr(nexthopintname, "Ethernet") = 0 Then
+            If InStr(nexthopintname, "Ethernet") <> 0 Then
                 cmd1 = New OleDbCommand("SELECT [" + osdevtble + "].[device_id] FROM " + osdevtble + " INNER JOIN " + osiptbl + " ON [" + osdevtble + "].[dev_no]=[" + osiptbl + "].[ref] where [" + osdevtble + "].[dev_name]= ? and [" & osiptbl & "].[int_name] = ? and [" & osiptbl & "].[int_area_num] = " & area_num & " and [" & osiptbl & "].[int_status] = yes and [" & osiptbl & "].[nw_protocol] = 'o' and [" & osiptbl & "].[int_name] like '" & dequ3 & "' ", con)
                 cmd1.Parameters.AddWithValue("?", nexthopdevname)
                 cmd1.Parameters.AddWithValue("?", nexthopintname)
@@ -61,10 +61,12 @@ Partial Module modciscocp
                             i = i + 1
                         End If
                     Loop
+                    cmdrd3.Close()
                     lsatype = lsatype + vbCrLf & intname & Space(22 - Len(intname)) & intname & Space(22 - Len(intname)) & "128   0x80000007    0XCEFF         " & i
                 End If
             End If
         Loop
+        cmdrd1.Close()
         Return lsatype
     End Function
 
@@ -120,6 +122,7 @@ Partial Module modciscocp
                                 i = i + 1
                             End If
                         Loop
+                        cmdrd2.Close()
                         ospfintdev = ospfintdev + vbCrLf & next12hopdevname & Space(22 - Len(next12hopdevname)) & next12hopdevname & Space(22 - Len(next12hopdevname)) & "128   0x80000007    0XCEFF         " & i
                     End If
                 End If
@@ -254,6 +257,7 @@ Partial Module modciscocp
             grstatic = cmdrd1(0)
             bgproute = cmdrd1(2)
         End If
+        cmdrd1.Close()
         ' "UA", "NA", "", "Unassigned" and "unassigned" all count as no value.
         If (lastresort <> "UA") And lastresort <> "NA" And lastresort <> "" And lastresort <> "Unassigned" And lastresort <> "unassigned" Then
             gtemp = " Gateway of last resort is " & lastresort & " to network 0.0.0.0 "
@@ -381,10 +385,10 @@ Partial Module modciscocp
                 ' First octet 1–127 is handled as class A, 128–191 as B, 192–223 as C. Networks
                 ' starting at 0 or 224 and above are skipped.
                 If (tmpnwid > 0 And tmpnwid < 128) Then
-                    eigrpstr = condfor_classAipadd(nwDest, nwtyp, intact, nextHop, CInt(tmpnwid), strtmp)
+                    eigrpstr = eigrpstr + vbCrLf & condfor_classAipadd(nwDest, nwtyp, intact, nextHop, CInt(tmpnwid), strtmp)
                 ElseIf tmpnwid > 127 And tmpnwid < 192 Then
                     tmpnwid = classAnwstr(0) & "." & classAnwstr(1)
-                    eigrpstr = condfor_classBipadd(nwDest, nwtyp, intact, nextHop, CInt(tmpnwid), strtmp)
+                    eigrpstr = eigrpstr + vbCrLf & condfor_classBipadd(nwDest, nwtyp, intact, nextHop, CInt(tmpnwid), strtmp)
                 ElseIf (tmpnwid > 191 And tmpnwid < 224) Then
                     tmpnwid = classAnwstr(0) & "." & classAnwstr(1) & "." & classAnwstr(2)
                     eigrpstr = eigrpstr + vbCrLf & condfor_classCipadd(nwDest, nwtyp, intact, nextHop, tmpnwid, strtmp)
