@@ -68,8 +68,7 @@ Partial Module modciscocp
                     nexthop = r1.Item(3)
 
                     ' This lookup supplies the interface and address shown after "via". If it
-                    ' finds no row, intnm and nexthopip keep the values from an earlier row, or
-                    ' stay empty on the first.
+                    ' finds no row, no route is printed for this entry.
                     com2 = New OleDbCommand("select int_name,ip from " & riptbl & " where ref=" & refno & " and ip<>'UA' and next_hop_devname<>?", con)
                     com2.Parameters.AddWithValue("@next_hop_devname", nexthop)
                     r2 = com2.ExecuteReader
@@ -77,21 +76,20 @@ Partial Module modciscocp
                         r2.Read()
                         intnm = r2.Item(0)
                         nexthopip = r2.Item(1)
+                        ' fstoct is a string and is converted to a number for these comparisons. 1-127
+                        ' is class A, 128-191 is class B and 192-223 is class C. Any other first
+                        ' octet, such as 0 or 224 and above, adds no line.
+                        If (fstoct > 0 And fstoct < 128) Then
+                            clsfstr = clsfstr & Space(6) & fstoct & ".0.0.0 is subnetted, 1 subnets " & vbCrLf & "D EX      " & ipadd & " [170/284160] via " & nexthopip & " " & intnm
+                        ElseIf (fstoct > 127 And fstoct < 192) Then
+                            clsfstr = clsfstr & Space(6) & fstoct & "." & scndoct & ".0.0 is subnetted, 1 subnets " & vbCrLf & "D EX      " & ipadd & " [170/284160] via " & nexthopip & " " & intnm
+                        ElseIf (fstoct > 191 And fstoct < 224) Then
+                            ' For class C the header shows the derived network itself, not a classful
+                            ' prefix.
+                            clsfstr = clsfstr & Space(6) & ipadd & " is subnetted, 1 subnets " & vbCrLf & "D EX      " & ipadd & " [170/284160] via " & nexthopip & " " & intnm
+                        End If
                     End If
                     r2.Close()
-
-                    ' fstoct is a string and is converted to a number for these comparisons. 1-127
-                    ' is class A, 128-191 is class B and 192-223 is class C. Any other first
-                    ' octet, such as 0 or 224 and above, adds no line.
-                    If (fstoct > 0 And fstoct < 128) Then
-                        clsfstr = clsfstr & Space(6) & fstoct & ".0.0.0 is subnetted, 1 subnets " & vbCrLf & "D EX      " & ipadd & " [170/284160] via " & nexthopip & " " & intnm
-                    ElseIf (fstoct > 127 And fstoct < 192) Then
-                        clsfstr = clsfstr & Space(6) & fstoct & "." & scndoct & ".0.0 is subnetted, 1 subnets " & vbCrLf & "D EX      " & ipadd & " [170/284160] via " & nexthopip & " " & intnm
-                    ElseIf (fstoct > 191 And fstoct < 224) Then
-                        ' For class C the header shows the derived network itself, not a classful
-                        ' prefix.
-                        clsfstr = clsfstr & Space(6) & ipadd & " is subnetted, 1 subnets " & vbCrLf & "D EX      " & ipadd & " [170/284160] via " & nexthopip & " " & intnm
-                    End If
                 End If
                 r1.Close()
             ElseIf ospfstatus Then
@@ -113,16 +111,15 @@ Partial Module modciscocp
                         r2.Read()
                         intnm = r2.Item(0)
                         nexthopip = r2.Item(1)
+                        If (fstoct > 0 And fstoct < 128) Then
+                            clsfstr = clsfstr & Space(6) & fstoct & ".0.0.0 is subnetted, 1 subnets " & vbCrLf & "D EX      " & ipadd & " [170/284160] via " & nexthopip & " " & intnm
+                        ElseIf (fstoct > 127 And fstoct < 192) Then
+                            clsfstr = clsfstr & Space(6) & fstoct & "." & scndoct & ".0.0 is subnetted, 1 subnets " & vbCrLf & "D EX      " & ipadd & " [170/284160] via " & nexthopip & " " & intnm
+                        ElseIf (fstoct > 191 And fstoct < 224) Then
+                            clsfstr = clsfstr & Space(6) & ipadd & " is subnetted, 1 subnets " & vbCrLf & "D EX      " & ipadd & " [170/284160] via " & nexthopip & " " & intnm
+                        End If
                     End If
                     r2.Close()
-
-                    If (fstoct > 0 And fstoct < 128) Then
-                        clsfstr = clsfstr & Space(6) & fstoct & ".0.0.0 is subnetted, 1 subnets " & vbCrLf & "D EX      " & ipadd & " [170/284160] via " & nexthopip & " " & intnm
-                    ElseIf (fstoct > 127 And fstoct < 192) Then
-                        clsfstr = clsfstr & Space(6) & fstoct & "." & scndoct & ".0.0 is subnetted, 1 subnets " & vbCrLf & "D EX      " & ipadd & " [170/284160] via " & nexthopip & " " & intnm
-                    ElseIf (fstoct > 191 And fstoct < 224) Then
-                        clsfstr = clsfstr & Space(6) & ipadd & " is subnetted, 1 subnets " & vbCrLf & "D EX      " & ipadd & " [170/284160] via " & nexthopip & " " & intnm
-                    End If
                 End If
                 r1.Close()
             End If
@@ -180,6 +177,7 @@ Partial Module modciscocp
             ReDim Preserve intmane(UBound(intmane) + 1)
             ReDim Preserve pasintme(UBound(pasintme) + 1)
         End While
+        r1.Close()
 
         ' Unlike the first pass, this query has no int_status filter, so every OSPF interface's
         ' neighbour is considered.
@@ -250,10 +248,10 @@ Partial Module modciscocp
                 ' idtip is first compared as a number. It is then replaced with the two- or
                 ' three-octet prefix that the class B and class C formatters take.
                 If idtip > 0 And idtip < 128 Then
-                    clsfstr = condfor_classAipadd(totlips, pasintme, intmane, rntr, idtip, strtmp)
+                    clsfstr = clsfstr & vbCrLf & condfor_classAipadd(totlips, pasintme, intmane, rntr, idtip, strtmp)
                 ElseIf (idtip > 127 And idtip < 192) Then
                     idtip = split_identip(0) & "." & split_identip(1)
-                    clsfstr = condfor_classBipadd(totlips, pasintme, intmane, rntr, idtip, strtmp)
+                    clsfstr = clsfstr & vbCrLf & condfor_classBipadd(totlips, pasintme, intmane, rntr, idtip, strtmp)
                 ElseIf (idtip > 191 And idtip < 224) Then
                     idtip = split_identip(0) & "." & split_identip(1) & "." & split_identip(2)
                     clsfstr = clsfstr & vbCrLf & condfor_classCipadd(totlips, pasintme, intmane, rntr, idtip, strtmp)
@@ -329,18 +327,17 @@ Partial Module modciscocp
                         r2.Read()
                         intnm = r2.Item(0)
                         nexthopip = r2.Item(1)
+                        If (fstoct > 0 And fstoct < 128) Then
+                            ' The "[170/284160]" text is a fixed string that is the same in every
+                            ' branch of both functions, not a computed metric.
+                            clsfstr = clsfstr & Space(6) & fstoct & ".0.0.0 is subnetted, 1 subnets " & vbCrLf & "O E2      " & ipadd & " [170/284160] via " & nexthopip & " " & intnm
+                        ElseIf (fstoct > 127 And fstoct < 192) Then
+                            clsfstr = clsfstr & Space(6) & fstoct & "." & scndoct & ".0.0 is subnetted, 1 subnets " & vbCrLf & "O E2      " & ipadd & " [170/284160] via " & nexthopip & " " & intnm
+                        ElseIf (fstoct > 191 And fstoct < 224) Then
+                            clsfstr = clsfstr & Space(6) & ipadd & " is subnetted, 1 subnets " & vbCrLf & "O E2      " & ipadd & " [170/284160] via " & nexthopip & " " & intnm
+                        End If
                     End If
                     r2.Close()
-
-                    If (fstoct > 0 And fstoct < 128) Then
-                        ' The "[170/284160]" text is a fixed string that is the same in every
-                        ' branch of both functions, not a computed metric.
-                        clsfstr = clsfstr & Space(6) & fstoct & ".0.0.0 is subnetted, 1 subnets " & vbCrLf & "O E2      " & ipadd & " [170/284160] via " & nexthopip & " " & intnm
-                    ElseIf (fstoct > 127 And fstoct < 192) Then
-                        clsfstr = clsfstr & Space(6) & fstoct & "." & scndoct & ".0.0 is subnetted, 1 subnets " & vbCrLf & "O E2      " & ipadd & " [170/284160] via " & nexthopip & " " & intnm
-                    ElseIf (fstoct > 191 And fstoct < 224) Then
-                        clsfstr = clsfstr & Space(6) & ipadd & " is subnetted, 1 subnets " & vbCrLf & "O E2      " & ipadd & " [170/284160] via " & nexthopip & " " & intnm
-                    End If
                 End If
                 r1.Close()
             ElseIf eigrpstatus Then
@@ -363,16 +360,15 @@ Partial Module modciscocp
                         r2.Read()
                         intnm = r2.Item(0)
                         nexthopip = r2.Item(1)
+                        If (fstoct > 0 And fstoct < 128) Then
+                            clsfstr = clsfstr & Space(6) & fstoct & ".0.0.0 is subnetted, 1 subnets " & vbCrLf & "O E2      " & ipadd & " [170/284160] via " & nexthopip & " " & intnm
+                        ElseIf (fstoct > 127 And fstoct < 192) Then
+                            clsfstr = clsfstr & Space(6) & fstoct & "." & scndoct & ".0.0 is subnetted, 1 subnets " & vbCrLf & "O E2      " & ipadd & " [170/284160] via " & nexthopip & " " & intnm
+                        ElseIf (fstoct > 191 And fstoct < 224) Then
+                            clsfstr = clsfstr & Space(6) & ipadd & " is subnetted, 1 subnets " & vbCrLf & "O E2      " & ipadd & " [170/284160] via " & nexthopip & " " & intnm
+                        End If
                     End If
                     r2.Close()
-
-                    If (fstoct > 0 And fstoct < 128) Then
-                        clsfstr = clsfstr & Space(6) & fstoct & ".0.0.0 is subnetted, 1 subnets " & vbCrLf & "O E2      " & ipadd & " [170/284160] via " & nexthopip & " " & intnm
-                    ElseIf (fstoct > 127 And fstoct < 192) Then
-                        clsfstr = clsfstr & Space(6) & fstoct & "." & scndoct & ".0.0 is subnetted, 1 subnets " & vbCrLf & "O E2      " & ipadd & " [170/284160] via " & nexthopip & " " & intnm
-                    ElseIf (fstoct > 191 And fstoct < 224) Then
-                        clsfstr = clsfstr & Space(6) & ipadd & " is subnetted, 1 subnets " & vbCrLf & "O E2      " & ipadd & " [170/284160] via " & nexthopip & " " & intnm
-                    End If
                 End If
                 r1.Close()
             End If
