@@ -115,12 +115,12 @@ Partial Module modciscocp
                 first_subnetterm = sar(0)
                 'for class a
                 If CDbl(first_subnetterm) > 0 And CDbl(first_subnetterm) < 128 Then
-                    temp_string = condfor_classAipadd(subnet, used_subnet, out_interface, via_ip, first_subnetterm, strtmp)
+                    temp_string = temp_string & vbCrLf & condfor_classAipadd(subnet, used_subnet, out_interface, via_ip, first_subnetterm, strtmp)
 
                     'for class b
                 ElseIf CDbl(first_subnetterm) > 127 And CDbl(first_subnetterm) < 192 Then
                     first_subnetterm = sar(0) & "." & sar(1)
-                    temp_string = condfor_classBipadd(subnet, used_subnet, out_interface, via_ip, first_subnetterm, strtmp)
+                    temp_string = temp_string & vbCrLf & condfor_classBipadd(subnet, used_subnet, out_interface, via_ip, first_subnetterm, strtmp)
                     'for class c
                 ElseIf CDbl(first_subnetterm) > 191 And CDbl(first_subnetterm) < 224 Then
                     first_subnetterm = sar(0) & "." & sar(1) & "." & sar(2)
@@ -240,12 +240,12 @@ Partial Module modciscocp
                 first_subnetterm = CInt(sar(0))
                 'for class a
                 If first_subnetterm > 0 And first_subnetterm < 128 Then
-                    temp_string = condfor_classAipadd(subnet, used_subnet, out_interface, via_ip, first_subnetterm, strtmp)
+                    temp_string = temp_string & vbCrLf & condfor_classAipadd(subnet, used_subnet, out_interface, via_ip, first_subnetterm, strtmp)
 
                     'for class b
                 ElseIf first_subnetterm > 127 And first_subnetterm < 192 Then
                     first_subnetterm = CInt(sar(0) & "." & sar(1))
-                    temp_string = condfor_classBipadd(subnet, used_subnet, out_interface, via_ip, first_subnetterm, strtmp)
+                    temp_string = temp_string & vbCrLf & condfor_classBipadd(subnet, used_subnet, out_interface, via_ip, first_subnetterm, strtmp)
                     'for class c
                 ElseIf first_subnetterm > 191 And first_subnetterm < 224 Then
                     temp_string = temp_string & vbCrLf & condfor_classCipadd(subnet, used_subnet, out_interface, via_ip, sar(0) & "." & sar(1) & "." & sar(2), strtmp)
@@ -325,21 +325,20 @@ Partial Module modciscocp
                     cmd1 = New OleDbCommand("select int_name,ip from " & eiiptbl & " where ref=" & devno & " and ip<>'UA' and next_hop_devname<>?", con)
                     cmd1.Parameters.AddWithValue("@next_hop_devname", nx_dev)
                     ospterm = cmd1.ExecuteReader
-                    ' When this lookup finds no row, nx_int and nx_ip keep the values from an
-                    ' earlier row, or stay empty on the first one.
+                    ' When this lookup finds no row, no route is printed for this entry.
                     If ospterm.HasRows = True Then
                         ospterm.Read()
                         nx_int = ospterm.Item(0)
                         nx_ip = ospterm.Item(1)
+                        If CDbl(ip) > 0 And CDbl(ip) < 128 Then
+                            tmp = tmp & Space(6) & ip & ".0.0.0 is subnetted, 1 subnets " & vbCrLf & "R       " & int & " [170/284160] via " & nx_ip & " " & nx_int
+                        ElseIf CDbl(ip) > 127 And CDbl(ip) < 192 Then
+                            tmp = tmp & Space(6) & ip & "." & oct2 & ".0.0 is subnetted, 1 subnets " & vbCrLf & "R       " & int & " [170/284160] via " & nx_ip & " " & nx_int
+                        ElseIf CDbl(ip) > 191 And CDbl(ip) < 224 Then
+                            tmp = tmp & Space(6) & int & " is subnetted, 1 subnets " & vbCrLf & "R       " & int & " [170/284160] via " & nx_ip & " " & nx_int
+                        End If
                     End If
                     ospterm.Close()
-                    If CDbl(ip) > 0 And CDbl(ip) < 128 Then
-                        tmp = tmp & Space(6) & ip & ".0.0.0 is subnetted, 1 subnets " & vbCrLf & "R       " & int & " [170/284160] via " & nx_ip & " " & nx_int
-                    ElseIf CDbl(ip) > 127 And CDbl(ip) < 192 Then
-                        tmp = tmp & Space(6) & ip & "." & oct2 & ".0.0 is subnetted, 1 subnets " & vbCrLf & "R       " & int & " [170/284160] via " & nx_ip & " " & nx_int
-                    ElseIf CDbl(ip) > 191 And CDbl(ip) < 224 Then
-                        tmp = tmp & Space(6) & int & " is subnetted, 1 subnets " & vbCrLf & "R       " & int & " [170/284160] via " & nx_ip & " " & nx_int
-                    End If
                 End If
                 conterm.Close()
 
@@ -361,15 +360,15 @@ Partial Module modciscocp
                         ospterm.Read()
                         nx_int = ospterm.Item(0)
                         nx_ip = ospterm.Item(1)
+                        If CDbl(ip) > 0 And CDbl(ip) < 128 Then
+                            tmp = tmp & Space(6) & ip & ".0.0.0 is subnetted, 1 subnets " & vbCrLf & "R        " & int & " [170/284160] via " & nx_ip & " " & nx_int
+                        ElseIf CDbl(ip) > 127 And CDbl(ip) < 192 Then
+                            tmp = tmp & Space(6) & ip & "." & oct2 & ".0.0 is subnetted, 1 subnets " & vbCrLf & "R       " & int & " [170/284160] via " & nx_ip & " " & nx_int
+                        ElseIf CDbl(ip) > 191 And CDbl(ip) < 224 Then
+                            tmp = tmp & Space(6) & int & " is subnetted, 1 subnets " & vbCrLf & "D EX      " & int & " [170/284160] via " & nx_ip & " " & nx_int
+                        End If
                     End If
                     ospterm.Close()
-                    If CDbl(ip) > 0 And CDbl(ip) < 128 Then
-                        tmp = tmp & Space(6) & ip & ".0.0.0 is subnetted, 1 subnets " & vbCrLf & "R        " & int & " [170/284160] via " & nx_ip & " " & nx_int
-                    ElseIf CDbl(ip) > 127 And CDbl(ip) < 192 Then
-                        tmp = tmp & Space(6) & ip & "." & oct2 & ".0.0 is subnetted, 1 subnets " & vbCrLf & "R       " & int & " [170/284160] via " & nx_ip & " " & nx_int
-                    ElseIf CDbl(ip) > 191 And CDbl(ip) < 224 Then
-                        tmp = tmp & Space(6) & int & " is subnetted, 1 subnets " & vbCrLf & "D EX      " & int & " [170/284160] via " & nx_ip & " " & nx_int
-                    End If
                 End If
                 conterm.Close()
             End If
