@@ -123,8 +123,8 @@ Partial Module modciscocp
          "0 output buffer failures, 0 output buffers swapped out" & vbCrLf & _
          "0 carrier(transitions)" & vbCrLf & "DCD=up  DSR=up  DTR=down  RTS=down  CTS=up"
 
-            dr.Close()
         End If
+        dr.Close()
 
         buffer1 = strbuff1 & vbCrLf
     End Sub
@@ -198,12 +198,12 @@ Partial Module modciscocp
 
         str1 = "Building configuration..." & vbCrLf & "Current configuration:" & vbCrLf & "!" & vbCrLf & _
                " Version 12.0" & vbCrLf & "service timestamps debug uptime" & vbCrLf & "service timestamps log uptime" & vbCrLf & _
-               "no service password-encryption" & vbCrLf & "!" & vbCrLf & "hostname " & device & vbCrLf & "!" & vbCrLf & str_en_sec & vbCrLf & "!" & vbCrLf & _
+               If(check_passwordencryption_enabled(), "service password-encryption", "no service password-encryption") & vbCrLf & "!" & vbCrLf & "hostname " & device & vbCrLf & "!" & vbCrLf & str_en_sec & vbCrLf & "!" & vbCrLf & _
                "ip subnet - zero" & vbCrLf & "!" & vbCrLf & "!" & vbCrLf & strred
 
         str1 = str1 & vbCrLf & "no ip directed-broadcast" & vbCrLf & "no fair - queue" & vbCrLf & "!" & vbCrLf & "!"
 
-        str1 = str1 & vbCrLf & "ip classless" & vbCrLf & "no ip http server" & vbCrLf & "!" & vbCrLf & bannerval & vbCrLf & "!" & vbCrLf & "no scheduler allocate" & vbCrLf & "End"
+        str1 = str1 & vbCrLf & "ip classless" & vbCrLf & "no ip http server" & vbCrLf & "!" & vbCrLf & bannerval & vbCrLf & "!" & vbCrLf & "no scheduler allocate"
         Dim strlc1 As String
         Dim straux1 As String
         Dim strvty As String
@@ -247,6 +247,7 @@ Partial Module modciscocp
         str1 = str1 & vbCrLf & functoret_eigrpprotdet()
         str1 = str1 & vbCrLf & functoret_ospfprotdet()
         str1 = str1 & vbCrLf & functoret_AAAdet()
+        str1 = str1 & vbCrLf & "End"
         buffer1 = str1 & vbCrLf
     End Sub
 
@@ -483,6 +484,7 @@ Partial Module modciscocp
         If dr.HasRows Then
 
             dr.Read()
+            dr.Close()
             ' "router rip" is written once, and then one network line follows for each RIP row of
             ' the device.
             strfnal = "router rip" & vbCrLf
@@ -514,6 +516,7 @@ Partial Module modciscocp
             drr1.Close()
 
         End If
+        dr.Close()
         Return strfnal
     End Function
 
@@ -548,6 +551,7 @@ Partial Module modciscocp
         If dr.HasRows Then
 
             dr.Read()
+            dr.Close()
             'instead of OSPF 1 fetch the eigrp as number
             Dim asnum As Integer = functoret_eiasnum(rt)
             strfnal = "router eigrp " & asnum & vbCrLf
@@ -577,6 +581,7 @@ Partial Module modciscocp
             drr1.Close()
 
         End If
+        dr.Close()
         Return strfnal
     End Function
 
