@@ -334,7 +334,7 @@ Partial Module modciscocp
         build_array = 0
         While Determine_need_to_create_table.Read
 
-            If Determine_need_to_create_table(0) = src_dev And (Determine_need_to_create_table(1) <> "UA" Or Determine_need_to_create_table(1) <> "") Then
+            If Determine_need_to_create_table(0) = src_dev And (Determine_need_to_create_table(1) <> "UA" And Determine_need_to_create_table(1) <> "") Then
 
                 build_array = build_array + 1
 
@@ -351,7 +351,7 @@ Partial Module modciscocp
 
         While Determine_need_to_create_table.Read
 
-            If Determine_need_to_create_table(0) = src_dev And (Determine_need_to_create_table(1) <> "UA" Or Determine_need_to_create_table(1) <> "") Then
+            If Determine_need_to_create_table(0) = src_dev And (Determine_need_to_create_table(1) <> "UA" And Determine_need_to_create_table(1) <> "") Then
 
                 source_dev_int(build_array) = Determine_need_to_create_table(1)
                 build_array = build_array + 1
