@@ -304,10 +304,12 @@ Partial Module modciscocp
             If routereader(1) = des_ip And routereader(0) = start_dev And routereader(1) <> "UA" And router_mode = "enable" Then
                 response = vbCrLf & "Type escape sequence to abort." & vbCrLf & "Tracing route to  " & des_ip & " 1000 msec 8 msec 4 msec"
                 routetrace_indicate = True
+                routereader.Close()
                 GoTo exit_routerfound
             ElseIf des_ip = "::1" Or des_ip = "0000:0000:0000:0000:0000:0000:0000:0001" Or des_ip = "0:0:0:0:0:0:0:1" Then
                 response = vbCrLf & "Type escape sequence to abort." & vbCrLf & "Tracing route to  " & des_ip & " 1000 msec 8 msec 4 msec"
                 routetrace_indicate = True
+                routereader.Close()
                 GoTo exit_routerfound
             End If
         End While
@@ -516,9 +518,7 @@ exit_routerfound:
                             If UBound(master_table_output) > 0 Then
                                 For dest_ind = 1 To UBound(master_table_output)
 
-                                    dev_ip = master_table_output(dest_ind)
-
-                                    ping_success = route_telnet(dev_ip)
+                                    ping_success = route_telnet(master_table_output(dest_ind))
                                     If ping_success = True Then
 
                                         Exit For
@@ -655,9 +655,7 @@ got_switchip:
                             For dest_ind = 1 To UBound(master_table_output)
 
 
-                                dev_ip = master_table_output(dest_ind)
-
-                                ping_success = route_telnet(dev_ip)
+                                ping_success = route_telnet(master_table_output(dest_ind))
 
                                 If ping_success = True Then
 
