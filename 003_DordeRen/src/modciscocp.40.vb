@@ -20,8 +20,7 @@ Partial Module modciscocp
                     If UBound(mast_ip_route) > 0 Then
                         Dim j As Integer
                         For j = 1 To UBound(mast_ip_route)
-                            ip_add = mast_ip_route(j)
-                            ping_success = route_telnet(ip_add)
+                            ping_success = route_telnet(mast_ip_route(j))
                             If ping_success = True Then
                                 Exit For
                             End If
@@ -34,6 +33,14 @@ Partial Module modciscocp
                         Exit For
                     End If
                 Next
+            Else
+                ping_success = False
+            End If
+            If ping_success = False Then
+                response = "% Unrecognized host or address, or protocol not running."
+                If dev_used_ind = 3 Then
+                    prompt = ":"
+                End If
             End If
         Else
             ' Index 1 telnets from the device in use.
@@ -86,6 +93,7 @@ Partial Module modciscocp
             If query_rs.Item(1) = des_ip And query_rs.Item(0) = start_dev And query_rs.Item(1) <> "UA" _
                                                     And query_rs.Item(2) = True Then
                 route_telnet = True
+                query_rs.Close()
                 resolve_telneted_device()
                 Exit Function
             End If
@@ -98,7 +106,7 @@ Partial Module modciscocp
         While query_rs.Read()
             ' Counting here and filling below must apply the same test, or the fill overruns
             ' source_dev_int.
-            If query_rs.Item(0) = src_dev And (query_rs.Item(1) <> "UA" Or query_rs.Item(1) <> "") Then
+            If query_rs.Item(0) = src_dev And (query_rs.Item(1) <> "UA" And query_rs.Item(1) <> "") Then
                 num_record = num_record + 1
             End If
         End While
@@ -114,7 +122,7 @@ Partial Module modciscocp
                       rdevtble & " INNER JOIN " & riptbl & " ON [" & rdevtble & "].[dev_no]=[" & riptbl & "].[ref]", con)
         query_rs = query_cl.ExecuteReader
         While query_rs.Read()
-            If query_rs.Item(0) = src_dev And (query_rs.Item(1) <> "UA" Or query_rs.Item(1) <> "") Then
+            If query_rs.Item(0) = src_dev And (query_rs.Item(1) <> "UA" And query_rs.Item(1) <> "") Then
                 source_dev_int(num_record) = query_rs.Item(1)
                 num_record = num_record + 1
             End If
