@@ -154,7 +154,7 @@ Partial Module modciscocp
             ' frame-relay map is only accepted on a serial interface, and anywhere else cmdfnd is
             ' cleared. int_type is compared upper-cased, so "serial" in any letter case matches.
             cmdfnd = False
-        ElseIf scmds(0) = "no" And scmds(1) = "frame" And scmds(2) = "map" And UCase(int_type) = "SERIAL" Then
+        ElseIf scmds(0) = "no" And (scmds(1) = "frame-relay" Or scmds(1) = "frame") And scmds(2) = "map" And UCase(int_type) = "SERIAL" Then
             frame_map_remove(query_rec)
         ElseIf scmds(0) = "no" And scmds(1) = "frame" And scmds(2) = "map" And UCase(int_type) <> "SERIAL" Then
             cmdfnd = False
