@@ -211,7 +211,7 @@ Partial Module modciscocp
         reader = com.ExecuteReader
         Dim cnt0 As Integer = 0
         While reader.Read()
-            If reader(0) = src_dev And (reader(1) <> "UA" Or reader(1) <> "") Then
+            If reader(0) = src_dev And (reader(1) <> "UA" And reader(1) <> "") Then
                 cnt0 = cnt0 + 1
             End If
         End While
@@ -227,7 +227,7 @@ Partial Module modciscocp
             riptbl & "].[ref]", con)
         reader = com.ExecuteReader
         While reader.Read()
-            If reader(0) = src_dev And (reader(1) <> "UA" Or reader(1) <> "") Then
+            If reader(0) = src_dev And (reader(1) <> "UA" And reader(1) <> "") Then
                 source_dev_int(cnt0) = reader(1)
                 cnt0 = cnt0 + 1
             End If
