@@ -467,7 +467,7 @@ Partial Module modciscocp
                     mplsdatareader.Read()
                     intenabled = mplsdatareader(2)
 
-                    strldpstat = mplsdatareader(3)
+                    strldpstat = IIf(IsDBNull(mplsdatareader(3)), "", mplsdatareader(3))
 
                     If intenabled = True And strldpstat = "ldp" Then
                         checkmplsenabled = True
@@ -681,6 +681,7 @@ Partial Module modciscocp
 
         Else
             strstrtyp = "MPLS is not configured on the interface or MPLS protocol LDP is not configured"
+            readerdata.Close()
         End If
 
         buffer1 = strstrtyp & vbNewLine
