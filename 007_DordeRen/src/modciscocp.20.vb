@@ -110,6 +110,7 @@ Partial Module modciscocp
             vlandr.Read()
             'store total no of vlans deinfed
             vlanno = vlandr(0)
+            vlandr.Close()
         End If
 
         Dim disp_vtpdomainname As String = fetch_vtpdomainname(deviceused)
@@ -125,7 +126,7 @@ Partial Module modciscocp
                   "VTP V2 Mode" & Space(21) & ": Disabled" & vbCrLf & _
                   "VTP Traps Generation" & Space(12) & ": Disabled" & vbCrLf & _
                   "MD5 digest" & Space(22) & ": <removed>" & vbCrLf & _
-     "Configuration last modified by 0.0.0.0 at " & DateTime.Now.ToString("dd-MM-yy") & " " & DateTime.Now.ToString("hh:mm:ss") & vbCrLf
+     "Configuration last modified by 0.0.0.0 at " & DateTime.Now.ToString("dd-MM-yy") & " " & DateTime.Now.ToString("HH:mm:ss") & vbCrLf
 
     End Sub
     ''' <summary>
@@ -337,9 +338,8 @@ Partial Module modciscocp
                     For Each dc As DataColumn In dt.Columns
                         If StrComp(dc.ColumnName, deviceused, CompareMethod.Text) = 0 Then
                             If CInt(dr(dc)) = vlanid Then
-                                ' varfillindex is not reset between VLANs, so wrapping counts
-                                ' ports across the whole list: a line break goes before the entry
-                                ' when the running count is 5, 9, 13 and so on, which is the 6th,
+                                ' varfillindex counts this VLAN's ports: a line break goes before
+                                ' the entry when the count is 5, 9, 13 and so on, which is the 6th,
                                 ' 10th and 14th port listed.
                                 If varfillindex Mod 4 = 1 And varfillindex > 4 Then
                                     ' Space(50) puts continued ports under the Ports column: 6 for
@@ -369,6 +369,7 @@ Partial Module modciscocp
             resstring = resstring & vbCrLf & vlanid & Space(6 - Len(CStr(vlanid))) & vlanname & Space(36 - Len(vlanname)) & "active  " & tempst & vbCrLf
             resstring = resstring & vbCrLf
             tempst = ""
+            varfillindex = 0
         End While
         rr.Close()
 
@@ -407,8 +408,7 @@ Partial Module modciscocp
                     For Each dc As DataColumn In dt.Columns
                         If StrComp(dc.ColumnName, deviceused, CompareMethod.Text) = 0 Then
                             If CInt(dr(dc)) = vlanid Then
-                                ' Same wrapping and layout as functoret_vlantransmode, with the
-                                ' counter again shared across all VLANs.
+                                ' Same wrapping and layout as functoret_vlantransmode.
                                 If varfillindex Mod 4 = 1 And varfillindex > 4 Then
                                     tempst = tempst & "," & vbCrLf & Space(50) & "fa0/" & forlpindex
                                 Else
@@ -430,6 +430,7 @@ Partial Module modciscocp
             End If
             resstring = resstring & vbCrLf & vlanid & Space(6 - Len(CStr(vlanid))) & vlanname & Space(36 - Len(vlanname)) & "active  " & tempst & vbCrLf
             tempst = ""
+            varfillindex = 0
         End While
         rr.Close()
 
@@ -570,6 +571,7 @@ Partial Module modciscocp
             ' lookup finds the device, 0 is returned.
             Dim devinfofinder As New OleDbCommand("select * from device where Device_Name = ?", con)
             devinfofinder.Parameters.AddWithValue("@Device_Name", If(deviceused, ""))
+            st.Close()
             st = devinfofinder.ExecuteReader
             If st.HasRows Then
                 st.Read()
