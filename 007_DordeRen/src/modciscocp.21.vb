@@ -221,6 +221,7 @@ lbl_1:
         Dim ipadd As String = ""
         Dim area As Integer
         Dim wan_int As String = ""
+        Dim routerid As String = ""
 
         Dim add As New OleDbCommand("SELECT * FROM int_device INNER JOIN int_det ON int_device.int_index = int_det.ref where int_device.dev_name = ?", con)
         add.Parameters.AddWithValue("@dev", deviceused)
@@ -237,6 +238,7 @@ lbl_1:
             If rdr1.HasRows = True Then
                 rdr1.Read()
                 ipadd = rdr1(2)
+                routerid = rdr1("device_id")
                 ipadd = rdr1(10)
                 area = rdr1(22)
             End If
@@ -245,7 +247,7 @@ lbl_1:
             con_str = con_str + wan_int & " is " & rdr(7) & " , line protocol is " & rdr(8) & vbNewLine & _
                 "Internet address is " & ipadd & vbNewLine & _
                 "Area is " & area & vbNewLine & _
-                "Process ID is 1, Router Id is $device_id , Network type is POINT_TO_POINT, Cost:1562" & vbNewLine
+                "Process ID is 1, Router Id is " & routerid & " , Network type is POINT_TO_POINT, Cost:1562" & vbNewLine
         End While
         rdr.Close()
         buffer1 = con_str
@@ -266,6 +268,8 @@ lbl_1:
             If rdr(2) <> "UA" And rdr(2) <> "" Then
                 nexthop_dev = rdr(0)
                 nexthop_int = rdr(1)
+            Else
+                Continue While
             End If
             ' OLE DB binds "?" placeholders by position, so parameters must be added in the
             ' placeholders' order; the names given are not used for matching.
@@ -283,6 +287,7 @@ lbl_1:
                         rdr1(1) & Space(18 - Len(rdr1(1))) & rdr1(2) & vbNewLine
                 End If
             End If
+            rdr1.Close()
         End While
 
         rdr.Close()
@@ -312,6 +317,7 @@ lbl_1:
                 con_str = con_str & vbNewLine & fetch_ospfinterfacedet(areanum, ipadd)
                 con_str = con_str & vbNewLine & fetch_lsatypedet(areanum, ipadd)
             End While
+            rdr.Close()
         End If
         buffer1 = con_str & vbNewLine
     End Sub
@@ -340,7 +346,7 @@ lbl_1:
         While rdr.Read()
             nexthop_dev = rdr(0)
             nexthop_int = rdr(1)
-            If InStr(nexthop_int, "Ethernet") = 0 Then
+            If InStr(nexthop_int, "Ethernet") <> 0 Then
                 ' The neighbour's device_id, taken from its own OSPF row in the same area, serves
                 ' below as both Link ID and ADV Router.
                 cmd = New OleDbCommand("SELECT [" & osdevtble & "].[device_id] FROM " & osdevtble & " INNER JOIN " & osiptbl & " ON [" & osdevtble & "].[dev_no]=[" & osiptbl & "].[ref] where [" & osdevtble & "].[dev_name]= ? and [" & osiptbl & "].[int_name] = ? and [" & osiptbl & "].[int_area_num] = " & area_num & " and [" & osiptbl & "].[int_status] = yes and [" & osiptbl & "].[nw_protocol] = 'o' and [" & osiptbl & "].[int_name] like '" & int_name_str & "' ", con)
@@ -365,10 +371,12 @@ lbl_1:
                             i = i + 1
                         End If
                     End While
+                    rdr2.Close()
                     con_str = con_str & vbNewLine & nexthop_ip & Space(22 - Len(nexthop_ip)) & nexthop_ip & Space(22 - Len(nexthop_ip)) & "128   0x80000007    0XCEFF         " & i
                 End If
             End If
         End While
+        rdr.Close()
         Return con_str
     End Function
 End Module
