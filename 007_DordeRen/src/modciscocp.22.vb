@@ -64,6 +64,7 @@ Module modciscocp
                                 strint_count = strint_count + 1
                             End If
                         End While
+                        rd1.Close()
                         str = str & vbNewLine & strint & Space(22 - Len(strint)) & strint & Space(22 - Len(strint)) & "128   0x80000007    0XCEFF         " & strint_count
                     End If
                 End If
@@ -189,6 +190,7 @@ Module modciscocp
             stract = rd.Item(0)
             lastgatip = rd.Item(2)
         End If
+        rd.Close()
 
         ' The gateway stored for the device takes priority over a static route. Values such as
         ' "UA", "NA", "Unassigned" and empty count as unset.
@@ -303,10 +305,10 @@ Module modciscocp
                 ' class B and 192–223 is class C. Entries with 0 or 224 and above are not
                 ' formatted.
                 If (CDbl(subnet) > 0) And (CDbl(subnet) < 128) Then
-                    tmpstr = condfor_classAipadd(ip, subnet_eigrp, intername, mask, CInt(subnet), strtmp)
+                    tmpstr = tmpstr & vbNewLine & condfor_classAipadd(ip, subnet_eigrp, intername, mask, CInt(subnet), strtmp)
                 ElseIf (CDbl(subnet) > 127) And (CDbl(subnet) < 192) Then
                     subnet = netwo(0) & "." & netwo(1)
-                    tmpstr = condfor_classBipadd(ip, subnet_eigrp, intername, mask, CInt(subnet), strtmp)
+                    tmpstr = tmpstr & vbNewLine & condfor_classBipadd(ip, subnet_eigrp, intername, mask, CInt(subnet), strtmp)
                 ElseIf (CDbl(subnet) > 191) And (CDbl(subnet) < 224) Then
                     subnet = netwo(0) & "." & netwo(1) & "." & netwo(2)
                     tmpstr = tmpstr & vbNewLine & condfor_classCipadd(ip, subnet_eigrp, intername, mask, subnet, strtmp)
@@ -377,18 +379,18 @@ Module modciscocp
                         rdtemp4.Read()
                         ' Column 0, the interface name, goes into DG_ip and column 1, the address,
                         ' into DG_int. The output line therefore prints the address before the
-                        ' interface. When no row matches, both keep their earlier values.
+                        ' interface. When no row matches, no route is printed for this entry.
                         DG_ip = rdtemp4.Item(0)
                         DG_int = rdtemp4.Item(1)
+                        If (CDbl(strri) > 0) And (CDbl(strri) < 128) Then
+                            strtmp = strtmp & Space(6) & strri & ".0.0.0 is subnetted, 1 subnets " & vbNewLine & "D EX      " & staticip & " [170/284160] via " & DG_int & " " & DG_ip
+                        ElseIf (CDbl(strri) > 127) And (CDbl(strri) < 192) Then
+                            strtmp = strtmp & Space(6) & strri & "." & strnex & ".0.0 is subnetted, 1 subnets " & vbNewLine & "D EX      " & staticip & " [170/284160] via " & DG_int & " " & DG_ip
+                        ElseIf (CDbl(strri) > 191) And (CDbl(strri) < 224) Then
+                            strtmp = strtmp & Space(6) & staticip & " is subnetted, 1 subnets " & vbNewLine & "D EX      " & staticip & " [170/284160] via " & DG_int & " " & DG_ip
+                        End If
                     End If
                     rdtemp4.Close()
-                    If (CDbl(strri) > 0) And (CDbl(strri) < 128) Then
-                        strtmp = strtmp & Space(6) & strri & ".0.0.0 is subnetted, 1 subnets " & vbNewLine & "D EX      " & staticip & " [170/284160] via " & DG_int & " " & DG_ip
-                    ElseIf (CDbl(strri) > 127) And (CDbl(strri) < 192) Then
-                        strtmp = strtmp & Space(6) & strri & "." & strnex & ".0.0 is subnetted, 1 subnets " & vbNewLine & "D EX      " & staticip & " [170/284160] via " & DG_int & " " & DG_ip
-                    ElseIf (CDbl(strri) > 191) And (CDbl(strri) < 224) Then
-                        strtmp = strtmp & Space(6) & staticip & " is subnetted, 1 subnets " & vbNewLine & "D EX      " & staticip & " [170/284160] via " & DG_int & " " & DG_ip
-                    End If
                 End If
                 rdtemp3.Close()
             ElseIf ospfflag = True Then
@@ -413,15 +415,15 @@ Module modciscocp
                         rdtemp4.Read()
                         DG_ip = rdtemp4.Item(0)
                         DG_int = rdtemp4.Item(1)
+                        If (CDbl(strri) > 0) And (CDbl(strri) < 128) Then
+                            strtmp = strtmp & Space(6) & strri & ".0.0.0 is subnetted, 1 subnets " & vbNewLine & "D EX      " & staticip & " [170/284160] via " & DG_int & " " & DG_ip
+                        ElseIf (CDbl(strri) > 127) And (CDbl(strri) < 192) Then
+                            strtmp = strtmp & Space(6) & strri & "." & strnex & ".0.0 is subnetted, 1 subnets " & vbNewLine & "D EX      " & staticip & " [170/284160] via " & DG_int & " " & DG_ip
+                        ElseIf (CDbl(strri) > 191) And (CDbl(strri) < 224) Then
+                            strtmp = strtmp & Space(6) & staticip & " is subnetted, 1 subnets " & vbNewLine & "D EX      " & staticip & " [170/284160] via " & DG_int & " " & DG_ip
+                        End If
                     End If
                     rdtemp4.Close()
-                    If (CDbl(strri) > 0) And (CDbl(strri) < 128) Then
-                        strtmp = strtmp & Space(6) & strri & ".0.0.0 is subnetted, 1 subnets " & vbNewLine & "D EX      " & staticip & " [170/284160] via " & DG_int & " " & DG_ip
-                    ElseIf (CDbl(strri) > 127) And (CDbl(strri) < 192) Then
-                        strtmp = strtmp & Space(6) & strri & "." & strnex & ".0.0 is subnetted, 1 subnets " & vbNewLine & "D EX      " & staticip & " [170/284160] via " & DG_int & " " & DG_ip
-                    ElseIf (CDbl(strri) > 191) And (CDbl(strri) < 224) Then
-                        strtmp = strtmp & Space(6) & staticip & " is subnetted, 1 subnets " & vbNewLine & "D EX      " & staticip & " [170/284160] via " & DG_int & " " & DG_ip
-                    End If
                 End If
                 rdtemp3.Close()
             End If
