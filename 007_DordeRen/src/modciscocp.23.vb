@@ -39,6 +39,7 @@ Partial Module modciscocp
             ReDim Preserve address2(UBound(address2) + 1)
             ReDim Preserve address3(UBound(address3) + 1)
         End While
+        ipdr.Close()
         ' This query has no int_status filter, so every OSPF interface of the device is checked.
         ' Down links are filtered out by interfaceup_check instead.
         ipcmd = New OleDbCommand("SELECT [" + osiptbl + "].[int_name],[" + osiptbl + "].[next_hop_devname],[" + osiptbl + "].[next_hop_intname],[" + osiptbl + "].[next_hopip] " & _
@@ -95,12 +96,10 @@ Partial Module modciscocp
                 Dim strarray() As String = Split(address(x), ".")
                 Dim class1 As String = strarray(0)
                 If class1 > 0 And class1 < 128 Then
-                    ' Class A and B results replace temp2, while every class C result is appended
-                    ' on a new line.
-                    temp2 = condfor_classAipadd(address, address3, address2, address1, class1, strtmp)
+                    temp2 = temp2 + vbCrLf + condfor_classAipadd(address, address3, address2, address1, class1, strtmp)
                 ElseIf class1 > 127 And class1 < 192 Then
                     class1 = strarray(0) + "." + strarray(1)
-                    temp2 = condfor_classBipadd(address, address3, address2, address1, class1, strtmp)
+                    temp2 = temp2 + vbCrLf + condfor_classBipadd(address, address3, address2, address1, class1, strtmp)
                 ElseIf class1 > 191 And class1 < 224 Then
                     class1 = strarray(0) + "." + strarray(1) + "." + strarray(2)
                     temp2 = temp2 + vbCrLf + condfor_classCipadd(address, address3, address2, address1, class1, strtmp)
@@ -167,27 +166,25 @@ Partial Module modciscocp
                     Dim cmdm2 As OleDbCommand = New OleDbCommand("select int_name,ip from " + riptbl + " where ref=" + CStr(tempr) + " and ip<>'UA' and next_hop_devname<>?", con)
                     cmdm2.Parameters.AddWithValue("?", tmpndid)
                     tempdr3 = cmdm2.ExecuteReader()
-                    ' metric and nexthop are declared outside the loop. If this query returns no
-                    ' row, they keep the values from the previous redistribution row, or stay
-                    ' empty on the first one.
+                    ' If this query returns no row, no route is printed for this entry.
                     If tempdr3.HasRows = True Then
                         tempdr3.Read()
                         ' metric receives the interface name and nexthop the IP. They are written
                         ' after "via" in the order IP, then name.
                         metric = tempdr3(0)
                         nexthop = tempdr3(1)
+                        If classA > 0 And classA < 128 Then
+                            ' The route text is the same fixed string for every redistributed route.
+                            ' Each route is added with no line break before it.
+                            output = output + Space(6) + classA + ".0.0.0 is subnetted, 1 subnets " & vbCrLf + "O E2      " + allrts + " [170/284160] via " + nexthop + " " + metric
+                        ElseIf classA > 127 And classA < 192 Then
+                            output = output + Space(6) + classA + "." + classB + ".0.0 is subnetted, 1 subnets " & vbCrLf + "O E2      " + allrts + " [170/284160] via " + nexthop + " " + metric
+                        ElseIf classA > 191 And classA < 224 Then
+                            ' For class C the network itself is used as the header.
+                            output = output + Space(6) + allrts + " is subnetted, 1 subnets " & vbCrLf + "O E2      " + allrts + " [170/284160] via " + nexthop + " " + metric
+                        End If
                     End If
                     tempdr3.Close()
-                    If classA > 0 And classA < 128 Then
-                        ' The route text is the same fixed string for every redistributed route.
-                        ' Each route is added with no line break before it.
-                        output = output + Space(6) + classA + ".0.0.0 is subnetted, 1 subnets " & vbCrLf + "O E2      " + allrts + " [170/284160] via " + nexthop + " " + metric
-                    ElseIf classA > 127 And classA < 192 Then
-                        output = output + Space(6) + classA + "." + classB + ".0.0 is subnetted, 1 subnets " & vbCrLf + "O E2      " + allrts + " [170/284160] via " + nexthop + " " + metric
-                    ElseIf classA > 191 And classA < 224 Then
-                        ' For class C the network itself is used as the header.
-                        output = output + Space(6) + allrts + " is subnetted, 1 subnets " & vbCrLf + "O E2      " + allrts + " [170/284160] via " + nexthop + " " + metric
-                    End If
 
                 End If
                 tempdr2.Close()
@@ -209,15 +206,15 @@ Partial Module modciscocp
                         tempdr3.Read()
                         metric = tempdr3(0)
                         nexthop = tempdr3(1)
+                        If classA > 0 And classA < 128 Then
+                            output = output + Space(6) + classA + ".0.0.0 is subnetted, 1 subnets " & vbCrLf + "O E2      " + allrts + " [170/284160] via " + nexthop + " " + metric
+                        ElseIf classA > 127 And classA < 192 Then
+                            output = output + Space(6) + classA + "." + classB + ".0.0 is subnetted, 1 subnets " & vbCrLf + "O E2      " + allrts + " [170/284160] via " + nexthop + " " + metric
+                        ElseIf classA > 191 And classA < 224 Then
+                            output = output + Space(6) + allrts + " is subnetted, 1 subnets " & vbCrLf + "O E2      " + allrts + " [170/284160] via " + nexthop + " " + metric
+                        End If
                     End If
                     tempdr3.Close()
-                    If classA > 0 And classA < 128 Then
-                        output = output + Space(6) + classA + ".0.0.0 is subnetted, 1 subnets " & vbCrLf + "O E2      " + allrts + " [170/284160] via " + nexthop + " " + metric
-                    ElseIf classA > 127 And classA < 192 Then
-                        output = output + Space(6) + classA + "." + classB + ".0.0 is subnetted, 1 subnets " & vbCrLf + "O E2      " + allrts + " [170/284160] via " + nexthop + " " + metric
-                    ElseIf classA > 191 And classA < 224 Then
-                        output = output + Space(6) + allrts + " is subnetted, 1 subnets " & vbCrLf + "O E2      " + allrts + " [170/284160] via " + nexthop + " " + metric
-                    End If
                 End If
                 tempdr2.Close()
             End If
@@ -312,14 +309,12 @@ Partial Module modciscocp
                 strarray = Split(address(x), ".")
                 class1v = strarray(0)
                 If class1v > 0 And class1v < 128 Then
-                    tmpstr2 = condfor_classAipadd(address, address3, address2, address1, class1v, strtmp)
+                    tmpstr2 = tmpstr2 + vbCrLf + condfor_classAipadd(address, address3, address2, address1, class1v, strtmp)
                 ElseIf class1v > 127 And class1v < 192 Then
                     class1v = strarray(0) + "." + strarray(1)
-                    tmpstr2 = condfor_classBipadd(address, address3, address2, address1, class1v, strtmp)
+                    tmpstr2 = tmpstr2 + vbCrLf + condfor_classBipadd(address, address3, address2, address1, class1v, strtmp)
                 ElseIf class1v > 191 And class1v < 224 Then
                     class1v = strarray(0) + "." + strarray(1) + "." + strarray(2)
-                    ' As in findospfdet, class A and B results overwrite tmpstr2 while class C
-                    ' results are appended.
                     tmpstr2 = tmpstr2 + vbCrLf + condfor_classCipadd(address, address3, address2, address1, class1v, strtmp)
                 End If
             End If
