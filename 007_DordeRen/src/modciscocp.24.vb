@@ -125,13 +125,13 @@ Partial Module modciscocp
                 ' First-octet ranges are 1-127 class A, 128-191 class B and 192-223 class C.
                 ' Anything else is skipped and its entry stays "N".
                 If first_octate > 0 And first_octate < 128 Then                         '               condition for easy classfull addressing
-                    Fspf = condfor_classAipadd(subnet, used, ospfout, vip, first_octate, strtmp)
+                    Fspf = Fspf & vbCrLf & condfor_classAipadd(subnet, used, ospfout, vip, first_octate, strtmp)
                 ElseIf first_octate > 127 And first_octate < 192 Then
                     ' The first two octets are joined and converted. condfor_classBipadd derives
                     ' octate the same way, so both sides of its comparison come from one
                     ' conversion.
                     first_octate = CInt(str_siplitip(0) & "." & str_siplitip(1))
-                    Fspf = condfor_classBipadd(subnet, used, ospfout, vip, first_octate, strtmp)
+                    Fspf = Fspf & vbCrLf & condfor_classBipadd(subnet, used, ospfout, vip, first_octate, strtmp)
                 ElseIf first_octate > 191 And first_octate < 224 Then
                     Fspf = Fspf & vbCrLf & condfor_classCipadd(subnet, used, ospfout, vip, str_siplitip(0) & "." & str_siplitip(1) & "." & str_siplitip(2), strtmp)
                 End If
@@ -206,26 +206,25 @@ Partial Module modciscocp
                     str7 = "select int_name,ip from " & eiiptbl & " where ref=" & d & " and ip" & "<>" & "'UA' and next_hop_devname<>?"
                     Dim comm777 As New OleDb.OleDbCommand(str7, con)
                     ' Rows facing the neighbour found above are excluded; the first remaining row
-                    ' supplies the exit interface name and address. If none exists, via_ip and
-                    ' redipadd keep the values from the previous redistribution row.
+                    ' supplies the exit interface name and address. If none exists, no route is
+                    ' printed for this entry.
                     comm777.Parameters.AddWithValue("?", via_out)
                     protip = comm777.ExecuteReader()
                     If protip.HasRows Then
                         protip.Read()
                         via_ip = protip.Item(0)
                         redipadd = protip.Item(1)
+                        ' basip is a string; comparing it with numbers converts it, so the same class
+                        ' ranges as in findbgproute apply. Outside 1-223 nothing is added.
+                        If basip > 0 And basip < 128 Then
+                            str = str & Space(6) & basip & ".0.0.0 is subnetted, 1 subnets " & vbCrLf & "R       " & fsubnet & " [170/284160] via " & redipadd & " " & via_ip
+                        ElseIf basip > 127 And basip < 192 Then
+                            str = str & Space(6) & basip & "." & m_len & ".0.0 is subnetted, 1 subnets " & vbCrLf & "R       " & fsubnet & " [170/284160] via " & redipadd & " " & via_ip
+                        ElseIf basip > 191 And basip < 224 Then
+                            str = str & Space(6) & fsubnet & " is subnetted, 1 subnets " & vbCrLf & "R       " & fsubnet & " [170/284160] via " & redipadd & " " & via_ip
+                        End If
                     End If
                     protip.Close()
-
-                    ' basip is a string; comparing it with numbers converts it, so the same class
-                    ' ranges as in findbgproute apply. Outside 1-223 nothing is added.
-                    If basip > 0 And basip < 128 Then
-                        str = str & Space(6) & basip & ".0.0.0 is subnetted, 1 subnets " & vbCrLf & "R       " & fsubnet & " [170/284160] via " & redipadd & " " & via_ip
-                    ElseIf basip > 127 And basip < 192 Then
-                        str = str & Space(6) & basip & "." & m_len & ".0.0 is subnetted, 1 subnets " & vbCrLf & "R       " & fsubnet & " [170/284160] via " & redipadd & " " & via_ip
-                    ElseIf basip > 191 And basip < 224 Then
-                        str = str & Space(6) & fsubnet & " is subnetted, 1 subnets " & vbCrLf & "R       " & fsubnet & " [170/284160] via " & redipadd & " " & via_ip
-                    End If
                 End If
                 conip.Close()
             ElseIf ei_static Then                                             'for ospf database
@@ -251,15 +250,15 @@ Partial Module modciscocp
                         protip.Read()
                         via_ip = protip.Item(0)
                         redipadd = protip.Item(1)
+                        If basip > 0 And basip < 128 Then
+                            str = str & Space(6) & basip & ".0.0.0 is subnetted, 1 subnets " & vbCrLf & "R        " & fsubnet & " [170/284160] via " & redipadd & " " & via_ip
+                        ElseIf basip > 127 And basip < 192 Then
+                            str = str & Space(6) & basip & "." & m_len & ".0.0 is subnetted, 1 subnets " & vbCrLf & "R       " & fsubnet & " [170/284160] via " & redipadd & " " & via_ip
+                        ElseIf basip > 191 And basip < 224 Then
+                            str = str & Space(6) & fsubnet & " is subnetted, 1 subnets " & vbCrLf & "D EX      " & fsubnet & " [170/284160] via " & redipadd & " " & via_ip
+                        End If
                     End If
                     protip.Close()
-                    If basip > 0 And basip < 128 Then
-                        str = str & Space(6) & basip & ".0.0.0 is subnetted, 1 subnets " & vbCrLf & "R        " & fsubnet & " [170/284160] via " & redipadd & " " & via_ip
-                    ElseIf basip > 127 And basip < 192 Then
-                        str = str & Space(6) & basip & "." & m_len & ".0.0 is subnetted, 1 subnets " & vbCrLf & "R       " & fsubnet & " [170/284160] via " & redipadd & " " & via_ip
-                    ElseIf basip > 191 And basip < 224 Then
-                        str = str & Space(6) & fsubnet & " is subnetted, 1 subnets " & vbCrLf & "D EX      " & fsubnet & " [170/284160] via " & redipadd & " " & via_ip
-                    End If
                 End If
                 conip.Close()
             End If
