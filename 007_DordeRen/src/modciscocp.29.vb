@@ -486,8 +486,8 @@ skipnextiteration1:
             "0 output buffer failures, 0 output buffers swapped out" + vbCrLf + _
             "0 carrier(transitions)" + vbCrLf + _
             "DCD=up  DSR=up  DTR=down  RTS=down  CTS=up"
-            reader2.Close()
         End If
+        reader2.Close()
         buffer1 = globaltemp + vbCrLf
 
     End Sub
@@ -555,7 +555,7 @@ skipnextiteration1:
         "hostname " + device + vbCrLf + "!" + vbCrLf + enandsecretpass + vbCrLf + "!" + vbCrLf + _
         "ip subnet - zero" + vbCrLf + "!" + vbCrLf + "!" + vbCrLf + ipintdet
         temp_config = temp_config + vbCrLf + "no ip directed-broadcast" + vbCrLf + "no fair - queue" + vbCrLf + "!" + vbCrLf + "!"
-        temp_config = temp_config + vbCrLf + "ip classless" + vbCrLf + "no ip http server" + vbCrLf + "!" + vbCrLf + bannerdet + vbCrLf + "!" + vbCrLf + "no scheduler allocate" + vbCrLf + "End"
+        temp_config = temp_config + vbCrLf + "ip classless" + vbCrLf + "no ip http server" + vbCrLf + "!" + vbCrLf + bannerdet + vbCrLf + "!" + vbCrLf + "no scheduler allocate"
         linecons = fetchlineconsolpass()
         lineaux = fetchauxpass()
         linevty = fetchvtypass()
@@ -582,6 +582,7 @@ skipnextiteration1:
         temp_config = temp_config + vbCrLf + functoret_eigrpprotdet()
         temp_config = temp_config + vbCrLf + functoret_ospfprotdet()
         temp_config = temp_config + vbCrLf + functoret_AAAdet()
+        temp_config = temp_config + vbCrLf + "End"
         buffer1 = temp_config + vbCrLf
 
     End Sub
