@@ -91,6 +91,7 @@ Partial Module modciscocp
             ' This first query only confirms that the device has at least one RIP network, so the
             ' header is written once before the network lines.
             devriprs.Read()
+            devriprs.Close()
             sersratement1 = "router rip" & vbCrLf
 
             Dim getdevripdet As New OleDb.OleDbCommand("SELECT [" & riptbl & "].[ip],[" & riptbl & "].[mask] from " & rdevtble & " INNER JOIN " & riptbl & " ON [" & rdevtble & "].[dev_no]=[" & riptbl & "].[ref] where [" & rdevtble & "].[dev_name] = ? and [" & riptbl & "].[nw_protocol] = 'r' ", con)
@@ -111,6 +112,7 @@ Partial Module modciscocp
             Loop
             veriprs.Close()
         End If
+        devriprs.Close()
         functoret_ripprotdet = sersratement1
     End Function
 
@@ -144,6 +146,7 @@ Partial Module modciscocp
             Dim ip_adds, mask_adds, net_number As String
             Dim counter As Integer
             veriprs.Read()
+            veriprs.Close()
 
             eigrpasnum = functoret_eiasnum(devrdevid)
             sersratement1 = "router eigrp " & eigrpasnum & vbCrLf
@@ -165,6 +168,7 @@ Partial Module modciscocp
             Loop
             eigrpviprs.Close()
         End If
+        veriprs.Close()
         functoret_eigrpprotdet = sersratement1
     End Function
 
