@@ -224,7 +224,7 @@ Partial Module modciscocp
         rd1 = cmd1.ExecuteReader
         Dim l As Integer = 0
         While rd1.Read
-            If rd1(0) = src_dev And (rd1(1) <> "UA" Or rd1(1) <> "") Then
+            If rd1(0) = src_dev And (rd1(1) <> "UA" And rd1(1) <> "") Then
                 l = l + 1
             End If
         End While
@@ -241,7 +241,7 @@ Partial Module modciscocp
                           " ON [" & rdevtble & "].[dev_no]=[" & riptbl & "].[ref]", con)
         rd1 = cmd1.ExecuteReader
         While rd1.Read
-            If rd1(0) = src_dev And (rd1(1) <> "UA" Or rd1(1) <> "") Then
+            If rd1(0) = src_dev And (rd1(1) <> "UA" And rd1(1) <> "") Then
                 source_dev_int(l) = rd1(1)
                 l = l + 1
             End If
