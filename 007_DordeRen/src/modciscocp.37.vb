@@ -634,11 +634,13 @@ Partial Module modciscocp
                 response = vbCrLf & "Type escape sequence to abort." & vbCrLf & "Tracing route to  " & des_ip &
                            " 1000 msec 8 msec 4 msec"
                 routetrace_foripv6 = True
+                rec_cour.Close()
                 Exit Function
             ElseIf des_ip = "::1" Or des_ip = "0000:0000:0000:0000:0000:0000:0000:0001" Or des_ip = "0:0:0:0:0:0:0:1" Then
                 response = vbCrLf & "Type escape sequence to abort." & vbCrLf & "Tracing route to  " & des_ip &
                            " 1000 msec 8 msec 4 msec"
                 routetrace_foripv6 = True
+                rec_cour.Close()
                 Exit Function
             End If
         End While
