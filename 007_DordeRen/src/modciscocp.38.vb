@@ -73,9 +73,8 @@ Partial Module modciscocp
                             If UBound(arr_chk_name_ip) > 0 Then 'if more than 1 service point is resolving to a single 
 
                                 For i = 1 To UBound(arr_chk_name_ip)
-                                    ip_add = arr_chk_name_ip(i)
 
-                                    ping_success = route_telnet(ip_add)
+                                    ping_success = route_telnet(arr_chk_name_ip(i))
                                     If ping_success = True Then Exit For
                                 Next
                             Else
@@ -172,9 +171,8 @@ Partial Module modciscocp
                         If UBound(dummy_ip) > 0 Then 'if more than 1 service point is resolving to a single 
 
                             For i = 1 To UBound(dummy_ip)
-                                ip_add = dummy_ip(i)
 
-                                ping_success = route_telnet(ip_add)
+                                ping_success = route_telnet(dummy_ip(i))
                                 If ping_success = True Then Exit For
                             Next
                         Else
@@ -359,8 +357,7 @@ Partial Module modciscocp
                     If UBound(arr_chk_name_ip) > 0 Then 'if more than 1 service point is resolving to a single 
 
                         For i = 1 To UBound(arr_chk_name_ip)
-                            ip_add = arr_chk_name_ip(i)
-                            ping_success = route_telnet(ip_add)
+                            ping_success = route_telnet(arr_chk_name_ip(i))
                             If ping_success = True Then Exit For
                         Next
                     Else
@@ -370,7 +367,13 @@ Partial Module modciscocp
             Next
 
             Else
-                Exit Sub
+                ping_success = False
+            End If
+            If ping_success = False Then
+                response = "% Unrecognized host or address, or protocol not running."
+                If dev_used_ind = 3 Then
+                    prompt = ":"
+                End If
             End If
         Else
             ' Index 1 uses the current device itself as source.
@@ -427,6 +430,7 @@ Partial Module modciscocp
             ' search is needed.
             If rs(1) = des_ip And rs(0) = start_dev And rs(1) <> "UA" And rs(2) = True Then
                 route_telnet = True
+                rs.Close()
                 resolve_telneted_device()
                 Exit Function
             End If
@@ -440,7 +444,7 @@ Partial Module modciscocp
         While rs.Read()
             ' This pass and the next must use the same filter, so the count sizes source_dev_int
             ' exactly for the rows written below.
-            If rs(0) = src_dev And (rs(1) <> "UA" Or rs(1) <> "") Then
+            If rs(0) = src_dev And (rs(1) <> "UA" And rs(1) <> "") Then
                 row_no = row_no + 1
             End If
         End While
@@ -454,7 +458,7 @@ Partial Module modciscocp
 
         rs = cmd.ExecuteReader
         While rs.Read()
-            If rs(0) = src_dev And (rs(1) <> "UA" Or rs(1) <> "") Then
+            If rs(0) = src_dev And (rs(1) <> "UA" And rs(1) <> "") Then
                 source_dev_int(row_no) = rs(1)
                 row_no = row_no + 1
             End If
