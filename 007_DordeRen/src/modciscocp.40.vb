@@ -132,7 +132,7 @@ Partial Module modciscocp
             Call frame_map_insert(query_rec)
         ElseIf (scmds(0) = "frame-relay" And scmds(1) = "map") And UCase(int_type) <> "SERIAL" Then
             cmdfnd = False
-        ElseIf (scmds(0) = "no" And scmds(1) = "frame" And scmds(2) = "map") And UCase(int_type) = "SERIAL" Then
+        ElseIf (scmds(0) = "no" And (scmds(1) = "frame-relay" Or scmds(1) = "frame") And scmds(2) = "map") And UCase(int_type) = "SERIAL" Then
             frame_map_remove(query_rec)
         ElseIf (scmds(0) = "no" And scmds(1) = "frame" And scmds(2) = "map") And UCase(int_type) <> "SERIAL" Then
             cmdfnd = False
