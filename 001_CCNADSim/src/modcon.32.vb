@@ -419,8 +419,8 @@ Partial Module modcon
 #Region "perform formatipv6 function on next hop address"
     ''' <summary>
     ''' Expands a next-hop IPv6 address toward its full eight-group form for storage. Addresses
-    ''' without "::" only have their groups padded. Addresses with "::" have the gap filled with
-    ''' "0000" groups.
+    ''' without "::" have their groups padded and missing groups added as "0000" at the end.
+    ''' Addresses with "::" have the gap filled with "0000" groups.
     ''' </summary>
     Private Function format_nxthopipv6addr(ByVal strtmpaddr As String) As String
         Dim sr() As String, strgainpaddr As String = "", tempint As Integer, strarr1() As String, tempstrmain As String, strarrfirst As String, strarrlast As String = "", remlen As String = ""
@@ -443,12 +443,20 @@ Partial Module modcon
             End If
             ' Each group is left-padded to four digits first, so "1:2b" becomes "0001:002b:"
             ' before the trailing colon is dropped below.
-            If Len(strgainpaddr) > 0 And Len(strgainpaddr) = 4 Then
-                strgainpaddr = strgainpaddr & ":0000:0000:0000"
-            ElseIf Len(strgainpaddr) > 0 And Len(strgainpaddr) = 9 Then
-                strgainpaddr = strgainpaddr & ":0000:0000"
-            ElseIf Len(strgainpaddr) > 0 And Len(strgainpaddr) = 14 Then
-                strgainpaddr = strgainpaddr & ":0000"
+            If Len(strgainpaddr) > 0 And Len(strgainpaddr) = 5 Then
+                strgainpaddr = strgainpaddr & "0000:0000:0000:0000:0000:0000:0000:"
+            ElseIf Len(strgainpaddr) > 0 And Len(strgainpaddr) = 10 Then
+                strgainpaddr = strgainpaddr & "0000:0000:0000:0000:0000:0000:"
+            ElseIf Len(strgainpaddr) > 0 And Len(strgainpaddr) = 15 Then
+                strgainpaddr = strgainpaddr & "0000:0000:0000:0000:0000:"
+            ElseIf Len(strgainpaddr) > 0 And Len(strgainpaddr) = 20 Then
+                strgainpaddr = strgainpaddr & "0000:0000:0000:0000:"
+            ElseIf Len(strgainpaddr) > 0 And Len(strgainpaddr) = 25 Then
+                strgainpaddr = strgainpaddr & "0000:0000:0000:"
+            ElseIf Len(strgainpaddr) > 0 And Len(strgainpaddr) = 30 Then
+                strgainpaddr = strgainpaddr & "0000:0000:"
+            ElseIf Len(strgainpaddr) > 0 And Len(strgainpaddr) = 35 Then
+                strgainpaddr = strgainpaddr & "0000:"
             End If
             ' This removes the trailing colon left by the loop.
             If Len(strgainpaddr) > 0 Then
