@@ -61,6 +61,7 @@ Partial Module modciscocp
     Private Sub condfor_pathfindforipv6_when_liszero(ByVal strsql As String, ByVal l As Integer, ByVal nexthop_ip As String, ByVal routemode As String, ByVal uip_index As Integer, ByVal uip_index1 As Integer, ByVal used_ip As String(), ByVal src_ipaddress As String(), ByVal strSrcIFaceProt As String)
         Dim cmds2 As New OleDbCommand(strsql, con)
         Dim rds2 As OleDbDataReader = cmds2.ExecuteReader
+        rds2.Close()
         Dim ip_checkflag, intname_checkflag, ipv_flag As Boolean
         Dim x As Integer
         Dim m As Integer = 0
@@ -92,6 +93,7 @@ Partial Module modciscocp
             b = x - 1
             rds2.Close()
         Else
+            rds2.Close()
             b = -1
             ReDim path(0)
             uip_index1 = 0
@@ -155,8 +157,8 @@ Partial Module modciscocp
             End While
             If k >= 0 Then
                 condforpathfind_for_nexthopip(otheripaddress, routemode, src_ipaddress, strSrcIFaceProt, uip_index, uip_index1, used_ip, k, ipaddress)
-                ' ipaddress is reset to one empty element after each explored candidate.
-                ReDim ipaddress(0)
+                ' ipaddress keeps the candidates up to k; the one just explored is now in used_ip.
+                ReDim Preserve ipaddress(k)
                 uip_index = uip_index + 1
             Else
                 Exit Sub
@@ -244,7 +246,11 @@ Partial Module modciscocp
             k = k - 1
             Dim m1 As String
             m1 = UBound(path) - 1
-            ReDim Preserve path(m1)
+            If m1 >= 0 Then
+                ReDim Preserve path(m1)
+            Else
+                ReDim path(0)
+            End If
         End If
     End Sub
     Private Sub fetch_otheripsfor_nexthopdev1(ByVal nexthop_dev1 As String, ByVal nexthop_ip1 As String, ByVal used_ip() As String, ByVal ipaddress() As String, ByVal routemode As String)
@@ -268,6 +274,7 @@ Partial Module modciscocp
             ' A destination address on the next-hop device records the path before any other
             ' interfaces are listed.
             If rds2.Item(1) = des_ip And ip_checkflag And intname_checkflag And ipv_intf_checkflag Then
+                rds2.Close()
                 calculatepath()
                 Exit Sub
             End If
@@ -351,9 +358,9 @@ Partial Module modciscocp
                 calculatepath()
                 Exit Sub
             End If
-            ' k is 0 here, so the first candidate is taken and path is cut back to before it if it
-            ' is present.
-            otheripaddress = ipaddress(k)
+            ' The fully explored next hop is taken and path is cut back to before it if it is
+            ' present.
+            otheripaddress = nexthop_ip1
             k = k - 1
             For p = 0 To UBound(path)
                 If path(p) = otheripaddress Then
