@@ -401,7 +401,7 @@ Partial Module modciscocp
             If temp_detectip1 = all_paths(i) Then
                 i = i + 1
                 For j = 1 To UBound(temp_path)
-                    If temp_path(j) = all_paths(i) Then
+                    If i <= UBound(all_paths) AndAlso temp_path(j) = all_paths(i) Then
                         path_exists = True
                         i = i + 1
                     Else
