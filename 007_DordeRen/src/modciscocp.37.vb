@@ -366,57 +366,57 @@ Partial Module modciscocp
 
                     Select Case cur_zero
 
-                        Case 0
+                        Case "0"
 
                             cur_zero = "0000"
                             iptobin = iptobin & cur_zero
 
-                        Case 1
+                        Case "1"
 
                             cur_zero = "0001"
                             iptobin = iptobin & cur_zero
 
-                        Case 2
+                        Case "2"
 
                             cur_zero = "0010"
                             iptobin = iptobin & cur_zero
 
 
-                        Case 3
+                        Case "3"
 
                             cur_zero = "0011"
                             iptobin = iptobin & cur_zero
 
 
-                        Case 4
+                        Case "4"
 
                             cur_zero = "0100"
                             iptobin = iptobin & cur_zero
 
 
-                        Case 5
+                        Case "5"
 
                             cur_zero = "0101"
                             iptobin = iptobin & cur_zero
 
 
-                        Case 6
+                        Case "6"
 
                             cur_zero = "0110"
                             iptobin = iptobin & cur_zero
 
-                        Case 7
+                        Case "7"
 
                             cur_zero = "0111"
                             iptobin = iptobin & cur_zero
 
 
-                        Case 8
+                        Case "8"
 
                             cur_zero = "1000"
                             iptobin = iptobin & cur_zero
 
-                        Case 9
+                        Case "9"
 
                             cur_zero = "1001"
                             iptobin = iptobin & cur_zero
@@ -552,12 +552,20 @@ Partial Module modciscocp
                     Next
                 End If
 
-                If Len(new_octet_val) > 0 And Len(new_octet_val) = 4 Then
-                    new_octet_val = new_octet_val & ":0000:0000:0000"
-                ElseIf Len(new_octet_val) > 0 And Len(new_octet_val) = 9 Then
-                    new_octet_val = new_octet_val & ":0000:0000"
-                ElseIf Len(new_octet_val) > 0 And Len(new_octet_val) = 14 Then
-                    new_octet_val = new_octet_val & ":0000"
+                If Len(new_octet_val) > 0 And Len(new_octet_val) = 5 Then
+                    new_octet_val = new_octet_val & "0000:0000:0000:0000:0000:0000:0000:"
+                ElseIf Len(new_octet_val) > 0 And Len(new_octet_val) = 10 Then
+                    new_octet_val = new_octet_val & "0000:0000:0000:0000:0000:0000:"
+                ElseIf Len(new_octet_val) > 0 And Len(new_octet_val) = 15 Then
+                    new_octet_val = new_octet_val & "0000:0000:0000:0000:0000:"
+                ElseIf Len(new_octet_val) > 0 And Len(new_octet_val) = 20 Then
+                    new_octet_val = new_octet_val & "0000:0000:0000:0000:"
+                ElseIf Len(new_octet_val) > 0 And Len(new_octet_val) = 25 Then
+                    new_octet_val = new_octet_val & "0000:0000:0000:"
+                ElseIf Len(new_octet_val) > 0 And Len(new_octet_val) = 30 Then
+                    new_octet_val = new_octet_val & "0000:0000:"
+                ElseIf Len(new_octet_val) > 0 And Len(new_octet_val) = 35 Then
+                    new_octet_val = new_octet_val & "0000:"
                 End If
 
                 new_octet_val = Left(new_octet_val, Len(new_octet_val) - 1)
@@ -574,8 +582,10 @@ Partial Module modciscocp
                 End If
                 ' The lengths assume four-character groups joined by colons: length = 5 × groups −
                 ' 1. For example, 9 is two groups, so six zero groups are inserted to make eight.
-                ' A single group (length 4) matches none of these and gets no zeros.
-                If Len(ip_nextoct) = 9 Then
+                ' A single group (length 4) gets seven.
+                If Len(ip_nextoct) = 4 Then
+                    oct_ip = ":0000:0000:0000:0000:0000:0000:0000:"
+                ElseIf Len(ip_nextoct) = 9 Then
                     ' oct_ip starts and ends with a colon so it can sit between the two halves.
                     oct_ip = ":0000:0000:0000:0000:0000:0000:"
                 ElseIf Len(ip_nextoct) = 14 Then
