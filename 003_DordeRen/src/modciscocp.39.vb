@@ -26,34 +26,34 @@ Partial Module modciscocp
                     bin_pointer = Microsoft.VisualBasic.Left(oct_pointer, 1)
 
                     Select Case bin_pointer
-                        Case 0
+                        Case "0"
                             bin_pointer = "0000"
                             got_ipadd_inbin &= bin_pointer
-                        Case 1
+                        Case "1"
                             bin_pointer = "0001"
                             got_ipadd_inbin &= bin_pointer
-                        Case 2
+                        Case "2"
                             bin_pointer = "0010"
                             got_ipadd_inbin &= bin_pointer
-                        Case 3
+                        Case "3"
                             bin_pointer = "0011"
                             got_ipadd_inbin &= bin_pointer
-                        Case 4
+                        Case "4"
                             bin_pointer = "0100"
                             got_ipadd_inbin &= bin_pointer
-                        Case 5
+                        Case "5"
                             bin_pointer = "0101"
                             got_ipadd_inbin &= bin_pointer
-                        Case 6
+                        Case "6"
                             bin_pointer = "0110"
                             got_ipadd_inbin &= bin_pointer
-                        Case 7
+                        Case "7"
                             bin_pointer = "0111"
                             got_ipadd_inbin &= bin_pointer
-                        Case 8
+                        Case "8"
                             bin_pointer = "1000"
                             got_ipadd_inbin &= bin_pointer
-                        Case 9
+                        Case "9"
                             bin_pointer = "1001"
                             got_ipadd_inbin &= bin_pointer
                         Case "A", "a"
@@ -170,12 +170,20 @@ Partial Module modciscocp
                     Next
                 End If
 
-                If Len(format_ipseries) > 0 And Len(format_ipseries) = 4 Then
-                    format_ipseries &= ":0000:0000:0000"
-                ElseIf Len(format_ipseries) > 0 And Len(format_ipseries) = 9 Then
-                    format_ipseries &= ":0000:0000"
-                ElseIf Len(format_ipseries) > 0 And Len(format_ipseries) = 14 Then
-                    format_ipseries &= ":0000"
+                If Len(format_ipseries) > 0 And Len(format_ipseries) = 5 Then
+                    format_ipseries &= "0000:0000:0000:0000:0000:0000:0000:"
+                ElseIf Len(format_ipseries) > 0 And Len(format_ipseries) = 10 Then
+                    format_ipseries &= "0000:0000:0000:0000:0000:0000:"
+                ElseIf Len(format_ipseries) > 0 And Len(format_ipseries) = 15 Then
+                    format_ipseries &= "0000:0000:0000:0000:0000:"
+                ElseIf Len(format_ipseries) > 0 And Len(format_ipseries) = 20 Then
+                    format_ipseries &= "0000:0000:0000:0000:"
+                ElseIf Len(format_ipseries) > 0 And Len(format_ipseries) = 25 Then
+                    format_ipseries &= "0000:0000:0000:"
+                ElseIf Len(format_ipseries) > 0 And Len(format_ipseries) = 30 Then
+                    format_ipseries &= "0000:0000:"
+                ElseIf Len(format_ipseries) > 0 And Len(format_ipseries) = 35 Then
+                    format_ipseries &= "0000:"
                 End If
                 format_ipseries = Microsoft.VisualBasic.Left(format_ipseries, Len(format_ipseries) - 1)
 
@@ -202,7 +210,9 @@ Partial Module modciscocp
                 ' brings the total to eight: 9 is two groups (six zero groups added), 14 is three
                 ' (five), 19 is four, 24 is five, 29 is six and 34 is seven (one). Any other
                 ' length adds nothing.
-                If Len(add_serieswithzero) = 9 Then
+                If Len(add_serieswithzero) = 4 Then
+                    zeroseries_code = ":0000:0000:0000:0000:0000:0000:0000:"
+                ElseIf Len(add_serieswithzero) = 9 Then
                     zeroseries_code = ":0000:0000:0000:0000:0000:0000:"
                 ElseIf Len(add_serieswithzero) = 14 Then
                     zeroseries_code = ":0000:0000:0000:0000:0000:"
