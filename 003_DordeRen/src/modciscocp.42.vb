@@ -218,15 +218,25 @@ Partial Module modciscocp
                     strret = strret & nthopstrarr(i) & ":"
                 Next
             End If
-            If Len(strret) > 0 And Len(strret) = 4 Then
-                strret = strret & ":0000:0000:0000"
-            ElseIf Len(strret) > 0 And Len(strret) = 9 Then
-                strret = strret & ":0000:0000"
-            ElseIf Len(strret) > 0 And Len(strret) = 14 Then
-                strret = strret & ":0000"
+            If Len(strret) > 0 And Len(strret) = 5 Then
+                strret = strret & "0000:0000:0000:0000:0000:0000:0000:"
+            ElseIf Len(strret) > 0 And Len(strret) = 10 Then
+                strret = strret & "0000:0000:0000:0000:0000:0000:"
+            ElseIf Len(strret) > 0 And Len(strret) = 15 Then
+                strret = strret & "0000:0000:0000:0000:0000:"
+            ElseIf Len(strret) > 0 And Len(strret) = 20 Then
+                strret = strret & "0000:0000:0000:0000:"
+            ElseIf Len(strret) > 0 And Len(strret) = 25 Then
+                strret = strret & "0000:0000:0000:"
+            ElseIf Len(strret) > 0 And Len(strret) = 30 Then
+                strret = strret & "0000:0000:"
+            ElseIf Len(strret) > 0 And Len(strret) = 35 Then
+                strret = strret & "0000:"
             End If
             ' Drops the colon the loop appended after the last group.
-            strret = Left(strret, Len(strret) - 1)
+            If Len(strret) > 0 Then
+                strret = Left(strret, Len(strret) - 1)
+            End If
         ElseIf templen > 0 Then
             ' With "::", the address is split into the part before it and the part after it. The
             ' gap is filled with zero groups so the result has eight groups.
@@ -241,12 +251,14 @@ Partial Module modciscocp
             Else
                 strtemp2 = tmp1str
             End If
-            ' The lengths 9, 14, 19, 24, 29 and 34 match 2 to 7 four-digit groups joined by colons
+            ' The lengths 4, 9, 14, 19, 24, 29 and 34 match 1 to 7 four-digit groups joined by colons
             ' (n groups take 5n - 1 characters). The fill supplies the remaining 8 - n groups. For
             ' example, if insertzeros returns "2001:0db8" and "0001", then strtemp2 has 14
             ' characters, five zero groups are inserted, and the result is
             ' "2001:0db8:0000:0000:0000:0000:0000:0001". Any other length gets no fill.
-            If Len(strtemp2) = 9 Then
+            If Len(strtemp2) = 4 Then
+                strtmpzeros = ":0000:0000:0000:0000:0000:0000:0000:"
+            ElseIf Len(strtemp2) = 9 Then
                 strtmpzeros = ":0000:0000:0000:0000:0000:0000:"
             ElseIf Len(strtemp2) = 14 Then
                 strtmpzeros = ":0000:0000:0000:0000:0000:"
@@ -284,11 +296,10 @@ Partial Module modciscocp
         If UBound(tmpstrarr) > 0 Then
             ' Both the master and server forms need a third token holding the value.
             If tmpstrarr(1) = "master" Then
-                strcmd = New OleDbCommand("select * from tbl_ntp where ntp_master=? and ref=" & intdevnum, con)
-                add_sqlparam(strcmd, tmpstrarr(2))
+                strcmd = New OleDbCommand("select * from tbl_ntp where ref=" & intdevnum, con)
                 strret = strcmd.ExecuteReader
-                ' A value already stored for the device is not inserted again. A new value adds
-                ' its own row.
+                ' A device that already has a row gets it updated; only a device with none adds
+                ' a row.
                 If strret.HasRows Then
                     strcmd = New OleDbCommand("update tbl_ntp set ntp_master=? where ref=" & intdevnum, con)
                     add_sqlparam(strcmd, tmpstrarr(2))
@@ -299,6 +310,7 @@ Partial Module modciscocp
                     add_sqlparam(strcmd, tmpstrarr(2))
                     strcmd.ExecuteNonQuery()
                 End If
+                strret.Close()
             ElseIf tmpstrarr(1) = "server" Then
                 strcmd = New OleDbCommand("select * from tbl_ntp where ntp_server=? and ref=" & intdevnum, con)
                 add_sqlparam(strcmd, tmpstrarr(2))
@@ -312,6 +324,7 @@ Partial Module modciscocp
                     add_sqlparam(strcmd, tmpstrarr(2))
                     strcmd.ExecuteNonQuery()
                 End If
+                strret.Close()
             End If
         End If
     End Sub
