@@ -439,6 +439,7 @@ label4:
                     If reader.HasRows = False Then
                         reader.Read()
                         response = "This Vlan number doesn't exist,so you cant assign this no. to a port"
+                        reader.Close()
                         Exit Sub
                     End If
                     reader.Close()
