@@ -538,6 +538,7 @@ Partial Module modciscocp
 
                         vlantestreader.Read()
                         response = "This Vlan number doesn't exist,so you cant assign this no. to a port"
+                        vlantestreader.Close()
                         Exit For
                     End If
                     vlantestreader.Close()
