@@ -100,7 +100,7 @@ Partial Module modciscocp
 
         ' Gives the count plus one as the last digit group, e.g. 3 used addresses give
         ' FE80:0000:0000:0000:0000:FEFF:FE00:0004.
-        link_address = "FE80:0000:0000:0000:0000:FEFF:FE00:000" & no_of_int
+        link_address = "FE80:0000:0000:0000:0000:FEFF:FE00:" & no_of_int.ToString("X4")
         ' The parameters are bound by position, so their order must follow the ? marks.
         Dim cmd4 As OleDb.OleDbCommand = New OleDb.OleDbCommand("update IPV_Info set ipv6_enable=1 , link_localaddr=? where int_name=? and ref=" & ref, con)
         cmd4.Parameters.AddWithValue("@link_localaddr", link_address)
