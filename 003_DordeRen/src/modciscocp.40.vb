@@ -468,7 +468,7 @@ exitfromdeviceresolve1:
         End If
         ' The new link-local number is the count of assigned ones plus one. With none assigned it
         ' ends in FE00:0001; with two assigned, addr_limit is 3 and it ends in FE00:0003.
-        deristr = "FE80:0000:0000:0000:0000:FEFF:FE00:000" & addr_limit
+        deristr = "FE80:0000:0000:0000:0000:FEFF:FE00:" & addr_limit.ToString("X4")
         query_cl = New OleDbCommand("update IPV_Info set ipv6_enable=1 , link_localaddr=? where int_name=? and ref=" & dev_id, con)
         query_cl.Parameters.AddWithValue("?", deristr)
         query_cl.Parameters.AddWithValue("?", If(interface_type, ""))
