@@ -856,8 +856,8 @@ Partial Module modciscocp
                         Continue Do
                 End Select
                 ' Only the first matching row whose case ends normally or by Exit Select gets
-                ' here. This path returns straight away and never reaches the dbrdr1.Close call
-                ' below.
+                ' here. This path closes the reader and returns straight away.
+                dbrdr1.Close()
                 Return flag
             Else
                 Continue Do
