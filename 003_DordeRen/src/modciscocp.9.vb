@@ -17,6 +17,7 @@ Partial Module modciscocp
         Dim retvalue As Boolean
         ' ExecuteReader needs con to be open already, or it throws.
         rdr = cmd.ExecuteReader
+        Try
         ' Every row is read. Only rows whose second column equals tmpvalue run a check, and a
         ' duplicate row for the same placeholder runs its case again.
         While rdr.Read
@@ -765,10 +766,12 @@ Partial Module modciscocp
                 End Select
             End If
         End While
-        rdr.Close()
         ' Reached only when no case returned early. The result is False if no row matched
         ' tmpvalue; otherwise it is the value left by the last matching row's case.
         Return retvalue
+        Finally
+            rdr.Close()
+        End Try
     End Function
 
 End Module
