@@ -194,6 +194,7 @@ Partial Module modciscocp
         Else
             check_transformset_name = False
         End If
+        rdr40.Close()
 
 
     End Function
