@@ -63,6 +63,7 @@ Partial Module modciscocp
         Else
             check_transformset_name = False
         End If
+        straclptr.Close()
 
     End Function
 
