@@ -366,7 +366,7 @@ Partial Module modciscocp
         rdr1.Close()
 
         split_commamain = Split(query_rec, " ")
-        If UBound(split_commamain) > 0 Then
+        If UBound(split_commamain) > 1 Then
 
             If split_commamain(2) = "ip" And UBound(split_commamain) = 3 Then ' hsrp ip add
                 If check_hsrpinfo_existsfordevice(intrefno, interface_type) = False Then
@@ -455,6 +455,7 @@ Partial Module modciscocp
         Else
             check_hsrpinfo_existsfordevice = False
         End If
+        rdr4.Close()
     End Function
 
     ''' <summary>
@@ -469,6 +470,7 @@ Partial Module modciscocp
         Else
             check_hsrp_groupexists = False
         End If
+        rdr4.Close()
     End Function
 
 
