@@ -355,9 +355,9 @@ Partial Module modciscocp
         strdeviceptr.Close()
 
         strdata = Split(query_rec, " ")
-        If UBound(strdata) > 0 Then
-            ' strdata(2) is read before any length check, so lines reaching here need at least
-            ' three tokens. The expected form is "standby G ip A", with group G in token 1 and
+        If UBound(strdata) > 1 Then
+            ' The test above guarantees strdata(2), so lines reaching here have at least three
+            ' tokens. The expected form is "standby G ip A", with group G in token 1 and
             ' address A in token 3.
             If strdata(2) = "ip" And UBound(strdata) = 3 Then
 
@@ -460,6 +460,7 @@ Partial Module modciscocp
         Else
             check_hsrpinfo_existsfordevice = False
         End If
+        struibptr.Close()
 
     End Function
 
@@ -478,6 +479,7 @@ Partial Module modciscocp
         Else
             check_hsrp_groupexists = False
         End If
+        struibptr.Close()
 
     End Function
 
