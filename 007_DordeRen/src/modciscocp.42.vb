@@ -394,7 +394,7 @@ Partial Module modciscocp
             If aut_sysnum = assystem Then
                 ' A fourth word of "*" removes every neighbour row of this device. Any other word
                 ' removes only rows whose neg_ip equals it.
-                If firstword(3) = "*" Then
+                If UBound(firstword) < 3 OrElse firstword(3) = "*" Then
                     cmd = New OleDbCommand("delete * from bgp_negtbl where ref=" & bgpdevid, con)
                     cmd.ExecuteNonQuery()
                 Else
