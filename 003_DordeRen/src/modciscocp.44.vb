@@ -373,7 +373,7 @@ Partial Module modciscocp
             If aut_sysnum = fileaut_sysnum Then
                 ' A "*" as the fourth word deletes every neighbour row of this device. Any other
                 ' value deletes only the rows whose neg_ip equals it.
-                If rec(3) = "*" Then
+                If UBound(rec) < 3 OrElse rec(3) = "*" Then
                     cmd = New OleDbCommand("delete * from bgp_negtbl where ref=" & refdevnum, con)
                     cmd.ExecuteNonQuery()
                 Else
