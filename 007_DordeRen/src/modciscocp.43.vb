@@ -43,6 +43,8 @@ Partial Module modciscocp
             End If
 
 
+        Else
+            dr.Close()
         End If
 
         Return neq
@@ -120,23 +122,24 @@ Partial Module modciscocp
         If dr.HasRows Then
             dr.Read()
             ' The neighbour's AS must equal aut_sysnum. The return value is either the next-hop
-            ' device name or a message, so callers must tell the two apart. response carries the
-            ' reason when the check fails.
+            ' device name or "", which callers treat as no match. response carries the reason
+            ' when the check fails.
             If CLng(dr.Item(1)) = aut_sysnum Then
 
 
                 checkbgpnegipexists = dr.Item(0)
             Else
-                checkbgpnegipexists = "Please check the AS number of this router"
+                checkbgpnegipexists = ""
 
                 response = "Please check the AS number of this router"
             End If
         Else
 
-            checkbgpnegipexists = "Please check the AS number of this router"
+            checkbgpnegipexists = ""
             response = "Neighbor ip doesn't match"
 
         End If
+        dr.Close()
 
 
     End Function
@@ -307,7 +310,9 @@ Partial Module modciscocp
         com = New OleDbCommand("select ip from " & riptbl & " where ref=" & i_dev & " and int_name=? and ip<>'UA'", con)
         addtextparam(com, interface_type)
         dr = com.ExecuteReader()
-        If dr.HasRows Then
+        Dim ipassigned As Boolean = dr.HasRows
+        dr.Close()
+        If ipassigned Then
             response = "Address is already assigned to this interface,remove that address using no ip address command"
             Exit Sub
         End If
@@ -336,6 +341,7 @@ Partial Module modciscocp
             strdnsaddr = dr.Item(3)
             strdefgw = dr.Item(4)
             strdommane = dr.Item(5)
+            dr.Close()
             ' All three client options must be set on the pool before an address is handed out.
             ' The first one missing is reported and nothing is written.
             If strdnsaddr = "UA" Then
@@ -372,15 +378,18 @@ Partial Module modciscocp
 
             End If
 
-            ' If every candidate is already in ipaddarr, the loop ends with clientipadd still
-            ' holding the last candidate, ind2. If ind1 is above ind2, the loop never runs and
-            ' clientipadd stays "".
+            ' If every candidate is already in ipaddarr, or ind1 is above ind2, s1 ends above
+            ' ind2 and no address is handed out.
             For s1 = ind1 To ind2
                 clientipadd = strsplit(0) & "." & strsplit(1) & "." & strsplit(2) & "." & s1
                 If checkiprepeatfun_fordhcp1(clientipadd) = False Then
                     Exit For
                 End If
             Next
+            If s1 > ind2 Then
+                response = "There is no free address left in the dhcp pool"
+                Exit Sub
+            End If
             flag = UBound(ipaddarr)
             ipaddarr(flag) = clientipadd
             ReDim Preserve ipaddarr(UBound(ipaddarr) + 1)
@@ -395,6 +404,7 @@ Partial Module modciscocp
             updateroutetable_fordhcp(i_dev, strmacaddr, clientipadd, strsubnet, interface_type)
 
         Else
+            dr.Close()
             response = "There is no address in the pool,first configure dhcp pool or there is no proper connection between client and server to assign the address"
 
         End If
