@@ -453,6 +453,7 @@ Partial Module modciscocp
                 Else
                     response = "Peer group name doesn't exist"
                 End If
+                dr.Close()
             End If
         End If
     End Sub
