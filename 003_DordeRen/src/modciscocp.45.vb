@@ -85,18 +85,19 @@ Partial Module modciscocp
             lread.Read()
             nw_as_number = lread.Item(1)
             ' A found next hop counts only when its AS number equals aut_sysnum, and then the
-            ' neighbour device name is returned. Both failure paths return the same text, so only
-            ' response tells a wrong AS number apart from an unknown neighbour address.
+            ' neighbour device name is returned. Both failure paths return "", so only response
+            ' tells a wrong AS number apart from an unknown neighbour address.
             If nw_as_number = aut_sysnum Then
                 checkbgpnegipexists = lread.Item(0)
             Else
-                checkbgpnegipexists = "Please check the AS number of this router"
+                checkbgpnegipexists = ""
                 response = "Please check the AS number of this router"
             End If
         Else
-            checkbgpnegipexists = "Please check the AS number of this router"
+            checkbgpnegipexists = ""
             response = "Neighbor ip doesn't match"
         End If
+        lread.Close()
     End Function
     '***************To clear the dhcp client address after user gives the command on client side(RouterB) ***********************************
     Private Sub procto_clear_clientadd(ByVal strquery As String)
