@@ -301,14 +301,17 @@ Partial Module modciscocp
         strSrcIntName = fetch_interfacenamefor_ipadd(srcint_ip)
         cmd = New OleDbCommand(strsql, con)
         rdr = cmd.ExecuteReader()
+        rdr.Close()
         ' With l = 0 this bound is -1, which gives a zero-length array, so the UBound(ipaddress)
         ' >= 0 test in the candidate walk skips it.
         ReDim Preserve nexthopipaddress(l - 1)
         liszero = 0
         cmd = New OleDbCommand(strsql, con)
         rdr = cmd.ExecuteReader()
+        If l <= 0 Then rdr.Close()
         If l > 0 Then
             While rdr.Read()
+                blninsideloopfunc = False
                 If rdr(1) <> "" And rdr(1) <> "UA" Then
                     strvarIpadd = rdr(1)
                     strvarIntName = rdr(2)
@@ -417,7 +420,7 @@ Partial Module modciscocp
                 End If
 
                 condforpathfind_for_nexthopip(src1_ip, routemode, src_ipaddress, strSrcIFaceProt, uip_index, uip_index1, used_ip, k, ipaddress)
-                ReDim ipaddress(0)
+                ReDim Preserve ipaddress(k)
                 uip_index = uip_index + 1
             End While
         End If
@@ -507,7 +510,7 @@ Partial Module modciscocp
             ReDim Preserve path(extra)
             used_ip(uip_index) = nexthop_ip
             path(extra) = nexthop_ip
-            If nexthop_ip = des_ip And blnospfcond = True And blneigrpcond = True And blnripcond = True Then
+            If nexthop_ip = des_ip And (blnospfcond Or blneigrpcond Or blnripcond) = True Then
                 calculatepath()
                 Exit Sub
             Else
@@ -515,10 +518,14 @@ Partial Module modciscocp
             End If
         ElseIf nexthop_ip <> "UA" And nexthop_ip <> "" And nexthop_ip <> "NA" Then
             k = k - 1
-            ' A rejected hop removes the last path entry. From a single entry this leaves path
-            ' empty.
+            ' A rejected hop removes the last path entry. From a single entry this leaves one
+            ' empty slot.
             extra = UBound(path) - 1
-            ReDim Preserve path(extra)
+            If CInt(extra) >= 0 Then
+                ReDim Preserve path(extra)
+            Else
+                ReDim path(0)
+            End If
         End If
     End Sub
 
