@@ -194,6 +194,7 @@ Partial Module modciscocp
             Dim i As Integer
             Dim v_currentdevice_nxthop_bit As Boolean
             ' The next hop counts as already used when it appears anywhere in used_ip.
+            v_subsumbit = False
             For i = 0 To UBound(used_ip)
                 If strnxthop = used_ip(i) Then
                     v_subsumbit = True
@@ -236,8 +237,9 @@ Partial Module modciscocp
                 ' hop set.
                 stnxthopip = strnxthop
             Else
-                ' Interface-only route: the current device qualifies when one of its IPV_Info rows
-                ' names this interface as next_hop_intname. Column 1 in this select is ip_fulladd.
+                ' Interface-only route: the current device qualifies when one of its own IPV_Info
+                ' rows (int_name, column 0) is this interface. Column 1 in this select is
+                ' ip_fulladd.
                 If strintname <> "UA" And strintname <> "" Then
                     v_nxtsubbit = True
                     v_currentdevice_nxthop_bit = False
@@ -251,8 +253,9 @@ Partial Module modciscocp
                         ' matching row or, without a match, from the last row read.
                         sta_dev = CStr(ipv61_reader(2))
                         If (CStr(c_intname) <> "UA" And CStr(c_nxthopip) <> "UA") Then
-                            If UCase(CStr(c_nxthopintname)) = UCase(CStr(strintname)) Then
+                            If UCase(CStr(ipv61_reader(0))) = UCase(CStr(strintname)) Then
                                 v_currentdevice_nxthop_bit = True
+                                stnxthopip = c_nxthopip
                                 Exit While
                             End If
                         End If
