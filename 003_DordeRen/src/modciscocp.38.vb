@@ -92,6 +92,7 @@ Module modciscocp
             ' If the destination is one of the next hop device's own addresses, the path is
             ' recorded and the other addresses are not expanded.
             If (rdrnew_old(1) = des_ip) And neighbor_found Then
+                rdrnew_old.Close()
                 calculatepath()
                 Exit Sub
             End If
@@ -188,7 +189,7 @@ Module modciscocp
             If nexthop_ip1 = des_ip And routemode = "enable" Then
                 calculatepath()
             Else
-                Dim new_ip As String = ipaddress(last_ip_index)
+                Dim new_ip As String = nexthop_ip1
                 last_ip_index = last_ip_index - 1
                 'cut the path off before the used address=======================================
                 For i As Integer = 0 To UBound(path)
