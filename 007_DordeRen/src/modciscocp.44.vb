@@ -60,6 +60,7 @@ Partial Module modciscocp
                     cmd.Parameters.AddWithValue("?", dtr.Item(0))
                     cmd.ExecuteNonQuery()
                 End If
+                dtr.Close()
             ElseIf str_as_num(0) = "no" And str_as_num(1) = "shutdown" Then
                 ' "no shutdown" stores shut_down = 1 on every EIGRP row of this device.
                 cmd = New OleDbCommand("update IPV6_eigrp_info set shut_down =1 where ref=" & dev_ref, con)
@@ -208,6 +209,7 @@ Partial Module modciscocp
                     cmd.ExecuteNonQuery()
 
                 End If
+                dtr.Close()
             ElseIf str_as_num(1) = "router" And str_as_num(2) = "rip" Then
                 rip_name = str_as_num(3)
 
@@ -256,6 +258,7 @@ Partial Module modciscocp
             dtr.Read()
             response = "Address is already assigned to this interface through DHCP server,first remove that address using no ip address dhcp command"
             ' Exit Sub here also skips the link-local update at the end.
+            dtr.Close()
             Exit Sub
         Else
             dtr.Close()
@@ -271,19 +274,21 @@ Partial Module modciscocp
                 dtr.Read()
                 int_ind = dtr.Item(0)
                 If int_ind <> 0 Then
-                    ' int_ind is read again from the still-open count reader, so both branches
-                    ' give the count of assigned addresses plus one.
+                    ' int_ind becomes the highest stored index plus one.
                     cmd = New OleDbCommand("select max(int_index) from IPV_Info", con)
+                    dtr.Close()
+                    dtr = cmd.ExecuteReader()
+                    dtr.Read()
                     int_ind = dtr.Item(0)
                     int_ind = int_ind + 1
                 Else
                     int_ind = int_ind + 1
                 End If
-                ' A four-group prefix gets a fixed interface ID appended. With three addresses
-                ' already stored, int_ind is 4, so "2001:DB8:0:1" becomes
+                ' A four-group prefix gets a fixed interface ID appended. With a highest stored
+                ' index of 3, int_ind is 4, so "2001:DB8:0:1" becomes
                 ' "2001:DB8:0:1:0000:FEFF:FE00:0004".
-                straddr = straddr & ":0000:FEFF:FE00:000" & int_ind
-                link_local_addr = "0000:FEFF:FE00:000" & int_ind
+                straddr = straddr & ":0000:FEFF:FE00:" & int_ind.ToString("D4")
+                link_local_addr = "0000:FEFF:FE00:" & int_ind.ToString("D4")
                 dtr.Close()
             ElseIf UBound(ipv46addr) > 0 And UBound(ipv46addr) = 7 Then
                 ' "UA" as interface_id marks that no ID was generated for this address.
@@ -293,8 +298,10 @@ Partial Module modciscocp
                 dtr = cmd.ExecuteReader()
                 If dtr.HasRows Then
                     response = "This address is already assigned.Please choose another address"
+                    dtr.Close()
                     Exit Sub
                 End If
+                dtr.Close()
             End If
             If link_local_addr <> "" Then
                 cmd = New OleDbCommand("update IPV_Info set ip_fulladd=?, subnet_mask=?, interface_id=?, int_index=" & int_ind & " where ref= " & dev_ref & " and int_name = ?", con)
