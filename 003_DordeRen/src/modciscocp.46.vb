@@ -79,11 +79,13 @@ Module modciscocp
                 rdr = cmd.ExecuteReader
                 If rdr.HasRows Then
                     rdr.Read()
-                    cmd = New OleDbCommand("update IPV6_OSPF_Info set router_id=? where int_name=? and ref=?")
+                    cmd = New OleDbCommand("update IPV6_OSPF_Info set router_id=? where int_name=? and ref=?", con)
                     cmd.Parameters.AddWithValue("?", strarr(1))
                     cmd.Parameters.AddWithValue("?", rdr(0))
                     cmd.Parameters.AddWithValue("?", rdr(1))
+                    cmd.ExecuteNonQuery()
                 End If
+                rdr.Close()
             ElseIf strarr(0) = "no" And strarr(1) = "shutdown" Then
                 ' "no shutdown" sets shut_down on every EIGRP row of the device.
                 cmd = New OleDbCommand("update IPV6_eigrp_info set shut_down =1 where ref=" & devnum, con)
@@ -222,6 +224,7 @@ Module modciscocp
                     cmd.Parameters.AddWithValue("?", ripname)
                     cmd.ExecuteNonQuery()
                 End If
+                rdr.Close()
             ElseIf strarr(1) = "router" And strarr(2) = "rip" Then
                 Dim ripname As String = strarr(3)
                 ' Each "ipv6 router rip NAME" adds a new process row.
@@ -271,6 +274,7 @@ Module modciscocp
         If rdr.HasRows Then
             rdr.Read()
             response = "Address is already assigned to this interface through DHCP server,first remove that address using no ip address dhcp command"
+            rdr.Close()
         Else
             rdr.Close()
             strarr = Split(straddr, ":")
@@ -279,14 +283,17 @@ Module modciscocp
             ' intfid_deviceid empty, so nothing is stored, but the link-local and list updates
             ' still run.
             If UBound(strarr) > 0 And UBound(strarr) = 3 Then
-                ' The index ends up one more than the number of interfaces already holding an
-                ' address, so the first address gets 1.
+                ' The index ends up one more than the highest stored index, so the first address
+                ' gets 1.
                 cmd = New OleDbCommand("select count(int_index) from IPV_Info where ip_fulladd<>'UA'", con)
                 rdr = cmd.ExecuteReader
                 rdr.Read()
                 int_index = rdr(0)
                 If int_index <> 0 Then
                     cmd = New OleDbCommand("select max(int_index) from IPV_Info", con)
+                    rdr.Close()
+                    rdr = cmd.ExecuteReader
+                    rdr.Read()
                     int_index = rdr(0)
                     int_index = int_index + 1
                 Else
@@ -294,10 +301,9 @@ Module modciscocp
                 End If
                 ' The generated interface ID is the fixed group text followed by the index. For
                 ' example, prefix 2001:DB8:1:1 with index 2 gives
-                ' 2001:DB8:1:1:0000:FEFF:FE00:0002. An index of 10 gives a five-digit last group,
-                ' 00010.
-                straddr = straddr & ":0000:FEFF:FE00:000" & int_index
-                intfid_deviceid = "0000:FEFF:FE00:000" & int_index
+                ' 2001:DB8:1:1:0000:FEFF:FE00:0002.
+                straddr = straddr & ":0000:FEFF:FE00:" & int_index.ToString("D4")
+                intfid_deviceid = "0000:FEFF:FE00:" & int_index.ToString("D4")
                 rdr.Close()
             ElseIf UBound(strarr) > 0 And UBound(strarr) = 7 Then
                 intfid_deviceid = "UA"
@@ -308,9 +314,10 @@ Module modciscocp
                 rdr = cmd.ExecuteReader
                 If rdr.HasRows Then
                     response = "This address is already assigned.Please choose another address"
+                    rdr.Close()
                     Exit Sub
                 End If
-
+                rdr.Close()
             End If
             If intfid_deviceid <> "" Then
                 ' prflen and strentaddr come from module state, so they must already hold this
