@@ -45,6 +45,23 @@ Partial Module modciscocp
             End If
 
 
+        Else
+            Dim int_dev As Integer
+            Dim cmd_intdev As New System.Data.OleDb.OleDbCommand("SELECT [" & rdevtble & "].[dev_no]  FROM " & rdevtble & " where [" & rdevtble & "].[dev_name] = ? ", con)
+            cmd_intdev.Parameters.AddWithValue("@dev_name", If(deviceused, ""))
+            readerref = cmd_intdev.ExecuteReader()
+            If readerref.HasRows Then
+                readerref.Read()
+                int_dev = readerref(0)
+            End If
+            readerref.Close()
+            If cmd_type = "inside" Or cmd_type = "outside" Then
+                For Each tbl As String In New String() {riptbl, osiptbl, eiiptbl}
+                    Dim nat_clear As New System.Data.OleDb.OleDbCommand("UPDATE " & tbl & " SET  nat_" & cmd_type & "_int  = 0 where ref = " & int_dev & " and int_name = ? ", con)
+                    nat_clear.Parameters.AddWithValue("@int_name", If(int_type, ""))
+                    nat_clear.ExecuteNonQuery()
+                Next
+            End If
         End If
         ' This runs after the prompt check, so the flag is cleared even when no mapping row was
         ' deleted.
@@ -295,7 +312,7 @@ Partial Module modciscocp
             saddr_v = acce_query_re(3)
             daddr_v = acce_query_re(4)
             swcmask_v = "0.0.0.0"
-            dwcmask_v = acce_query_re(5)
+            If UBound(acce_query_re) >= 5 Then dwcmask_v = acce_query_re(5) Else dwcmask_v = "0.0.0.0"
             ' The flags are concatenated as the text True or False, so the provider must accept
             ' these as boolean literals. A first word that is neither "permit" nor "deny" stores
             ' both as False.
@@ -369,10 +386,12 @@ Partial Module modciscocp
 
         End If
         readerref.Read()
+        Dim bound_acl As Object = readerref(0)
+        readerref.Close()
         ' The interface keeps its list only if the stored number differs from the one typed. A
         ' matching number is reset to -1, the value apply_acc_grp reads as "no list applied". If
         ' no row exists for the interface, reading column 0 throws.
-        If readerref(0) = acc_list_num Then
+        If bound_acl = acc_list_num Then
             If acc_field1(4) = "in" Then
                 Dim cmd1 As New System.Data.OleDb.OleDbCommand("UPDATE " & riptbl & " SET in_acl_num  = -1 where ref = " & dev_ref & "  and int_name = ? ", con)
                 cmd1.Parameters.AddWithValue("@int_name", If(interface_type, ""))
