@@ -182,6 +182,23 @@ Partial Module modciscocp
 
             End If
 
+        Else
+            Dim int_dev As Integer
+            cmd = New OleDbCommand("SELECT [" & rdevtble & "].[dev_no]  FROM " & rdevtble & " where [" & rdevtble & "].[dev_name] = ? ", con)
+            cmd.Parameters.AddWithValue("?", If(deviceused, ""))
+            rdr = cmd.ExecuteReader()
+            If (rdr.HasRows) Then
+                rdr.Read()
+                int_dev = CInt(rdr.Item(0))
+            End If
+            rdr.Close()
+            If cmd_type = "inside" Or cmd_type = "outside" Then
+                For Each tbl As String In New String() {riptbl, osiptbl, eiiptbl}
+                    cmd = New OleDbCommand("UPDATE " & tbl & " SET  nat_" & cmd_type & "_int  = 0 where ref = " & int_dev & " and int_name = ? ", con)
+                    cmd.Parameters.AddWithValue("?", If(int_type, ""))
+                    cmd.ExecuteNonQuery()
+                Next
+            End If
         End If
 
         cmd = New OleDbCommand("UPDATE " & tbl_nat_dev &
@@ -502,7 +519,7 @@ Partial Module modciscocp
 
             dwcmask = strsplit(4)
             swcmask = "0.0.0.0"
-            daddr = strsplit(5)
+            If UBound(strsplit) >= 5 Then daddr = strsplit(5) Else daddr = "0.0.0.0"
             cmd = New OleDbCommand("insert into " & "Namd_Aclist_Det" & "" &
                                  "(acl_pmt,acl_deny,prot_type,saddr,swcmask,daddr,dwcmask,ref_dev) " &
                                  "values(" & permit & "," & denyp & ",?,?,?,?,?," & rdevno & ")", con)
@@ -579,10 +596,12 @@ Partial Module modciscocp
         End If
         ' This assumes the interface row exists; with no row, reading Item(0) throws.
         rdr.Read()
+        Dim bound_acl As Object = rdr.Item(0)
+        rdr.Close()
 
         ' The list is detached only when the stored number matches the one typed, and -1 marks "no
         ' list applied" in all three tables.
-        If rdr.Item(0) = access_grp_id Then
+        If bound_acl = access_grp_id Then
             If com_q(4) = "in" Then
                 cmd = New OleDbCommand("UPDATE " & riptbl &
                                       " SET in_acl_num  = -1 where ref = " & rdevno & "  and int_name = ? ", con)
