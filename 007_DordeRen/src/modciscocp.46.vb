@@ -107,6 +107,7 @@ Partial Module modciscocp
                     reader.Read()
                     pno = reader(0)
                 Else
+                    reader.Close()
                     pno = cmd_parse(7)
                 End If
             End If
@@ -149,6 +150,7 @@ Partial Module modciscocp
                     reader.Read()
                     pno = reader(0)
                 Else
+                    reader.Close()
                     pno = cmd_parse(8)
                 End If
             End If
@@ -176,7 +178,9 @@ Partial Module modciscocp
             wc_mask = "0.0.0.0"
 
             If UBound(cmd_parse) > 6 Then
-                If cmd_parse(7) <> "log" Then
+                If cmd_parse(6) = "host" Then
+                    dsn_address = cmd_parse(7)
+                ElseIf cmd_parse(7) <> "log" Then
                     dsn_mask = cmd_parse(7)
                 End If
             End If
@@ -197,8 +201,10 @@ Partial Module modciscocp
                         reader.Read()
                         pno = reader(0)
                     Else
+                        reader.Close()
                         pno = cmd_parse(9)
                     End If
+                    reader.Close()
                 End If
             End If
             Dim ext_intmtreat11 As New OleDb.OleDbCommand("insert into Ext_Aclist(acl_num,acl_pmt,acl_deny,prot_type,saddr,swcmask,daddr,dwcmask,doptr,dportno,ref_device) values(?,?,?,?,?,?,?,?,?,?,?)", con)
@@ -220,18 +226,21 @@ Partial Module modciscocp
             wc_mask = "255.255.255.255"
             dsn_address = cmd_parse(6)
             dsn_mask = "0.0.0.0"
-            soperator = cmd_parse(7)
-            mfield = cmd_parse(8)
-            Dim ext_intmtreat7 As New OleDb.OleDbCommand("select Prot_num from Protocols where Prot_name =?", con)
-            ext_intmtreat7.Parameters.AddWithValue("?", UCase(mfield))
-            reader = ext_intmtreat7.ExecuteReader()
-            If reader.HasRows Then
-                reader.Read()
-                pno = reader(0)
-            Else
-                pno = cmd_parse(8)
+            If UBound(cmd_parse) > 7 Then
+                soperator = cmd_parse(7)
+                mfield = cmd_parse(8)
+                Dim ext_intmtreat7 As New OleDb.OleDbCommand("select Prot_num from Protocols where Prot_name =?", con)
+                ext_intmtreat7.Parameters.AddWithValue("?", UCase(mfield))
+                reader = ext_intmtreat7.ExecuteReader()
+                If reader.HasRows Then
+                    reader.Read()
+                    pno = reader(0)
+                Else
+                    reader.Close()
+                    pno = cmd_parse(8)
+                End If
+                reader.Close()
             End If
-            reader.Close()
             Dim ext_intmtreat3 As New OleDb.OleDbCommand("insert into Ext_Aclist(acl_num,acl_pmt,acl_deny,prot_type,saddr,swcmask,daddr,dwcmask,doptr,dportno,ref_device)values(?,?,?,?,?,?,?,?,?,?,?)", con)
             ext_intmtreat3.Parameters.AddWithValue("?", start_ip)
             ext_intmtreat3.Parameters.AddWithValue("?", permit_flag)
@@ -288,8 +297,10 @@ Partial Module modciscocp
                     reader.Read()
                     pno = reader(0)
                 Else
+                    reader.Close()
                     pno = cmd_parse(8)
                 End If
+                reader.Close()
             End If
             Dim ext_intmtreat9 As New OleDb.OleDbCommand("insert into Ext_Aclist(acl_num,acl_pmt,acl_deny,prot_type,saddr,swcmask,daddr,dwcmask,doptr,dportno,ref_device) values(?,?,?,?,?,?,?,?,?,?,?)", con)
             ext_intmtreat9.Parameters.AddWithValue("?", start_ip)
