@@ -125,6 +125,7 @@ Partial Module modciscocp
                     reader.Read()
                     prot_val = reader.Item(0)
                 Else
+                    reader.Close()
                     prot_val = acc_val(7)
                 End If
             End If
@@ -158,6 +159,7 @@ Partial Module modciscocp
                     reader.Read()
                     prot_val = reader.Item(0)
                 Else
+                    reader.Close()
                     prot_val = acc_val(8)
                 End If
             End If
@@ -176,7 +178,9 @@ Partial Module modciscocp
             Dim sourceaddwc1 As String = "0.0.0.0"
             Dim destaddwc1 As String = "0.0.0.0"
             If UBound(acc_val) > 6 Then
-                If acc_val(7) <> "log" Then
+                If acc_val(6) = "host" Then
+                    destadd = acc_val(7)
+                ElseIf acc_val(7) <> "log" Then
                     destaddwc1 = acc_val(7)
                 End If
             End If
@@ -197,8 +201,10 @@ Partial Module modciscocp
                         reader.Read()
                         prot_val = reader.Item(0)
                     Else
+                        reader.Close()
                         prot_val = acc_val(9)
                     End If
+                    reader.Close()
                 End If
             End If
             cmdval = New OleDbCommand("insert into Ext_Aclist(acl_num,acl_pmt,acl_deny,prot_type,saddr,swcmask,daddr,dwcmask,doptr,dportno,ref_device) values(" & acl_num & "," & acl_permit & "," & acl_deny & ",?,?,?,?,?,?," & prot_val & "," & ndxval_dev & ")", con)
@@ -214,18 +220,22 @@ Partial Module modciscocp
             destadd = "255.255.255.255"
             Dim destadd1 As String = acc_val(6)
             Dim destaddwc1 As String = "0.0.0.0"
-            Dim srcoptr1 As String = acc_val(7)
-            prot_type = acc_val(8)
-            cmdval = New OleDbCommand("select Prot_num from Protocols where Prot_name = ?", con)
-            cmdval.Parameters.AddWithValue("?", UCase(prot_type))
-            reader = cmdval.ExecuteReader()
-            If reader.HasRows = True Then
-                reader.Read()
-                prot_val = reader.Item(0)
-            Else
-                prot_val = acc_val(8)
+            Dim srcoptr1 As String = srcoptr
+            If UBound(acc_val) > 7 Then
+                srcoptr1 = acc_val(7)
+                prot_type = acc_val(8)
+                cmdval = New OleDbCommand("select Prot_num from Protocols where Prot_name = ?", con)
+                cmdval.Parameters.AddWithValue("?", UCase(prot_type))
+                reader = cmdval.ExecuteReader()
+                If reader.HasRows = True Then
+                    reader.Read()
+                    prot_val = reader.Item(0)
+                Else
+                    reader.Close()
+                    prot_val = acc_val(8)
+                End If
+                reader.Close()
             End If
-            reader.Close()
             cmdval = New OleDbCommand("insert into Ext_Aclist(acl_num,acl_pmt,acl_deny,prot_type,saddr,swcmask,daddr,dwcmask,doptr,dportno,ref_device)values(" & acl_num & "," & acl_permit & "," & acl_deny & ",?,?,?,?,?,?," & prot_val & "," & ndxval_dev & ")", con)
             cmdval.Parameters.AddWithValue("?", acl_source)
             cmdval.Parameters.AddWithValue("?", sourceadd)
@@ -270,8 +280,10 @@ Partial Module modciscocp
                     reader.Read()
                     prot_val = reader.Item(0)
                 Else
+                    reader.Close()
                     prot_val = acc_val(8)
                 End If
+                reader.Close()
             End If
             cmdval = New OleDbCommand("insert into Ext_Aclist(acl_num,acl_pmt,acl_deny,prot_type,saddr,swcmask,daddr,dwcmask,doptr,dportno,ref_device) values(" & acl_num & "," & acl_permit & "," & acl_deny & ",?,?,?,?,?,?," & prot_val & "," & ndxval_dev & ")", con)
             cmdval.Parameters.AddWithValue("?", acl_source)
