@@ -312,9 +312,9 @@ Partial Module modciscocp
 
 
             Else
-                cmdtext = "update port_security set port=?,port_security=True where ref=" & devind
+                cmdtext = "update port_security set port=?,port_security=True where ref=" & devind & " and port=?"
                 Dim updateportsecuritydetails As OleDbCommand
-                updateportsecuritydetails = paramcmd(cmdtext, shintport)
+                updateportsecuritydetails = paramcmd(cmdtext, shintport, shintport)
                 updateportsecuritydetails.ExecuteNonQuery()
 
             End If
@@ -328,9 +328,9 @@ Partial Module modciscocp
                 insertvmacaddr2.ExecuteNonQuery()
 
             Else
-                cmdtext = "update port_security set port=?,violation_mode=? where ref=" & devind
+                cmdtext = "update port_security set port=?,violation_mode=? where ref=" & devind & " and port=?"
                 Dim updateportsecuritydetails As OleDbCommand
-                updateportsecuritydetails = paramcmd(cmdtext, shintport, maccmdarr(3))
+                updateportsecuritydetails = paramcmd(cmdtext, shintport, maccmdarr(3), shintport)
                 updateportsecuritydetails.ExecuteNonQuery()
 
             End If
@@ -345,9 +345,9 @@ Partial Module modciscocp
                 insertvmacaddr2.ExecuteNonQuery()
 
             Else
-                cmdtext = "update port_security set port=?,mac_addr=? where ref=" & devind
+                cmdtext = "update port_security set port=?,mac_addr=? where ref=" & devind & " and port=?"
                 Dim updateportsecuritydetails As OleDbCommand
-                updateportsecuritydetails = paramcmd(cmdtext, shintport, maccmdarr(3))
+                updateportsecuritydetails = paramcmd(cmdtext, shintport, maccmdarr(3), shintport)
                 updateportsecuritydetails.ExecuteNonQuery()
             End If
         ElseIf maccmdarr(0) = "switchport" And maccmdarr(1) = "port-security" And maccmdarr(2) = "maximum" And UBound(maccmdarr) = 3 Then
@@ -360,13 +360,13 @@ Partial Module modciscocp
                 insertvmacaddr2.ExecuteNonQuery()
 
             Else
-                cmdtext = "update port_security set port=?,max_macaddr=? where ref=" & devind
+                cmdtext = "update port_security set port=?,max_macaddr=? where ref=" & devind & " and port=?"
                 Dim updateportsecuritydetails As OleDbCommand
-                updateportsecuritydetails = paramcmd(cmdtext, shintport, maccmdarr(3))
+                updateportsecuritydetails = paramcmd(cmdtext, shintport, maccmdarr(3), shintport)
                 updateportsecuritydetails.ExecuteNonQuery()
 
             End If
-        ElseIf maccmdarr(0) = "switchport" And maccmdarr(1) = "port-security" And maccmdarr(2) = "mac-address" And maccmdarr(3) = "sticky" And UBound(maccmdarr) = 4 Then
+        ElseIf maccmdarr(0) = "switchport" And maccmdarr(1) = "port-security" And maccmdarr(2) = "mac-address" And UBound(maccmdarr) = 4 AndAlso maccmdarr(3) = "sticky" Then
 
 
             If check_portsecuritydetails_exists(devind) = False Then
@@ -376,13 +376,13 @@ Partial Module modciscocp
                 insertvmacaddr2.ExecuteNonQuery()
 
             Else
-                cmdtext = "update port_security set port=?,sticky_macaddr=? where ref=" & devind
+                cmdtext = "update port_security set port=?,sticky_macaddr=? where ref=" & devind & " and port=?"
                 Dim updateportsecuritydetails As OleDbCommand
-                updateportsecuritydetails = paramcmd(cmdtext, shintport, maccmdarr(4))
+                updateportsecuritydetails = paramcmd(cmdtext, shintport, maccmdarr(4), shintport)
                 updateportsecuritydetails.ExecuteNonQuery()
 
             End If
-        ElseIf maccmdarr(0) = "switchport" And maccmdarr(1) = "port-security" And maccmdarr(2) = "aging" And maccmdarr(3) = "time" And UBound(maccmdarr) = 4 Then
+        ElseIf maccmdarr(0) = "switchport" And maccmdarr(1) = "port-security" And maccmdarr(2) = "aging" And UBound(maccmdarr) = 4 AndAlso maccmdarr(3) = "time" Then
 
 
             If check_portsecuritydetails_exists(devind) = False Then
@@ -391,9 +391,9 @@ Partial Module modciscocp
                 insertvmacaddr2 = paramcmd(cmdtext, shintport, maccmdarr(4))
                 insertvmacaddr2.ExecuteNonQuery()
             Else
-                cmdtext = "update port_security set port=?,aging_time =? where ref=" & devind
+                cmdtext = "update port_security set port=?,aging_time =? where ref=" & devind & " and port=?"
                 Dim updateportsecuritydetails As OleDbCommand
-                updateportsecuritydetails = paramcmd(cmdtext, shintport, maccmdarr(4))
+                updateportsecuritydetails = paramcmd(cmdtext, shintport, maccmdarr(4), shintport)
                 updateportsecuritydetails.ExecuteNonQuery()
             End If
 
