@@ -436,7 +436,8 @@ Partial Module modciscocp
                 add_param(cmdr, portsec_port)
                 cmdr.executenonquery
             Else
-                cmdr = New OleDbCommand("update port_security set port=?,port_security=True where ref=" & strng, con)
+                cmdr = New OleDbCommand("update port_security set port=?,port_security=True where ref=" & strng & " and port=?", con)
+                add_param(cmdr, portsec_port)
                 add_param(cmdr, portsec_port)
                 cmdr.executenonquery
             End If
@@ -447,9 +448,10 @@ Partial Module modciscocp
                 add_param(cmdr, a(3))
                 cmdr.executenonquery
             Else
-                cmdr = New OleDbCommand("update port_security set port=?,violation_mode=? where ref=" & strng, con)
+                cmdr = New OleDbCommand("update port_security set port=?,violation_mode=? where ref=" & strng & " and port=?", con)
                 add_param(cmdr, portsec_port)
                 add_param(cmdr, a(3))
+                add_param(cmdr, portsec_port)
                 cmdr.executenonquery
             End If
         ElseIf a(0) = "switchport" And a(1) = "port-security" And a(2) = "mac-address" And UBound(a) = 3 Then
@@ -459,9 +461,10 @@ Partial Module modciscocp
                 add_param(cmdr, a(3))
                 cmdr.executenonquery
             Else
-                cmdr = New OleDbCommand("update port_security set port=?,mac_addr=? where ref=" & strng, con)
+                cmdr = New OleDbCommand("update port_security set port=?,mac_addr=? where ref=" & strng & " and port=?", con)
                 add_param(cmdr, portsec_port)
                 add_param(cmdr, a(3))
+                add_param(cmdr, portsec_port)
                 cmdr.executenonquery
             End If
         ElseIf a(0) = "switchport" And a(1) = "port-security" And a(2) = "maximum" And UBound(a) = 3 Then
@@ -471,33 +474,36 @@ Partial Module modciscocp
                 add_param(cmdr, a(3))
                 cmdr.executenonquery
             Else
-                cmdr = New OleDbCommand("update port_security set port=?,max_macaddr=? where ref=" & strng, con)
+                cmdr = New OleDbCommand("update port_security set port=?,max_macaddr=? where ref=" & strng & " and port=?", con)
                 add_param(cmdr, portsec_port)
                 add_param(cmdr, a(3))
+                add_param(cmdr, portsec_port)
                 cmdr.executenonquery
             End If
-        ElseIf a(0) = "switchport" And a(1) = "port-security" And a(2) = "mac-address" And a(3) = "sticky" And UBound(a) = 4 Then
+        ElseIf a(0) = "switchport" And a(1) = "port-security" And a(2) = "mac-address" And UBound(a) = 4 AndAlso a(3) = "sticky" Then
             If check_portsecuritydetails_exists(strng) = False Then
                 cmdr = New OleDbCommand("INSERT INTO port_security (port,sticky_macaddr,ref) VALUES (?,?," & strng & ")", con)
                 add_param(cmdr, portsec_port)
                 add_param(cmdr, a(4))
                 cmdr.executenonquery
             Else
-                cmdr = New OleDbCommand("update port_security set port=?,sticky_macaddr=? where ref=" & strng, con)
+                cmdr = New OleDbCommand("update port_security set port=?,sticky_macaddr=? where ref=" & strng & " and port=?", con)
                 add_param(cmdr, portsec_port)
                 add_param(cmdr, a(4))
+                add_param(cmdr, portsec_port)
                 cmdr.executenonquery
             End If
-        ElseIf a(0) = "switchport" And a(1) = "port-security" And a(2) = "aging" And a(3) = "time" And UBound(a) = 4 Then
+        ElseIf a(0) = "switchport" And a(1) = "port-security" And a(2) = "aging" And UBound(a) = 4 AndAlso a(3) = "time" Then
             If check_portsecuritydetails_exists(strng) = False Then
                 cmdr = New OleDbCommand("INSERT INTO port_security (port,aging_time,ref) VALUES (?,?," & strng & ")", con)
                 add_param(cmdr, portsec_port)
                 add_param(cmdr, a(4))
                 cmdr.executenonquery
             Else
-                cmdr = New OleDbCommand("update port_security set port=?,aging_time =? where ref=" & strng, con)
+                cmdr = New OleDbCommand("update port_security set port=?,aging_time =? where ref=" & strng & " and port=?", con)
                 add_param(cmdr, portsec_port)
                 add_param(cmdr, a(4))
+                add_param(cmdr, portsec_port)
                 cmdr.executenonquery
             End If
         End If
