@@ -16,12 +16,11 @@ Partial Module modciscocp
         Dim rdr As OleDbDataReader
         Dim peer_dev As String = ""
         Dim id_octets(), ip_octets() As String
-        Dim id_num As Integer
+        Dim id_num As Long
         Dim ip_num As String
         Dim abr_dev As String = ""
         found = False
-        ' Types "T" and "S" are both treated as stub areas. Setting the message does not stop the
-        ' steps below, which still run.
+        ' Types "T" and "S" are both treated as stub areas. Setting the message ends the check.
         Dim cmd_area As New OleDbCommand("SELECT [int_area_type], [int_area_num] FROM " & osiptbl & " where int_area_num = " & area_id, con)
         rdr = cmd_area.ExecuteReader()
         While rdr.Read()
@@ -32,6 +31,7 @@ Partial Module modciscocp
             End If
         End While
         rdr.Close()
+        If result <> "" Then Return result
         found = False
         ' Step 1: the current device must have an interface in the transit area.
         Dim cmd_own As New OleDbCommand("SELECT [" & rdevtble & "].[dev_name], [" & osiptbl & "].[int_area_num] FROM " & rdevtble & " INNER JOIN " & osiptbl & " ON [" & rdevtble & "].[dev_no]=[" & osiptbl & "].[ref] where [" & rdevtble & "].[dev_name] = ? ", con)
@@ -73,7 +73,7 @@ Partial Module modciscocp
                     id_num = CInt(id_octets(0))
                     ip_num = ip_octets(0)
                     For n As Integer = 1 To 3
-                        id_num = CInt(id_num & id_octets(n))
+                        id_num = CLng(id_num & id_octets(n))
                         ip_num &= ip_octets(n)
                     Next
                     If id_num < CDbl(ip_num) Then
@@ -125,9 +125,9 @@ Partial Module modciscocp
                     Dim cmd_links As New OleDbCommand("SELECT [" & rdevtble & "].[dev_name], [" & osiptbl & "].[int_area_num],[" & osiptbl & "].[next_hop_devname],[" & osiptbl & "].[next_hop_intname],[" & osiptbl & "].[nxt_int_area_num] FROM " & rdevtble & " INNER JOIN " & osiptbl & " ON [" & rdevtble & "].[dev_no]=[" & osiptbl & "].[ref] ", con)
                     rdr = cmd_links.ExecuteReader()
                     While rdr.Read()
-                        ' This reduces to rows of deviceused when deviceused is not abr_dev. Areas
-                        ' 0 and -1 are never marked as connected to the backbone.
-                        If rdr(0) <> abr_dev And (rdr(0) = deviceused Or rdr(0) = abr_dev) Then
+                        ' Rows of the two link routers except those of abr_dev. Areas 0 and -1 are
+                        ' never marked as connected to the backbone.
+                        If rdr(0) <> abr_dev And (rdr(0) = deviceused Or rdr(0) = peer_dev) Then
                             area_num = CInt(rdr(1))
                             hop_dev = CStr(rdr(2))
                             hop_int = CStr(rdr(3))
@@ -161,13 +161,14 @@ Partial Module modciscocp
                     cmd_upd_peer.ExecuteNonQuery()
                     Dim idx As Integer = p
                     ' Removes the completed pair by shifting later entries down. The array never
-                    ' shrinks below one element, so the last entry can be left holding a stale
-                    ' value.
+                    ' shrinks below one element; its only element is emptied instead.
                     For r As Integer = idx To UBound(virt_link_pair) - 1
                         virt_link_pair(r) = virt_link_pair(r + 1)
                     Next
                     If UBound(virt_link_pair) > 0 Then
                         ReDim Preserve virt_link_pair(UBound(virt_link_pair) - 1)
+                    Else
+                        virt_link_pair(0) = ""
                     End If
                     Exit For
                 End If
