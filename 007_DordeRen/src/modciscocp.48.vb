@@ -419,8 +419,8 @@ Partial Module modciscocp
             End If
         ElseIf prot_used = "o" Then
             ' OSPF expects "network <address> <wildcard> area <id>". The id must be a decimal
-            ' number for CInt, and a line of three or four words throws on parts(4).
-            If UBound(parts) > 1 Then
+            ' number for CInt; a line of three or four words clears cmdfnd.
+            If UBound(parts) >= 4 Then
                 wild_mask = parts(2)
                 area_id = CInt(parts(4))
                 protocol_enable(network_num, wild_mask, area_id)
