@@ -29,8 +29,7 @@ Partial Module modciscocp
         srec = scmd.ExecuteReader
         Do While srec.Read
             ' Area types "T" and "S" are rejected here. This is the only place the return text is
-            ' set; otherwise the function returns Nothing. The checks below still run and report
-            ' only through the database and virt_link_pair.
+            ' set; otherwise the function returns Nothing. A rejected area ends the check.
             If srec(0) = "T" Or srec(0) = "S" Then
                 success = False
                 vlres = "Stub areas cannot act as transit areas"
@@ -38,6 +37,7 @@ Partial Module modciscocp
             End If
         Loop
         srec.Close()
+        If vlres <> "" Then Return vlres
 
         'code to find whether the device in whose interface the virtual link is being attempted and the name of the device which it is trying to form a link to exist in the same area or not
 
@@ -87,7 +87,7 @@ Partial Module modciscocp
                 v1 = Split(device_id, ".")
                 v2 = Split(srec(1), ".")
                 If UBound(v1) = 3 And UBound(v2) = 3 Then
-                    Dim n1 As Integer = v1(0)
+                    Dim n1 As Long = v1(0)
                     Dim n2 As String = v2(0)
                     For i As Integer = 1 To 3
                         n1 = n1 & v1(i)
@@ -163,10 +163,10 @@ Partial Module modciscocp
                     srec = scmd.ExecuteReader
                     Do While srec.Read
 
-                        ' The condition reduces to rows of deviceused, and only when deviceused is
-                        ' not the device found with an area 0 interface. device_no here holds the
-                        ' interface's area number, not a device number.
-                        If srec(0) <> device_connectedtobackbone And (srec(0) = deviceused Or srec(0) = device_connectedtobackbone) Then
+                        ' Rows of the two link routers except those of the device found with an
+                        ' area 0 interface. device_no here holds the interface's area number, not a
+                        ' device number.
+                        If srec(0) <> device_connectedtobackbone And (srec(0) = deviceused Or srec(0) = connected_device) Then
                             device_no = srec(1)
                             Dim nxtintname As String = srec(2)
                             Dim next_int_name As String = srec(3)
@@ -212,7 +212,7 @@ Partial Module modciscocp
                     For k As Integer = j To UBound(virt_link_pair, 1) - 1
                         virt_link_pair(k) = virt_link_pair(k + 1)
                     Next
-                    If UBound(virt_link_pair, 1) > 0 Then ReDim Preserve virt_link_pair(UBound(virt_link_pair, 1) - 1)
+                    If UBound(virt_link_pair, 1) > 0 Then ReDim Preserve virt_link_pair(UBound(virt_link_pair, 1) - 1) Else virt_link_pair(0) = ""
                     Exit For
                 End If
             Next
