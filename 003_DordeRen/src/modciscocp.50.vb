@@ -407,6 +407,7 @@ Partial Module modciscocp
             srec.Read()
             device_no = srec(0)
         End If
+        srec.Close()
 
         Dim exp() As String = Split(qrec, " ")
         If UBound(exp, 1) > 0 Then
@@ -455,7 +456,7 @@ Partial Module modciscocp
             srec.Read()
             device_no = srec(0)
         End If
-
+        srec.Close()
 
         scmd = New OleDbCommand("insert into eigrp_asnum(dev_no,As_Num) values (" & device_no & ",?)", con)
         ' "router eigrp 100" gives exp(2) = "100". A command with fewer than three tokens throws
@@ -483,7 +484,7 @@ Partial Module modciscocp
                 protocol_enable(network_num, 0, 0)
             End If
         ElseIf prot_used = "o" Then
-            If UBound(exp, 1) <= 1 Then
+            If UBound(exp, 1) < 4 Then
                 cmdfnd = False
                 Exit Sub
             Else
