@@ -72,6 +72,7 @@ Partial Module modciscocp
                 End If
             End If
         End While
+        ddr.Close()
     End Sub
 
     Private Sub update_ospfnetworknum(ByVal ospfipadd As String, ByVal arid As Integer)
@@ -313,16 +314,16 @@ Partial Module modciscocp
             rec = cmdvlan.ExecuteReader()
             fond = False
             While rec.Read()
-                ' The match is on the number alone, and the delete removes that number for every
-                ' device.
-                If vnum = rec.Item(0) Then
+                ' The match is on the number and this device, and the delete removes that number
+                ' for this device only.
+                If vnum = rec.Item(0) And vlan_refdevice = rec.Item(2) Then
                     fond = True
                     Exit While
                 End If
             End While
             rec.Close()
             If fond Then
-                cmdvlan = New OleDbCommand("DELETE * from vlan_info where vlan_num = " & vnum, con)
+                cmdvlan = New OleDbCommand("DELETE * from vlan_info where vlan_num = " & vnum & " and ref_dev = " & vlan_refdevice, con)
                 cmdvlan.ExecuteNonQuery()
             End If
 
@@ -389,6 +390,7 @@ outoftheloop:
             ' Falls back to the device table when the name is not in rdevtble.
             cmdvlan = New OleDbCommand("select * from device where Device_Name = ?", con)
             cmdvlan.Parameters.AddWithValue("@Device_Name", If(deviceused, ""))
+            rec1.Close()
             rec1 = cmdvlan.ExecuteReader()
             If rec1.HasRows Then
                 rec1.Read()
