@@ -433,6 +433,9 @@ outoftheloop:
             ElseIf UBound(term) = 3 Then
                 vnum = CInt(term(1))
                 v_nam = term(3)
+            Else
+                cmdfnd = False
+                Exit Sub
             End If
 
             cmdvlan = New OleDbCommand("SELECT * from vlan_info", con)
@@ -469,16 +472,16 @@ outoftheloop:
             rec = cmdvlan.ExecuteReader()
             fond = False
             While rec.Read()
-                ' The match is on the number alone, and the delete removes that number for every
-                ' device.
-                If vnum = rec.Item(0) Then
+                ' The match is on the number and this device, and the delete removes that number
+                ' for this device only.
+                If vnum = rec.Item(0) And vlan_refdevice = rec.Item(2) Then
                     fond = True
                     Exit While
                 End If
             End While
             rec.Close()
             If fond Then
-                cmdvlan = New OleDbCommand("DELETE * from vlan_info where vlan_num = " & vnum, con)
+                cmdvlan = New OleDbCommand("DELETE * from vlan_info where vlan_num = " & vnum & " and ref_dev = " & vlan_refdevice, con)
                 cmdvlan.ExecuteNonQuery()
             End If
 
@@ -556,7 +559,7 @@ outoftheloop:
         ElseIf prot_used = "o" Then
             ' OSPF needs "no network <net> <wildcard> area <id>", with the wildcard at word 3 and
             ' the area at word 5.
-            If UBound(wnmom) <= 2 Then
+            If UBound(wnmom) < 5 Then
                 cmdfnd = False
             Else
                 wild_mask = wnmom(3)
