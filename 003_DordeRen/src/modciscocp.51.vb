@@ -71,7 +71,7 @@ Partial Module modciscocp
                 End If
             End If
         End While
-
+        dbreader.Close()
     End Sub
     ''' <summary>
     ''' Puts one interface into an OSPF area, copies the area to the far end of its link, then
@@ -289,14 +289,14 @@ Partial Module modciscocp
             rec_vlan = dbcmd.ExecuteReader()
             tb_int_vlan = False
             While rec_vlan.Read
-                If int_vlan = rec_vlan.Item(0) Then
+                If int_vlan = rec_vlan.Item(0) And ref_add1 = rec_vlan.Item(2) Then
                     tb_int_vlan = True
                     Exit While
                 End If
             End While
             rec_vlan.Close()
             If tb_int_vlan = True Then
-                dbcmd = New OleDbCommand("DELETE * from vlan_info where vlan_num = " & int_vlan, con)
+                dbcmd = New OleDbCommand("DELETE * from vlan_info where vlan_num = " & int_vlan & " and ref_dev = " & ref_add1, con)
                 dbcmd.ExecuteNonQuery()
             End If
             Dim dbtbl As New DataTable
@@ -365,6 +365,7 @@ Partial Module modciscocp
         Else
             sql_cmd = New OleDbCommand("select * from device where Device_Name = ?", con)
             sql_cmd.Parameters.AddWithValue("@Device_Name", If(deviceused, ""))
+            sql_rec.Close()
             sql_rec = sql_cmd.ExecuteReader()
             If (sql_rec.HasRows) Then
                 sql_rec.Read()
