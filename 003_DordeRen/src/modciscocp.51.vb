@@ -403,6 +403,9 @@ Partial Module modciscocp
             ElseIf UBound(vlaninfocmd) = 3 Then
                 intvlannum = vlaninfocmd(1)
                 s = vlaninfocmd(3)
+            Else
+                cmdfnd = False
+                Exit Sub
             End If
 
             dbcmd = New OleDbCommand("SELECT * from vlan_info", con)
@@ -436,14 +439,14 @@ Partial Module modciscocp
             rec_vlan = dbcmd.ExecuteReader()
             tb_int_vlan = False
             While rec_vlan.Read
-                If int_vlan = rec_vlan.Item(0) Then
+                If int_vlan = rec_vlan.Item(0) And ref_add1 = rec_vlan.Item(2) Then
                     tb_int_vlan = True
                     Exit While
                 End If
             End While
             rec_vlan.Close()
             If tb_int_vlan = True Then
-                dbcmd = New OleDbCommand("DELETE * from vlan_info where vlan_num = " & int_vlan, con)
+                dbcmd = New OleDbCommand("DELETE * from vlan_info where vlan_num = " & int_vlan & " and ref_dev = " & ref_add1, con)
                 dbcmd.ExecuteNonQuery()
             End If
             Dim dbtbl As New DataTable
@@ -523,7 +526,7 @@ Partial Module modciscocp
 
             End If
         ElseIf prot_used = "o" Then
-            If UBound(netcmd) > 2 Then
+            If UBound(netcmd) >= 5 Then
                 wild_mask = netcmd(3)
                 area_id = netcmd(5)
                 Call protocol_disable()
