@@ -33,6 +33,7 @@ Partial Module modciscocp
             strcmd = "select * from device where Device_Name = ?"
             rcmd = New OleDbCommand(strcmd, con)
             rcmd.Parameters.AddWithValue("?", If(deviceused, ""))
+            drcmd.Close()
             drcmd = rcmd.ExecuteReader
             If drcmd.HasRows Then
                 drcmd.Read()
@@ -83,9 +84,9 @@ Partial Module modciscocp
                 If stpcmd(0) = "no" And stpcmd(1) = "spanning-tree" And stpcmd(2) = "vlan" Then
                     If CInt(stpcmd(3)) = 1 Then
                         Dim switch_en_stp As OleDbCommand
-                        ' "no spanning-tree vlan 1" deletes the device's stp_info row rather than
-                        ' clearing sp_endis.
-                        switch_en_stp = New OleDbCommand("delete from stp_info where devnum=" & devnum, con)
+                        ' "no spanning-tree vlan 1" clears sp_endis and keeps the device's stp_info
+                        ' row.
+                        switch_en_stp = New OleDbCommand("update stp_info set sp_endis=false where devnum=" & devnum, con)
                         switch_en_stp.ExecuteNonQuery()
                     Else
                         response = "Vlan number 1 only allowed"
@@ -332,6 +333,7 @@ Partial Module modciscocp
             ' row here.
             nxthopdevname = drcmd.Item(5)
             nxthopintname = drcmd.Item(6)
+            drcmd.Close()
             strcmd = "INSERT into " & riptbl & " (nwnum,int_name,next_hop_devname,next_hop_intname,int_status,ref) values('UA',?,?,?,Yes, " & devnum & ")  "
             rcmd = New OleDbCommand(strcmd, con)
             rcmd.Parameters.AddWithValue("?", dlci_num)
