@@ -19,6 +19,7 @@ Partial Module modciscocp
             ' statements target devnum 0.
             cmd = New System.Data.OleDb.OleDbCommand("select * from device where Device_Name = ?", con)
             cmd.Parameters.AddWithValue("?", If(deviceused, ""))
+            rs.Close()
             rs = cmd.ExecuteReader()
             If rs.HasRows Then
                 rs.Read()
@@ -66,13 +67,12 @@ Partial Module modciscocp
                     cmd.ExecuteNonQuery()
                 End If
             ElseIf UBound(cmdsplit) = 3 Then
-                ' The "no" form deletes the whole stp_info row instead of clearing sp_endis. Later
-                ' updates for this device then match no row until one is inserted again.
+                ' The "no" form clears sp_endis and keeps the device's stp_info row.
                 If cmdsplit(0) = "no" And cmdsplit(1) = "spanning-tree" And cmdsplit(2) = "vlan" Then
                     Dim vlno As Integer
                     vlno = CInt(cmdsplit(3))
                     If vlno = 1 Then
-                        cmd = New System.Data.OleDb.OleDbCommand("delete from stp_info where devnum=" & vid, con)
+                        cmd = New System.Data.OleDb.OleDbCommand("update stp_info set sp_endis=false where devnum=" & vid, con)
                         cmd.ExecuteNonQuery()
                     Else
                         response = "Vlan number 1 only allowed"
