@@ -493,8 +493,8 @@ OUTOFLOOP:
             If myReader.Item(0) = "ppp" Then
                 check_flag = True
             End If
-            myReader.Close()
         End If
+        myReader.Close()
         checkencapexists = check_flag
     End Function
     ''' <summary>
