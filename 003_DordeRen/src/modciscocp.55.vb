@@ -542,8 +542,8 @@ Partial Module modciscocp
             If reader(0) = "ppp" Then
                 tmp_encap = True
             End If
-            reader.Close()
         End If
+        reader.Close()
         Return tmp_encap
     End Function
     Private Function checkfordialermapexists() As Boolean
