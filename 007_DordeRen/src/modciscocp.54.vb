@@ -225,11 +225,16 @@ Partial Module modciscocp
         ElseIf num >= 2 Then
 
             If rds = "ip" Or rds = "dial" Or rds = "dialer" Then
-                rc2 = New OleDbCommand("SELECT * From tblsublabcmds WHERE command = '" & rds & "' and commandprompt = '" & prompt & "' And ref = " & dev_used_ind & " ", con)
+                rc2 = New OleDbCommand("SELECT * From tblsublabcmds WHERE command = '" & rds & "' and commandprompt = '" & doprompt & "' And ref = " & dev_used_ind & " ", con)
                 rdr1 = rc2.ExecuteReader
-                rdr1.Read()
+                If Not rdr1.Read() Then
+                    rdr1.Close()
+                    cmd_left = "Ambigiuos Command"
+                    Exit Sub
+                End If
                 scmds(0) = rdr1.Item(3)
                 tblind(0) = rdr1.Item(0)
+                rdr1.Close()
                 If cmdtypedlevels >= 0 Then
                     check_commandin_secondlevel(cmdtypedsplit(1), tblind(0), cmdtypedlevels)
                 End If
@@ -246,10 +251,12 @@ Partial Module modciscocp
             rdr.Read()
             scmds(0) = rdr.Item(3)
             tblind(0) = rdr.Item(0)
+            Dim takesmore As Boolean = rdr.Item(13)
+            rdr.Close()
             ' Column 13 of tblsublabcmds must be True for the second word to be looked up at all.
             ' It is read by position from SELECT *, so reordering the table's columns changes its
             ' meaning, as it does for columns 0 and 3.
-            If rdr.Item(13) = True And cmdtypedlevels >= 0 Then
+            If takesmore = True And cmdtypedlevels >= 0 Then
                 check_commandin_secondlevel(cmdtypedsplit(1), tblind(0), cmdtypedlevels)
             End If
         End If
