@@ -242,9 +242,14 @@ Partial Module modciscocp
                 cmd.Parameters.AddWithValue("@command", cmd0)
                 cmd.Parameters.AddWithValue("@commandprompt", If(doprompt, ""))
                 obje1 = cmd.ExecuteReader
-                obje1.Read()
+                If Not obje1.Read() Then
+                    obje1.Close()
+                    cmd_left = "Ambigiuos Command"
+                    Exit Sub
+                End If
                 scmds(0) = CStr(obje1.Item(3))
                 tblind(0) = obje1.Item(0)
+                obje1.Close()
                 If noofcmdwrds >= 0 Then
                     check_commandin_secondlevel(cmdtypedsplit(1), tblind(0), noofcmdwrds)
                 End If
@@ -259,9 +264,11 @@ Partial Module modciscocp
             obje.Read()
             scmds(0) = CStr(obje.Item(3))
             tblind(0) = obje.Item(0)
+            Dim takesmore As Boolean = obje.Item(13)
+            obje.Close()
             ' Column 13 must be True before the second word is checked. Otherwise only scmds(0)
             ' and tblind(0) are set.
-            If obje.Item(13) = True And noofcmdwrds >= 0 Then
+            If takesmore = True And noofcmdwrds >= 0 Then
                 check_commandin_secondlevel(cmdtypedsplit(1), tblind(0), noofcmdwrds)
             End If
             rval = 0
@@ -327,6 +334,7 @@ Partial Module modciscocp
                 dbr111.Read()
                 scmds(1) = dbr111.Item(1)
                 tblind(1) = dbr111.Item(0)
+                dbr111.Close()
                 If cmdlevels >= 1 Then
                     check_commandin_thirdlevel(cmdtypedsplit(2), cmdlevels)
                 End If
