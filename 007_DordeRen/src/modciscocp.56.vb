@@ -632,8 +632,8 @@ Partial Module modciscocp
                 End If
             Next
 
-            ' Only riptbl, osiptbl and eiiptbl get int_status 0 here; bgpiptbl is left as it is,
-            ' while no shutdown sets it to 1.
+            ' riptbl, osiptbl, eiiptbl and bgpiptbl get int_status 0 here, as no shutdown sets
+            ' all four to 1.
             If interface_type <> "loopback0" Then
                 Dim int_up As New OleDbCommand("UPDATE " & riptbl & " SET int_status = 0  where int_name = ? and ref = " & dev_index & " ", con)
                 int_up.Parameters.AddWithValue("@int_name", interface_type)
@@ -644,6 +644,10 @@ Partial Module modciscocp
                 int_up.ExecuteNonQuery()
 
                 int_up = New OleDbCommand("UPDATE " & eiiptbl & " SET int_status = 0  where int_name = ? and ref = " & dev_index & " ", con)
+                int_up.Parameters.AddWithValue("@int_name", interface_type)
+                int_up.ExecuteNonQuery()
+
+                int_up = New OleDbCommand("UPDATE " & bgpiptbl & " SET int_status = 0  where int_name = ? and ref = " & dev_index & " ", con)
                 int_up.Parameters.AddWithValue("@int_name", interface_type)
                 int_up.ExecuteNonQuery()
             End If
