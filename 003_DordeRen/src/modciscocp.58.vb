@@ -519,8 +519,7 @@ Partial Module modciscocp
 
             If (interface_type <> "loopback0") Then
 
-                ' shutdown sets int_status to 0 in riptbl, osiptbl and eiiptbl, but bgpiptbl is
-                ' not updated here.
+                ' shutdown sets int_status to 0 in riptbl, osiptbl, eiiptbl and bgpiptbl.
                 intcom = New OleDbCommand("UPDATE " & riptbl & " SET int_status = 0  where int_name = ? and ref = " & dev_index & " ", con)
                 intcom.Parameters.AddWithValue("?", If(interface_type, ""))
                 intcom.ExecuteNonQuery()
@@ -530,6 +529,10 @@ Partial Module modciscocp
                 intcom.ExecuteNonQuery()
 
                 intcom = New OleDbCommand("UPDATE " & eiiptbl & " SET int_status = 0  where int_name = ? and ref = " & dev_index & " ", con)
+                intcom.Parameters.AddWithValue("?", If(interface_type, ""))
+                intcom.ExecuteNonQuery()
+
+                intcom = New OleDbCommand("UPDATE " & bgpiptbl & " SET int_status = 0  where int_name = ? and ref = " & dev_index & " ", con)
                 intcom.Parameters.AddWithValue("?", If(interface_type, ""))
                 intcom.ExecuteNonQuery()
 
