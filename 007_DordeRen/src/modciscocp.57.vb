@@ -87,9 +87,11 @@ Partial Module modciscocp
             reader = querycommand.ExecuteReader()
             If reader.HasRows Then
                 reader.Read()
+                reader.Close()
                 response = "Address is already assigned to this interface through DHCP server,first remove that address using no ip address dhcp command"
                 Exit Sub
             Else
+                reader.Close()
                 rout_ipadd(ip_add, mask_add, deviceused, interface_type)
             End If
         End If
@@ -218,6 +220,7 @@ Partial Module modciscocp
             End If
 
             devname_B = reader6(0)
+            reader6.Close()
             dev_indx = find_devind_fornexthopdev(devname_B)
 
             ' A next hop with dev_index 1 is paired directly. 'UA', 'NA' or any other next hop is
@@ -344,8 +347,8 @@ Partial Module modciscocp
         Dim flag As Boolean = False
         Dim flag1 As Boolean = False
         Dim q As Integer
-        ' Nothing is done unless the previous step found a dev_index 1 hop.
-        If next_router_check Then
+        ' Nothing is done when the previous step already found a dev_index 1 hop.
+        If Not next_router_check Then
                 ReDim ad(0)
                 ad(UBound(ad)) = next_hop_dev
                 ReDim Preserve ad(UBound(ad) + 1)
@@ -459,6 +462,8 @@ Partial Module modciscocp
                                 next_dev_arr(UBound(next_dev_arr)) = reader6(0)
                                 ReDim Preserve next_dev_arr(UBound(next_dev_arr) + 1)
                             End While
+                            reader6.Close()
+                            i = UBound(next_dev_arr)
                         End If
                     End If
                     i = i - 1
