@@ -99,9 +99,11 @@ Partial Module modciscocp
 
             If adddreader.HasRows Then
                 adddreader.Read()
+                adddreader.Close()
                 response = "Address is already assigned to this interface through DHCP server,first remove that address using no ip address dhcp command"
                 Exit Sub
             End If
+            adddreader.Close()
 
             rout_ipadd(ip_add, mask_add, deviceused, interface_type)
         End If
@@ -221,6 +223,7 @@ Partial Module modciscocp
             End If
 
             master_dev = CType(rdr1(0), String)
+            rdr1.Close()
 
             ' type is reused here and now holds the index of the next-hop device, not of dev_name.
             type = find_devind_fornexthopdev(master_dev)
@@ -361,7 +364,7 @@ Partial Module modciscocp
         Dim str6(), str7() As String, master_ip_cal As String
         Dim ip_duplicate As Boolean = False
 
-        If next_router_check Then
+        If Not next_router_check Then
             ReDim check_dev_arr(0)
             ' check_dev_arr holds the devices already visited and always ends with one empty slot;
             ' nxt_hop_dev_arr likewise keeps one trailing empty slot.
@@ -473,6 +476,8 @@ Partial Module modciscocp
                             nxt_hop_dev_arr(UBound(nxt_hop_dev_arr)) = rdr3(0)
                             ReDim Preserve nxt_hop_dev_arr(UBound(nxt_hop_dev_arr) + 1)
                         Loop
+                        rdr3.Close()
+                        c = UBound(nxt_hop_dev_arr)
                     End If
                 End If
                 c -= 1
