@@ -245,7 +245,7 @@ Partial Module modciscocp
         insval3 = UBound(va)
         If insval3 = 2 Then
             Dim intascval As Integer
-            intascval = Asc(va(0))
+            intascval = If(va(0) <> "", Asc(va(0)), 0)
             ' Only the first character of each field is tested as a digit (48 to 57); CDbl handles
             ' the rest.
             If intascval >= 48 And intascval <= 57 Then
@@ -261,7 +261,7 @@ Partial Module modciscocp
                 End If
             End If
             s = False
-            intascval = Asc(va(2))
+            If va(2) <> "" Then intascval = Asc(va(2)) Else intascval = 0
             If intascval >= 48 And intascval <= 57 Then
                 If CDbl(va(2)) >= 0 And CDbl(va(2)) <= 59 Then
                     s = True
@@ -314,8 +314,8 @@ Partial Module modciscocp
         End If
     End Function
     ''' <summary>
-    ''' Checks the end of a port range. The start is read from the typed line: the three characters
-    ''' from the first "0", e.g. "0/3" in "... 0/3 - 7", give a start of 3.
+    ''' Checks the end of a port range. The start is read from the typed line: up to two digits
+    ''' after the first "0/", e.g. "0/3" in "... 0/3 - 7", give a start of 3.
     ''' </summary>
     Private Function condfor_portnumcheck1(ByVal cmndvalue As String) As Boolean
         Dim query_subrec As String
@@ -323,11 +323,11 @@ Partial Module modciscocp
         Dim buffer As String
         condfor_portnumcheck1 = False
         query_subrec = query_rec
-        poslprom = InStr(1, query_subrec, "0")
-        buffer = Mid(query_subrec, poslprom, 3)
+        poslprom = InStr(1, query_subrec, "0/")
+        buffer = Mid(query_subrec, poslprom, 4)
         Dim va As Object = Split(buffer, "/")
         va(0) = Trim(va(0))
-        va(1) = Trim(va(1))
+        va(1) = CStr(Val(va(1)))
         Dim untportval As Integer
         Dim spnval As Integer
         untportval = va(1)
