@@ -524,7 +524,7 @@ Partial Module modciscocp
         Loop
         rdr3.Close()
 
-        If master_ip <> "UA" And master_mask <> "UA" Then
+        If master_ip <> "UA" And master_ip <> "NA" And master_mask <> "UA" Then
 
             str6 = Split(master_ip, ".")
             str7 = Split(master_mask, ".")
