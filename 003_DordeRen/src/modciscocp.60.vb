@@ -13,7 +13,7 @@ Partial Module modciscocp
         Dim ipadddtble As New DataTable
         fetch_ipaddressfor_devind2 = ""
 
-        ipdaptble = New OleDbDataAdapter("SELECT * from " & rvblestble & " where Config_Variable = 'FastEthernet1_ip_address' or Config_Variable = 'FastEthernet1_dec_mask' ", con)
+        ipdaptble = New OleDbDataAdapter("SELECT * from " & rvblestble & " where Config_Variable = 'FastEthernet1_ip_address' ", con)
         ipdaptble.Fill(ipadddtble)
         For Each row As DataRow In ipadddtble.Rows
             For Each col As DataColumn In ipadddtble.Columns
@@ -118,7 +118,7 @@ Partial Module modciscocp
         Loop
 
         reader.Close()
-        If fcount = 1 Or ip_ind_val_found Or subipadd_exist Then
+        If fcount >= 1 Or ip_ind_val_found Or subipadd_exist Then
             Return True
         Else
             Return False
@@ -393,7 +393,7 @@ Partial Module modciscocp
 
         ElseIf StrComp(strCmdTyped, "no switchport port-security", CompareMethod.Text) = 0 Then
             update_confvariablefor_noswitchportsecurity(routvbles)
-        ElseIf StrComp(strCmdTyped, "no ip routing", CompareMethod.Text) = 0 Or StrComp(strCmdTyped, "no ip domain-lookup", CompareMethod.Text) = 0 Or StrComp(strCmdTyped, "ipx routing", CompareMethod.Text) = 0 Or StrComp(strCmdTyped, "no cdp run", CompareMethod.Text) = 0 Or StrComp(strCmdTyped, "no cdp run", CompareMethod.Text) = 0 And ifacetype = "loopback0" Then
+        ElseIf StrComp(strCmdTyped, "no ip routing", CompareMethod.Text) = 0 Or StrComp(strCmdTyped, "no ip domain-lookup", CompareMethod.Text) = 0 Or StrComp(strCmdTyped, "no ipx routing", CompareMethod.Text) = 0 Or StrComp(strCmdTyped, "no cdp run", CompareMethod.Text) = 0 Or StrComp(strCmdTyped, "no cdp run", CompareMethod.Text) = 0 And ifacetype = "loopback0" Then
 
             update_confvariable_noiproutingandothercommand(rout_len, routvbles)
         ElseIf StrComp(strCmdTyped, "no ip route", CompareMethod.Text) = 0 Or StrComp(strCmdTyped, "no banner motd", CompareMethod.Text) = 0 Or StrComp(strCmdTyped, "no ip address", CompareMethod.Text) = 0 Then
@@ -521,6 +521,7 @@ Partial Module modciscocp
                         vlantestreader.Read()
                         vlnum_ind = vlantestreader(0)
                     Else
+                        vlantestreader.Close()
                         fetch_vlnum_ind1 = New OleDbCommand("select * from device where Device_Name = ?", con)
                         fetch_vlnum_ind1.Parameters.AddWithValue("?", If(deviceused, ""))
                         vlantestreader = fetch_vlnum_ind1.ExecuteReader()
