@@ -33,8 +33,8 @@ Partial Module modciscocp
                 End If
             End If
         End If
-        rdrpasslen.Close()
 pass:
+        rdrpasslen.Close()
     End Function
     Private Function functtoret_switchportmode() As String
         Dim resultSet As New DataTable
@@ -178,10 +178,10 @@ TabHostnameverified:
         Dim odvalue As String = ""
         For cnt = routlen To 0 Step -1
             ' The check sits inside the loop, so this lookup and delete repeat once per variable.
-            ' The device's FastEthernet1 address is dropped from eth_iplist unless dev_used_ind is
-            ' 1.
+            ' The interface's address is dropped from eth_iplist unless dev_used_ind is 1.
             If StrComp(strcmdtyped, "no ip address", vbTextCompare) = 0 Then
-                Dim varDataAdapterodevaddr As OleDbDataAdapter = New OleDbDataAdapter("SELECT * from " & rvblestble & " where Config_Variable = 'FastEthernet1_ip_address' ", con)
+                Dim varDataAdapterodevaddr As OleDbDataAdapter = New OleDbDataAdapter("SELECT * from " & rvblestble & " where Config_Variable = ? ", con)
+                varDataAdapterodevaddr.SelectCommand.Parameters.AddWithValue("@var", If(dev_used_ind = 2, "FastEthernet1", ifacetype) & "_ip_address")
                 varDataAdapterodevaddr.Fill(resultSet)
                 For Each drow As DataRow In resultSet.Rows
                     For Each dcol As DataColumn In resultSet.Columns
@@ -214,8 +214,10 @@ TabHostnameverified:
                 Next
             Next
         Next
-        ' Static routes are cleared for every command routed here, not only "no ip address".
-        static_route_remove(deviceused)
+        ' Static routes are cleared only for "no ip route".
+        If StrComp(strcmdtyped, "no ip route", vbTextCompare) = 0 Then
+            static_route_remove(deviceused)
+        End If
     End Sub
 
     Public Sub static_route_remove(ByVal dev_use As String)
