@@ -74,7 +74,7 @@ Partial Module modciscocp
                 For Each r As DataRow In dt1.Rows
                     For Each c As DataColumn In dt1.Columns
                         ' Only the first matching column in a row is cleared.
-                        If r(c) = strmes1 Then
+                        If Not IsDBNull(r(c)) AndAlso r(c) = strmes1 Then
 
                             strName = c.ColumnName
                             tblcmd = New OleDbCommand("UPDATE " & rvblestble & " SET " & strName & " = " & "'" & "nill" & "'" & " where Config_Variable = ? ", con)
@@ -274,6 +274,9 @@ Partial Module modciscocp
                         While ds2.Read
                             strdevname1 = CStr(ds2.Item(3))
                             deviceid = fetch_deviceid(strdevname1)
+                            If deviceid = 0 Then
+                                deviceid = 1
+                            End If
                             If deviceid <> 1 Then
                                 ' A device is added under a given master device and interface only
                                 ' once. This check is also what lets the walk run out of new
