@@ -222,6 +222,7 @@ Partial Module modciscocp
         If File.Exists(fname) Then
             fstream = New FileStream(fname, FileMode.Open, FileAccess.Read)
             objread = New StreamReader(fstream)
+            Try
             While objread.Peek <> -1
                 finfo = objread.ReadLine()
 
@@ -236,6 +237,8 @@ Partial Module modciscocp
                         ind = 0
                         currdev = Left(finfo, Len(finfo) - 1)
                         currdev = Right(currdev, Len(currdev) - 1)
+                        intdev = 0
+                        currdevtype = ""
                         If currdev = "2501" Or currdev = "2503" Or currdev = "2610" Or currdev = "2620" Or currdev = "2621" Or currdev = "805" Or currdev = "806" Or currdev = "1710" Or currdev = "1720" Or currdev = "3620" Or currdev = "3640" Or currdev = "2610XM" Or currdev = "2620XM" Or currdev = "1905" Or currdev = "1921" Or currdev = "1941" Or currdev = "2611XM" Or currdev = "2621XM" Then
                             intdev = 1
                             currdevtype = currdev
@@ -281,11 +284,15 @@ Partial Module modciscocp
                     End If
                 End If
             End While
-            insertdatato_riptablefromfile(fname)
+            If finfo <> "<ospf information>" Then
+                insertdatato_riptablefromfile(fname)
+            End If
 
             insertdatato_ospftablefromfile(fname)
             insertdatato_eigrptablefromfile(fname)
+            Finally
             objread.Close()
+            End Try
         End If
 
 
@@ -322,10 +329,12 @@ Partial Module modciscocp
         While objread.Peek <> -1
             ln = objread.ReadLine()
             ln = Trim(ln)
-            If ln = "<ospf information>" And Trim(insertstr) <> "" Then
-                insertstr = Left(insertstr, Len(insertstr) - 1)
-                cmd = New OleDbCommand("insert into " & riptbl & "(" & setupstr & ") values(" & insertstr & ")", con)
-                cmd.ExecuteNonQuery()
+            If ln = "<ospf information>" Then
+                If Trim(insertstr) <> "" Then
+                    insertstr = Left(insertstr, Len(insertstr) - 1)
+                    cmd = New OleDbCommand("insert into " & riptbl & "(" & setupstr & ") values(" & insertstr & ")", con)
+                    cmd.ExecuteNonQuery()
+                End If
                 insertstr = ""
                 cmdvar = 0
                 Exit While
