@@ -193,16 +193,17 @@ Partial Module modciscocp
         While objread.Peek <> -1
             tempstr = objread.ReadLine
             tempstr = Trim(tempstr)
-            ' This marker ends the OSPF section only when values are pending. Directly after a tag
-            ' line it falls through, is handled as an ordinary tag, and reading continues. Leaving
-            ' the loop here keeps objread positioned just after the marker for the EIGRP parse.
-            If tempstr = "<eigrp information>" And Trim(datastr) <> "" Then
-                datastr = Left(datastr, Len(datastr) - 1)
-                cmdtext = New OleDbCommand("insert into " & osiptbl & "(" & fldnames & ") values(" & datastr & ")", con)
-                For Each dval As Object In datavals
-                    cmdtext.Parameters.AddWithValue("?", dval)
-                Next
-                cmdtext.ExecuteNonQuery()
+            ' This marker ends the OSPF section, flushing any pending values first. Leaving the loop
+            ' here keeps objread positioned just after the marker for the EIGRP parse.
+            If tempstr = "<eigrp information>" Then
+                If Trim(datastr) <> "" Then
+                    datastr = Left(datastr, Len(datastr) - 1)
+                    cmdtext = New OleDbCommand("insert into " & osiptbl & "(" & fldnames & ") values(" & datastr & ")", con)
+                    For Each dval As Object In datavals
+                        cmdtext.Parameters.AddWithValue("?", dval)
+                    Next
+                    cmdtext.ExecuteNonQuery()
+                End If
                 datavals.Clear()
                 datastr = ""
                 fldcnt = 0
@@ -363,7 +364,7 @@ Partial Module modciscocp
         While objread.Peek <> -1
             tempstr = objread.ReadLine
             tempstr = Trim(tempstr)
-            ' Same rule as the OSPF end marker. It ends the section only when values are pending;
+            ' Unlike the OSPF end marker, this one ends the section only when values are pending;
             ' directly after a tag it is taken as a tag and reading goes on.
             If tempstr = "<description>" And Trim(datastr) <> "" Then
                 datastr = Left(datastr, Len(datastr) - 1)
