@@ -472,9 +472,9 @@ Public Class frminterfacefeatureedit
             End If
         End While
         dr.Close()
-        ' True means the address is already in use: by exactly one other device row, in the
+        ' True means the address is already in use: by another device row, in the
         ' variables table, or in the map table.
-        If intcount = 1 Or fvalue = True Or founddub = True Then
+        If intcount >= 1 Or fvalue = True Or founddub = True Then
             check_iprepeatfuncfor_loopbackaddress = True
         Else
             check_iprepeatfuncfor_loopbackaddress = False
