@@ -21,7 +21,7 @@ Partial Module modciscocp
         ' Exactly three colon-separated fields are required. For any other count all three flags
         ' stay False.
         If UBound(data) = 2 Then
-            If Asc(data(0)) >= 48 And Asc(data(0)) <= 57 Then
+            If data(0) <> "" AndAlso Asc(data(0)) >= 48 And Asc(data(0)) <= 57 Then
                 If data(0) >= 0 And data(0) <= 23 Then
                     nval = True
                 End If
@@ -33,7 +33,7 @@ Partial Module modciscocp
                 End If
             End If
             nval2 = False
-            If Asc(data(2)) >= 48 And Asc(data(2)) <= 57 Then
+            If data(2) <> "" AndAlso Asc(data(2)) >= 48 And Asc(data(2)) <= 57 Then
                 If data(2) >= 0 And data(2) <= 59 Then
                     nval2 = True
                 End If
@@ -81,19 +81,19 @@ Partial Module modciscocp
         End If
     End Function
     ''' <summary>
-    ''' Builds a port range. The start port is read from query_rec, beginning at its first "0" and
-    ''' taking three characters. With query_rec containing "0/3" and cmndvalue "7", interface_type
+    ''' Builds a port range. The start port is read from query_rec, from up to two digits after
+    ''' its first "0/". With query_rec containing "0/3" and cmndvalue "7", interface_type
     ''' becomes scmds(2) &amp; "0/3-7". The end port must be at least the start port and at most 12.
     ''' </summary>
     Private Function condfor_portnumcheck1(ByVal cmndvalue As String) As Boolean
         Dim pnum, vnum As String, onum, nvalue, num2 As Integer
         Dim data As Object, ch As String
         pnum = query_rec
-        onum = InStr(1, pnum, "0")
-        ch = Mid(pnum, onum, 3)
+        onum = InStr(1, pnum, "0/")
+        ch = Mid(pnum, onum, 4)
         data = Split(ch, "/")
         data(0) = Trim(data(0))
-        data(1) = Trim(data(1))
+        data(1) = CStr(Val(data(1)))
         num2 = data(1)
         nvalue = cmndvalue
         condfor_portnumcheck1 = False
