@@ -514,7 +514,7 @@ Partial Module modciscocp
         End While
         reader5.Close()
 
-        If master_ip <> "UA" And master_mask <> "UA" Then
+        If master_ip <> "UA" And master_ip <> "NA" And master_mask <> "UA" Then
             Dim sub_master_ip() = Split(master_ip, ".")
             Dim sub_master_mask() = Split(master_mask, ".")
 
