@@ -4,7 +4,7 @@ Partial Module modciscocp
         Dim rtip_address As New DataTable
         Dim getip_address As String = ""
 
-        Dim da2 As New OleDb.OleDbDataAdapter("SELECT * from " & rvblestble & " where Config_Variable = 'FastEthernet1_ip_address' or Config_Variable = 'FastEthernet1_dec_mask' ", con)
+        Dim da2 As New OleDb.OleDbDataAdapter("SELECT * from " & rvblestble & " where Config_Variable = 'FastEthernet1_ip_address' ", con)
         da2.Fill(rtip_address) 'Fill Dataset
         For Each myRow As DataRow In rtip_address.Rows
             For Each myCol As DataColumn In rtip_address.Columns
@@ -84,7 +84,7 @@ label11:
         End While
         reader.Close()
 
-        If count2 = 1 Or boobar1 = True Or boobar2 = True Then
+        If count2 >= 1 Or boobar1 = True Or boobar2 = True Then
             check_iprepeat = True
         Else
             check_iprepeat = False
@@ -321,7 +321,7 @@ label11:
             End If
         ElseIf (StrComp(strCmdTyped, "no switchport port-security", CompareMethod.Text) = 0) Then
             Call update_confvariablefor_noswitchportsecurity(routvbles)
-        ElseIf (StrComp(strCmdTyped, "no ip routing", CompareMethod.Text) = 0 Or StrComp(strCmdTyped, "no ip domain-lookup", CompareMethod.Text) = 0 Or StrComp(strCmdTyped, "ipx routing", CompareMethod.Text) = 0 Or StrComp(strCmdTyped, "no cdp run", CompareMethod.Text) = 0 Or StrComp(strCmdTyped, "no cdp run", CompareMethod.Text) = 0 And ifacetype = "loopback0") Then
+        ElseIf (StrComp(strCmdTyped, "no ip routing", CompareMethod.Text) = 0 Or StrComp(strCmdTyped, "no ip domain-lookup", CompareMethod.Text) = 0 Or StrComp(strCmdTyped, "no ipx routing", CompareMethod.Text) = 0 Or StrComp(strCmdTyped, "no cdp run", CompareMethod.Text) = 0 Or StrComp(strCmdTyped, "no cdp run", CompareMethod.Text) = 0 And ifacetype = "loopback0") Then
             Call update_confvariable_noiproutingandothercommand(num, routvbles)
         ElseIf StrComp(strCmdTyped, "no ip route", CompareMethod.Text) = 0 Or StrComp(strCmdTyped, "no banner motd", CompareMethod.Text) = 0 Or StrComp(strCmdTyped, "no ip address", CompareMethod.Text) = 0 Then
             Call update_confvariable_noiprouteandnobanner(num, routvbles, strCmdTyped)
@@ -423,6 +423,7 @@ label4:
 
                         intDevNo = CInt(reader(0))
                     Else
+                        reader.Close()
                         Dim comDev As OleDb.OleDbCommand = New OleDb.OleDbCommand("select * from device where Device_Name = ?", con)
                         comDev.Parameters.AddWithValue("?", If(deviceused, ""))
                         reader = comDev.ExecuteReader
