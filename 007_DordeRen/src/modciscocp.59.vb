@@ -263,10 +263,10 @@ Partial Module modciscocp
             'check for the command no ip address and then delete the ip address from the interface
             If StrComp(strcmdtyped, "no ip address", CompareMethod.Text) = 0 Then
                 'getting ip address
-                adapter = New OleDbDataAdapter("SELECT * from " & rvblestble & " where Config_Variable = 'FastEthernet1_ip_address' ", con)
+                adapter = New OleDbDataAdapter("SELECT * from " & rvblestble & " where Config_Variable = ? ", con)
+                adapter.SelectCommand.Parameters.AddWithValue("@confvar", If(dev_used_ind = 2, "FastEthernet1", ifacetype) & "_ip_address")
                 ' The check sits inside the loop, so for "no ip address" this read and the delete
-                ' repeat on every pass. The address always comes from the FastEthernet1_ip_address
-                ' row, whatever ifacetype holds.
+                ' repeat on every pass.
                 adapter.Fill(dttble)
 
                 For Each dtrow In dttble.Rows
@@ -306,9 +306,10 @@ Partial Module modciscocp
         Next
 
 
-        ' This runs once after the loop for every command routed here, so each call drops all
-        ' static routes of the current device.
-        static_route_remove(deviceused)
+        ' This runs only for 'no ip route', and drops all static routes of the current device.
+        If StrComp(strcmdtyped, "no ip route", CompareMethod.Text) = 0 Then
+            static_route_remove(deviceused)
+        End If
 
     End Sub
 
