@@ -32,7 +32,7 @@ Partial Module modciscocp
                     For Each dc In dt.Columns
                         ' Every column is compared, Config_Variable included, so the first column
                         ' holding strmes1 is the one that gets blanked.
-                        If (dr(dc) = strmes1) Then
+                        If (Not IsDBNull(dr(dc)) AndAlso dr(dc) = strmes1) Then
                             config_variable1 = dc.ColumnName
                             ' OLE DB parameters bind values only, so the table and column names
                             ' are concatenated into the SQL.
@@ -236,6 +236,9 @@ out:
                         While (rs1.Read)
                             dev_name = rs1(3)
                             i = fetch_deviceid(dev_name)
+                            If (i = 0) Then
+                                i = 1
+                            End If
                             If (i <> 1) Then
                                 Dim cmd2 As OleDbCommand
                                 ' An existing row for this master interface and sub device stops
@@ -380,7 +383,7 @@ out:
                 End If
             ElseIf (i = 1) Then
                 cmd = New OleDbCommand("SELECT * From tblsublabcmds WHERE command like ? and commandprompt = ? and ref = " & dev_used_ind & " order by command ", con)
-                cmd.Parameters.AddWithValue("?", cmds(0))
+                cmd.Parameters.AddWithValue("?", strcmd)
                 cmd.Parameters.AddWithValue("?", prompt)
                 rs = cmd.ExecuteReader
                 rs.Read()
