@@ -202,6 +202,7 @@ Partial Module modciscocp
 
         Dim filestr As New FileStream(fname, FileMode.Open, FileAccess.Read)
         objread = New StreamReader(filestr)
+        Try
         Do While objread.Peek <> -1             'READ FILE IF NOT EMPY
             linetoread = objread.ReadLine
             linetoread = Trim(linetoread)       'READ ONE LINE FROM FILE
@@ -218,6 +219,8 @@ Partial Module modciscocp
             If colnum = 1 Then
                 linetwo = Left(linetoread, Len(linetoread) - 1)
                 linetwo = Right(linetwo, Len(linetwo) - 1)
+                devid = 0
+                devcat = ""
                 If linetwo = "2501" Or linetwo = "2503" Or linetwo = "2610" Or linetwo = "2620" Or linetwo = "2621" Or linetwo = "805" Or linetwo = "806" Or linetwo = "1710" Or linetwo = "1720" Or linetwo = "3620" Or linetwo = "3640" Or linetwo = "2610XM" Or linetwo = "2620XM" Or linetwo = "1905" Or linetwo = "1921" Or linetwo = "1941" Or linetwo = "2611XM" Or linetwo = "2621XM" Then
                     devid = 1
                     devcat = linetwo
@@ -261,11 +264,15 @@ Partial Module modciscocp
                 End If
             End If
         Loop
-        insertdatato_riptablefromfile(fname)
+        If linetoread <> "<ospf information>" Then
+            insertdatato_riptablefromfile(fname)
+        End If
         insertdatato_ospftablefromfile(fname)
         insertdatato_eigrptablefromfile(fname)
 
+        Finally
         objread.Close()
+        End Try
 
     End Sub
     Private Sub insertdatato_riptablefromfile(ByVal fname As String)
@@ -304,10 +311,12 @@ Partial Module modciscocp
         Do While objread.Peek <> -1
             linetoread = objread.ReadLine
             linetoread = Trim(linetoread)
-            If linetoread = "<ospf information>" And Trim(linetwo) <> "" Then
-                linetwo = Left(linetwo, Len(linetwo) - 1)
-                rdev_cmd = New OleDbCommand("insert into " & riptbl & "(" & fldstr & ") values(" & linetwo & ")", con)
-                rdev_cmd.ExecuteNonQuery()
+            If linetoread = "<ospf information>" Then
+                If Trim(linetwo) <> "" Then
+                    linetwo = Left(linetwo, Len(linetwo) - 1)
+                    rdev_cmd = New OleDbCommand("insert into " & riptbl & "(" & fldstr & ") values(" & linetwo & ")", con)
+                    rdev_cmd.ExecuteNonQuery()
+                End If
                 linetwo = ""
                 loopind = 0
                 Exit Do
