@@ -151,13 +151,15 @@ Partial Module modciscocp
          inputstring = Trim(inputstring)
          ' "<eigrp information>" ends the OSPF section and leaves the reader just past it, so the
          ' EIGRP reader must run next on the same objread.
-         If inputstring = "<eigrp information>" And Trim(recordstring) <> "" Then
-            recordstring = Left(recordstring, Len(recordstring) - 1)
-            cmd = New OleDbCommand("insert into " & osiptbl & "(" & recstr & ") values(" & recordstring & ")", con)
-            For Each recvalue As Object In recvalues
-               cmd.Parameters.AddWithValue("?", recvalue)
-            Next
-            cmd.ExecuteNonQuery()
+         If inputstring = "<eigrp information>" Then
+            If Trim(recordstring) <> "" Then
+               recordstring = Left(recordstring, Len(recordstring) - 1)
+               cmd = New OleDbCommand("insert into " & osiptbl & "(" & recstr & ") values(" & recordstring & ")", con)
+               For Each recvalue As Object In recvalues
+                  cmd.Parameters.AddWithValue("?", recvalue)
+               Next
+               cmd.ExecuteNonQuery()
+            End If
             recordstring = ""
             recvalues.Clear()
             cind = 0
