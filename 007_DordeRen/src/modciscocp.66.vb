@@ -48,10 +48,14 @@ Partial Module modciscocp
         k = k - 1
         Dim k1 As Integer
         ' Cuts path back to just before the first entry equal to i. A match at index 0 leaves path
-        ' empty, and with no match path is unchanged.
+        ' as one empty slot, and with no match path is unchanged.
         For k1 = 0 To UBound(path)
             If path(k1) = i Then
-                ReDim Preserve path(k1 - 1)
+                If k1 = 0 Then
+                    ReDim path(0)
+                Else
+                    ReDim Preserve path(k1 - 1)
+                End If
                 Exit For
             End If
 
