@@ -105,9 +105,9 @@ Partial Module modciscocp
             For j As Integer = 1 To 3
                 des_ip_network = des_ip_network & "." & (ipbytes(j) And maskbytes(j))
             Next
-            ' This branch is skipped only when both next-hop fields are blank or both are 'UA'. If
-            ' just one field is set, execution still reaches the split below.
-            If (route_reader(1) <> "" Or route_reader(2) <> "") And (route_reader(1) <> "UA" Or route_reader(2) <> "UA") Then
+            ' This branch runs only when both next-hop fields hold a real value, neither blank, 'UA'
+            ' nor 'NA'.
+            If (route_reader(1) <> "" And route_reader(2) <> "") And (route_reader(1) <> "UA" And route_reader(2) <> "UA") And (route_reader(1) <> "NA" And route_reader(2) <> "NA") Then
                 Dim nexthop_ip_fromdb As String = route_reader(1)
                 Dim nexthop_mask_fromdb As String = route_reader(2)
                 Dim nexthop_ipbytes() As String = Split(nexthop_ip_fromdb, ".")
