@@ -74,9 +74,9 @@ Partial Module modciscocp
                 End If
                 boolprempt = dr.Item(4)
                 If boolprempt = True Then
-                    strservstate = "Active"
+                    strservstate = "P"
                 ElseIf boolprempt = False Then
-                    strservstate = "Standby"
+                    strservstate = ""
                 End If
                 intprevstandbyno = dr.Item(3)
                 Dim intactgrpcrdinal As Integer
@@ -110,9 +110,9 @@ Partial Module modciscocp
 
                     ' Columns are padded with Space(width - Len(text)). A value longer than its
                     ' width gives a negative count and Space raises an error, so the interface
-                    ' text must stay within 28 characters, the state within 13 and the addresses
-                    ' within 22.
-                    tempstr = tempstr & vbCrLf & tempstr2 & Space(28 - Len(tempstr2)) & intprevstandbyno & Space(3) & intcuurgpno & Space(3) & strservstate & Space(13 - Len(strservstate)) & strhsrpstdbygrpip & Space(22 - Len(strhsrpstdbygrpip)) & stractsendertmp & Space(22 - Len(stractsendertmp)) & strvirtip
+                    ' text must stay within 28 characters, the preempt flag within 2, the state
+                    ' within 11 and the addresses within 22.
+                    tempstr = tempstr & vbCrLf & tempstr2 & Space(28 - Len(tempstr2)) & intprevstandbyno & Space(3) & intcuurgpno & Space(3) & strservstate & Space(2 - Len(strservstate)) & strrouterstate & Space(11 - Len(strrouterstate)) & strhsrpstdbygrpip & Space(22 - Len(strhsrpstdbygrpip)) & stractsendertmp & Space(22 - Len(stractsendertmp)) & strvirtip
                 End If
 
             Loop
@@ -237,6 +237,13 @@ Partial Module modciscocp
 
         functoretdeviceip = ippp
     End Function
+    Private Function functoipnum(ByVal strip As String) As Long
+        Dim lngval As Long = 0
+        For Each stroct As String In strip.Split("."c)
+            lngval = lngval * 256 + CLng(Val(stroct))
+        Next
+        Return lngval
+    End Function
     Private Function hsrp_routerstate(ByVal intdevno As Integer, ByVal intpriority1 As Integer, ByVal strdevip As String, ByVal intgrpno As Integer, ByVal strdevip1 As String) As String
         Dim dr As OleDbDataReader
         Dim strrstate As String = "Active"
@@ -259,9 +266,9 @@ Partial Module modciscocp
                     ' When either address is empty or holds the "UA" marker, an equal-priority row
                     ' leaves the current result unchanged.
                     If strdevip <> "" And strdevip <> "UA" And strdevip1 <> "" And strdevip1 <> "UA" Then
-                        If strdevip.CompareTo(strdevip1) = 1 Then
+                        If functoipnum(strdevip) > functoipnum(strdevip1) Then
                             strrstate = "Active"
-                        ElseIf strdevip.CompareTo(strdevip1) = -1 Then
+                        ElseIf functoipnum(strdevip) < functoipnum(strdevip1) Then
                             strrstate = "Standby"
                         End If
 
@@ -310,6 +317,7 @@ Partial Module modciscocp
         dr = cmd.ExecuteReader
         Dim tempstr As String = ""
         Dim tempstr1 As String = ""
+        Dim blnmplsint As Boolean = False
         temstr2 = "Prefix                Next Hop              Interface" & vbCrLf
         Do While dr.Read
             strdevint = dr.Item(0)
@@ -319,14 +327,13 @@ Partial Module modciscocp
                 strnxthopdevip = dr.Item(2)
                 tempstr = fetch_negipnetworkaddrdet1(strname, strnxthopdevip, strdevint)
                 temstr2 = temstr2 & tempstr
-            Else
-                temstr2 = ""
+                blnmplsint = True
             End If
         Loop
 
         dr.Close()
-        ' The device's own prefixes are only collected when the table text is not empty.
-        If temstr2 <> "" Then
+        ' The device's own prefixes are only collected when some interface runs MPLS.
+        If blnmplsint Then
             Dim cmd1 As New OleDbCommand("select ip,mask from " & riptbl & " where ref=" & intdevno & " and ip<>'UA'", con)
             Dim strtemplabipstr As String
             Dim strnxthopip As String
@@ -465,6 +472,7 @@ Partial Module modciscocp
         Dim tempstr As String = ""
         Dim tempstr1 As String = ""
         Dim tempstr2 As String = ""
+        Dim blnmplsint As Boolean = False
         tempstr1 = "Local Tag  Outgoing Tag  Prefix or tunnel Id   Out going interface   Next hop" & vbCrLf
         Do While (dr.Read())
             strdevint = dr.Item(0)
@@ -474,13 +482,11 @@ Partial Module modciscocp
                 strnxthopdevip = dr.Item(2)
                 tempstr = fetch_negipnetworkaddrdet(strnexhopname, strnxthopdevip, strdevint)
                 tempstr1 = tempstr1 & tempstr
-
-            Else
-                tempstr1 = ""
+                blnmplsint = True
             End If
         Loop
         dr.Close()
-        If tempstr1 <> "" Then
+        If blnmplsint Then
             Dim cmd1 As New OleDbCommand("select ip,mask from " & riptbl & " where ref=" & intdevno & " and ip<>'UA'", con)
             Dim strtemplabipstr As String
             dr = cmd1.ExecuteReader
