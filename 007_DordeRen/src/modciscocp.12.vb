@@ -117,9 +117,8 @@ Partial Module modciscocp
             display_switchipintdet()
 
         ElseIf showquery = "show clock" Then
-            ' The pattern pads neither the hour nor the minutes or seconds and gives no AM/PM, for
-            ' example "9:5:3".
-            buffer1 = Date.Now.ToString("h:m:s dddd, dd MMMM yyyy") & vbCrLf
+            ' "HH:mm:ss" gives a zero-padded 24-hour time, such as "15:05:09".
+            buffer1 = Date.Now.ToString("HH:mm:ss dddd, dd MMMM yyyy") & vbCrLf
         ElseIf showquery = "show Router running-config" Then
             disp_routerrunningconfigdet()
         ElseIf showquery = "show Switch running-config" Then
