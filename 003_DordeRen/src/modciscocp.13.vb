@@ -134,8 +134,8 @@ Partial Module modciscocp
 
         ElseIf (showquery = "show clock") Then
 
-            ' "h:m:s" has no zero padding, so 09:05:07 prints as "9:5:7".
-            buffer1 = Date.Now.ToString("h:m:s dddd, dd MMMM yyyy") & vbCrLf
+            ' "HH:mm:ss" gives a zero-padded 24-hour time, such as "15:05:09".
+            buffer1 = Date.Now.ToString("HH:mm:ss dddd, dd MMMM yyyy") & vbCrLf
 
         ElseIf (showquery = "show Router running-config") Then
 
