@@ -216,6 +216,7 @@ Partial Module modciscocp
 
             Else
                 cmdfnd = False
+                DR1.Close()
                 Exit Sub
 
             End If
@@ -258,6 +259,7 @@ Partial Module modciscocp
                 incompcmd = True
                 INDEX = dreader(0)
                 cmdstatus = True
+                dreader.Close()
                 checkcondfor_incompcommand(lastcmd, INDEX)
                 Exit Sub
 
@@ -480,6 +482,7 @@ Partial Module modciscocp
             If dr(13) Then
                 incompcmd = True
                 tblind(0) = dr(0)
+                dr.Close()
                 Dim cmdinc1 As New OleDbCommand("SELECT * From tblsublabcmds1 WHERE tblsublabcmds1.command like '" & lastcmd & "' and ref in(select tblsublabcmds.tbl_index from tblsublabcmds where tblsublabcmds.tbl_index like '" & tblind(0) & "' and tblsublabcmds.ref = " & dev_used_ind & ") ", con)
                 dr1 = cmdinc1.ExecuteReader
                 If dr1.HasRows Then
@@ -533,10 +536,10 @@ Partial Module modciscocp
                     Dim num1 As Integer = 10
                     Dim num2 As Integer = 0
                     For cntr = 0 To ford - 1
-                        ' Beyond three values, the next one is read from column 17 and copying
+                        ' Beyond three values, the next one is read from column 7 and copying
                         ' stops.
                         If num1 > 12 Then
-                            values(num2) = dr(17)
+                            values(num2) = dr(7)
                             Exit For
 
                         Else
@@ -552,8 +555,8 @@ Partial Module modciscocp
                     End If
 
                 End If
-                dr.Close()
             End If
+            dr.Close()
 
         End If
 
@@ -615,9 +618,11 @@ Partial Module modciscocp
         cmdtypedsplit = Split(query_rec, " ")
 
 
-        ' This path returns before the saved prompt is restored below.
         If UBound(cmdtypedsplit) = 0 Then
             condtocheck_docommandinfirstlevel()
+            If predocmd = "do" Then
+                prompt = destncmd
+            End If
             Exit Sub
         Else
 
@@ -705,6 +710,7 @@ Partial Module modciscocp
                     checkthecommand_inseclevel(cmdtypedsplit(1), tblind(0), add_prompt, strdocmd, docmdpmt)
                     Exit Sub
                 End If
+                dr.Close()
             Else
                 incompcmd = False
                 cmdfnd = True
