@@ -474,11 +474,22 @@ Partial Module modciscocp
             Dim namedacl_det_command As OleDbCommand = New OleDbCommand("SELECT * FROM Namd_Aclist_Det", con)
             reader = namedacl_det_command.ExecuteReader()
             If reader.HasRows = True Then
+                Dim matched As Boolean = False
+                Dim permitentry As Object = Nothing
+                Dim denyentry As Object = Nothing
                 While reader.Read()
                     ' The first detail row for which ip_wildmask_check1 returns True decides, and
                     ' later rows are not checked. No matching row, or an empty table, gives False.
                     If ip_wildmask_check1(source_ip, ipadd1, reader.Item(3), reader.Item(7), reader.Item(4), reader.Item(8)) = True Then
+                        matched = True
                         dest_ip_command = reader.Item(2)
+                        permitentry = reader.Item(0)
+                        denyentry = reader.Item(1)
+                        Exit While
+                    End If
+                End While
+                reader.Close()
+                If matched Then
                         Dim protocolid_command As OleDbCommand = New OleDbCommand("select * from Protocol_match where trans_prot=?", con)
                         protocolid_command.Parameters.AddWithValue("?", dest_ip_command)
                         Dim namedacl_det_reader As OleDbDataReader
@@ -499,14 +510,12 @@ Partial Module modciscocp
                         namedacl_det_reader.Close()
                         ' If column 0 is set and the protocol matched, traffic is allowed. If
                         ' column 1 is set, it is denied. Any other case keeps False.
-                        If reader.Item(0) = True And portcheck = True Then
+                        If permitentry = True And portcheck = True Then
                             withres = True
-                        ElseIf reader.Item(1) = True Then
+                        ElseIf denyentry = True Then
                             withres = False
                         End If
-                        Exit While
-                    End If
-                End While
+                End If
             Else
                 withres = False
                 GoTo 1
