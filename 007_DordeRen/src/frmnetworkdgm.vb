@@ -857,6 +857,7 @@ Public Class frmnetworkdgm
 
     End Sub
     Private Sub check_thecoordinatesin_devicenamestable_inmousemove(ByVal clickx As Single, ByVal clicky As Single)
+        Static handcursor As Cursor
 
         Dim cmd As New OleDbCommand("select * from devicenames", con)
         Dim dtr As OleDbDataReader = cmd.ExecuteReader
@@ -867,8 +868,8 @@ Public Class frmnetworkdgm
             ' for every row that misses and the loop stops at the first hit, so the hand cursor
             ' shows only if some row matches.
             If clickx >= clickx1 And clickx <= clickx1 + 30 And clicky >= clicky1 And clicky <= clicky1 + 30 Then
-                Dim str As New System.IO.MemoryStream((My.Resources.Hand))
-                Me.picnetdgm.Cursor = New Cursor(str)
+                If handcursor Is Nothing Then handcursor = New Cursor(New System.IO.MemoryStream((My.Resources.Hand)))
+                Me.picnetdgm.Cursor = handcursor
                 Exit While
             Else
                 Me.picnetdgm.Cursor = Cursors.Default
