@@ -1125,6 +1125,7 @@ Public Class frmnetworkdgm
     ''' The hover box is 30 by 30 pixels, against 50 by 50 for a click.
     ''' </summary>
     Private Sub check_thecoordinatesin_devicenamestable_inmousemove(ByVal clickx As Single, ByVal clicky As Single)
+        Static handcursor As Cursor
         Dim dr_devcoord As OleDbDataReader
         Dim cmd_devcoord As OleDbCommand
         Dim x_point As Single
@@ -1136,9 +1137,11 @@ Public Class frmnetworkdgm
             x_point = dr_devcoord.Item(2)
             y_point = dr_devcoord.Item(3)
             If clickx >= x_point And clickx <= x_point + 30 And clicky >= y_point And clicky <= y_point + 30 Then
-                cursorfile = New MemoryStream(My.Resources.Hand)
-
-                Me.picnetdgm.Cursor = New Cursor(cursorfile)
+                If handcursor Is Nothing Then
+                    cursorfile = New MemoryStream(My.Resources.Hand)
+                    handcursor = New Cursor(cursorfile)
+                End If
+                Me.picnetdgm.Cursor = handcursor
                 Exit While
             Else
                 ' Reset for every non-matching row until a match is found. The cursor ends as the
