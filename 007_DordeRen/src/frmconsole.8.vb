@@ -297,6 +297,7 @@ Partial Public Class frmconsole
                         srdr.Read()
                         cmdfnd1 = True
                         tblind(0) = srdr.Item(0)
+                        srdr.Close()
                         checkthe_commandforhelp_inseclevel_withoutspace()
                         Exit Sub
                     End If
@@ -320,11 +321,13 @@ Partial Public Class frmconsole
 
                 If srdr.Item(13) = True And cmdlevel > 0 Then
                     cmdfnd1 = False
+                    srdr.Close()
                     checkthe_commandforhelp_inseclevel_withoutspace()
                     Exit Sub
                 End If
                 'end of command has been reached
                 If srdr.Item(13) = False And cmdlevel > 0 Then
+                    srdr.Close()
                 ElseIf cmdlevel = 0 Then
                     cmdfnd1 = True
                     supcmds = supcmds & vbNewLine &
@@ -374,7 +377,6 @@ Partial Public Class frmconsole
                 scmd.Parameters.AddWithValue("@cmd", thistmplt1)
                 srdr = scmd.ExecuteReader()
 
-                srdr.Read()
                 While srdr.Read()
 
                     supcmds = supcmds & vbNewLine &
@@ -398,10 +400,12 @@ Partial Public Class frmconsole
             tblind(1) = srdr.Item(0)
             If srdr.Item(7) = True And cmdlevel > 1 Then
                 cmdfnd1 = False
+                srdr.Close()
                 checkthe_commandforhelp_inthirdlevel_withoutspace()
                 Exit Sub
 
             ElseIf srdr.Item(7) = False And cmdlevel > 1 Then
+                srdr.Close()
             ElseIf cmdlevel = 1 Then
                 cmdfnd1 = True
 
@@ -457,10 +461,12 @@ Partial Public Class frmconsole
 
                 End If
 
+                srdr.Close()
                 Exit Sub
             End If
 
         End While
+        srdr.Close()
 
     End Sub
 
@@ -500,7 +506,6 @@ Partial Public Class frmconsole
                 scmd.Parameters.AddWithValue("@cmd", thistmplt1)
                 srdr = scmd.ExecuteReader()
 
-                srdr.Read()
                 While srdr.Read()
 
                     supcmds = supcmds & vbNewLine &
@@ -525,12 +530,14 @@ Partial Public Class frmconsole
 
             If srdr.Item(7) = True And cmdlevel > 2 Then
                 cmdfnd1 = False
+                srdr.Close()
 
                 checkthe_commandforhelp_infourthlevel_withoutspace()
 
                 Exit Sub
 
             ElseIf srdr.Item(7) = False And cmdlevel > 2 Then
+                srdr.Close()
             ElseIf cmdlevel = 2 Then
                 cmdfnd1 = True
 
