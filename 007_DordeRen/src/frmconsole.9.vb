@@ -55,9 +55,11 @@ Partial Public Class frmconsole
                 If dr(7) = False And cmdlevel > 2 Then
 
                 End If
+                dr.Close()
                 Exit Sub
             End If
         End While  'dr.read
+        dr.Close()
 
 
     End Sub 'anglebrac_checkin_thirdlevel_for
@@ -110,7 +112,6 @@ Partial Public Class frmconsole
                 cmd = New OleDbCommand(syntax, con)
                 cmd.Parameters.AddWithValue("@command", comm)
                 dr = cmd.ExecuteReader()
-                dr.Read()
                 While (dr.Read() = True)
 
                     supcmds = supcmds & vbCrLf & dr(1) & Space(40 - Len(dr(1))) & dr(9)
@@ -134,9 +135,11 @@ Partial Public Class frmconsole
             If dr(7) = True And cmdlevel > 3 Then
 
                 cmdfnd1 = False
+                dr.Close()
                 checkthe_commandforhelp_infifthlevel_withoutspace()
             ElseIf dr(7) = False And cmdlevel > 3 Then
                 ' The keyword has no deeper level, but more words were typed. cmdfnd1 stays True.
+                dr.Close()
                 Exit Sub
             ElseIf cmdlevel = 3 Then
 
@@ -186,12 +189,14 @@ Partial Public Class frmconsole
                 If dr(7) = False And cmdlevel > 3 Then
 
                 End If
+                dr.Close()
                 Exit Sub
 
 
             End If
 
         End While  'dr.read
+        dr.Close()
     End Sub
 
     ''' <summary>
@@ -233,7 +238,6 @@ Partial Public Class frmconsole
                 cmd = New OleDbCommand(syntax, con)
                 cmd.Parameters.AddWithValue("@command", comm)
                 dr = cmd.ExecuteReader()
-                dr.Read()
 
                 While (dr.Read() = True)
 
@@ -257,8 +261,10 @@ Partial Public Class frmconsole
             tblind(4) = dr(0)
             If dr(7) = True And cmdlevel > 4 Then
                 cmdfnd1 = False
+                dr.Close()
                 checkthe_commandforhelp_insixthlevel_withoutspace()
             ElseIf dr(7) = False And cmdlevel > 4 Then
+                dr.Close()
 
             ElseIf cmdlevel = 4 Then
                 cmdfnd1 = True
@@ -307,10 +313,12 @@ Partial Public Class frmconsole
                 If dr(7) = False And cmdlevel > 4 Then
 
                 End If
+                dr.Close()
                 Exit Sub
             End If
 
         End While  'dr.read
+        dr.Close()
     End Sub
 
     ''' <summary>
@@ -347,7 +355,6 @@ Partial Public Class frmconsole
                 cmd = New OleDbCommand(syntax, con)
                 cmd.Parameters.AddWithValue("@command", comm)
                 dr = cmd.ExecuteReader()
-                dr.Read()
                 While (dr.Read() = True)
 
                     supcmds = supcmds & vbCrLf & dr(1) & Space(40 - Len(dr(1))) & dr(9)
@@ -371,8 +378,10 @@ Partial Public Class frmconsole
             tblind(5) = dr(0)
             If dr(7) = True And cmdlevel > 5 Then
                 cmdfnd1 = False
+                dr.Close()
                 checkthe_commandforhelp_inseventhlevel_withoutspace()
             ElseIf dr(7) = False And cmdlevel > 5 Then
+                dr.Close()
 
             ElseIf cmdlevel = 5 Then
                 cmdfnd1 = True
@@ -427,9 +436,11 @@ Partial Public Class frmconsole
                 If dr(7) = False And cmdlevel > 5 Then
 
                 End If
+                dr.Close()
                 Exit Sub
             End If
         End While  'dr.read
+        dr.Close()
 
 
     End Sub
