@@ -44,7 +44,6 @@ Partial Public Class frmconsole
                 cmdins = New OleDbCommand(SqlStrevth, con)
                 cmdins.Parameters.AddWithValue("@command", tblin)
                 reader = cmdins.ExecuteReader()
-                reader.Read()
                 While reader.Read
                     ' Command names must be at most 40 characters, because Space rejects a
                     ' negative count. A 4-character name gets 36 spaces.
@@ -69,8 +68,10 @@ Partial Public Class frmconsole
             ' descend into.
             If (reader(7) = True And cmdlevel > 6) Then
                 cmdfnd1 = False
+                reader.Close()
                 checkthe_commandforhelp_ineighthlevel_withoutspace()
             ElseIf (reader(7) = False And cmdlevel > 6) Then
+                reader.Close()
 
             ElseIf cmdlevel = 6 Then
                 cmdfnd1 = True
@@ -112,9 +113,11 @@ Partial Public Class frmconsole
 
                 End If
                 ' Stop at the first placeholder that fits. If none fits, cmdfnd1 stays False.
+                reader.Close()
                 Exit Sub
             End If
         End While
+        reader.Close()
     End Sub
     ''' <summary>
     ''' Same steps as the seventh level, one level deeper: cmds(7) against tblsublabcmds7, under the
@@ -145,7 +148,6 @@ Partial Public Class frmconsole
                 cmdins = New OleDbCommand(SqlStrevth, con)
                 cmdins.Parameters.AddWithValue("@command", tblin)
                 reader = cmdins.ExecuteReader()
-                reader.Read()
                 While reader.Read
                     supcmds = supcmds + vbCrLf & reader(1) & Space(40 - Len(reader(1))) & reader(9)
                 End While
@@ -164,8 +166,10 @@ Partial Public Class frmconsole
             tblind(7) = CInt(reader(0))
             If (reader(7) = True And cmdlevel > 7) Then
                 cmdfnd1 = False
+                reader.Close()
                 checkthe_commandforhelp_inninethlevel_withoutspace()
             ElseIf (reader(7) = False And cmdlevel > 7) Then
+                reader.Close()
 
             ElseIf cmdlevel = 7 Then
                 cmdfnd1 = True
@@ -200,9 +204,11 @@ Partial Public Class frmconsole
                 If reader(7) = False And cmdlevel > 7 Then
 
                 End If
+                reader.Close()
                 Exit Sub
             End If
         End While
+        reader.Close()
     End Sub
     ''' <summary>
     ''' Same steps for cmds(8) against tblsublabcmds8. A single match that has sub-commands
@@ -232,7 +238,6 @@ Partial Public Class frmconsole
                 cmdins = New OleDbCommand(SqlStrevth, con)
                 cmdins.Parameters.AddWithValue("@command", tblin)
                 reader = cmdins.ExecuteReader()
-                reader.Read()
                 While reader.Read
                     supcmds = supcmds + vbCrLf & reader(1) & Space(40 - Len(reader(1))) & reader(9)
                 End While
@@ -251,8 +256,10 @@ Partial Public Class frmconsole
             tblind(8) = CInt(reader(0))
             If (reader(7) = True And cmdlevel > 8) Then
                 cmdfnd1 = False
+                reader.Close()
                 checkthe_commandforhelp_intenthlevel_withoutspace()
             ElseIf (reader(7) = False And cmdlevel > 8) Then
+                reader.Close()
 
             ElseIf cmdlevel = 8 Then
                 cmdfnd1 = True
@@ -287,9 +294,11 @@ Partial Public Class frmconsole
                 If reader(7) = False And cmdlevel > 8 Then
 
                 End If
+                reader.Close()
                 Exit Sub
             End If
         End While
+        reader.Close()
     End Sub
 
 End Class
