@@ -68,6 +68,7 @@ Partial Public Class frmconsole
 
             End Select
         ElseIf cmdrescnt = 1 Then
+            cmdfnd1 = True
 
             Select Case cmdlevel
                 Case 9
