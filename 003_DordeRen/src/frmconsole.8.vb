@@ -100,6 +100,7 @@ Partial Public Class frmconsole
                     oledbcmddr.Read()
                     cmdfnd1 = True
                     tblind(0) = oledbcmddr(0)
+                    oledbcmddr.Close()
                     checkthe_commandforhelp_inseclevel_withoutspace()
                 End If
             End If
@@ -117,8 +118,10 @@ Partial Public Class frmconsole
             ' recognized.
             If (oledbcmddr(13) = True And cmdlevel > 0) Then
                 cmdfnd1 = False
+                oledbcmddr.Close()
                 checkthe_commandforhelp_inseclevel_withoutspace()
             ElseIf (oledbcmddr(13) = False And cmdlevel > 0) Then
+                oledbcmddr.Close()
             ElseIf (cmdlevel = 0) Then
                 cmdfnd1 = True
                 supcmds = supcmds & vbCrLf & oledbcmddr(3) & Space(40 - Len(oledbcmddr(3))) & oledbcmddr(15)
@@ -155,7 +158,6 @@ Partial Public Class frmconsole
                 oledbcmdd = New OleDbCommand("SELECT * From tblsublabcmds1 WHERE tblsublabcmds1.command like ? and ref in(select tblsublabcmds.tbl_index from tblsublabcmds where tblsublabcmds.tbl_index like '" & tblind(0) & "' and tblsublabcmds.ref = " & dev_used_ind & " ) order by tblsublabcmds1.command ", con)
                 oledbcmdd.Parameters.AddWithValue("@command", cmdtyped)
                 cndrde = oledbcmdd.ExecuteReader()
-                cndrde.Read()
                 While (cndrde.Read())
                     supcmds = supcmds & vbCrLf & cndrde(1) & Space(40 - Len(cndrde(1))) & cndrde(9)
                 End While
@@ -173,8 +175,10 @@ Partial Public Class frmconsole
             ' Column 7 of the sub-command tables marks rows that have further sub-commands.
             If (cndrde(7) = True And cmdlevel > 1) Then
                 cmdfnd1 = False
+                cndrde.Close()
                 checkthe_commandforhelp_inthirdlevel_withoutspace()
             ElseIf (cndrde(7) = False And cmdlevel > 1) Then
+                cndrde.Close()
             ElseIf (cmdlevel = 1) Then
                 cmdfnd1 = True
                 supcmds = supcmds & vbCrLf & cndrde(1) & Space(40 - Len(cndrde(1))) & cndrde(9)
@@ -206,9 +210,11 @@ Partial Public Class frmconsole
                 End If
                 ' Only the first accepting placeholder in command order is used, and later ones
                 ' are not checked.
+                cndrde.Close()
                 Return
             End If
         End While
+        cndrde.Close()
     End Sub
     ''' <summary>
     ''' Like anglebrac_checkin_seclevel_forwithoutspace, except that when cmdlevel is 1 it lists the
