@@ -42,7 +42,6 @@ Partial Public Class frmconsole
                 sqlcm = New OleDbCommand(strsql, con)
                 sqlcm.Parameters.AddWithValue("@cmd", cmd)
                 rd = sqlcm.ExecuteReader
-                rd.Read()
                 While rd.Read
                     ' Pads the name to 40 columns before the description, so "show" (4 chars) gets
                     ' 36 spaces. Names must stay under 41 characters, since Space rejects a
@@ -66,8 +65,10 @@ Partial Public Class frmconsole
             ' the next level sets it.
             If rd(7) = True And cmdlevel > 2 Then 'for enter key execution.
                 cmdfnd1 = False
+                rd.Close()
                 Call checkthe_commandforhelp_infourthlevel_withoutspace()
             ElseIf rd(7) = False And cmdlevel > 2 Then
+                rd.Close()
             ElseIf cmdlevel = 2 Then
                 cmdfnd1 = True
                 supcmds &= vbCrLf & rd(1) & Space(40 - Len(rd(1))) & rd(9)
@@ -111,9 +112,11 @@ Partial Public Class frmconsole
                 End If
                 ' Stops at the first accepted entry, so later ones in command order are never
                 ' tried.
+                rd.Close()
                 Exit Sub
             End If
         End While
+        rd.Close()
     End Sub
 
     ''' <summary>
@@ -143,7 +146,6 @@ Partial Public Class frmconsole
                 sqlcm = New OleDbCommand(strsql, con)
                 sqlcm.Parameters.AddWithValue("@cmd", cmd)
                 rd = sqlcm.ExecuteReader
-                rd.Read()
                 While rd.Read
                     supcmds &= vbCrLf & rd(1) & Space(40 - Len(rd(1))) & rd(9)
                 End While
@@ -161,8 +163,10 @@ Partial Public Class frmconsole
             tblind(3) = rd(0)
             If rd(7) = True And cmdlevel > 3 Then 'for enter key execution.
                 cmdfnd1 = False
+                rd.Close()
                 Call checkthe_commandforhelp_infifthlevel_withoutspace()
             ElseIf rd(7) = False And cmdlevel > 3 Then
+                rd.Close()
 
             ElseIf cmdlevel = 3 Then
                 cmdfnd1 = True
@@ -199,9 +203,11 @@ Partial Public Class frmconsole
                 If rd(7) = False And cmdlevel > 3 Then
 
                 End If
+                rd.Close()
                 Exit Sub
             End If
         End While
+        rd.Close()
 
     End Sub
 
@@ -232,7 +238,6 @@ Partial Public Class frmconsole
                 sqlcm = New OleDbCommand(strsql, con)
                 sqlcm.Parameters.AddWithValue("@cmd", cmd)
                 rd = sqlcm.ExecuteReader
-                rd.Read()
                 While rd.Read
                     supcmds &= vbCrLf & rd(1) & Space(40 - Len(rd(1))) & rd(9)
                 End While
@@ -252,8 +257,10 @@ Partial Public Class frmconsole
             tblind(4) = rd(0)
             If rd(7) = True And cmdlevel > 4 Then 'for enter key execution.
                 cmdfnd1 = False
+                rd.Close()
                 Call checkthe_commandforhelp_insixthlevel_withoutspace()
             ElseIf rd(7) = False And cmdlevel > 4 Then
+                rd.Close()
 
             ElseIf cmdlevel = 4 Then
                 cmdfnd1 = True
@@ -289,9 +296,11 @@ Partial Public Class frmconsole
                 If rd(7) = False And cmdlevel > 4 Then
 
                 End If
+                rd.Close()
                 Exit Sub
             End If
         End While
+        rd.Close()
 
     End Sub
 
@@ -322,7 +331,6 @@ Partial Public Class frmconsole
                 sqlcm = New OleDbCommand(strsql, con)
                 sqlcm.Parameters.AddWithValue("@cmd", cmd)
                 rd = sqlcm.ExecuteReader
-                rd.Read()
                 While rd.Read
                     supcmds &= vbCrLf & rd(1) & Space(40 - Len(rd(1))) & rd(9)
                 End While
@@ -341,8 +349,10 @@ Partial Public Class frmconsole
             tblind(5) = rd(0)
             If rd(7) = True And cmdlevel > 5 Then 'for enter key execution.
                 cmdfnd1 = False
+                rd.Close()
                 Call checkthe_commandforhelp_inseventhlevel_withoutspace()
             ElseIf rd(7) = False And cmdlevel > 5 Then
+                rd.Close()
 
             ElseIf cmdlevel = 5 Then
                 cmdfnd1 = True
@@ -379,9 +389,11 @@ Partial Public Class frmconsole
                 If rd(7) = False And cmdlevel > 5 Then
 
                 End If
+                rd.Close()
                 Exit Sub
             End If
         End While
+        rd.Close()
 
     End Sub
 
