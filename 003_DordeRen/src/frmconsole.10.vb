@@ -63,7 +63,6 @@ Partial Public Class frmconsole
                 ocmd = New OleDbCommand(oradb, con)
                 add_helpquery_params(ocmd, commandinsert, 5)
                 ocmd1 = ocmd.ExecuteReader
-                ocmd1.Read()
 
                 While ocmd1.Read = True
 
@@ -100,9 +99,11 @@ Partial Public Class frmconsole
             If ocmd1(7) = True And cmdlevel > 6 Then
                 ' Cleared so that the deeper level alone decides whether the command was found.
                 cmdfnd1 = False
+                ocmd1.Close()
                 checkthe_commandforhelp_ineighthlevel_withoutspace()
 
             ElseIf ocmd1(7) = False And cmdlevel > 6 Then
+                ocmd1.Close()
 
 
             Else
@@ -187,6 +188,7 @@ Partial Public Class frmconsole
             End If
 
         End While
+        ordr2x.Close()
 
     End Sub
     '**********************end of anglebrac_checkin_seventhlevel_forwithoutspace
@@ -222,7 +224,6 @@ Partial Public Class frmconsole
                 ocmd = New OleDbCommand(oradb, con)
                 add_helpquery_params(ocmd, commandinsert, 6)
                 ocmd1 = ocmd.ExecuteReader
-                ocmd1.Read()
 
                 While ocmd1.Read = True
 
@@ -250,9 +251,11 @@ Partial Public Class frmconsole
 
             If ocmd1(7) = True And cmdlevel > 7 Then
                 cmdfnd1 = False
+                ocmd1.Close()
                 checkthe_commandforhelp_inninethlevel_withoutspace()
 
             ElseIf ocmd1(7) = False And cmdlevel > 7 Then
+                ocmd1.Close()
 
 
             Else
@@ -328,6 +331,7 @@ Partial Public Class frmconsole
             End If
 
         End While
+        ordr2x.Close()
 
     End Sub
     '**********************end of anglebrac_checkin_eighthlevel_forwithoutspace
@@ -363,7 +367,6 @@ Partial Public Class frmconsole
                 ocmd = New OleDbCommand(oradb, con)
                 add_helpquery_params(ocmd, commandinsert, 7)
                 ocmd1 = ocmd.ExecuteReader
-                ocmd1.Read()
 
                 While ocmd1.Read = True
 
@@ -391,9 +394,11 @@ Partial Public Class frmconsole
 
             If ocmd1(7) = True And cmdlevel > 8 Then
                 cmdfnd1 = False
+                ocmd1.Close()
                 checkthe_commandforhelp_intenthlevel_withoutspace()
 
             ElseIf ocmd1(7) = False And cmdlevel > 8 Then
+                ocmd1.Close()
 
 
             Else
@@ -469,6 +474,7 @@ Partial Public Class frmconsole
             End If
 
         End While
+        ordr2x.Close()
 
     End Sub
 
