@@ -152,7 +152,7 @@ Partial Public Class frmciscocp
             ' offset within its record.
             For Count = 2 To fld - 1
                 Line = ""
-                If CStr(rs(Count)) <> "" Then
+                If CStr(IIf(IsDBNull(rs(Count)), "", rs(Count))) <> "" Then
                     Line = rs(Count)
 
                 End If
