@@ -30,12 +30,11 @@ Partial Public Class frmciscocp
             iCtr = 0
             Dim devval As String
             Dim configstr As String
-            ' Assigning a NULL first or second column to a String raises an exception, so these
-            ' two columns need values.
-            devval = dtrecd(0)
+            ' A NULL first or second column is written as "<>".
+            devval = CStr(IIf(IsDBNull(dtrecd(0)), "", dtrecd(0)))
             devval = "<" & devval & ">"
             sw.WriteLine(devval)
-            devval = dtrecd(1)
+            devval = CStr(IIf(IsDBNull(dtrecd(1)), "", dtrecd(1)))
             devval = "<" & devval & ">"
             sw.WriteLine(devval)
             ' No EOR is written after a BGP row. A reader must rely on the angle-bracket lines and
@@ -497,11 +496,11 @@ Partial Public Class frmciscocp
                     ' four parts is skipped. If only the current choice is malformed, any
                     ' four-part address replaces it.
                     If UBound(Octets1) = 3 And UBound(octets2) = 3 Then
-                        ipaddr = Octets1(0)
-                        minimum = octets2(0)
+                        ipaddr = Octets1(0).PadLeft(3, "0"c)
+                        minimum = octets2(0).PadLeft(3, "0"c)
                         For i = 1 To 3
-                            ipaddr = ipaddr & Octets1(i)
-                            minimum = minimum & octets2(i)
+                            ipaddr = ipaddr & Octets1(i).PadLeft(3, "0"c)
+                            minimum = minimum & octets2(i).PadLeft(3, "0"c)
                         Next i
                         If ipaddr < minimum Then ipospf = drip(0)
                     ElseIf UBound(octets2) = 3 Then
