@@ -232,10 +232,10 @@ Module modsave
             Dim intcols8 = dr8.FieldCount
             Dim strtmp8 As String
             Dim intrc8 As Integer
-            strtmp8 = dr8.Item(0)
+            strtmp8 = CStr(IIf(IsDBNull(dr8.Item(0)), "", dr8.Item(0)))
             strtmp8 = "<" & strtmp8 & ">"
             sw.WriteLine(strtmp8)
-            strtmp8 = dr8.Item(1)
+            strtmp8 = CStr(IIf(IsDBNull(dr8.Item(1)), "", dr8.Item(1)))
 
             strtmp8 = "<" & strtmp8 & ">"
 
@@ -1216,14 +1216,14 @@ Module modsave
                 Dim checksplitaddr1() As String = Split(drovip.Item(0), ".")
                 If UBound(checksplitaddr) = 3 And UBound(checksplitaddr1) = 3 Then
 
-                    Dim chkipadd3 As String = checksplitaddr(0)
-                    Dim chkipadd31 As String = checksplitaddr1(0)
+                    Dim chkipadd3 As String = checksplitaddr(0).PadLeft(3, "0"c)
+                    Dim chkipadd31 As String = checksplitaddr1(0).PadLeft(3, "0"c)
 
                     For modcnt As Integer = 1 To 3
 
 
-                        chkipadd3 = chkipadd3 & checksplitaddr(modcnt)
-                        chkipadd31 = chkipadd31 & checksplitaddr1(modcnt)
+                        chkipadd3 = chkipadd3 & checksplitaddr(modcnt).PadLeft(3, "0"c)
+                        chkipadd31 = chkipadd31 & checksplitaddr1(modcnt).PadLeft(3, "0"c)
                     Next
 
                     'check which is small
