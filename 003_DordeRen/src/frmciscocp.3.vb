@@ -672,8 +672,8 @@ Partial Public Class frmciscocp
             ' count of the join to split the rows.
             For cblncnt = 2 To cblnreadernum - 1
                 strrr = ""
-                ' CStr of a null column throws, so every joined column must hold a value.
-                If CStr(dbriproutereader(cblncnt)) <> "" Then
+                ' A null column gives an empty line.
+                If CStr(IIf(IsDBNull(dbriproutereader(cblncnt)) = True, "", dbriproutereader(cblncnt))) <> "" Then
                     strrr = dbriproutereader(cblncnt)
                 End If
                 sw.WriteLine(strrr)
