@@ -433,10 +433,10 @@ Partial Public Class frmciscocp
         While dr.Read
             NumofColumns = dr.FieldCount
             count = 0
-            rowstring = dr(0)
+            rowstring = CStr(IIf(IsDBNull(dr(0)), "", dr(0)))
             rowstring = "<" & rowstring & ">"
             sw.WriteLine(rowstring)
-            rowstring = dr(1)
+            rowstring = CStr(IIf(IsDBNull(dr(1)), "", dr(1)))
             rowstring = "<" & rowstring & ">"
             sw.WriteLine(rowstring)
             For count = 2 To NumofColumns - 1 Step 1
