@@ -313,12 +313,12 @@ Partial Public Class frmciscocp
                 Dim res() = Split(str, ".")
                 Dim res1() = Split(r2.Item(0), ".")
                 If UBound(res) = 3 And UBound(res1) = 3 Then
-                    Dim str2 As String = res(0)
-                    Dim str3 As String = res1(0)
+                    Dim str2 As String = res(0).PadLeft(3, "0"c)
+                    Dim str3 As String = res1(0).PadLeft(3, "0"c)
 
                     For i As Integer = 1 To 3
-                        str2 = str2 & res(i)
-                        str3 = str3 & res1(i)
+                        str2 = str2 & res(i).PadLeft(3, "0"c)
+                        str3 = str3 & res1(i).PadLeft(3, "0"c)
                     Next
                     If str2 < str3 Then
                         str = r2.Item(0)
