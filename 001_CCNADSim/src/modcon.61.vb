@@ -1023,7 +1023,7 @@ OUTOFLOOP:
         myReader = myCommand1.ExecuteReader
         len = 0
         Do While myReader.Read()
-            If myReader.Item(0) = src_dev And (myReader.Item(1) <> "UA" Or myReader.Item(1) <> "") Then
+            If myReader.Item(0) = src_dev And (myReader.Item(1) <> "UA" And myReader.Item(1) <> "") Then
                 len = len + 1
             End If
         Loop
@@ -1037,7 +1037,7 @@ OUTOFLOOP:
         Dim myCommand2 As New OleDbCommand("SELECT [" & rdevtble & "].[dev_name], [" & riptbl & "].[ip],[" & riptbl & "].[int_status] FROM " & rdevtble & " INNER JOIN " & riptbl & " ON [" & rdevtble & "].[dev_no]=[" & riptbl & "].[ref]", con)
         myReader = myCommand2.ExecuteReader
         Do While myReader.Read()
-            If myReader.Item(0) = src_dev And (myReader.Item(1) <> "UA" Or myReader.Item(1) <> "") Then
+            If myReader.Item(0) = src_dev And (myReader.Item(1) <> "UA" And myReader.Item(1) <> "") Then
                 source_dev_int(len) = myReader.Item(1)
                 len = len + 1
             End If
