@@ -420,10 +420,10 @@ Module modsave
             Dim intrcount As Integer = rstable.FieldCount
             Dim intvar As Integer = 0
             Dim strtmp As String
-            strtmp = CStr(rstable(0))
+            strtmp = CStr(IIf(IsDBNull(rstable(0)), "", rstable(0)))
             strtmp = "<" & strtmp & ">"
             sw.WriteLine(strtmp)
-            strtmp = CStr(rstable(1))
+            strtmp = CStr(IIf(IsDBNull(rstable(1)), "", rstable(1)))
             strtmp = "<" & strtmp & ">"
             sw.WriteLine(strtmp)
             intvar = 2
@@ -957,9 +957,7 @@ Module modsave
             ' the fixed column count.
             While intvar <= intrcount - 1
                 strtmp = ""
-                ' There is no null check here, unlike the table dumps, so CStr throws on a null
-                ' column in the joined rows.
-                If CStr(rstable(intvar)) <> "" Then
+                If CStr(IIf(IsDBNull(rstable(intvar)), "", rstable(intvar))) <> "" Then
                     strtmp = CStr(rstable(intvar))
 
                 End If
@@ -1004,8 +1002,7 @@ Module modsave
             intvar = 2
             While intvar <= intrcount - 1
                 strtmp = ""
-                ' CStr is applied without a null check, so a null in any joined column throws.
-                If CStr(rstable(intvar)) <> "" Then
+                If CStr(IIf(IsDBNull(rstable(intvar)), "", rstable(intvar))) <> "" Then
                     strtmp = CStr(rstable(intvar))
 
                 End If
