@@ -255,7 +255,7 @@ Partial Module modciscocp
                         ElseIf basip > 127 And basip < 192 Then
                             str = str & Space(6) & basip & "." & m_len & ".0.0 is subnetted, 1 subnets " & vbCrLf & "R       " & fsubnet & " [170/284160] via " & redipadd & " " & via_ip
                         ElseIf basip > 191 And basip < 224 Then
-                            str = str & Space(6) & fsubnet & " is subnetted, 1 subnets " & vbCrLf & "D EX      " & fsubnet & " [170/284160] via " & redipadd & " " & via_ip
+                            str = str & Space(6) & fsubnet & " is subnetted, 1 subnets " & vbCrLf & "R       " & fsubnet & " [170/284160] via " & redipadd & " " & via_ip
                         End If
                     End If
                     protip.Close()
@@ -304,7 +304,7 @@ Partial Module modciscocp
                         End If
                     Else
                         If via_ip(i) = "NA" Then
-                            iout = iout & vbCrLf & "C      is directly connected, " & out_interface(i)
+                            iout = iout & vbCrLf & "C      is directly connected, " & str1
                         Else
                             iout = iout & vbCrLf & strtmp & "                                   [110/324] via " & via_ip(i) & ", 00:00:08, " & str1   'str1 = out interface
                         End If
@@ -353,7 +353,7 @@ Partial Module modciscocp
                         End If
                     Else
                         If via_ip(i) = "NA" Then
-                            iout = iout & vbCrLf & "C      is directly connected, " & out_interface(i)
+                            iout = iout & vbCrLf & "C      is directly connected, " & str1
                         Else
                             iout = iout & vbCrLf & strtmp & "                                   [110/324] via " & via_ip(i) & ", 00:00:08, " & str1 'str1 = outinterface
                         End If
@@ -401,7 +401,7 @@ Partial Module modciscocp
                         End If
                     Else
                         If via_ip(i) = "NA" Then
-                            iout = iout & vbCrLf & "C          is directly connected, " & out_interface(i)
+                            iout = iout & vbCrLf & "C          is directly connected, " & str1
                         Else
                             iout = iout & vbCrLf & strtmp & "                                   [110/324] via " & via_ip(i) & ", 00:00:08, " & str1 'str1 = outinterface
                         End If
@@ -477,6 +477,7 @@ Partial Module modciscocp
                 eiarp2 = comm2.ExecuteReader()
                 eiarp2.Read()
                 eia = eiarp2.Item(0)
+                eiarp2.Close()
                 eiapr2 = eiapr2 & vbCrLf & "P " & fsubnet & " " & eiastr & ", " & eia & " successors, FD is - " & vbCrLf & "via " & hopi & ", " & via_cintname & vbCrLf
             End If
         End While
