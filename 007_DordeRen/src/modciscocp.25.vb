@@ -125,6 +125,7 @@ Partial Module modciscocp
             End While
             not2reader.Close()
         End If
+        reader.Close()
         towrite = opstring
         Return towrite
     End Function
@@ -192,7 +193,9 @@ Partial Module modciscocp
                 compip = segip(0) & "." & segip(1) & "." & segip(2) & "." & segip(3)
                 opstring = opstring & compip & vbCrLf
             End While
+            not2reader.Close()
         End If
+        reader.Close()
         towrite = opstring
         Return towrite
     End Function
