@@ -365,7 +365,7 @@ Partial Module modciscocp
                         ElseIf CDbl(ip) > 127 And CDbl(ip) < 192 Then
                             tmp = tmp & Space(6) & ip & "." & oct2 & ".0.0 is subnetted, 1 subnets " & vbCrLf & "R       " & int & " [170/284160] via " & nx_ip & " " & nx_int
                         ElseIf CDbl(ip) > 191 And CDbl(ip) < 224 Then
-                            tmp = tmp & Space(6) & int & " is subnetted, 1 subnets " & vbCrLf & "D EX      " & int & " [170/284160] via " & nx_ip & " " & nx_int
+                            tmp = tmp & Space(6) & int & " is subnetted, 1 subnets " & vbCrLf & "R       " & int & " [170/284160] via " & nx_ip & " " & nx_int
                         End If
                     End If
                     ospterm.Close()
@@ -421,7 +421,7 @@ Partial Module modciscocp
                         'sum of string of same subnet if already used..
                     Else
                         If via_ip(i) = "NA" Then
-                            tempstring = tempstring & vbCrLf & "C      is directly connected, " & out_interface(i)
+                            tempstring = tempstring & vbCrLf & "C      is directly connected, " & ospess
                         Else
                             tempstring = tempstring & vbCrLf & strtmp & "                                   [110/324] via " & via_ip(i) & ", 00:00:08, " & ospess
                         End If
@@ -472,7 +472,7 @@ Partial Module modciscocp
                         'sum of string of same subnet if already used..
                     Else
                         If via_ip(i) = "NA" Then
-                            tempstring = tempstring & vbCrLf & "C      is directly connected, " & out_interface(i)
+                            tempstring = tempstring & vbCrLf & "C      is directly connected, " & ospess
                         Else
                             tempstring = tempstring & vbCrLf & strtmp & "                                   [110/324] via " & via_ip(i) & ", 00:00:08, " & ospess
                         End If
