@@ -52,7 +52,7 @@ Partial Module modciscocp
                         End If
                     Else
                         If via_ip(i) = "NA" Then
-                            tmp = tmp & vbCrLf & "C          is directly connected, " & out_interface(i)
+                            tmp = tmp & vbCrLf & "C          is directly connected, " & out_inter
                         Else
                             tmp = tmp & vbCrLf & strtmp & "                                   [110/324] via " & via_ip(i) & ", 00:00:08, " & out_inter
                         End If
@@ -144,6 +144,7 @@ Partial Module modciscocp
                 reader2 = cmd2.ExecuteReader
                 reader2.Read()
                 no = reader2(0)
+                reader2.Close()
                 tmp = tmp & vbCrLf & "P " & tmpcell & " " & fd & ", " & no & " successors, FD is - " & vbCrLf & "via " & code & ", " & nexthoped & vbCrLf
             End If
         Loop
@@ -279,6 +280,7 @@ Partial Module modciscocp
             reader1.Close()
 
         End If
+        reader.Close()
         Return tmp
     End Function
 
@@ -345,8 +347,10 @@ Partial Module modciscocp
                 calcsub = netaddr(0) & "." & netaddr(1) & "." & netaddr(2) & "." & netaddr(3)
                 tmp = tmp & calcsub & vbCrLf
             Loop
+            reader1.Close()
 
         End If
+        reader.Close()
         Return tmp
     End Function
 
