@@ -252,10 +252,11 @@ Partial Module modciscocp
                     For k As Integer = 0 To UBound(eigrpnet) Step 1
                         segip(k) = CLng(eigrpnet(k)) And CLng(eigrpmsk(k))
                     Next
+                    compip = segip(0) & "." & segip(1) & "." & segip(2) & "." & segip(3)
+                    opstring = opstring & compip & vbCrLf
                 End If
-                compip = segip(0) & "." & segip(1) & "." & segip(2) & "." & segip(3)
-                opstring = opstring & compip & vbCrLf
             End While
+            not2reader.Close()
         End If
         reader.Close()
         towrite = opstring
@@ -305,7 +306,7 @@ Partial Module modciscocp
         ' nothing is written and buffer1 ends up holding only a line break.
         If asrtid Then
             towrite = "BGP currently operating :" & vbCrLf & "AS: " & asrtid & vbCrLf & "Router ID: " & routerid
-            towrite = "Neighbor           V  AS      MsgRcvd  MsgSent  Up/Down  State/PfxRcd"
+            towrite = towrite & vbCrLf & "Neighbor           V  AS      MsgRcvd  MsgSent  Up/Down  State/PfxRcd"
             Dim bgpneipcmd As New OleDbCommand("select ip_add from " & bgpdevtbl & " inner join " & bgpiptbl & " on " & bgpdevtbl & ".dev_no=" & bgpiptbl & ".ref where " & bgpdevtbl & ".dev_name=? and " & bgpiptbl & ".nw_protocol='b' and " & bgpiptbl & ".int_status=yes", con)
             bgpneipcmd.Parameters.AddWithValue("?", If(deviceused, ""))
             reader = bgpneipcmd.ExecuteReader
@@ -319,6 +320,7 @@ Partial Module modciscocp
                 If bgpneiread.HasRows Then
                     bgpneiread.Read()
                     bgpneiip = bgpneiread(0)
+                    bgpneiread.Close()
                     ' bgp_negtbl is a fixed table name, unlike the per-protocol tables named in
                     ' the module fields.
                     bgpipcmd = New OleDbCommand("select neg_asnum,neg_conn,shutdown from bgp_negtbl where neg_ip=? and ref=" & bgpdevno, con)
@@ -337,7 +339,8 @@ Partial Module modciscocp
                         ' values make Space raise an error.
                         towrite = towrite & vbCrLf & bgpneiip & Space(19 - Len(bgpneiip)) & "4  " & ashere & Space(8 - Len(CStr(ashere))) & "-        -        never    estab"
                     End If
-
+                Else
+                    bgpneiread.Close()
                 End If
             End While
             reader.Close()
