@@ -93,7 +93,7 @@ Partial Module modciscocp
         readerrd.Close()
         ipv6route = fndipv6routingmode(deviceused)
         Dim strin = "Codes: C - Connected, L - Local, S - Static, R - RIP, B - BGP" + vbNewLine + Space(7) + "U - Per-user Static route" + vbNewLine + Space(7) + "I1 - ISIS L1, I2 - ISIS L2, IA - ISIS interarea" + vbNewLine + Space(7) + "O - OSPF intra, OI - OSPF inter, OE1 - OSPF ext 1, OE2 - OSPF ext 2"
-        strin = vbNewLine
+        strin = strin & vbNewLine
         If (ipv6route = "enable") Then
             ' Rows whose full address is still "UA" (unset) are left out, so they get neither a C
             ' nor an L line.
