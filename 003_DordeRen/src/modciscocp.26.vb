@@ -409,10 +409,11 @@ Partial Module modciscocp
                     For t As Integer = 0 To UBound(arr1)
                         netaddr(t) = arr1(t) And arr2(t)
                     Next
+                    calcsub = netaddr(0) & "." & netaddr(1) & "." & netaddr(2) & "." & netaddr(3)
+                    tmp = tmp & calcsub & vbCrLf
                 End If
-                calcsub = netaddr(0) & "." & netaddr(1) & "." & netaddr(2) & "." & netaddr(3)
-                tmp = tmp & calcsub & vbCrLf
             Loop
+            reader1.Close()
         End If
         reader.Close()
 
@@ -457,7 +458,7 @@ Partial Module modciscocp
         ' running.
         If lasnum <> vbEmpty Then
             tmp = "BGP currently operating :" & vbCrLf & "AS: " & lasnum & vbCrLf & "Router ID: " & maxipadd
-            tmp = "Neighbor           V  AS      MsgRcvd  MsgSent  Up/Down  State/PfxRcd"
+            tmp = tmp & vbCrLf & "Neighbor           V  AS      MsgRcvd  MsgSent  Up/Down  State/PfxRcd"
 
             cmd = New OleDbCommand("select ip_add from " & bgpdevtbl & " inner join " & bgpiptbl & " on " & bgpdevtbl & ".dev_no=" & bgpiptbl & ".ref where " & bgpdevtbl & ".dev_name=? and " & bgpiptbl & ".nw_protocol='b' and " & bgpiptbl & ".int_status=yes", con)
             cmd.Parameters.AddWithValue("@dev_name", If(deviceused, ""))
@@ -475,6 +476,7 @@ Partial Module modciscocp
                 If reader1.HasRows Then
                     reader1.Read()
                     Dim chkipadd As String = reader1(0)
+                    reader1.Close()
 
                     cmd = New OleDbCommand("select neg_asnum,neg_conn,shutdown from bgp_negtbl where neg_ip=? and ref=" & bgpnegid, con)
                     cmd.Parameters.AddWithValue("@neg_ip", chkipadd)
@@ -490,8 +492,10 @@ Partial Module modciscocp
                     rdr1.Close()
                     ' A neighbour is listed only when connected and not shut down.
                     If neg_conn = True And shutst = False Then
-                        tmp = tmp & vbCrLf & chkipadd & Space(19 - Len(chkipadd)) & "4  " & rasnum & Space(8 - Len(CStr(lasnum))) & "-        -        never    estab"
+                        tmp = tmp & vbCrLf & chkipadd & Space(19 - Len(chkipadd)) & "4  " & rasnum & Space(8 - Len(CStr(rasnum))) & "-        -        never    estab"
                     End If
+                Else
+                    reader1.Close()
                 End If
             Loop
             dr.Close()
