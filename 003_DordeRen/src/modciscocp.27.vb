@@ -214,7 +214,7 @@ Partial Module modciscocp
         Dim bufferipv6Route As String = "Codes: C - Connected, L - Local, S - Static, R - RIP, B - BGP" & vbNewLine & Space(7) & "U - Per-user Static route" & vbNewLine & _
         Space(7) & "I1 - ISIS L1, I2 - ISIS L2, IA - ISIS interarea" & vbNewLine & _
         Space(7) & "O - OSPF intra, OI - OSPF inter, OE1 - OSPF ext 1, OE2 - OSPF ext 2"
-        bufferipv6Route = vbNewLine
+        bufferipv6Route = bufferipv6Route & vbNewLine
         ' Connected and local routes are listed only when unicast routing is enabled. The
         ' FE80::/10 and FF00::/8 entries below are always added.
         If ipmode = "enable" Then
