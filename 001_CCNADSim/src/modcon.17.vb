@@ -67,6 +67,7 @@ Partial Module modcon
                     buffer = buffer & eigrpadd & vbCrLf
                 End If
             End While
+            eigrpir.Close()
         End If
         eigrpdr.Close()
 
