@@ -417,15 +417,14 @@ Partial Module modcon
                 mask = r2.Item(1)
                 network = Split(int_name, ".")
                 netwk_addr = Split(mask, ".")
-                ' temp_arr is shared across rows. An address that does not split into four parts
-                ' therefore prints the previous row's network, or only dots on the first row.
+                ' An address that does not split into four parts prints no network line.
                 If UBound(network) = 3 Then
                     For j As Integer = 0 To UBound(network)
                         temp_arr(j) = network(j) And netwk_addr(j)
                     Next
+                    subnet = temp_arr(0) & "." & temp_arr(1) & "." & temp_arr(2) & "." & temp_arr(3)
+                    tmpstr = tmpstr & subnet & vbNewLine
                 End If
-                subnet = temp_arr(0) & "." & temp_arr(1) & "." & temp_arr(2) & "." & temp_arr(3)
-                tmpstr = tmpstr & subnet & vbNewLine
             End While
             r2.Close()
         End If
@@ -483,9 +482,9 @@ Partial Module modcon
                     For j As Integer = 0 To UBound(network)
                         temp_arr(j) = network(j) And netwk_addr(j)
                     Next
+                    subnet = temp_arr(0) & "." & temp_arr(1) & "." & temp_arr(2) & "." & temp_arr(3)
+                    tmpstr = tmpstr & subnet & vbNewLine
                 End If
-                subnet = temp_arr(0) & "." & temp_arr(1) & "." & temp_arr(2) & "." & temp_arr(3)
-                tmpstr = tmpstr & subnet & vbNewLine
             End While
             r2.Close()
         End If
