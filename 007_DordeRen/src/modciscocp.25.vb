@@ -113,15 +113,14 @@ Partial Module modciscocp
                 Dim nemaskadd As String = not2reader(1)
                 Dim ospfnet() As String = Split(neipadd, ".")
                 Dim ospfmsk() As String = Split(nemaskadd, ".")
-                ' If an address doesn't split into four parts, segip keeps the previous row's
-                ' octets (empty on the first row), and those are printed again.
+                ' An address that doesn't split into four parts prints no network line.
                 If UBound(ospfnet) = 3 Then
                     For k As Integer = 0 To UBound(ospfnet) Step 1
                         segip(k) = CLng(ospfnet(k)) And CLng(ospfmsk(k))
                     Next
+                    compip = segip(0) & "." & segip(1) & "." & segip(2) & "." & segip(3)
+                    opstring = opstring & compip & vbCrLf
                 End If
-                compip = segip(0) & "." & segip(1) & "." & segip(2) & "." & segip(3)
-                opstring = opstring & compip & vbCrLf
             End While
             not2reader.Close()
         End If
@@ -189,9 +188,9 @@ Partial Module modciscocp
                     For k As Integer = 0 To UBound(ripnet) Step 1
                         segip(k) = CLng(ripnet(k)) And CLng(ripmsk(k))
                     Next
+                    compip = segip(0) & "." & segip(1) & "." & segip(2) & "." & segip(3)
+                    opstring = opstring & compip & vbCrLf
                 End If
-                compip = segip(0) & "." & segip(1) & "." & segip(2) & "." & segip(3)
-                opstring = opstring & compip & vbCrLf
             End While
             not2reader.Close()
         End If
