@@ -273,9 +273,9 @@ Partial Module modciscocp
                     For t As Integer = 0 To UBound(arr1)
                         netaddr(t) = arr1(t) And arr2(t)
                     Next
+                    calcsub = netaddr(0) & "." & netaddr(1) & "." & netaddr(2) & "." & netaddr(3)
+                    tmp = tmp & calcsub & vbCrLf
                 End If
-                calcsub = netaddr(0) & "." & netaddr(1) & "." & netaddr(2) & "." & netaddr(3)
-                tmp = tmp & calcsub & vbCrLf
             Loop
             reader1.Close()
 
@@ -343,9 +343,9 @@ Partial Module modciscocp
                     For t As Integer = 0 To UBound(arr1)
                         netaddr(t) = arr1(t) And arr2(t)
                     Next
+                    calcsub = netaddr(0) & "." & netaddr(1) & "." & netaddr(2) & "." & netaddr(3)
+                    tmp = tmp & calcsub & vbCrLf
                 End If
-                calcsub = netaddr(0) & "." & netaddr(1) & "." & netaddr(2) & "." & netaddr(3)
-                tmp = tmp & calcsub & vbCrLf
             Loop
             reader1.Close()
 
