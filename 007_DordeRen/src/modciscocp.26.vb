@@ -183,10 +183,11 @@ Partial Module modciscocp
         Dim cmareanumn As New OleDbCommand("select count(int_area_num) from IPV6_OSPF_Info where ref=" & rdeve, con)
         readerospf = cmareanumn.ExecuteReader()
         readerospf.Read()
+        areanum = readerospf(0)
+        readerospf.Close()
         ' Counts only non-null int_area_num values. The "1 normal 0 stub 0 nssa" text stays fixed
         ' whatever the count.
-        If readerospf(0) <> 0 Then
-            areanum = readerospf(0)
+        If areanum <> 0 Then
             strin = strin & vbNewLine & "Number of areas in this router is " & areanum & ". 1 normal 0 stub 0 nssa"
             Dim cmintaread As New OleDbCommand("select int_area_num from IPV6_OSPF_Info where ref=" & rdeve, con)
             readerospf = cmintaread.ExecuteReader()
@@ -275,6 +276,7 @@ Partial Module modciscocp
                     strin = strin & vbNewLine & Space(5) & riniface
                 End If
             End While
+            readerrip.Close()
             If strin <> "" Then
                 strin = strin + vbNewLine & "-- output omitted for brevity --"
             End If
