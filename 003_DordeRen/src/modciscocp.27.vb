@@ -306,8 +306,9 @@ Partial Module modciscocp
         cm = New OleDbCommand("select count(int_area_num) from IPV6_OSPF_Info where ref=" & deffpos, con)
         dr = cm.ExecuteReader()
         dr.Read()
-        If dr(0) <> 0 Then
-            no_area = dr(0)
+        no_area = dr(0)
+        dr.Close()
+        If no_area <> 0 Then
             bufferIPv6ospf = bufferIPv6ospf & vbNewLine & "Number of areas in this router is " & no_area & ". 1 normal 0 stub 0 nssa"
             cm = New OleDbCommand("select int_area_num from IPV6_OSPF_Info where ref=" & deffpos, con)
             dr = cm.ExecuteReader()
