@@ -77,6 +77,7 @@ Partial Module modciscocp
                     buffer = buffer & vbNewLine & Space(5) & int1
                 End If
             End While
+            getdata.Close()
             ' The footer is added only when something was printed.
             If buffer <> "" Then
                 buffer = buffer & vbNewLine & "-- output omitted for brevity --"
