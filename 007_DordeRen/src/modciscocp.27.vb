@@ -263,8 +263,9 @@ Partial Module modciscocp
                 ipadd = rec1.Item(0)
             End If
             rec1.Close()
-            ' ipnew is rebuilt for each row, so buffer1 receives only the last matching map.
-            ipnew = functocheck_waninterfaces(rec.Item(1)) & " (" & ipadd & ") : ip " & rec.Item(2) & " " & "dlci " & rec.Item(3) & ", Dynamic,"
+            ' Each row adds its map line to ipnew.
+            If ipnew <> "" Then ipnew = ipnew & vbNewLine
+            ipnew = ipnew & functocheck_waninterfaces(rec.Item(1)) & " (" & ipadd & ") : ip " & rec.Item(2) & " " & "dlci " & rec.Item(3) & ", Dynamic,"
             If rec.Item(4) = True Then
                 ipnew = ipnew & " Broadcast,"
             End If
@@ -292,10 +293,11 @@ Partial Module modciscocp
             ifacetype = rec.Item(3)
             Dim ipenc As String = rec.Item(11)
             Dim lmityp As String = rec.Item(15)
-            ' Interfaces with other encapsulations are skipped. Each frame relay row replaces
-            ' lmiinfo, so only the last one is shown.
+            ' Interfaces with other encapsulations are skipped. Each frame relay row adds its
+            ' block to lmiinfo.
             If ipenc = "framerelay" Then
-                lmiinfo = "LMI Statistics for interface " & ifacetype & " (Frame Relay DTE) LMI TYPE= " & lmityp & vbNewLine & "Invalid Unnumbered info" & Space(1) & "0     Invalid Prot Disc" & Space(5) & "0" & vbNewLine & "Invalid dummy call ref" & Space(2) & "0     Invalid Msg Type" & Space(6) & "0" & vbNewLine & "Invalid Status Message" & Space(2) & "0     Invalid Lock Shift" & Space(4) & "0" & vbNewLine & "Invalid Information ID" & Space(2) & "0     Invalid Report IE Len 0" & vbNewLine & "Invalid Report Request  0     Invalid Keep IE Len" & Space(3) & "0" & vbNewLine & "Num Status Enq. Sent" & Space(4) & "9     Num Status msgs Rcvd  0" & vbNewLine & "Num Update Status Rcvd" & Space(2) & "0     Num Status Timeouts" & Space(3) & "9"
+                If lmiinfo <> "" Then lmiinfo = lmiinfo & vbNewLine
+                lmiinfo = lmiinfo & "LMI Statistics for interface " & ifacetype & " (Frame Relay DTE) LMI TYPE= " & lmityp & vbNewLine & "Invalid Unnumbered info" & Space(1) & "0     Invalid Prot Disc" & Space(5) & "0" & vbNewLine & "Invalid dummy call ref" & Space(2) & "0     Invalid Msg Type" & Space(6) & "0" & vbNewLine & "Invalid Status Message" & Space(2) & "0     Invalid Lock Shift" & Space(4) & "0" & vbNewLine & "Invalid Information ID" & Space(2) & "0     Invalid Report IE Len 0" & vbNewLine & "Invalid Report Request  0     Invalid Keep IE Len" & Space(3) & "0" & vbNewLine & "Num Status Enq. Sent" & Space(4) & "9     Num Status msgs Rcvd  0" & vbNewLine & "Num Update Status Rcvd" & Space(2) & "0     Num Status Timeouts" & Space(3) & "9"
             End If
         End While
         rec.Close()
