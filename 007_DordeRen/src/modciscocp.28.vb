@@ -259,6 +259,7 @@ Partial Module modciscocp
                 ipAd2 = rdr(0)
                 rdr.Close()
             Else
+                rdr.Close()
                 cmddd3 = New OleDbCommand("select beg_in_global from nat_pool", con)
                 rdr = cmddd3.ExecuteReader()
                 If rdr.HasRows Then
@@ -267,6 +268,7 @@ Partial Module modciscocp
                 Else
                     ipAd2 = ipAd
                 End If
+                rdr.Close()
             End If
 
 
