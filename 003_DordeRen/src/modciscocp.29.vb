@@ -95,7 +95,8 @@ Partial Module modciscocp
 
             intmtch = functocheck_waninterfaces(intmtch)
 
-            returnstring = intmtch + " (" + subintnum + ")" + " : ip " & _
+            If returnstring <> "" Then returnstring = returnstring & vbCrLf
+            returnstring = returnstring & intmtch + " (" + subintnum + ")" + " : ip " & _
                 oledbreader1(2) & " " & "dlci " & oledbreader1(3) & ", Dynamic,"
 
             If oledbreader1(4) = True Then
@@ -140,10 +141,10 @@ Partial Module modciscocp
             interface_type = oledbreader1(11)
             lmitype = oledbreader1(15)
 
-            ' Only "framerelay" rows produce text, and a later matching row replaces an earlier
-            ' one.
+            ' Only "framerelay" rows produce text, each row adding its block.
             If interface_type = "framerelay" Then
-                returnstring = "LMI Statistics for interface " + intmtch + " (Frame Relay DTE) LMI TYPE= " + lmitype + vbCrLf + _
+                If returnstring <> "" Then returnstring = returnstring & vbCrLf
+                returnstring = returnstring & "LMI Statistics for interface " + intmtch + " (Frame Relay DTE) LMI TYPE= " + lmitype + vbCrLf + _
                                 "Invalid Unnumbered info" + Space(1) + "0" + _
                                 "     Invalid Prot Disc" + Space(5) + "0" + vbCrLf + _
                                 "Invalid dummy call ref" + Space(2) + "0" + "     Invalid Msg Type" + Space(6) + "0" + vbCrLf + _
@@ -410,6 +411,7 @@ Partial Module modciscocp
                 oledbreader1.Close()
 
             Else
+                oledbreader1.Close()
                 selectcmd = New OleDb.OleDbCommand("select beg_in_global from nat_pool", con)
                 oledbreader1 = selectcmd.ExecuteReader()
                 If oledbreader1.HasRows Then
@@ -418,6 +420,7 @@ Partial Module modciscocp
                 Else
                     telnetsess_ip = ipadd
                 End If
+                oledbreader1.Close()
             End If
 
 
