@@ -400,6 +400,7 @@ Partial Module modciscocp
                 ElseIf rd(7) = True Then
                     tblind(1) = rd(0)
                     checkthecommand_inthirdlevel(cmdtypedsplit(2), prompttemp, strdocmd, docmdpmt)
+                    Exit While
                 End If
             End If
 
