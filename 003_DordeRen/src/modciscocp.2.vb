@@ -61,7 +61,13 @@ Partial Module modciscocp
                 prompt = prompttemp
                 scmds(1) = cmdrd(1)
                 cmdrd.Close()
-                Call checkthecommand_inthirdlevel(cmdtypedsplit(2), prompttemp, strdocmd, docmdpmt)
+                If UBound(cmdtypedsplit) > 1 Then
+                    Call checkthecommand_inthirdlevel(cmdtypedsplit(2), prompttemp, strdocmd, docmdpmt)
+                Else
+                    cmdfnd = True
+                    cmdstatus = True
+                    incompcmd = True
+                End If
             End If
 
             ' If no exact row exists, nothing is set and the flags keep their earlier values.
@@ -522,7 +528,7 @@ Partial Module modciscocp
                     tblind(1) = cmdrdsl(0)
 
                     Call checkthecommand_inthirdlevel(cmdtypedsplit(2), prompttemp, strdocmd, docmdpmt)
-
+                    Exit While
                 End If
             End If
 
