@@ -374,6 +374,8 @@ Partial Module modciscocp
         'do the final carriage return if and only if the thing is not empty
         If StrComp(Trim(buff), "") <> 0 Then
             buffer1 = buff & vbCrLf
+        Else
+            buffer1 = ""
         End If
 
     End Sub
@@ -417,31 +419,31 @@ Partial Module modciscocp
             End If
 
             If StrComp(dest_ip_mask, "0.0.0.0") = 0 And StrComp(src_addr, "255.255.255.255") = 0 And StrComp(src_mask, "0.0.0.0") = 0 And StrComp(prot, "255.255.255.255") = 0 Then
-                buff = buff & vbCrLf & "Extended IP access-list " & acc_no & vbCrLf & pacc_type & " " & dest_addrake & " any any"
+                buff = buff & vbCrLf & "Extended IP access-list " & acc_no & vbCrLf & pacc_type & " " & dest_addrake & " any" & fmtaclport(src_wmask, CStr(ref)) & " any"
             ElseIf StrComp(dest_ip_mask, "0.0.0.0") = 0 And StrComp(src_addr, "255.255.255.255") = 0 And StrComp(prot, "0.0.0.0") = 0 Then
                 ' "UA" in dest_port means no port, so the port part is left off.
                 If StrComp(dest_port, "UA") <> 0 Then
-                    buff = buff & vbCrLf & "Extended IP access-list " & acc_no & vbCrLf & pacc_type & " " & dest_addrake & " any host " & src_mask & " " & dest_port & " " & port
+                    buff = buff & vbCrLf & "Extended IP access-list " & acc_no & vbCrLf & pacc_type & " " & dest_addrake & " any" & fmtaclport(src_wmask, CStr(ref)) & " host " & src_mask & " " & dest_port & " " & port
                 ElseIf StrComp(dest_port, "UA") = 0 Then
-                    buff = buff & vbCrLf & "Extended IP access-list " & acc_no & vbCrLf & pacc_type & " " & dest_addrake & " any host " & src_mask
+                    buff = buff & vbCrLf & "Extended IP access-list " & acc_no & vbCrLf & pacc_type & " " & dest_addrake & " any" & fmtaclport(src_wmask, CStr(ref)) & " host " & src_mask
                 End If
             ElseIf StrComp(src_mask, "0.0.0.0") = 0 And StrComp(prot, "255.255.255.255") = 0 And StrComp(src_addr, "0.0.0.0") = 0 Then
                 If StrComp(dest_port, "UA") <> 0 Then
-                    buff = buff & vbCrLf & "Extended IP access-list " & acc_no & vbCrLf & pacc_type & " " & dest_addrake & " host " & dest_ip_mask & " any " & dest_port & " " & port
+                    buff = buff & vbCrLf & "Extended IP access-list " & acc_no & vbCrLf & pacc_type & " " & dest_addrake & " host " & dest_ip_mask & fmtaclport(src_wmask, CStr(ref)) & " any " & dest_port & " " & port
                 ElseIf StrComp(dest_port, "UA") = 0 Then
-                    buff = buff & vbCrLf & "Extended IP access-list " & acc_no & vbCrLf & pacc_type & " " & dest_addrake & " host " & dest_ip_mask & " any"
+                    buff = buff & vbCrLf & "Extended IP access-list " & acc_no & vbCrLf & pacc_type & " " & dest_addrake & " host " & dest_ip_mask & fmtaclport(src_wmask, CStr(ref)) & " any"
                 End If
             ElseIf StrComp(src_mask, "0.0.0.0") = 0 And StrComp(prot, "255.255.255.255") = 0 And StrComp(src_addr, "0.0.0.0") <> 0 Then
                 If StrComp(dest_port, "UA") <> 0 Then
-                    buff = buff & vbCrLf & "Extended IP access-list " & acc_no & vbCrLf & pacc_type & " " & dest_addrake & " " & dest_ip_mask & " " & src_addr & " any " & dest_port & " " & port
+                    buff = buff & vbCrLf & "Extended IP access-list " & acc_no & vbCrLf & pacc_type & " " & dest_addrake & " " & dest_ip_mask & " " & src_addr & fmtaclport(src_wmask, CStr(ref)) & " any " & dest_port & " " & port
                 ElseIf StrComp(dest_port, "UA") = 0 Then
-                    buff = buff & vbCrLf & "Extended IP access-list " & acc_no & vbCrLf & pacc_type & " " & dest_addrake & " " & dest_ip_mask & " " & src_addr & " any"
+                    buff = buff & vbCrLf & "Extended IP access-list " & acc_no & vbCrLf & pacc_type & " " & dest_addrake & " " & dest_ip_mask & " " & src_addr & fmtaclport(src_wmask, CStr(ref)) & " any"
                 End If
             Else
                 If StrComp(dest_port, "UA") <> 0 Then
-                    buff = buff & vbCrLf & "Extended IP access-list " & acc_no & vbCrLf & pacc_type & " " & dest_addrake & " " & dest_ip_mask & " " & src_addr & " " & src_mask & " " & prot & " " & dest_port & " " & port
+                    buff = buff & vbCrLf & "Extended IP access-list " & acc_no & vbCrLf & pacc_type & " " & dest_addrake & " " & dest_ip_mask & " " & src_addr & fmtaclport(src_wmask, CStr(ref)) & " " & src_mask & " " & prot & " " & dest_port & " " & port
                 ElseIf StrComp(dest_port, "UA") = 0 Then
-                    buff = buff & vbCrLf & "Extended IP access-list " & acc_no & vbCrLf & pacc_type & " " & dest_addrake & " " & dest_ip_mask & " " & src_addr & " " & src_mask & " " & prot
+                    buff = buff & vbCrLf & "Extended IP access-list " & acc_no & vbCrLf & pacc_type & " " & dest_addrake & " " & dest_ip_mask & " " & src_addr & fmtaclport(src_wmask, CStr(ref)) & " " & src_mask & " " & prot
                 End If
             End If
 
@@ -496,12 +498,19 @@ Partial Module modciscocp
             If StrComp(src_addr, "0.0.0.0") = 0 And StrComp(src_mask, "255.255.255.255") = 0 And StrComp(dest_ada, "0.0.0.0") = 0 And StrComp(dest_mask, "255.255.255.255") = 0 Then
                 buff = buff & vbCrLf & "Extended IP access list " & bus & vbCrLf & pacc_type & " " & prot & " any any"
             Else
-                buff = buff & vbCrLf & "Extended IP access list " & bus & vbCrLf & pacc_type & " " & prot & " host " & src_addr & " " & dest_ada & " " & dest_mask
+                buff = buff & vbCrLf & "Extended IP access list " & bus & vbCrLf & pacc_type & " " & prot & " " & If(src_mask = "0.0.0.0", "host " & src_addr, If(src_addr = "0.0.0.0" And src_mask = "255.255.255.255", "any", src_addr & " " & src_mask)) & fmtaclport(dest_addrake, dest_master) & " " & dest_ada & " " & dest_mask & fmtaclport(dest_port, port)
             End If
 
         End While
         rdr.Close()
         fetchnamedacclistdet = buff
+    End Function
+    Private Function fmtaclport(ByVal portopt As String, ByVal port As String) As String
+        If portopt <> "UA" Then
+            fmtaclport = " " & portopt & " " & port
+        Else
+            fmtaclport = ""
+        End If
     End Function
 
 #End Region
@@ -555,6 +564,7 @@ Partial Module modciscocp
                 addr2 = rder2(1)
                 mac_addr = rder2(2)
             End If
+            rder2.Close()
             ' Widths of 18 match the "Address" and "Hardware Addr" heading columns. Age 120 and
             ' type ARPA are fixed text. A value over 18 characters makes Space throw.
             heading = heading & vbCrLf & "Internet   " & addr2 & Space(18 - Len(addr2)) & "120        " & mac_addr & Space(18 - Len(mac_addr)) & "ARPA   " & wan
