@@ -52,12 +52,14 @@ Partial Module modciscocp
             ' dev_no is taken as the first column of SELECT *, so the device table's column order
             ' matters. The neighbour must exist in that table or reading the item fails.
             devno = readerdevno.Item(0)
+            readerdevno.Close()
             Dim getintstatquerry As New OleDbCommand("select int_status from " + riptbl + " where int_name=? and ref=" + CStr(devno), con)
             getintstatquerry.Parameters.AddWithValue("@int_name", If(interface_type, ""))
             Dim readerintstat As OleDbDataReader
             readerintstat = getintstatquerry.ExecuteReader
             readerintstat.Read()
             int_stat = readerintstat.Item(0)
+            readerintstat.Close()
             Dim remspace1 As Integer
             If Len(neigh_name) >= Len("Device ID") Then
                 remspace1 = Len(neigh_name) - Len("Device ID") + 2
@@ -71,10 +73,10 @@ Partial Module modciscocp
                 remspace2 = Len("Local Intrfce") - Len(interface_type) + (Len("Local Intrfce") - Len(interface_type))
             End If
             If int_stat = True Then
-                ' Space(n) throws on a negative count, so names must fit the column widths:
-                ' neighbour 15, local interface 22, holdtime 11, platform 11 characters.
+                ' Space(n) throws on a negative count, so the local interface must fit 22 and the
+                ' holdtime 11 characters; a longer neighbour or platform name gets no padding.
                 globaltemp += vbCrLf + _
-                              neigh_name + Space(15 - Len(neigh_name)) + connected_int + Space(22 - Len(connected_int)) + holdt + Space(11 - Len(holdt)) + "R" + "             " + platform + Space(11 - Len(platform)) + connected_inttype + vbCrLf
+                              neigh_name + Space(Math.Max(0, 15 - Len(neigh_name))) + connected_int + Space(22 - Len(connected_int)) + holdt + Space(11 - Len(holdt)) + "R" + "             " + platform + Space(Math.Max(0, 11 - Len(platform))) + connected_inttype + vbCrLf
 
             End If
 skipnextiteration1:
