@@ -528,7 +528,8 @@ Partial Module modciscocp
 
         If Trim(accessliststr) <> "" Then
             buffer1 = accessliststr + vbCrLf
-
+        Else
+            buffer1 = ""
         End If
     End Sub
 
