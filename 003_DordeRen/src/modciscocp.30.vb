@@ -37,37 +37,37 @@ Partial Module modciscocp
                 protocol = "deny"
             End If
             If (srcip = "0.0.0.0" And srcwild = "255.255.255.255" And desip = "0.0.0.0" And destwild = "255.255.255.255") Then
-                resultstr &= vbNewLine & "Extended IP access-list " & tmpacclistnum & vbNewLine & protocol & " " & actionstr & " any any"
+                resultstr &= vbNewLine & "Extended IP access-list " & tmpacclistnum & vbNewLine & protocol & " " & actionstr & " any" & fmtaclport(srcprotstr, CStr(dstport)) & " any"
             ElseIf (srcip = "0.0.0.0" And srcwild = "255.255.255.255" And destwild = "0.0.0.0") Then
                 ' It is a destination rule
                 If (protstr <> "UA") Then
-                    resultstr &= vbNewLine & "Extended IP access-list " & tmpacclistnum & vbNewLine & protocol & " " & actionstr & " any host " & desip & " " & protstr & " " & srcport
+                    resultstr &= vbNewLine & "Extended IP access-list " & tmpacclistnum & vbNewLine & protocol & " " & actionstr & " any" & fmtaclport(srcprotstr, CStr(dstport)) & " host " & desip & " " & protstr & " " & srcport
                 ElseIf (protstr = "UA") Then
-                    resultstr &= vbNewLine & "Extended IP access-list " & tmpacclistnum & vbNewLine & protocol & " " & actionstr & " any host " & desip
+                    resultstr &= vbNewLine & "Extended IP access-list " & tmpacclistnum & vbNewLine & protocol & " " & actionstr & " any" & fmtaclport(srcprotstr, CStr(dstport)) & " host " & desip
                 End If
             ElseIf (desip = "0.0.0.0" And destwild = "255.255.255.255" And srcwild = "0.0.0.0") Then
                 ' It is a source rule
                 If (protstr <> "UA") Then
                     ' This is the mirror of the destination case: a source host matched against
                     ' any destination.
-                    resultstr &= vbNewLine & "Extended IP access-list " & tmpacclistnum & vbNewLine & protocol & " " & actionstr & " host " & srcip & " any " & protstr & " " & srcport
+                    resultstr &= vbNewLine & "Extended IP access-list " & tmpacclistnum & vbNewLine & protocol & " " & actionstr & " host " & srcip & fmtaclport(srcprotstr, CStr(dstport)) & " any " & protstr & " " & srcport
                 ElseIf (protstr = "UA") Then
-                    resultstr &= vbNewLine & "Extended IP access-list " & tmpacclistnum & vbNewLine & protocol & " " & actionstr & " host " & srcip & " any"
+                    resultstr &= vbNewLine & "Extended IP access-list " & tmpacclistnum & vbNewLine & protocol & " " & actionstr & " host " & srcip & fmtaclport(srcprotstr, CStr(dstport)) & " any"
                 End If
             ElseIf (desip = "0.0.0.0" And destwild = "255.255.255.255" And srcwild <> "0.0.0.0") Then
                 ' It is a source rule
                 If (protstr <> "UA") Then
-                    resultstr &= vbNewLine & "Extended IP access-list " & tmpacclistnum & vbNewLine & protocol & " " & actionstr & " " & srcip & " " & srcwild & " any " & protstr & " " & srcport
+                    resultstr &= vbNewLine & "Extended IP access-list " & tmpacclistnum & vbNewLine & protocol & " " & actionstr & " " & srcip & " " & srcwild & fmtaclport(srcprotstr, CStr(dstport)) & " any " & protstr & " " & srcport
                 ElseIf (protstr = "UA") Then
-                    resultstr &= vbNewLine & "Extended IP access-list " & tmpacclistnum & vbNewLine & protocol & " " & actionstr & " " & srcip & " " & srcwild & " any"
+                    resultstr &= vbNewLine & "Extended IP access-list " & tmpacclistnum & vbNewLine & protocol & " " & actionstr & " " & srcip & " " & srcwild & fmtaclport(srcprotstr, CStr(dstport)) & " any"
                 End If
             Else
                 ' It is a generic rule
                 If (protstr <> "UA") Then
                     ' Every remaining combination prints both address and wildcard pairs in full.
-                    resultstr &= vbNewLine & "Extended IP access-list " & tmpacclistnum & vbNewLine & protocol & " " & actionstr & " " & srcip & " " & srcwild & " " & desip & " " & destwild & " " & protstr & " " & srcport
+                    resultstr &= vbNewLine & "Extended IP access-list " & tmpacclistnum & vbNewLine & protocol & " " & actionstr & " " & srcip & " " & srcwild & fmtaclport(srcprotstr, CStr(dstport)) & " " & desip & " " & destwild & " " & protstr & " " & srcport
                 ElseIf (protstr = "UA") Then
-                    resultstr &= vbNewLine & "Extended IP access-list " & tmpacclistnum & vbNewLine & protocol & " " & actionstr & " " & srcip & " " & srcwild & " " & desip & " " & destwild
+                    resultstr &= vbNewLine & "Extended IP access-list " & tmpacclistnum & vbNewLine & protocol & " " & actionstr & " " & srcip & " " & srcwild & fmtaclport(srcprotstr, CStr(dstport)) & " " & desip & " " & destwild
                 End If
             End If
         End While
@@ -119,13 +119,20 @@ Partial Module modciscocp
             If (desip = "0.0.0.0" And destwild = "255.255.255.255" And srcip = "0.0.0.0" And srcwild = "255.255.255.255") Then
                 resultstr &= vbNewLine & "Extended IP access list " & tmpacclistname & vbNewLine & protocol & " " & protstr & " any any"
             Else
-                ' Any rule other than any/any is printed as host <destination> followed by the
-                ' source address and wildcard.
-                resultstr &= vbNewLine & "Extended IP access list " & tmpacclistname & vbNewLine & protocol & " " & protstr & " host " & desip & " " & srcip & " " & srcwild
+                ' Any rule other than any/any is printed as its source, as host, any or address
+                ' and wildcard, then the destination address and wildcard, each with its port.
+                resultstr &= vbNewLine & "Extended IP access list " & tmpacclistname & vbNewLine & protocol & " " & protstr & " " & If(destwild = "0.0.0.0", "host " & desip, If(desip = "0.0.0.0" And destwild = "255.255.255.255", "any", desip & " " & destwild)) & fmtaclport(actionstr, colstr6) & " " & srcip & " " & srcwild & fmtaclport(colstr9, colstr10)
             End If
         End While
         rsttacl_res.Close()
         Return resultstr
+    End Function
+    Private Function fmtaclport(ByVal portopt As String, ByVal port As String) As String
+        If portopt <> "UA" Then
+            fmtaclport = " " & portopt & " " & port
+        Else
+            fmtaclport = ""
+        End If
     End Function
     ''' <summary>
     ''' Builds the ARP table with one line per interface of the device in use.
@@ -169,6 +176,7 @@ Partial Module modciscocp
                 strtmparpage = rsttemp2(1)
                 strtmparphdware = rsttemp2(2)
             End If
+            rsttemp2.Close()
             ' Age is always the fixed "120". Address and hardware strings must be shorter than 18
             ' characters, because Space throws on a negative count. For example, "UA" is padded
             ' with 16 spaces.
@@ -211,12 +219,14 @@ Partial Module modciscocp
                 ' The first column of the neighbour's device row is used as the ref key into the
                 ' IP table.
                 rowcnt = checkresult1(0)
+                checkresult1.Close()
                 rsttemp = New OleDbCommand("select int_status from " & riptbl & " where int_name=? and ref=?", con)
                 rsttemp.Parameters.AddWithValue("?", If(interface_type, ""))
                 rsttemp.Parameters.AddWithValue("?", rowcnt)
                 checkresult2 = rsttemp.ExecuteReader()
                 checkresult2.Read()
                 tmpvar = checkresult2(0)
+                checkresult2.Close()
                 If (Len(strtmpdevname) >= Len("Device ID")) Then
                     len_holdtime = Len(strtmpdevname) - Len("Device ID") + 2
                     space_holdtime = 2
@@ -233,10 +243,10 @@ Partial Module modciscocp
                 End If
                 ' A neighbour is listed only when its own interface is also up.
                 If (tmpvar) Then
-                    ' Column widths require a device name under 15 characters, a local interface
-                    ' under 22, and a hold time and platform under 11 each. Capability is always
-                    ' shown as R.
-                    strtemp &= vbNewLine & strtmpdevname & Space(15 - Len(strtmpdevname)) & tmpname & Space(22 - Len(tmpname)) & tmptime & Space(11 - Len(tmptime)) & "R             " & platform & Space(11 - Len(platform)) & tempname & vbNewLine
+                    ' Column widths require a local interface under 22 and a hold time under 11
+                    ' characters; a longer device or platform name gets no padding. Capability is
+                    ' always shown as R.
+                    strtemp &= vbNewLine & strtmpdevname & Space(Math.Max(0, 15 - Len(strtmpdevname))) & tmpname & Space(22 - Len(tmpname)) & tmptime & Space(11 - Len(tmptime)) & "R             " & platform & Space(Math.Max(0, 11 - Len(platform))) & tempname & vbNewLine
                 End If
             End If
         End While
