@@ -366,6 +366,7 @@ Partial Module modciscocp
                 ip_address_ipv6 = "Not Set"
                 mask_addipv6 = "Not Set"
             End If
+            intipvrs.Close()
             ser_eachip = ser_eachip & _
        "interface " & interface_type & vbCrLf & _
        "ip address " & ip_address_int & vbCrLf & _
