@@ -91,7 +91,7 @@ Partial Module modciscocp
         Next
 3:      If value = "enable" Then
             If connet = "" Then
-                connet = "Switchport port-security"
+                connet = "switchport port-security"
             Else
                 connet = connet & vbNewLine & "switchport port-security"
             End If
