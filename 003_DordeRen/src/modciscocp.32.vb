@@ -80,6 +80,7 @@ Partial Module modciscocp
                 ipv6add1 = "Not Set"
                 ipv6mas1 = "Not Set"
             End If
+            dreaderipv_det.Close()
             functoret_ipintdet = functoret_ipintdet & "interface " & disp_interface_type & vbCrLf & "ip address " & ipadd1 & vbCrLf & "mask address " & ipmas1 & vbCrLf & "ipv6 address " & ipv6add1 & vbCrLf & "ipv6 mask address " & ipv6mas1 & vbCrLf & "description " & desp1 & vbCrLf
         End While
         dreaderipintdet.Close()
@@ -368,7 +369,7 @@ Partial Module modciscocp
         Next
         If StrComp(strtemp2, "enable") = 0 Then
             If fetch_switchportdet = "" Then
-                fetch_switchportdet = "Switchport port-security"
+                fetch_switchportdet = "switchport port-security"
             Else
                 fetch_switchportdet = fetch_switchportdet & vbCrLf & "switchport port-security"
 
