@@ -244,6 +244,7 @@ Partial Module modciscocp
             holder = holder & vbCrLf & temp2 & Space(28 - Len(temp2)) & intip & Space(15 - Len(intip)) & "YES   Manual     " & intline & Space(10 - Len(intline)) & intprot
 
         End While
+        rd.Close()
         ' The table goes out through buffer1 instead of a return value. interface_type is left
         ' holding the last row's type.
         buffer1 = holder & vbCrLf
@@ -280,7 +281,7 @@ Partial Module modciscocp
             Next
         Next
 9:      propertytble.Rows.Clear()
-        DataAdapter = New OleDbDataAdapter("select * from " + rvblestble + " where Config_Variable= 'FastEthernet1_line ' ", con)
+        DataAdapter = New OleDbDataAdapter("select * from " + rvblestble + " where Config_Variable= 'FastEthernet1_line' ", con)
         DataAdapter.Fill(propertytble)
         For Each row As DataRow In propertytble.Rows
             For Each col As DataColumn In propertytble.Columns
@@ -292,7 +293,7 @@ Partial Module modciscocp
         Next
 10:     propertytble.Rows.Clear()
 
-        DataAdapter = New OleDbDataAdapter("select * from " + rvblestble + " where Config_Variable= 'FastEthernet1_prot ' ", con)
+        DataAdapter = New OleDbDataAdapter("select * from " + rvblestble + " where Config_Variable= 'FastEthernet1_prot' ", con)
         DataAdapter.Fill(propertytble)
         For Each row As DataRow In propertytble.Rows
             For Each col As DataColumn In propertytble.Columns
