@@ -515,6 +515,7 @@ Partial Module modciscocp
             ' status gives Space a negative count, which throws.
             strriiheading = strriiheading & vbCrLf & strstatInterface & Space(28 - Len(strstatInterface)) & strIp_address & Space(15 - Len(strIp_address)) & "YES   Manual     " & strstus & Space(10 - Len(strstus)) & strProtocol
         End While
+        dreaderipintdet.Close()
         buffer1 = strriiheading & vbCrLf
     End Sub
 
