@@ -38,7 +38,7 @@ Partial Module modciscocp
         ' Rows.Clear keeps the columns from the first Fill. It is needed because each loop reads
         ' only the first row, and without it the previous query's row would be read again.
         cmdtable.Rows.Clear()
-        cmdtocheck = New OleDbDataAdapter("select * from " & rvblestble & " where Config_Variable= 'FastEthernet1_line ' ", con)
+        cmdtocheck = New OleDbDataAdapter("select * from " & rvblestble & " where Config_Variable= 'FastEthernet1_line' ", con)
         cmdtocheck.Fill(cmdtable)
         For Each row As DataRow In cmdtable.Rows
             For Each col As DataColumn In cmdtable.Columns
@@ -50,7 +50,7 @@ Partial Module modciscocp
             Exit For
         Next
         cmdtable.Rows.Clear()
-        cmdtocheck = New OleDbDataAdapter("select * from " & rvblestble & " where Config_Variable= 'FastEthernet1_prot ' ", con)
+        cmdtocheck = New OleDbDataAdapter("select * from " & rvblestble & " where Config_Variable= 'FastEthernet1_prot' ", con)
         cmdtocheck.Fill(cmdtable)
         For Each row As DataRow In cmdtable.Rows
             For Each col As DataColumn In cmdtable.Columns
