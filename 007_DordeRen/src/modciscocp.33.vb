@@ -267,7 +267,7 @@ Partial Module modciscocp
                     Else
                         str_temp = str_temp + vbNewLine + "line vty 0 4"
                     End If
-                    str_temprefvar = str_temprefvar + vbNewLine + "hostname " + device + vbNewLine + "interface " + interface_type + vbNewLine + "ip address " + ipv4_address + vbNewLine + "mask address " + ipv4_netmask + vbNewLine + "ipv6 address " + ipv6addr + vbNewLine + "ipv6 mask address " + subnetmask + vbNewLine + "description " + farrtemp(1)
+                    str_temprefvar = vbNewLine + "hostname " + device + vbNewLine + "interface " + interface_type + vbNewLine + "ip address " + ipv4_address + vbNewLine + "mask address " + ipv4_netmask + vbNewLine + "ipv6 address " + ipv6addr + vbNewLine + "ipv6 mask address " + subnetmask + vbNewLine + "description " + farrtemp(1)
                     runcfgdet = runcfgdet + vbNewLine + str_temprefvar
                 End While
                 rst_rdr1.Close()
