@@ -448,7 +448,7 @@ Partial Module modciscocp
                         line_pass = line_pass & vbNewLine & "line vty 0 4"
                     End If
 
-                    dev_config = dev_config & vbNewLine & "hostname " & device & vbNewLine & "interface " & interface_type & vbNewLine & "ip address " & rsip4 & vbNewLine & "mask address " & rsmask & vbNewLine & "ipv6 address " & int_ipv6 & vbNewLine & "ipv6 mask address " & int_ipv6_sub & vbNewLine & "description " & intdescp
+                    dev_config = vbNewLine & "hostname " & device & vbNewLine & "interface " & interface_type & vbNewLine & "ip address " & rsip4 & vbNewLine & "mask address " & rsmask & vbNewLine & "ipv6 address " & int_ipv6 & vbNewLine & "ipv6 mask address " & int_ipv6_sub & vbNewLine & "description " & intdescp
                     config = config & vbNewLine & dev_config
                 End While
 
