@@ -577,13 +577,15 @@ last_part1:
 
         If dev_used_ind <> 1 Then
             carr_mastdev = mast_rout_lookup()
+            ping_success = False
+            vvar_pcip = ip_add
             ' The lookup arrays are 1-based and element 0 is unused, so UBound > 0 means at least
             ' one entry.
             If UBound(carr_mastdev) > 0 Then
                 For j = 1 To UBound(carr_mastdev)
                     src_dev = carr_mastdev(j)
                     start_dev = carr_mastdev(j)
-                    vvar_pcip = ip_add
+                    ip_add = vvar_pcip
                     des_ip1 = ip_add
                     ' Tries each candidate address for this master router and stops at the first
                     ' success; with no candidates the typed address is pinged directly.
