@@ -121,6 +121,7 @@ Partial Module modciscocp
             ' as a ping to its own address. The answer then rests wholly on
             ' checkforsubinterface, and the NAT and path checks below are skipped.
             If dr.Item(1) = des_ip And dr.Item(0) = start_dev And dr.Item(1) <> "UA" And dr.Item(2) = True Then
+                dr.Close()
                 If checkforsubinterface() = True Then
                     response = vbCrLf + "Type escape sequence to abort." + vbCrLf + "Sending 5,100-byte ICMP Echos to  " & ip_add & " ," + vbCrLf + "Timeout is 2 seconds:" + vbCrLf + " !!!!! " & vbCrLf + "Success rate is 100 percent (5/5), round-trip min/avg/max = 6/6/6 ms"
                     route_ping = True
@@ -242,7 +243,7 @@ Partial Module modciscocp
         While dr.Read()
 
             If dr.Item(1) = des_ip And dr.Item(0) = start_dev And dr.Item(1) <> "UA" And dr.Item(2) = True Then
-
+                dr.Close()
                 If checkforsubinterface() = True Then
                     response = vbCrLf + "Type escape sequence to abort." + vbCrLf + "Sending 5,100-byte ICMP Echos to  " & ip_add & " ," + vbCrLf + "Timeout is 2 seconds:" + vbCrLf + " !!!!! " & vbCrLf + "Success rate is 100 percent (5/5), round-trip min/avg/max = 6/6/6 ms"
                     pingsame_device = True
