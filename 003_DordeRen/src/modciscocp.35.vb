@@ -224,6 +224,8 @@ Partial Module modciscocp
 
         If dev_used_ind <> 1 Then
             source_paths = mast_rout_lookup()
+            ping_success = False
+            ip_per = ip_add
 
             If UBound(source_paths) > 0 Then
                 For i = 1 To UBound(source_paths)
@@ -232,7 +234,7 @@ Partial Module modciscocp
                     ' ip_per keeps the typed address for the success text because ip_add is
                     ' overwritten by the candidates. The failure text shows the last candidate
                     ' tried.
-                    ip_per = ip_add
+                    ip_add = ip_per
                     des_ip1 = ip_add
                     paths = mast_lookup(ip_add)
                     If UBound(paths) > 0 Then
@@ -402,7 +404,7 @@ Partial Module modciscocp
             ' The row must carry the destination address, belong to start_dev, not be "UA", and
             ' have int_status True. Even then, the subinterface/VLAN check decides the result.
             If obdr(1) = des_ip And obdr(0) = start_dev And obdr(1) <> "UA" And obdr(2) = True Then
-
+                obdr.Close()
                 int_up = checkforsubinterface()
                 If (int_up = True) Then
                     response = vbNewLine & "Type escape sequence to abort." & vbNewLine & "Sending 5,100-byte ICMP Echos to  " & ip_add & " ," & vbNewLine & "Timeout is 2 seconds:" & vbNewLine & " !!!!! " & vbNewLine & "Success rate is 100 percent (5/5), round-trip min/avg/max = 6/6/6 ms"
@@ -516,7 +518,7 @@ Partial Module modciscocp
         'if more than one ip address is assigned to the interface
         While obdr.Read
             If obdr(1) = des_ip And obdr(0) = start_dev And obdr(1) <> "UA" And obdr(2) = True Then
-
+                obdr.Close()
                 int_up = checkforsubinterface()
                 If (int_up = True) Then
                     response = vbNewLine & "Type escape sequence to abort." & vbNewLine & "Sending 5,100-byte ICMP Echos to  " & ip_add & " ," & vbNewLine & "Timeout is 2 seconds:" & vbNewLine & " !!!!! " & vbNewLine & "Success rate is 100 percent (5/5), round-trip min/avg/max = 6/6/6 ms"
