@@ -501,11 +501,12 @@ Partial Module modcon
         If dev_used_ind <> 1 Then
             ping_success = False
             sourcedev = mast_rout_lookup()
+            sender_ip = ip_add
             If (UBound(sourcedev)) > 0 Then
                 For i As Integer = 1 To (UBound(sourcedev))
                     src_dev = sourcedev(i)
                     start_dev = sourcedev(i)
-                    sender_ip = ip_add
+                    ip_add = sender_ip
                     arraylist = mast_lookup(ip_add)
                     If (UBound(arraylist)) > 0 Then
                         For j As Integer = 1 To (UBound(arraylist))
