@@ -406,9 +406,11 @@ Partial Module modciscocp
         trunk_ind = True
         vlan_objcmd = New OleDbCommand("select * from vlan_info", con)
         vlan_drr = vlan_objcmd.ExecuteReader()
+        Dim vlan_has_rows As Boolean = vlan_drr.HasRows
+        vlan_drr.Close()
 
         ' With an empty vlan_info table the check passes.
-        If vlan_drr.HasRows = True Then
+        If vlan_has_rows = True Then
 
             ' Try to find whether the path has devices sharing the same vlan or not 
             'Assign the trunk table
@@ -445,7 +447,7 @@ Partial Module modciscocp
 
                 'Switch or Router or Others
                 function_vlan = next_hop_int1 + "_vlan"
-                If fetch_deviceid(next_hop_dev) = 2 Then
+                If fetch_deviceid(next_hop_dev1) = 2 Then
 
                     destvlannum = srcvlan_numfor_switch(function_vlan, next_hop_dev1)
 
