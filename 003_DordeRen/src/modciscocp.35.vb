@@ -654,9 +654,11 @@ Partial Module modciscocp
 
         obcmd = New OleDbCommand("select * from vlan_info", con)
         Dim obdr_sample As OleDbDataReader = obcmd.ExecuteReader
+        Dim vlan_has_rows As Boolean = obdr_sample.HasRows
+        obdr_sample.Close()
 
 
-        If (obdr_sample.HasRows) Then
+        If (vlan_has_rows) Then
 
             ' The source side is the neighbour of deviceused, and the destination side is the
             ' neighbour that owns des_ip1. A VLAN number is read only where that neighbour is a
