@@ -362,7 +362,7 @@ Partial Module modciscocp
 
                 ' Each sampled address must have a metric row; an address with none makes the
                 ' field read fail.
-                cmd1 = New OleDbCommand("SELECT metric from route_ip where ip = ? ", con)
+                cmd1 = New OleDbCommand("SELECT metric from " & If(rout_tabl, "route_ip") & " where ip = ? ", con)
                 cmd1.Parameters.AddWithValue("?", If(ip_addr, ""))
                 rd1 = cmd1.ExecuteReader
                 rd1.Read()
@@ -431,6 +431,7 @@ Partial Module modciscocp
 
             End If
         End While
+        rd1.Close()
     End Function
     'complete
     ''' <summary>
@@ -461,10 +462,12 @@ Partial Module modciscocp
                 des_ip & " ," & vbNewLine & "Timeout is 2 seconds:" & vbNewLine & " !!!!! " & vbNewLine & _
                 "Success rate is 100 percent (5/5), round-trip min/avg/max = 6/6/6 ms"
                 checkforipv6_ping = True
+                rd1.Close()
                 Exit Function
             ElseIf des_ip = "::1" Or des_ip = "0000:0000:0000:0000:0000:0000:0000:0001" Or des_ip = "0:0:0:0:0:0:0:1" Then
                 response = vbNewLine & "64 bytes from ::1 icmp_seq=1 tt1=64 time=0.026 ms"
                 checkforipv6_ping = True
+                rd1.Close()
                 Exit Function
             End If
         End While
