@@ -30,6 +30,7 @@ Partial Module modciscocp
                 If rds2.Item(1) = des_ip And routemode = ("enable") And ip_checkflag And intname_checkflag And ipv_flag Then
                     calculatepath()
                     find_otherips = True
+                    rds2.Close()
                     Exit Function
                 End If
             End If
