@@ -495,7 +495,7 @@ Partial Module modciscocp
             'find metric of the first path
             For i = CInt(all_paths_ind(0)) To CInt(all_paths_ind(1)) - 1 Step 2
                 destip = all_paths(i)
-                Dim com17 As OleDbCommand = New OleDbCommand("SELECT metric from route_ip where ip = ? ", con)
+                Dim com17 As OleDbCommand = New OleDbCommand("SELECT metric from " & If(rout_tabl, "route_ip") & " where ip = ? ", con)
                 com17.Parameters.AddWithValue("?", If(destip, ""))
                 Dim first_metric_reader = com17.ExecuteReader
                 ' Every priced address needs a row in the metric table. Read is not checked, so a
@@ -566,6 +566,7 @@ Partial Module modciscocp
             End If
 
         End While
+        get_dev_ipreader.Close()
 
         Return function_for_pingsame_device
     End Function
@@ -622,10 +623,12 @@ Partial Module modciscocp
             If Determine_need_to_create_table(1) = des_ip And Determine_need_to_create_table(0) = start_dev And Determine_need_to_create_table(1) <> "UA" And ipv6_routingmode = "enable" Then
                 response = vbCrLf & "Type escape sequence to abort." & vbCrLf & "Sending 5,100-byte ICMP Echos to " & " " & des_ip & " ," & vbCrLf & "Timeout is 2 seconds:" & vbCrLf & " !!!!! " & vbCrLf & "Success rate is 100 percent (5/5), round-trip min/avg/max = 6/6/6 ms"
                 checkforipv6_ping = True
+                Determine_need_to_create_table.Close()
                 Exit Function
             ElseIf des_ip = "::1" Or des_ip = "0000:0000:0000:0000:0000:0000:0000:0001" Or des_ip = "0:0:0:0:0:0:0:1" Then
                 response = vbCrLf & "64 bytes from ::1 icmp_seq=1 tt1=64 time=0.026 ms"
                 checkforipv6_ping = True
+                Determine_need_to_create_table.Close()
                 Exit Function
 
 
