@@ -232,6 +232,7 @@ Partial Module modciscocp
                 If rdr(1) = des_ip And routemode = "enable" And blninsideloopfunc = True Then
                     calculatepath()
                     find_otherips = True
+                    rdr.Close()
                     Exit Function
                 End If
             End If
