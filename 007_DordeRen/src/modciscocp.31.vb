@@ -304,7 +304,7 @@ Partial Module modciscocp
             Next
         Next
 11:     propertytble.Rows.Clear()
-        connet = "vlan 1                " & ipadd & Space(22 - Len(ipadd)) & "YES     Manual       " & line & Space(11 - Len(line)) & stat
+        connet = "vlan 1                " & ipadd & Space(22 - Len(ipadd)) & "YES     Manual       " & line & Space(Math.Max(1, 11 - Len(line))) & stat
         holder = holder & vbCrLf & connet
         fecp = 1
         ' Runs for fecp 1 to 12; index 0 and 13 to 15 of the arrays are never used.
