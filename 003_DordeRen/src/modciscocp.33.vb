@@ -63,7 +63,7 @@ Partial Module modciscocp
         Next
         cmdtable.Rows.Clear()
         strtmpent = "vlan 1                " & strvlanip & Space(22 - Len(strvlanip)) & "YES " _
-                    & "    Manual       " & strvlanline & Space(11 - Len(strvlanline)) & strvlanprot
+                    & "    Manual       " & strvlanline & Space(Math.Max(1, 11 - Len(strvlanline))) & strvlanprot
         strtmpbuf1 = strtmpbuf1 & vbCrLf & strtmpent
         For bytctr = 1 To 12
             int_port = "FastEthernet0/" & bytctr & "_line"
