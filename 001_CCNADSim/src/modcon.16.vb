@@ -55,23 +55,22 @@ Partial Module modcon
                     Dim newdr4 As OleDbCommand = New OleDbCommand("select int_name,ip from " & eiiptbl & " where ref=" & ref_var & " and ip<>'UA' and next_hop_devname<>?", con)
                     newdr4.Parameters.AddWithValue("@next_hop_devname", dev_name)
                     tmpdr2 = newdr4.ExecuteReader
-                    ' With no such row, out_interface and firstoctate keep the values from the
-                    ' previous loop pass, or stay empty on the first pass.
+                    ' With no such row, no route is printed for this entry.
                     If tmpdr2.HasRows Then
                         tmpdr2.Read()
                         out_interface = tmpdr2.Item(0)
                         firstoctate = tmpdr2.Item(1)
+                        If (first > 0) And (first < 128) Then
+                            strout = strout & Space(6) & first & ".0.0.0 is subnetted, 1 subnets " & vbNewLine & "R       " & print_succ & " [170/284160] via " & firstoctate & " " & out_interface
+                        ElseIf (first > 127) And (first < 192) Then
+                            strout = strout & Space(6) & first & "." & second & ".0.0 is subnetted, 1 subnets " & vbNewLine & "R       " & print_succ & " [170/284160] via " & firstoctate & " " & out_interface
+                        ElseIf (first > 191) And (first < 224) Then
+                            ' For class C the header shows the ANDed network itself rather than a
+                            ' classful major network.
+                            strout = strout & Space(6) & print_succ & " is subnetted, 1 subnets " & vbNewLine & "R       " & print_succ & " [170/284160] via " & firstoctate & " " & out_interface
+                        End If
                     End If
                     tmpdr2.Close()
-                    If (first > 0) And (first < 128) Then
-                        strout = strout & Space(6) & first & ".0.0.0 is subnetted, 1 subnets " & vbNewLine & "R       " & print_succ & " [170/284160] via " & firstoctate & " " & out_interface
-                    ElseIf (first > 127) And (first < 192) Then
-                        strout = strout & Space(6) & first & "." & second & ".0.0 is subnetted, 1 subnets " & vbNewLine & "R       " & print_succ & " [170/284160] via " & firstoctate & " " & out_interface
-                    ElseIf (first > 191) And (first < 224) Then
-                        ' For class C the header shows the ANDed network itself rather than a
-                        ' classful major network.
-                        strout = strout & Space(6) & print_succ & " is subnetted, 1 subnets " & vbNewLine & "R       " & print_succ & " [170/284160] via " & firstoctate & " " & out_interface
-                    End If
                 End If
                 tmpdr1.Close()
             ElseIf i_area Then
@@ -92,15 +91,15 @@ Partial Module modcon
                         tmpdr2.Read()
                         out_interface = tmpdr2.Item(0)
                         firstoctate = tmpdr2.Item(1)
+                        If (first > 0) And (first < 128) Then
+                            strout = strout & Space(6) & first & ".0.0.0 is subnetted, 1 subnets " & vbNewLine & "R        " & print_succ & " [170/284160] via " & firstoctate & " " & out_interface
+                        ElseIf (first > 127) And (first < 192) Then
+                            strout = strout & Space(6) & first & "." & second & ".0.0 is subnetted, 1 subnets " & vbNewLine & "R       " & print_succ & " [170/284160] via " & firstoctate & " " & out_interface
+                        ElseIf (first > 191) And (first < 224) Then
+                            strout = strout & Space(6) & print_succ & " is subnetted, 1 subnets " & vbNewLine & "R       " & print_succ & " [170/284160] via " & firstoctate & " " & out_interface
+                        End If
                     End If
                     tmpdr2.Close()
-                    If (first > 0) And (first < 128) Then
-                        strout = strout & Space(6) & first & ".0.0.0 is subnetted, 1 subnets " & vbNewLine & "R        " & print_succ & " [170/284160] via " & firstoctate & " " & out_interface
-                    ElseIf (first > 127) And (first < 192) Then
-                        strout = strout & Space(6) & first & "." & second & ".0.0 is subnetted, 1 subnets " & vbNewLine & "R       " & print_succ & " [170/284160] via " & firstoctate & " " & out_interface
-                    ElseIf (first > 191) And (first < 224) Then
-                        strout = strout & Space(6) & print_succ & " is subnetted, 1 subnets " & vbNewLine & "R       " & print_succ & " [170/284160] via " & firstoctate & " " & out_interface
-                    End If
                 End If
                 tmpdr1.Close()
             End If
