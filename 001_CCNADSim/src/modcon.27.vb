@@ -432,6 +432,7 @@ skip5:
         Dim cmd_for_chk_nw As String
         cmd_for_chk_nw = "SELECT [" & rdevtble & "].[dev_name], IPV_Info.ip_fulladd,IPV_Info.int_name,IPV_Info.subnet_mask FROM " & rdevtble & " INNER JOIN IPV_Info  ON [" & rdevtble & "].[dev_no]=IPV_Info.ref where [" & rdevtble & "].[dev_name] = '" & nexthop_dev & "'"
         While read_nexthop.Read
+            nwstatmentfound = False
             If read_nexthop(1) <> "" And read_nexthop(1) <> "UA" And read_nexthop(1) <> nexthop_ip Then 'here condition added to avoid other ips like loopback and serial and so on
                 nhopfetchdev_ipadd = read_nexthop(1)
                 nhopfetchdev_intname = read_nexthop(2)
@@ -447,8 +448,6 @@ skip5:
                 End If
                 'this condition of rip or ospf or eigrp added
                 If nethoprip_data = True Or nethopeigrp_data = True Or nethopospf_data = True Then
-                    ' nwstatmentfound is never reset, so once one row passes it stays True for the
-                    ' rest of this device's rows.
                     nwstatmentfound = True
                 Else
                     If source_nwprot <> "" And source_nwprot = "sr" Then
@@ -543,6 +542,7 @@ skip5:
         cmd_get_nexthop.Parameters.AddWithValue("@dev_name", If(nexthop_dev, ""))
         read_nexthop = cmd_get_nexthop.ExecuteReader
         While read_nexthop.Read
+            nwstatmentfound = False
             If read_nexthop(1) <> "" And read_nexthop(1) <> "UA" Then
                 nhopfetchdev_ipadd = read_nexthop(1)
                 nhopfetchdev_intname = read_nexthop(2)
@@ -562,7 +562,7 @@ skip5:
                 End If
             End If
             ' This test sits outside the block above, so it reads the address again. A row counts
-            ' only after some row, this one or an earlier one, has set nwstatmentfound.
+            ' only when its own protocol check has passed.
             If read_nexthop(1) <> nexthop_ip And (read_nexthop(1) <> "UA" And read_nexthop(1) <> "") And StrComp(read_nexthop(1), "Unassigned", vbTextCompare) <> 0 And routemode = "enable" And nwstatmentfound = True Then
                 intreturn_level += 1
             End If
