@@ -108,6 +108,7 @@ Partial Module modcon
 
                     ' Descends with token 3. The fourth level decides cmdfnd from here on.
                     checkthecommand_infourthlevel(cmdtypedsplit(3), prompttemp)
+                    Exit While
 
                 End If
 
@@ -513,6 +514,7 @@ Partial Module modcon
                     tblind(3) = dr12(0)
 
                     checkthecommand_infifthlevel(cmdtypedsplit(4), prompttemp)
+                    Exit While
 
                 End If
 
@@ -1888,6 +1890,7 @@ Partial Module modcon
                     ' descending so the sixth-level queries nest under it.
                     tblind(4) = CInt(objread(0))
                     checkthecommand_insixthlevel(cmdtypedsplit(5), prompttemp)
+                    Exit Do
                 End If
             End If
         Loop
@@ -2010,6 +2013,7 @@ Partial Module modcon
                     ElseIf dreader.Item(7) = True Then
                         tblind(5) = CInt(dreader.Item(0))
                         checkthecommand_inseventhlevel(cmdtypedsplit(6), prompttemp)
+                        Exit While
                     End If
                 End If
             End If
@@ -2083,6 +2087,7 @@ Partial Module modcon
                     If dreader.Item(7) = True Then
                         tblind(6) = CInt(dreader.Item(0))
                         checkthecommand_ineighthlevel(cmdtypedsplit(7), prompttemp)
+                        Exit While
                     End If
                 End If
             End If
@@ -2155,6 +2160,7 @@ Partial Module modcon
                     If dreader.Item(7) = True Then
                         tblind(7) = CInt(dreader.Item(0))
                         checkthecommand_inninethlevel(cmdtypedsplit(8), prompttemp)
+                        Exit While
                     End If
                 End If
             End If
@@ -2227,6 +2233,7 @@ Partial Module modcon
                     If dreader.Item(7) = True Then
                         tblind(8) = CInt(dreader.Item(0))
                         checkthecommand_intenthlevel(cmdtypedsplit(9), prompttemp)
+                        Exit While
                     End If
                 End If
             End If
