@@ -12,6 +12,8 @@ Public Class ConsoleTests
             Assert.Equal("Command Not Found" & vbCrLf & "R1#", Cli.Line(frm, "enabel").Trim())
             Assert.EndsWith("R1(config)#", Cli.Line(frm, "configure terminal").Trim())
             Assert.Equal("Core(config)#", Cli.Line(frm, "hostname Core").Trim())
+            ' A one-word do command leaves the mode as it was.
+            Assert.Equal("Core(config)#", Cli.Line(frm, "do disable").Trim())
             Cli.Line(frm, "enable secret cisco")
             Assert.Equal("Core(config)#", Cli.Line(frm, "ip route 10.9.0.0 255.255.0.0 10.1.1.2").Trim())
             Assert.Equal("Core#", Cli.Line(frm, "end").Trim())
@@ -19,6 +21,7 @@ Public Class ConsoleTests
             Assert.Contains("hostname Core", run)
             Assert.Contains("enable secret ", run)
             Assert.Contains("interface Serial0/0", run)
+            Assert.True(run.LastIndexOf("End") > run.IndexOf("line vty 0 4"), run)
             Assert.Contains("Gateway of last resort is 10.1.1.2 to network 10.9.0.0", Cli.Line(frm, "show ip route"))
             Assert.Contains("FastEthernet0/0             UA", Cli.Line(frm, "show ip interface brief"))
             Assert.Contains("% Destination unreachable", Cli.Line(frm, "ping 10.7.7.7"))
@@ -98,5 +101,22 @@ Public Class ConsoleTests
         frm.cmdexit.PerformClick()
         Assert.True(frm.IsDisposed)
         Assert.False(CCNADSim.modsave.blnisfrunning)
+    End Sub
+
+    <Fact>
+    Public Sub SwitchBriefShowsTheVlan1LineAndProtocolStates()
+        Dim frm = Cli.Open()
+        Try
+            Cli.Line(frm, "")
+            Ui.Closing(Sub() frm.cmdnetwdgm.PerformClick(), Sub(f)
+                                                                CType(f, CCNADSim.frmnetdgm).cmbodevlist.SelectedItem = "SW1"
+                                                                CType(f, CCNADSim.frmnetdgm).butselandexit.PerformClick()
+                                                            End Sub)
+            Cli.Line(frm, "enable")
+            Dim vlan1 = Cli.Line(frm, "show ip interface brief").Split({vbCrLf}, StringSplitOptions.None).First(Function(l) l.StartsWith("vlan 1 "))
+            Assert.EndsWith("Manual administratively down down", String.Join(" ", vlan1.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)))
+        Finally
+            frm.Dispose()
+        End Try
     End Sub
 End Class
