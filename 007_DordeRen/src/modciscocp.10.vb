@@ -127,6 +127,7 @@ Partial Module modciscocp
         Else
             cmd1 = New OleDbCommand("select * from device where Device_Name = ?", con)
             cmd1.Parameters.AddWithValue("@Device_Name", If(deviceused, ""))
+            reader.Close()
             reader = cmd1.ExecuteReader()
             If reader.HasRows Then
                 reader.Read()
@@ -310,6 +311,7 @@ Partial Module modciscocp
             r_val1 = Left(r_val1, pos - 1)
             r_val1 = LTrim(r_val1)
             r_val1 = RTrim(r_val1)
+            val1 = Len(r_val1)
             If val1 <= 255 Then
                 condfor_bannercommand = True
                 routvalues(rval) = r_val1
