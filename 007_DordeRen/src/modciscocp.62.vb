@@ -524,6 +524,7 @@ Partial Module modciscocp
       If (File.Exists(fname)) Then
          fs = New FileStream(fname, FileMode.Open, FileAccess.Read)
          objread = New StreamReader(fs)
+         Try
          Do While objread.Peek <> -1
             readstring = objread.ReadLine()
             readstring = Trim(readstring)
@@ -596,6 +597,9 @@ Partial Module modciscocp
          objread.Close()
          cmd1 = New OleDbCommand("ALTER TABLE " & frmaptble & " DROP COLUMN rec_index ", con)
          cmd1.ExecuteNonQuery()
+         Finally
+            objread.Close()
+         End Try
       End If
    End Sub
 End Module
