@@ -42,12 +42,12 @@ Partial Module modciscocp
         adapter.Fill(dt)
         For Each row As DataRow In dt.Rows
             For Each column As DataColumn In dt.Columns
-                ' The checks below run for every column, not only the matching one, and use
-                ' whatever defgateip_add last held.
                 If column.ColumnName = nexthop_dev Then
                     defgateip_add = CStr(row(column)) 'Defgateip_add is the variable name that holds the host-IP of that default gateway
                     starter = False
                     default_gateway = False
+                Else
+                    Continue For
                 End If
                 ' An empty used_ip has UBound -1 and skips the loop, but a Nothing array throws.
                 ' current_dev_int and source_dev_int must be filled before the call.
@@ -244,6 +244,8 @@ Partial Module modciscocp
         selectcmd.Parameters.AddWithValue("?", If(nexthop_ip, ""))
         tempdread = selectcmd.ExecuteReader()
         While tempdread.Read()
+            protocolbos = False
+            windowopened = False
             If tempdread(1) <> "" And tempdread(1) <> "UA" Then
                 tempstring = CStr(tempdread(1))
                 protocolbos = False
@@ -291,10 +293,12 @@ Partial Module modciscocp
             ' A destination on an interface whose name contains LOOPBACK, in any case, is accepted
             ' without the protocol, interface, area or AS checks of the next branch.
             If tempdread(1) = des_ip AndAlso InStr(UCase(functoret_destipintname(des_ip)), "LOOPBACK") > 0 Then
+                tempdread.Close()
                 calculatepath() 'Does the calculation of shortest path if subroutine calculatepath receives true for the goin if statment
                 fetch_otherips = True
                 Exit Function
             ElseIf (((tempdread(1) = des_ip And dest_nat = False And src_nat = False) Or (dest_nat = True And destnet = True) Or (tempdread(1) = des_ip And out_glob_des = True)) And protocolbos = True And windowopened = True And asnum_maintainer = True And in_check = True And in_check1 = True And incheckforname = True And tempvar1 = nxtdevasnum) Then 'Checks the condition for the if statment to get true
+                tempdread.Close()
                 calculatepath() 'Does the calculation of path
                 fetch_otherips = True
                 Exit Function
