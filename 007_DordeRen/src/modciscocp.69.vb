@@ -427,16 +427,15 @@ Partial Module modciscocp
         Return m
     End Function
     ''' <summary>
-    ''' Returns True when the first rout_tabl row for ipadd has nw_protocol equal to prot. Such a
-    ''' row must exist, because reading column 0 with no current row raises an exception.
+    ''' Returns True when the first rout_tabl row for ipadd has nw_protocol equal to prot. An ipadd
+    ''' with no row in rout_tabl gives False.
     ''' </summary>
     Public Function check_routing(ByVal prot As String, ByVal ipadd As String) As Boolean
         Dim flag As Boolean
         Dim str As New OleDbCommand("SELECT nw_protocol from " & rout_tabl & " where ip = ? ", con)
         str.Parameters.AddWithValue("@ip", ipadd)
         Dim dr8 As OleDbDataReader = str.ExecuteReader()
-        dr8.Read()
-        If dr8(0) = prot Then
+        If dr8.Read() AndAlso dr8(0) = prot Then
             flag = True
         End If
         dr8.Close()
