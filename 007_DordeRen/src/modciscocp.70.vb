@@ -116,9 +116,9 @@ Partial Module modciscocp
 
                             '' As a starting step first intf_ip is coverted to binary to incremented
                             temp_array = Split(curr_ouside_ip, ".")
-                            ip_hex_currop = temp_array(0)
+                            ip_hex_currop = temp_array(0).PadLeft(3, "0"c)
                             For i = 1 To 3
-                                ip_hex_currop = ip_hex_currop & temp_array(i)
+                                ip_hex_currop = ip_hex_currop & temp_array(i).PadLeft(3, "0"c)
                             Next
                             ' True on the first pass so the pool begin address is tested before
                             ' any step.
@@ -128,11 +128,15 @@ Partial Module modciscocp
                                 If int_incre = False Then
                                     next_ipincre = Split(ip_hex, ".")
                                     ' Checking from the fourth octet upward, one is added to the
-                                    ' first octet whose value plus one stays within 255; if octets
-                                    ' two to four are all at 255, the first octet is raised.
+                                    ' first octet whose value plus one stays within 255, and the
+                                    ' octets below it are reset to 0; if octets two to four are all
+                                    ' at 255, the first octet is raised.
                                     If next_ipincre(3) + 1 > 255 Then
+                                        next_ipincre(3) = "0"
                                         If next_ipincre(2) + 1 > 255 Then
+                                            next_ipincre(2) = "0"
                                             If next_ipincre(1) + 1 > 255 Then
+                                                next_ipincre(1) = "0"
                                                 next_ipincre(0) = next_ipincre(0) + 1
                                             Else
                                                 next_ipincre(1) = next_ipincre(1) + 1
@@ -143,13 +147,13 @@ Partial Module modciscocp
                                     Else
                                         next_ipincre(3) = next_ipincre(3) + 1
                                     End If
-                                    ip_hexincre = next_ipincre(0)
+                                    ip_hexincre = next_ipincre(0).PadLeft(3, "0"c)
                                     For i = 1 To 3
-                                        ip_hexincre = ip_hexincre & next_ipincre(i)
+                                        ip_hexincre = ip_hexincre & next_ipincre(i).PadLeft(3, "0"c)
                                     Next
-                                    ' Both sides are octets joined with no separator and compared
-                                    ' as strings, so stepping stops once the undotted address
-                                    ' sorts after the pool end, e.g. "101221" > "101220".
+                                    ' Both sides are octets padded to three digits and joined with
+                                    ' no separator, so the string comparison follows address order
+                                    ' and stepping stops once the address passes the pool end.
                                     If (ip_hexincre > ip_hex_currop) = True Then
                                         Exit Do
                                     Else
@@ -188,11 +192,12 @@ Partial Module modciscocp
                                     Exit Do
                                 End If
 
-                                ' A matching protocol other than "d" adds the interface but does
-                                ' not leave the loop, so stepping carries on through the pool.
+                                ' A matching protocol other than "d" adds the interface once and
+                                ' leaves the loop.
                                 If (reader2.Item(2) = nat_protocol) And (nat_protocol <> "d") Then
                                     nat_info_matched(UBound(nat_info_matched)) = current_ndevinterface_ip
                                     ReDim Preserve nat_info_matched(UBound(nat_info_matched) + 1)
+                                    Exit Do
                                 End If
 
                             Loop
