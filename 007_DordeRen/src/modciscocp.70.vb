@@ -262,11 +262,9 @@ Partial Module modciscocp
             ''  following ip. upon getting equality between, it will return the record.
             ''''''For inside ip the criteria is nat_access_num of that dev should be equality with the object passed from the main func
             Dim cmd2 As New OleDb.OleDbCommand("SELECT ip,wildcard_mask FROM access_list where ref_devce = " & dev_id & _
-                                     " and deny = 0 and accesslist_num = " & access_list_num & _
-                                     " and ip = ? ", con)
-            ' Only permit entries (deny = 0) of this pool's access list whose ip equals
-            ' inside_local exactly are read.
-            cmd2.Parameters.AddWithValue("?", If(inside_local, ""))
+                                     " and deny = 0 and accesslist_num = " & access_list_num, con)
+            ' All permit entries (deny = 0) of this pool's access list are read and matched
+            ' against inside_local under their wildcard masks.
 
             reader2 = cmd2.ExecuteReader()
 
@@ -275,8 +273,12 @@ Partial Module modciscocp
                 per_acl_mask = reader2.Item(1)
                 aclip_add_array = Split(per_aclip_add, ".", -1, vbBinaryCompare)
                 Dim acl_mask_add_array() As String = Split(per_acl_mask, ".", -1, vbBinaryCompare)
-                ' A wildcard octet of 0 means that octet must equal the access list octet; once
-                ' set, a flag stays True for the rest of this call.
+                ' A wildcard octet of 0 means that octet must equal the access list octet; the
+                ' flags are set afresh for each entry.
+                innet_acl = False
+                ounet_acl = False
+                inhost_acl = False
+                ouhost_acl = False
                 If acl_mask_add_array(0) = 0 Then innet_acl = True
                 If acl_mask_add_array(1) = 0 Then ounet_acl = True
                 If acl_mask_add_array(2) = 0 Then inhost_acl = True
@@ -361,6 +363,7 @@ Partial Module modciscocp
             If reader.HasRows Then
                 reader.Read()
                 mv_nxt_cnd = True
+                reader.Close()
                 Exit While
             End If
             reader.Close()
@@ -444,8 +447,10 @@ Partial Module modciscocp
                 End While
                 reader4.Close()
             End If
+            reader3.Close()
 
         End While
+        reader2.Close()
 
         ' The array is grown with ReDim Preserve inside the callee, so callers must use the
         ' returned array, not the one they passed in.
@@ -515,6 +520,8 @@ Partial Module modciscocp
                     End If
                 End If
             End While
+            reader1.Close()
+        Else
             reader1.Close()
         End If
         master_ipcheckfor_natdevice = source_dev_int1
