@@ -312,6 +312,7 @@ Partial Public Class frmroutsim
         If File.Exists(fname) Then
             fs = New FileStream(fname, FileMode.Open, FileAccess.Read)
             sr = New StreamReader(fs)
+            Try
 
             While sr.Peek <> -1
                 strstr = sr.ReadLine
@@ -359,7 +360,9 @@ Partial Public Class frmroutsim
                     indarr = indarr + 1
                 End If
             End While
-            sr.Close()
+            Finally
+                sr.Close()
+            End Try
         End If
 
     End Sub
@@ -559,6 +562,7 @@ Partial Public Class frmroutsim
         If File.Exists(fname) Then
             fs = New FileStream(fname, FileMode.Open, FileAccess.Read)
             sr = New StreamReader(fs)
+            Try
 
             While sr.Peek <> -1
                 strstr = sr.ReadLine
@@ -600,7 +604,9 @@ Partial Public Class frmroutsim
                     indarr = indarr + 1
                 End If
             End While
-            sr.Close()
+            Finally
+                sr.Close()
+            End Try
         End If
     End Sub
     ''' <summary>
@@ -675,7 +681,7 @@ Partial Public Class frmroutsim
         Dim fs As FileStream
         Dim sr As StreamReader
         Dim strvalf As String
-        Dim dtsdr As OleDb.OleDbDataReader
+        Dim dtsdr As OleDb.OleDbDataReader = Nothing
         Dim intnofld As Integer
         Dim scolname As String
         Dim intvalf As Integer
@@ -685,6 +691,7 @@ Partial Public Class frmroutsim
         If File.Exists(fname) Then
             fs = New FileStream(fname, FileMode.Open, FileAccess.Read)
             sr = New StreamReader(fs)
+            Try
             While sr.Peek <> -1
                 strvalf = sr.ReadLine
                 strvalf = Trim(strvalf)
@@ -766,8 +773,10 @@ Partial Public Class frmroutsim
                     intctr = intctr + 1
                 End If
             End While
-            dtsdr.Close()
-            sr.Close()
+            Finally
+                If dtsdr IsNot Nothing Then dtsdr.Close()
+                sr.Close()
+            End Try
         End If
     End Sub
     ''' <summary>
@@ -779,7 +788,7 @@ Partial Public Class frmroutsim
         Dim sr As StreamReader
         Dim strvalf As String, sdevname As String
         Dim intvalf As Integer, intnofld As Integer
-        Dim dtrdr As OleDb.OleDbDataReader
+        Dim dtrdr As OleDb.OleDbDataReader = Nothing
 
         Dim scolname As String
 
@@ -788,6 +797,7 @@ Partial Public Class frmroutsim
         If File.Exists(fname) Then
             fs = New FileStream(fname, FileMode.Open, FileAccess.Read)
             sr = New StreamReader(fs)
+            Try
             While sr.Peek <> -1
                 strvalf = sr.ReadLine
                 strvalf = Trim(strvalf)
@@ -858,8 +868,10 @@ Partial Public Class frmroutsim
                     intctr = intctr + 1
                 End If
             End While
-            dtrdr.Close()
-            sr.Close()
+            Finally
+                If dtrdr IsNot Nothing Then dtrdr.Close()
+                sr.Close()
+            End Try
         End If
     End Sub
 End Class
