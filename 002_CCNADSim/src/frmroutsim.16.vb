@@ -47,6 +47,8 @@ Partial Public Class frmroutsim
 
             ocmd.ExecuteNonQuery()
 
+            Try
+
             rec_index_val = rec_index_val + 1
 
             Dim icm As New OleDb.OleDbCommand("INSERT INTO " & tbl_nat_inout & " (rec_index) VALUES (" & rec_index_val & ")", con)
@@ -109,9 +111,17 @@ Partial Public Class frmroutsim
 
             dlt_rd_index_cmd.ExecuteNonQuery()
 
+            Finally
+
+            If ocdr IsNot Nothing Then ocdr.Close()
+
+            str_read.Close()
+
             Dim dlt_cmd As New OleDb.OleDbCommand("ALTER TABLE " & tbl_nat_inout & " DROP COLUMN rec_index ", con)
 
             dlt_cmd.ExecuteNonQuery()
+
+            End Try
 
         End If
 
@@ -828,13 +838,17 @@ Partial Public Class frmroutsim
 
                 strng = Trim(strng)
 
-                If strng = "BGPneg-Information" And Trim(vals) <> "" Then
+                If strng = "BGPneg-Information" Then
 
-                    vals = Strings.Left(vals, Len(vals) - 1)
+                    If Trim(vals) <> "" Then
 
-                    Dim ins_cmd As New OleDb.OleDbCommand("insert into " & bgpiptbl & "(" & varibl & ") values(" & vals & ")", con)
+                        vals = Strings.Left(vals, Len(vals) - 1)
 
-                    ins_cmd.ExecuteNonQuery()
+                        Dim ins_cmd As New OleDb.OleDbCommand("insert into " & bgpiptbl & "(" & varibl & ") values(" & vals & ")", con)
+
+                        ins_cmd.ExecuteNonQuery()
+
+                    End If
 
                     vals = ""
                     i = 0
@@ -897,6 +911,8 @@ Partial Public Class frmroutsim
 
                             ocdr.Read()
 
+                            ocdr.Close()
+
                             Dim ins_devicecmd As New OleDb.OleDbCommand("INSERT INTO " & bgpdevtbl & " (dev_no,dev_name) VALUES (" & devno & ", ?)", con)
 
                             ins_devicecmd.Parameters.AddWithValue("@dev_name", strng)
@@ -906,6 +922,8 @@ Partial Public Class frmroutsim
                             devnam = ""
 
                         End If
+
+                        ocdr.Close()
 
                     End If
 
