@@ -227,6 +227,7 @@ Partial Public Class frmroutsim
             If strlab > 0 Then
                 expfilepath = Mid(expfilepath, strlab)
                 expfilepath = "\" & expfilepath
+                certstr = InStr(expfilepath, "certsim")
             End If
             If certstr > 0 Then
                 expfilepath = Mid(expfilepath, certstr)
