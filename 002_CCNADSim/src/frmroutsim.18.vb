@@ -359,6 +359,7 @@ Partial Public Class frmroutsim
         If IO.File.Exists(fname) Then
             Dim fstream1 As New IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
             Dim fr As New StreamReader(fstream1)
+            Try
             While fr.Peek <> -1
                 strline = fr.ReadLine
                 strline = Trim(strline)
@@ -429,7 +430,9 @@ L1:
                     selreder.Close()
                 End If
             End While
-            fr.Close()
+            Finally
+                fr.Close()
+            End Try
         End If
         procto_addnexthopdet()
 
