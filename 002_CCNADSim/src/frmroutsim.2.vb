@@ -7,6 +7,9 @@ Imports System.Management
 Partial Public Class frmroutsim
     Inherits System.Windows.Forms.Form
 
+    ' Device whose change to successful last raised gblnlabsuccess.
+    Private strlabsuccessdev As String = ""
+
 
     Private Sub frmroutsim_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
 
@@ -119,7 +122,7 @@ Partial Public Class frmroutsim
 
         For intcnt As Integer = 0 To UBound(txtincsteps) - 1
             strdeviceName = Split(txtincsteps(intcnt).Tag, "#")
-            If strdeviceName(0) = deviceused Then
+            If strdeviceName(0) = strlabsuccessdev Then
                 intdevind = strdeviceName(1)
                 '-- increment the devulate details
                 txtincsteps(intdevind).Width = txtincsteps(intdevind).Width + 3
@@ -213,7 +216,7 @@ Partial Public Class frmroutsim
             Dim blncompleted As Boolean = checkfor_labcompletion()
             If blncompleted And gintlabcomplete = 1 Then
                 Me.ProgressBar1.Value = Me.ProgressBar1.Maximum
-                procto_increment_labprogresstext_forlabsuccess()
+                procto_increment_labprogresstext_forcompletion()
                 gblnlabsuccess = False
                 Dim cmdupd As New OleDb.OleDbCommand("update Lab_DemoExercises set lab_reset=no", con)
                 cmdupd.ExecuteNonQuery()
@@ -377,6 +380,7 @@ Partial Public Class frmroutsim
                 Dim cmdup As New OleDb.OleDbCommand("update Lab_DemoAnswers set labsuccess=yes where labind=" & gintlabind & " and devname=?", con)
                 cmdup.Parameters.AddWithValue("devname", deviceused)
                 cmdup.ExecuteNonQuery()
+                strlabsuccessdev = deviceused
             End If
         End If
 
@@ -441,6 +445,7 @@ Partial Public Class frmroutsim
                 Dim cmdup As New OleDb.OleDbCommand("update Lab_DemoAnswers set labsuccess=yes where labind=" & gintlabind & " and devname=?", con)
                 cmdup.Parameters.AddWithValue("devname", prevdevused)
                 cmdup.ExecuteNonQuery()
+                strlabsuccessdev = prevdevused
             End If
         End If
 
