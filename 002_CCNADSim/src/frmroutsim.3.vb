@@ -105,7 +105,8 @@ Partial Public Class frmroutsim
             'setting the cancel argument of the FormClosingEventArgs object to TRUE will prevent the user from closing the form.
             Dim frm As Object
             Try
-                For Each frm In Application.OpenForms
+                For i As Integer = Application.OpenForms.Count - 1 To 0 Step -1
+                    frm = Application.OpenForms(i)
                     If frm.name = "frmlabs" Then
                         frm.close()
                         frm.dispose()
@@ -675,9 +676,11 @@ Partial Public Class frmroutsim
                   & "in_acl_num=-1,out_acl_num=-1,nat_outside_int= false ", con)
         execcmd.ExecuteNonQuery()
 
-        execcmd = New OleDbCommand("UPDATE " & eiiptbl & " SET int_status = true where ref = 4  ")
+        execcmd = New OleDbCommand("UPDATE " & eiiptbl & " SET int_status = true where ref = 4  ", con)
+        execcmd.ExecuteNonQuery()
 
         execcmd = New OleDbCommand("DELETE * From " & eiiptbl & " where int_name like '" & likeek & "' ", con)
+        execcmd.ExecuteNonQuery()
 
         'set Bgp_ip table to default values
         execcmd = New OleDbCommand("update " & bgpiptbl & " set nw_protocol = 'd',ip_add = 'UA',mask_add = 'UA',next_hopip = 'UA',next_hopmask = 'UA',as_number=0,metric=0,int_status =false,local_pref=100", con)
