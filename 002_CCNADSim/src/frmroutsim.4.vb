@@ -72,6 +72,7 @@ Partial Public Class frmroutsim
                 nextdevnme = dr4(1)
                 nextintnme = dr4(2)
                 Dim cmdins As OleDb.OleDbCommand = New OleDbCommand("insert into IPV_Info(int_name,next_hop_dev,next_hop_intname,ref) values('" & intname & "','" & nextdevnme & "','" & nextintnme & "'," & devno & ")", con)
+                cmdins.ExecuteNonQuery()
 
             End While
             dr4.Close()
@@ -101,6 +102,7 @@ Partial Public Class frmroutsim
                 nextdevnme1 = dr6(1)
                 nextintnme1 = dr6(2)
                 Dim cmdins As OleDb.OleDbCommand = New OleDbCommand("insert into dhcp_info_tbl(int_name,next_hop_dev,next_hop_intname,ref) values('" & intname1 & "','" & nextdevnme1 & "','" & nextintnme1 & "'," & devno1 & ")", con)
+                cmdins.ExecuteNonQuery()
 
             End While
             dr6.Close()
