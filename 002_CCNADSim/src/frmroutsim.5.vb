@@ -206,7 +206,7 @@ Partial Public Class frmroutsim
         Dim dataadpter As OleDbDataAdapter
 
         dataadpter = New OleDbDataAdapter("select * from " & rvblestble & " where Config_Variable = 'secret_password'", con)
-
+        dataadpter.Fill(datatble)
         For Each datarow As DataRow In datatble.Rows
             For Each datacol As DataColumn In datatble.Columns
                 If StrComp(datacol.ColumnName, deviceused, CompareMethod.Text) = 0 Then
