@@ -540,7 +540,7 @@ Partial Public Class frmroutsim
         ans = Split(answer, vbCrLf)
         ' More than index 19 means over 20 lines, so the list is paged.
         If UBound(ans) > 19 Then
-            screens = UBound(ans) / 20  'UBound(ans) gives total no line in dodisp
+            screens = Math.Ceiling((UBound(ans) + 1) / 20)  'UBound(ans) + 1 gives total no line in dodisp
             dash = InStr(CInt(screens), ".")
             If dash <> 0 Then
                 screens = CInt(Microsoft.VisualBasic.Left(CInt(screens), dash))
