@@ -490,7 +490,7 @@ label2:
                        "WHERE " & "command = ? and commandprompt = ?" & _
                        " and " & "ref = ? order by command ", modcon.con)
                     i99.Parameters.AddWithValue("?", modcon.cmds(0))
-                    i99.Parameters.AddWithValue("?", modcon.prompt)
+                    i99.Parameters.AddWithValue("?", strpromptfrstlevel)
                     i99.Parameters.AddWithValue("?", modcon.dev_used_ind)
 
                     Dim odr2 As OleDbDataReader = i99.ExecuteReader()
@@ -498,6 +498,7 @@ label2:
                     cmdfnd1 = False
                     tblind(0) = odr2(0)
                     modcon.scmds(0) = odr2(3)
+                    odr2.Close()
 
                     If modcon.cmdlevel > 0 Then
                         checkthe_helpcommandin_seclevel1()
@@ -526,17 +527,21 @@ label2:
                 ' read.
                 If odr2(13) = True And modcon.cmdlevel > 0 Then
                     cmdfnd1 = False
+                    odr2.Close()
                     checkthe_helpcommandin_seclevel1()
                     Exit Sub
                 ElseIf odr2(13) = False And modcon.cmdlevel = 0 Then
+                    odr2.Close()
                     GoTo label3
                 ElseIf odr2(13) = True And modcon.cmdlevel = 0 Then
                     cmdfnd1 = True
                     supcmds = ""
+                    odr2.Close()
                     checkthe_helpcommandin_seclevel()
                     Exit Sub
                 ElseIf odr2(13) = False And modcon.cmdlevel > 0 Then
                 End If
+                odr2.Close()
             End If
         End If
 label3:
@@ -560,6 +565,7 @@ label3:
         While odr.Read
             cmdexstsecondlev = cmdexstsecondlev + 1
         End While
+        odr.Close()
         If cmdexstsecondlev = 0 Then
             cmdfnd1 = False
             anglebrac_checkin_seclevel()
@@ -576,10 +582,14 @@ label3:
                 i99.Parameters.AddWithValue("?", modcon.dev_used_ind)
 
                 Dim odr2 As OleDbDataReader = i99.ExecuteReader()
-                odr2.Read()
+                If Not odr2.Read() Then
+                    odr2.Close()
+                    Exit Sub
+                End If
                 cmdfnd1 = False
                 tblind(1) = odr2(0)
                 modcon.scmds(1) = odr2(1)
+                odr2.Close()
 
                 If modcon.cmdlevel > 1 Then
                     checkthe_commandforhelp_inthirdlevel()
