@@ -62,12 +62,14 @@ Partial Public Class frmroutsim
                             supcmds = supcmds & vbCrLf & supcmd & Space(40 - Len(supcmd)) & supdesc
                         End If
                     Loop
+                    dr21.Close()
 
                 End If
                 ' Stops after the first accepted argument row, even when its flag is not set.
                 Exit Do
             End If
         Loop
+        dr2.Close()
 
     End Sub
     ''' <summary>
@@ -200,12 +202,14 @@ Partial Public Class frmroutsim
                             supcmds = supcmds & vbCrLf & supcmd & Space(40 - Len(supcmd)) & supdesc
                         End If
                     Loop
+                    dr31.Close()
 
                 End If
                 ' Exits after the first accepted row, whether or not it descended.
                 Exit Do
             End If
         Loop
+        dr3.Close()
 
 
     End Sub
@@ -232,6 +236,7 @@ Partial Public Class frmroutsim
         Do While dr4.Read
             count = count + 1
         Loop
+        dr4.Close()
 
         If count = 0 Then
             'not found
@@ -274,6 +279,7 @@ Partial Public Class frmroutsim
                 ElseIf dr4.Item(7) = False And cmdlevel > 3 Then
                     'next line command not avility to execute in real device
                 End If
+                dr4.Close()
             End If
         End If
 
@@ -330,11 +336,13 @@ Partial Public Class frmroutsim
                             supcmds = supcmds & vbCrLf & supcmd & Space(40 - Len(supcmd)) & supdesc
                         End If
                     Loop
+                    dr41.Close()
 
                 End If
                 Exit Do
             End If
         Loop
+        dr4.Close()
 
     End Sub
 
@@ -362,6 +370,7 @@ Partial Public Class frmroutsim
         Do While dr5.Read
             count = count + 1
         Loop
+        dr5.Close()
 
         If count = 0 Then
             Call anglebrac_checkin_fifthlevel()
@@ -404,6 +413,7 @@ Partial Public Class frmroutsim
                 ElseIf dr5.Item(7) = False And cmdlevel > 4 Then
                     'next line command not avility to execute in real device
                 End If
+                dr5.Close()
             End If
         End If
 
@@ -454,11 +464,13 @@ Partial Public Class frmroutsim
                             supcmds = supcmds & vbCrLf & supcmd & Space(40 - Len(supcmd)) & supdesc
                         End If
                     Loop
+                    dr51.Close()
 
                 End If
                 Exit Do
             End If
         Loop
+        dr5.Close()
 
     End Sub
 
