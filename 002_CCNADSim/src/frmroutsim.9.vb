@@ -155,11 +155,13 @@ Partial Public Class frmroutsim
                             supcmds = supcmds + vbNewLine & combi & Space(40 - (Len(combi))) & desq
                         End If
                     End While
+                    rsrtemp.Close()
                 End If
                 'search ends here
                 Exit While
             End If 'for sntxtbllcheck condition
         End While
+        newrsr.Close()
     End Sub
 
     '''''''''''''''''''level 7
