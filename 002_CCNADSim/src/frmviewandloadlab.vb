@@ -117,7 +117,7 @@ Public Class frmviewandloadlab
             Cursor = Cursors.WaitCursor
             If mnulabmanual And from_exlabs = False Then
                 from_exlabs = True
-                Dim frmrs As New CCNADSim.frmroutsim
+                Dim frmrs As CCNADSim.frmroutsim = frmroutsim
                 frmrs.Show()
             End If
             frmroutsim.lastattempted_configfile(lastregfilepath)
@@ -138,7 +138,7 @@ Public Class frmviewandloadlab
             labpath = App_path() & labpath
             If mnulabmanual And from_exlabs = False Then
                 from_exlabs = True
-                Dim frmrs As New CCNADSim.frmroutsim
+                Dim frmrs As CCNADSim.frmroutsim = frmroutsim
                 frmrs.Show()
             End If
             If System.IO.File.Exists(labpath) Then
@@ -580,6 +580,9 @@ Public Class frmviewandloadlab
                     cmd.ExecuteNonQuery()
                     retline = ""
                     insertind = 0
+                    Exit While
+                End If
+                If strline = "<switchmacaddress>" Then
                     Exit While
                 End If
 
