@@ -33,9 +33,9 @@ Public Class Frmaddikepolicy
                 Exit Sub
             End If
             ' The text is converted to Integer for the call. The digits-only check above stops
-            ' non-digit text from reaching the conversion, but a digit string beyond the Integer
-            ' range fails there.
-            bln = condto_checkpriority(txtpriority.Text)
+            ' non-digit text from reaching the conversion, and the Double comparison keeps a digit
+            ' string beyond the Integer range from reaching it.
+            bln = CDbl(txtpriority.Text) <= 65535 AndAlso condto_checkpriority(txtpriority.Text)
             If bln <> True Then
                 MsgBox("Priority value must be between 1-65,535", , "VPN configuration")
                 txtpriority.Focus()
@@ -44,6 +44,7 @@ Public Class Frmaddikepolicy
             ' Mode "a" creates or renumbers the device's policy row and mode "e" renumbers the
             ' policy opened for editing. With any other mode the priority is not written, and the
             ' field updates below only hit a row that already has this number.
+            gblnlabsuccess = False
             If strtmptext = "a" Then
                 update_priority_invpntable()
             ElseIf strtmptext = "e" Then
@@ -189,9 +190,8 @@ Public Class Frmaddikepolicy
         Dim userans As String
         Dim cmd As OleDbCommand
         Dim ruser As OleDbDataReader
-        ' This is reset on every call and set only when the lab becomes complete. Because each
-        ' saved field calls this, the value after OK reflects only the last call.
-        gblnlabsuccess = False
+        ' This is reset once per OK before the saves and set only when the lab becomes complete,
+        ' so a completion by any saved field stays reported.
         cmd = New OleDbCommand("select * from LabGUI_CorAnswers where labind=" & gintlabind & " and devname=?", con)
         cmd.Parameters.AddWithValue("?", If(deviceused, ""))
         ruser = cmd.ExecuteReader()
@@ -309,11 +309,11 @@ Public Class Frmaddikepolicy
             txtpriority.Text = strtmptext1
             ' These positional reads take authentication from column 2, encryption 3, hash 4,
             ' group 5 and lifetime 6.
-            cboencryption.Text = rs(3)
-            cboauthentication.Text = rs(2)
-            cbohash.Text = rs(4)
-            cbodhgroup.Text = rs(5)
-            txtlifetime.Text = rs(6)
+            cboencryption.Text = rs(3).ToString()
+            cboauthentication.Text = rs(2).ToString()
+            cbohash.Text = rs(4).ToString()
+            cbodhgroup.Text = rs(5).ToString()
+            txtlifetime.Text = rs(6).ToString()
         End If
         rs.Close()
     End Sub
