@@ -87,8 +87,8 @@ Public Class frmNATConfiguration
     End Sub
 
     ''' <summary>
-    ''' Only the first selected row is handled per click, but its values are read from CurrentRow
-    ''' rather than row i. The removal command is sent before the record is deleted and the grid row
+    ''' Only the first selected row is handled per click, and its values are read from that row
+    ''' (row i). The removal command is sent before the record is deleted and the grid row
     ''' removed.
     ''' </summary>
     Private Sub butdelete_Click(sender As Object, e As EventArgs) Handles butdelete.Click
@@ -100,7 +100,7 @@ Public Class frmNATConfiguration
             Else
                 For i As Int32 = 0 To dgnatdet.Rows.Count - 1
                     If dgnatdet.Rows(i).Selected Then
-                        Dim rowindex As Integer = dgnatdet.CurrentRow.Index
+                        Dim rowindex As Integer = i
                         rownum = i
                         Dim columnZeroValue As String = dgnatdet.Rows(rowindex).Cells(0).Value
                         Dim columnOneValue As String = dgnatdet.Rows(rowindex).Cells(1).Value
@@ -109,7 +109,7 @@ Public Class frmNATConfiguration
                         multicmdlevelcheck2()
                         strip = dgnatdet.Rows(rowindex).Cells(2).Value
                         deleteoutsidelocal(strip)
-                        dgnatdet.Rows.Remove(dgnatdet.CurrentRow)
+                        dgnatdet.Rows.RemoveAt(rowindex)
                         Exit For
                     End If
                 Next i
