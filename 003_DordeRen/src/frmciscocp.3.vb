@@ -587,10 +587,10 @@ Partial Public Class frmciscocp
                 dbgetdevnamecommand = New OleDbCommand("select * from device where Device_Name = ? ", con)
                 dbgetdevnamecommand.Parameters.AddWithValue("@Device_Name", currdevname)
                 dbdevnamereader = dbgetdevnamecommand.ExecuteReader
+                devname = ""
                 If dbdevnamereader.HasRows Then
                     dbdevnamereader.Read()
-                    ' When the device table has no match, devname keeps the name found for the
-                    ' previous column, or "" for the first one.
+                    ' When the device table has no match, devname stays "".
                     devname = dbdevnamereader(1)
                 End If
                 dbdevnamereader.Close()
@@ -619,6 +619,7 @@ Partial Public Class frmciscocp
                 dbgetdevnamecommand = New OleDbCommand("select * from device where Device_Name = ? ", con)
                 dbgetdevnamecommand.Parameters.AddWithValue("@Device_Name", currdevname)
                 dbdevnamereader = dbgetdevnamecommand.ExecuteReader
+                devname = ""
                 If dbdevnamereader.HasRows Then
                     dbdevnamereader.Read()
                     devname = dbdevnamereader(1)
