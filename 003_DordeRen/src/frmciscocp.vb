@@ -362,7 +362,7 @@ Partial Public Class frmciscocp
             If checkfor_labcompletion() = True Then
                 If gintlabcomplete = 1 Then
                     ProgressBar1.Value = ProgressBar1.Maximum
-                    procto_increment_labprogresstext_forlabsuccess()
+                    procto_increment_labprogresstext_forcompletion()
                     gblnlabsuccess = False
 
 
