@@ -195,6 +195,7 @@ Partial Public Class frmconsole
                 com.Parameters.AddWithValue("?", nxt_hop)
                 com.Parameters.AddWithValue("?", nxt_hopint)
 
+                com.ExecuteNonQuery()
             End While
 
             dr1.Close()
@@ -376,8 +377,10 @@ Partial Public Class frmconsole
 
         com = New OleDbCommand("UPDATE " & eiiptbl & " SET nw_protocol = 'd',ip = 'UA',mask = 'UA',next_hopip = 'UA',next_hopmask = 'UA',nwnum = 'UA',metric = 0,int_status = false,in_acl_num=-1,out_acl_num=-1,nat_outside_int= false ", con)
         com.ExecuteNonQuery()
-        com = New OleDbCommand("UPDATE " & eiiptbl & " SET int_status = true where ref = 4  ")
+        com = New OleDbCommand("UPDATE " & eiiptbl & " SET int_status = true where ref = 4  ", con)
+        com.ExecuteNonQuery()
         com = New OleDbCommand("DELETE * From " & eiiptbl & " where int_name like '" & intname & "' ", con)
+        com.ExecuteNonQuery()
         com = New OleDbCommand("update " & bgpiptbl & " set nw_protocol = 'd',ip_add = 'UA',mask_add = 'UA',next_hopip = 'UA',next_hopmask = 'UA',as_number=0,metric=0,int_status =false,local_pref=100", con)
         com.ExecuteNonQuery()
 
@@ -558,7 +561,7 @@ Partial Public Class frmconsole
         Dim vals As New List(Of Object)
         If File.Exists(spath) Then
             Dim fs As New FileStream(spath, FileMode.Open, FileAccess.Read)
-            Dim sr As New StreamReader(fs)
+            Using sr As New StreamReader(fs)
             Dim strtext As String
             While sr.Peek <> -1
                 strtext = sr.ReadLine
@@ -614,7 +617,7 @@ Partial Public Class frmconsole
                 End If
 
             End While
-            sr.Close()
+            End Using
         End If
     End Sub
     ''' <summary>
