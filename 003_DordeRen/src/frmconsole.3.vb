@@ -11,6 +11,7 @@ Partial Public Class frmconsole
     updisp As Boolean, downdisp As Boolean,
      helpdisp1 As Boolean,
     doconthlp As Boolean, dev_sel As String
+    Private handcursor As Cursor
 
     '---------------------------------------------------------------------------------------
     'sub routine to fetch the hostname for that device
@@ -40,7 +41,7 @@ Partial Public Class frmconsole
                 End If
             Next
         Else
-            For i = 2 To Fieldcount1 Step 2
+            For i = 2 To Fieldcount1 - 1 Step 2
                 If Reader9.Item(i) = device Then
                     deviceused = Reader9.GetName(i)
                     Exit For
@@ -87,8 +88,12 @@ Partial Public Class frmconsole
                 ' Edges count as inside. The cursor is reset for each non-matching row, and the
                 ' loop stops on the first hit so the hand stays.
                 If (clickx >= ctlleft And clickx <= ctlleft + ctlwidth1 And clicky >= ctltop And clicky <= ctltop + ctlheight1) Then
-                    memoryhand = New MemoryStream(My.Resources.Hand)       'initialize the cursor object
-                    picnetdgm.Cursor = New Cursor(memoryhand)
+                    If handcursor Is Nothing Then
+                        memoryhand = New MemoryStream(My.Resources.Hand)       'initialize the cursor object
+                        handcursor = New Cursor(memoryhand)
+                        memoryhand.Dispose()
+                    End If
+                    picnetdgm.Cursor = handcursor
                     Exit While
                 Else
                     picnetdgm.Cursor = Cursors.Default
