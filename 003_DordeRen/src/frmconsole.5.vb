@@ -401,7 +401,7 @@ Partial Public Class frmconsole
 
 
         cmd2 = New OleDbDataAdapter("select * from " & rvblestble & " where Config_Variable = 'secret_password'", con)
-
+        cmd2.Fill(table1)
 
         For Each row As DataRow In table1.Rows
             For Each column As DataColumn In table1.Columns
