@@ -278,7 +278,7 @@ Partial Public Class frmconsole
                     Return
                 End If
             End If
-        ElseIf (moredisp = True And (Asc(32) <> Keys.Space)) Then 'if there is more output then on pressing any key other than space bar stopping the dsiplay.'
+        ElseIf (moredisp = True And (keyas <> Keys.Space)) Then 'if there is more output then on pressing any key other than space bar stopping the dsiplay.'
             lineno = 19
             moredisp = False
             txtconsole.SelectionStart = 0
@@ -530,12 +530,16 @@ Partial Public Class frmconsole
                 ' the first word. Any other ambiguous prefix gives no listing here.
                 cmds_dbtable = New OleDbCommand("SELECT * From tblsublabcmds WHERE command = ? and commandprompt = ? and ref = " & dev_used_ind & " order by command ", con)
                 cmds_dbtable.Parameters.AddWithValue("@command", cmds(0))
-                cmds_dbtable.Parameters.AddWithValue("@commandprompt", prompt)
+                cmds_dbtable.Parameters.AddWithValue("@commandprompt", queryprompt)
                 objread_helpq = cmds_dbtable.ExecuteReader
-                objread_helpq.Read()
+                If Not objread_helpq.Read() Then
+                    objread_helpq.Close()
+                    Return
+                End If
                 cmdfnd1 = False
                 tblind(0) = objread_helpq(0)
                 scmds(0) = objread_helpq(3)
+                objread_helpq.Close()
                 If cmdlevel > 0 Then
                     checkthe_helpcommandin_seclevel1()
                     Return
@@ -555,18 +559,20 @@ Partial Public Class frmconsole
             scmds(0) = objread_helpq(3)
             tblind(0) = objread_helpq(0)
             Dim cmds1 As String = objread_helpq(3)
+            Dim hassub As Boolean = objread_helpq(13)
+            objread_helpq.Close()
             ' Column 13 marks a command that has subcommands; without it the search stops at this
             ' level.
-            If objread_helpq(13) = True And cmdlevel > 0 Then
+            If hassub = True And cmdlevel > 0 Then
                 cmdfnd1 = False
                 checkthe_helpcommandin_seclevel1()
-            ElseIf (objread_helpq(13) = False And cmdlevel = 0) Then 'check for subcommand'
+            ElseIf (hassub = False And cmdlevel = 0) Then 'check for subcommand'
                 Return
-            ElseIf (objread_helpq(13) = True And cmdlevel = 0) Then 'check for subcommand'
+            ElseIf (hassub = True And cmdlevel = 0) Then 'check for subcommand'
                 cmdfnd1 = True
                 supcmds = ""
                 checkthe_helpcommandin_seclevel()
-            ElseIf (objread_helpq(13) = False And cmdlevel > 0) Then
+            ElseIf (hassub = False And cmdlevel > 0) Then
                 Return
             End If
         End If
