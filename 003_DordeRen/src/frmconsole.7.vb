@@ -66,6 +66,7 @@ Partial Public Class frmconsole
         While (extconcmdre33.Read())
             cont = cont + 1
         End While
+        extconcmdre33.Close()
         ' No row starts with the typed text, so the lookup passes to anglebrac_checkin_seclevel
         ' with cmdfnd1 cleared.
         If cont = 0 Then
@@ -80,7 +81,7 @@ Partial Public Class frmconsole
                 extconmd33.Parameters.AddWithValue("?", CStr(tblind(0)))
                 extconmd33.Parameters.AddWithValue("?", dev_used_ind)
                 extconcmdre33 = extconmd33.ExecuteReader()
-                extconcmdre33.Read()
+                If extconcmdre33.Read() Then
                 ' cmdfnd1 is cleared before descending, so the deeper level decides its final
                 ' value.
                 cmdfnd1 = False
@@ -95,6 +96,8 @@ Partial Public Class frmconsole
                 Else
                     checkthe_helpcommandin_thirdlevel1()
                 End If
+                End If
+                extconcmdre33.Close()
             End If
         ElseIf cont = 1 Then
             cmdfnd1 = True
@@ -262,6 +265,7 @@ Partial Public Class frmconsole
         While (extconcmdre1.Read())
             cont = cont + 1
         End While
+        extconcmdre1.Close()
         If cont = 0 Then
             anglebrac_checkin_fourthlevel()
         ElseIf cont >= 2 Then
@@ -307,6 +311,7 @@ Partial Public Class frmconsole
             ElseIf extconcmdre1.Item(7) = False And cmdlevel > 3 Then
 
             End If
+            extconcmdre1.Close()
         End If
 
     End Sub
@@ -337,6 +342,7 @@ Partial Public Class frmconsole
         While (extconcmdre1.Read())
             cont = cont + 1
         End While
+        extconcmdre1.Close()
         If cont = 0 Then
             anglebrac_checkin_fifthlevel()
         ElseIf cont >= 2 Then
@@ -383,6 +389,7 @@ Partial Public Class frmconsole
             ElseIf extconcmdre1.Item(7) = False And cmdlevel > 4 Then
 
             End If
+            extconcmdre1.Close()
         End If
 
     End Sub
