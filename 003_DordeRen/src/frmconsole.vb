@@ -271,6 +271,7 @@ Partial Public Class frmconsole
             Dim input As StreamReader = New StreamReader(fs)
             Dim i As Integer
             Dim fieldcount As Integer
+            Try
 
             Do While input.Peek <> -1
                 TextLine = input.ReadLine
@@ -358,7 +359,9 @@ Partial Public Class frmconsole
             Loop
 
 
-            input.Close()
+            Finally
+                input.Close()
+            End Try
 
         End If
 
