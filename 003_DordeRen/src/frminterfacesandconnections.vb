@@ -109,8 +109,8 @@ Public Class frminterfacesandconnections
             dginterfacecon.Rows.Add()
             Dim straddon As String = reader(2)
             straddon = functocheck_waninterfaces(straddon)
-            ' Tag keeps the raw database name while Value shows the converted one; later lookups
-            ' use Value.
+            ' Tag keeps the raw database name while Value shows the converted one; the
+            ' encapsulation lookup uses Tag.
             dginterfacecon.Rows.Item(inti).Cells(0).Tag = reader(2)
             dginterfacecon.Rows.Item(inti).Cells(0).Value = straddon
             dginterfacecon.Rows.Item(inti).Cells(1).Value = reader(3)
@@ -373,8 +373,8 @@ Public Class frminterfacesandconnections
         strmaskadd = fetchmaskaddfor_givenip(stripadd)
         lblipaddsubnetmaskvalue.Text = stripadd & "/" & strmaskadd
 
-        ' Looks up encapsulation by the displayed name in int_det.int_name.
-        lblencapvalue.Text = fetchencapfor_interface(strinttobe)
+        ' Looks up encapsulation by the raw stored name in int_det.int_name.
+        lblencapvalue.Text = fetchencapfor_interface(CStr(dginterfacecon.Rows(introwtobeset).Cells(0).Tag))
         lblinterfacename.Text = strinttobe
 
     End Sub
