@@ -141,12 +141,12 @@ Public Class frmipv6ospfconfiguration
     End Sub
 
     ''' <summary>
-    ''' Callers pass only non-empty text. CDbl raises on text that is not numeric, and the keypress
-    ''' filters do not stop pasted text.
+    ''' Callers pass only non-empty text. Text that is not numeric is treated as invalid, since the
+    ''' keypress filters do not stop pasted text.
     ''' </summary>
     Private Function condfor_areaprocid(ByVal cmndvalue As String) As Boolean
         Dim tmpblnvalidcmnd As Boolean = False
-        If CDbl(cmndvalue) >= 0 And CDbl(cmndvalue) <= 65535 Then tmpblnvalidcmnd = True Else tmpblnvalidcmnd = False
+        If IsNumeric(cmndvalue) AndAlso CDbl(cmndvalue) >= 0 And CDbl(cmndvalue) <= 65535 Then tmpblnvalidcmnd = True Else tmpblnvalidcmnd = False
         Return tmpblnvalidcmnd
     End Function
 
