@@ -162,9 +162,9 @@ Public Class frmipv6routing
                     Dim strdest_prefix As String, strdest_prefixmask As String, strint_fwdaddress As String, stroutint As String
                     Dim teintrowindex As Integer
 
-                    ' Values come from the current row, and Exit For then stops after one removal
+                    ' Values come from the selected row, and Exit For then stops after one removal
                     ' per click.
-                    teintrowindex = dgstaticrouting.CurrentRow.Index
+                    teintrowindex = introwindex
                     intcntr = introwindex
                     strdest_prefix = dgstaticrouting.Rows(teintrowindex).Cells(0).Value
                     strdest_prefixmask = dgstaticrouting.Rows(teintrowindex).Cells(1).Value
@@ -178,7 +178,7 @@ Public Class frmipv6routing
                             prompt = "(config)#"
                             query_rec = "no ipv6 route ::/0 " & strint_fwdaddress
                             multicmdlevelcheck2()
-                            dgstaticrouting.Rows.Remove(dgstaticrouting.CurrentRow)
+                            dgstaticrouting.Rows.RemoveAt(teintrowindex)
                             Exit For
                         Else
 
@@ -187,7 +187,7 @@ Public Class frmipv6routing
                             ' route 2001:db8::/32 2001:db8::1".
                             query_rec = "no ipv6 route " & strdest_prefix & "/" & strdest_prefixmask & " " & strint_fwdaddress
                             multicmdlevelcheck2()
-                            dgstaticrouting.Rows.Remove(dgstaticrouting.CurrentRow)
+                            dgstaticrouting.Rows.RemoveAt(teintrowindex)
                             Exit For
                         End If
 
@@ -199,14 +199,14 @@ Public Class frmipv6routing
                             prompt = "(config)#"
                             query_rec = "no ipv6 route ::/0 " & stroutint
                             multicmdlevelcheck2()
-                            dgstaticrouting.Rows.Remove(dgstaticrouting.CurrentRow)
+                            dgstaticrouting.Rows.RemoveAt(teintrowindex)
                             Exit For
                         Else
 
                             prompt = "(config)#"
                             query_rec = "no ipv6 route " & strdest_prefix & "/" & strdest_prefixmask & " " & stroutint
                             multicmdlevelcheck2()
-                            dgstaticrouting.Rows.Remove(dgstaticrouting.CurrentRow)
+                            dgstaticrouting.Rows.RemoveAt(teintrowindex)
                             Exit For
                         End If
 
