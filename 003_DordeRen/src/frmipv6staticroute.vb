@@ -81,7 +81,8 @@ Public Class frmipv6staticroute
             End If
             ' The mask text is converted to a number for this comparison. 64 and 128 are both
             ' accepted.
-            If txtdestmask.Text < 64 Or txtdestmask.Text > 128 Then
+            Dim dblmask As Double
+            If Not Double.TryParse(txtdestmask.Text, dblmask) OrElse dblmask < 64 OrElse dblmask > 128 Then
                 MsgBox("Prefix mask should be between 64 and 128")
                 txtdestmask.Text = ""
                 txtdestmask.Focus()
