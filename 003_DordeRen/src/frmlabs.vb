@@ -33,8 +33,9 @@ Public Class frmlabs
             Case CloseReason.UserClosing
                 proctosave_formsettings()
                 blnlabmanual = False
+                Panel2.Controls.Remove(adobereader)
+                If adobereader IsNot Nothing Then adobereader.Dispose()
                 procto_deleteafile()
-                Controls.Remove(adobereader)
         End Select
     End Sub
 
