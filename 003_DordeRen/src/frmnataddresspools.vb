@@ -20,7 +20,7 @@ Public Class frmnataddresspools
 
                     If dgnatpooldet.Rows(rowcnt).Selected = True Then
 
-                        rowselect = dgnatpooldet.CurrentRow.Index
+                        rowselect = rowcnt
                         junk1 = rowcnt
                         nat_pl = dgnatpooldet.Rows(rowselect).Cells(0).Value
                         org_det = dgnatpooldet.Rows(rowselect).Cells(1).Value
@@ -36,7 +36,7 @@ Public Class frmnataddresspools
                         query_rec = "no ip nat pool " & nat_pl & " " & row_addr & " " & row_nat_pn & " netmask " & row_nm
                         multicmdlevelcheck2()
                         ' The grid row is removed only after the device command has been issued.
-                        dgnatpooldet.Rows.Remove(dgnatpooldet.CurrentRow)
+                        dgnatpooldet.Rows.RemoveAt(rowselect)
                         Exit For
                     End If
 
