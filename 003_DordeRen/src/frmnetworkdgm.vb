@@ -403,6 +403,7 @@ Public Class frmnetworkdgm
                     ' Example: "FastEthernet0/1" splits into "FastEthernet0" and "1". vlanval
                     ' becomes "F0", and the result is "F0/1". Without a "/", e.g. "Serial0", the
                     ' first and last characters give "S0".
+                    vlanval = ""
                     strarydets = Split(int, "/")
                     If UBound(strarydets) > 0 Then
                         vlanval = Strings.Left(strarydets(0), 1)
@@ -867,6 +868,7 @@ Public Class frmnetworkdgm
             intname = int
             intindex = InStr(int, ".")
             If intindex = 0 Then
+                vlanval = ""
                 strarydets = Split(int, "/")
                 If UBound(strarydets) > 0 Then
                     vlanval = Strings.Left(strarydets(0), 1)
@@ -1002,7 +1004,7 @@ Public Class frmnetworkdgm
                 End If
             Next
         Else
-            For intcntindev = 2 To varnumdev Step 2
+            For intcntindev = 2 To varnumdev - 1 Step 2
                 If rdrdev.Item(intcntindev) = device Then
                     deviceused = rdrdev.GetName(intcntindev)
                     Exit For
@@ -1176,6 +1178,7 @@ Public Class frmnetworkdgm
         If File.Exists(strexppath) Then
             Dim objfs As FileStream = New FileStream(strexppath, FileMode.Open, FileAccess.Read)
             Dim objstream As StreamReader = New StreamReader(objfs)
+            Try
             Dim strreadline As String
 
             Dim intlen As Integer
@@ -1264,8 +1267,10 @@ Public Class frmnetworkdgm
                     intcnt = intcnt + 1
                 End If
             End While
-            ' Closing the reader also closes the underlying FileStream.
-            objstream.Close()
+            Finally
+                ' Closing the reader also closes the underlying FileStream.
+                objstream.Close()
+            End Try
 
         End If
 
