@@ -303,7 +303,7 @@ Public Class frmrouteredistribution
                 txtasnumber.Focus()
                 Exit Function
             Else
-                Dim tmpmetric As Integer
+                Dim tmpmetric As Long
                 Dim tmpuservalue As String
                 prompt = "(config)#"
                 ' Only process id 1 gets this far, because checkfor_processid accepts nothing
@@ -628,6 +628,13 @@ Public Class frmrouteredistribution
             e.Handled = True
         Else
 
+        End If
+    End Sub
+
+    Private Sub txtasprid_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles txtasprid.KeyPress
+        If Not Char.IsDigit(e.KeyChar) And Not Char.IsControl(e.KeyChar) Then
+            ' Stop character from being entered into control.
+            e.Handled = True
         End If
     End Sub
 
