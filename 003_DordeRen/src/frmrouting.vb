@@ -187,9 +187,6 @@ Public Class frmrouting
             MsgBox("Please select a row for edit an interface")
             Exit Sub
         End If
-        blnbutendis = True
-        butadd.Enabled = False
-        butedit.Enabled = False
         Dim strst, strprefixin As String
         strst = dgstaticrouting.Rows(currentrow).Cells(0).Value
         strprefixin = dgstaticrouting.Rows(currentrow).Cells(0).Value
@@ -198,6 +195,9 @@ Public Class frmrouting
         strpos2 = InStr(strprefixin, ":")
         ' Only a prefix containing "." opens the editor, in mode "e" with the row's three values.
         If strpos1 > 0 Then
+            blnbutendis = True
+            butadd.Enabled = False
+            butedit.Enabled = False
             Dim obj = New frmipstaticroute("e", dgstaticrouting.Rows(currentrow).Cells(0).Value, dgstaticrouting.Rows(currentrow).Cells(1).Value, dgstaticrouting.Rows(currentrow).Cells(2).Value)
             obj.Show()
         End If
