@@ -277,6 +277,9 @@ Public Class frmtestconnectivity
                                 End If
                                 cjh = Microsoft.VisualBasic.Right(cjh, Len(cjh) - 1)
                             Next f
+                            If blnv = False Then
+                                Exit For
+                            End If
                         Else
                             blnv = False
                             Exit For
@@ -330,7 +333,7 @@ Public Class frmtestconnectivity
                         ' Compared as numbers, so "0" and "0000" both count as zero. At the first
                         ' group that is not zero, the whole address goes to the general hex check
                         ' and the loop ends with that result.
-                        If strsp(ig) = 0 And strsp(7) = 1 Then
+                        If IsNumeric(strsp(ig)) AndAlso IsNumeric(strsp(7)) AndAlso strsp(ig) = 0 AndAlso strsp(7) = 1 Then
                             blnresult = True
                         Else
                             blnresult = fg Like "[2-9 a-e A-E]"
