@@ -322,6 +322,7 @@ Public Class frmviewandloadlab
         If File.Exists(fname) Then
             Dim fs As New FileStream(fname, FileMode.Open, FileAccess.Read)
             Dim sr As New StreamReader(fs)
+            Try
             Do While sr.Peek <> -1
                 tfield = sr.ReadLine
                 tfield = Trim(tfield)
@@ -354,8 +355,8 @@ Public Class frmviewandloadlab
             Do While sr.Peek <> -1
                 tfield = sr.ReadLine
                 tfield = Trim(tfield)
-                ' The section ends at "<switchmacaddress>" only while a row is pending; that row
-                ' is inserted before leaving.
+                ' The section ends at "<switchmacaddress>"; a pending row is inserted before
+                ' leaving.
                 If tfield = "<switchmacaddress>" And Trim(t_res) <> "" Then
                     t_res = Strings.Left(t_res, Len(t_res) - 1)
                     cmd2 = New OleDbCommand("insert into " + bgpiptbl + "(" + tintname + ") " + "values(" + t_res + ")", con)
@@ -370,6 +371,7 @@ Public Class frmviewandloadlab
                     cnt = 0
                     Exit Do
                 End If
+                If tfield = "<switchmacaddress>" Then Exit Do
                 ' InStr returns a position, so the Or combines positions bitwise; the result only
                 ' means "no device prefix" when it is 0 and "some device prefix" otherwise.
                 ii = InStr(tfield, "<R") Or InStr(tfield, "<PC") Or InStr(tfield, "<SW") Or InStr(tfield, "<WS") Or InStr(tfield, "<2950")
@@ -422,7 +424,10 @@ Public Class frmviewandloadlab
                     rdr2.Close()
                 End If
             Loop
-            sr.Close()
+            Finally
+                If rdr2 IsNot Nothing AndAlso Not rdr2.IsClosed Then rdr2.Close()
+                sr.Close()
+            End Try
         End If
         procto_addnexthopdet()
     End Sub
@@ -458,7 +463,7 @@ Public Class frmviewandloadlab
         Do While rdr.Read
             ' Only rows whose next device and next interface are both set to something other than
             ' "UA" get a next hop.
-            If rdr(7) <> "UA" And rdr(8) <> "UA" Then
+            If Not IsDBNull(rdr(7)) AndAlso Not IsDBNull(rdr(8)) AndAlso rdr(7) <> "UA" AndAlso rdr(8) <> "UA" Then
                 devno = rdr(0)
                 tintname = rdr(4)
                 nextdev = rdr(7)
@@ -469,8 +474,8 @@ Public Class frmviewandloadlab
                 rdr2 = cmd.ExecuteReader()
                 If rdr2.HasRows Then
                     rdr2.Read()
-                    nextip = rdr2(0)
-                    nextmask = rdr2(1)
+                    nextip = rdr2(0).ToString()
+                    nextmask = rdr2(1).ToString()
                     ' An empty address or mask on the neighbour's interface is stored as "UA"
                     ' instead of an empty string.
                     If nextip = "" Then
