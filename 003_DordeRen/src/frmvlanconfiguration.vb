@@ -71,8 +71,8 @@ Public Class frmvlanconfiguration
         Dim strvlanname As String, strvlannumber As String
         Dim intcountvlannum As Integer, posindexvaule As Integer = 0
         ' A VLAN is added only when the stored mode for this device is not client and the combo
-        ' shows "server".
-        If vtpmode_check() = True And cbovtpmode.Text = "server" Then
+        ' shows "server" or "transparent".
+        If vtpmode_check() = True And (cbovtpmode.Text = "server" Or cbovtpmode.Text = "transparent") Then
             If txtvlanname.Text = "" Then
                 strvlannumber = txtvlannumber.Text
                 strvlanname = strvlannumber
@@ -288,7 +288,7 @@ Public Class frmvlanconfiguration
                         checkfor_userans(strmssgandvalue)
                         delete_vlandetails(strvlannum)
 
-                        dgvlandet.Rows.Remove(dgvlandet.CurrentRow)
+                        dgvlandet.Rows.Remove(dgvlandet.Rows(intgridrowcount))
                         Exit For
                     End If
                 Next
@@ -304,7 +304,9 @@ Public Class frmvlanconfiguration
 
     'function to delete vlan details
     Private Sub delete_vlandetails(ByVal intvlannum As Integer)
-        Dim cmdchkvlannum As OleDbCommand = New OleDbCommand("SELECT * from vlan_info  ", con), drvlannums As OleDbDataReader, blnrecordexists As Boolean = False
+        Dim intdevindex As Integer = functoret_devindex()
+        Dim cmdchkvlannum As OleDbCommand = New OleDbCommand("SELECT * from vlan_info where ref_dev=?", con), drvlannums As OleDbDataReader, blnrecordexists As Boolean = False
+        cmdchkvlannum.Parameters.AddWithValue("?", intdevindex)
 
         drvlannums = cmdchkvlannum.ExecuteReader
         Do While drvlannums.Read
@@ -317,7 +319,8 @@ Public Class frmvlanconfiguration
 
         ' A VLAN added in this session but never stored has no row, so nothing is deleted.
         If blnrecordexists = True Then
-            cmdchkvlannum = New OleDbCommand("DELETE * from vlan_info where vlan_num = " & intvlannum, con)
+            cmdchkvlannum = New OleDbCommand("DELETE * from vlan_info where vlan_num = " & intvlannum & " and ref_dev=?", con)
+            cmdchkvlannum.Parameters.AddWithValue("?", intdevindex)
             cmdchkvlannum.ExecuteNonQuery()
         End If
     End Sub
