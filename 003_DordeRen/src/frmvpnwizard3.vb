@@ -82,7 +82,7 @@ Public Class frmvpnwizard3
         sql = "select * from tbl_vpninfo where dev_ref=" + nndevindex.ToString + " and crypto_policyno <> 0"
         Dim cmd As New OleDbCommand(sql, con)
         Dim dr As OleDbDataReader = cmd.ExecuteReader
-
+        Try
         Do While dr.Read()
 
             dgikepolicies.Rows.Add()
@@ -101,7 +101,9 @@ Public Class frmvpnwizard3
 
             x = x + 1
         Loop
+        Finally
         dr.Close()
+        End Try
     End Sub
     Private Function functoret_devindex() As Integer
 
