@@ -95,6 +95,12 @@ Public Class frmvpnwizard6
             save_check = False
             Exit Function
 
+        ElseIf txtsourceipadd.Text = "" And Not txtdestipadd.Text = "" Then
+            MsgBox("Enter the source address and mask")
+            txtsourceipadd.Focus()
+            save_check = False
+            Exit Function
+
         End If
 
         If Not txtsourceipadd.Text = "" And Not txtdestipadd.Text = "" And Not txtsourcemask.Text = "" And Not txtdestmask.Text = "" Then
