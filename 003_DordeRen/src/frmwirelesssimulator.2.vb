@@ -128,6 +128,7 @@ Partial Public Class frmwirelesssimulator
             End If
         End If
         dr.Close()
+        update_userans(strqosans)
 
     End Sub
     Private Sub update_userans(ByVal strres As String)
@@ -327,7 +328,9 @@ Partial Public Class frmwirelesssimulator
         ' either file is missing. A new ImageList is built on every page switch.
         myImageList.Images.Add(Image.FromFile(My.Application.Info.DirectoryPath & "/img_rightarrow.jpg"))
         myImageList.Images.Add(Image.FromFile(My.Application.Info.DirectoryPath & "/img_downarrow.jpg"))
+        Dim oldImageList As ImageList = treDevices.ImageList
         treDevices.ImageList = myImageList
+        If oldImageList IsNot Nothing Then oldImageList.Dispose()
         treDevices.ImageIndex = 0
         treDevices.SelectedImageIndex = 0
     End Sub
@@ -513,6 +516,8 @@ Partial Public Class frmwirelesssimulator
             ' in the table. The reader is closed first because this call runs another command on
             ' the same connection.
             display_layer3secdetails(profilename)
+        Else
+            dr.Close()
         End If
 
     End Sub
