@@ -7,6 +7,9 @@ Imports System.Data.OleDb
 Partial Public Class frmwirelesssimulator
     Inherits System.Windows.Forms.Form
 
+    Private origmacdelimeterlblloc As Nullable(Of Point)
+    Private origmacdelimetercboloc As Nullable(Of Point)
+
     ''' <summary>
     ''' Saves the form to the authentication row whose index is shown in lblserverind.
     ''' </summary>
@@ -206,7 +209,7 @@ Partial Public Class frmwirelesssimulator
                         Exit Function
                     End If
                     ' Only the first entry is checked for characters. The confirm entry is covered
-                    ' by the case-insensitive match below.
+                    ' by the exact match below.
                     If IsAlphaNum1(txtsharedsecret.Text) = False Then
                         MsgBox("Shared secret is alphanumeric")
                         validate_radius_server_controls = False
@@ -214,8 +217,8 @@ Partial Public Class frmwirelesssimulator
                     End If
                     strstring1 = txtsharedsecret.Text
                     strstring2 = txtconfirmsharedsecret.Text
-                    ' The comparison ignores case, so "Secret1" and "SECRET1" count as a match.
-                    If UCase(strstring1) <> UCase(strstring2) Then
+                    ' The comparison is case-sensitive, so "Secret1" and "SECRET1" do not match.
+                    If strstring1 <> strstring2 Then
                         MsgBox("Shared secret doesn't match with confirm shared secret")
                         validate_radius_server_controls = False
                         Exit Function
@@ -424,6 +427,7 @@ Partial Public Class frmwirelesssimulator
         butradiusapply.Visible = True
         dgradiusacc.Visible = False
         dgldap.Visible = False
+        restore_macdelimeterlocation()
         display_radiusserver_detailsingrid()
 
 
@@ -439,6 +443,10 @@ Partial Public Class frmwirelesssimulator
         cbomacdelimeter.Visible = True
         ' Accounting has no station ID setting, so the MAC delimiter controls move into the slot
         ' of the hidden station ID controls.
+        If Not origmacdelimeterlblloc.HasValue Then
+            origmacdelimeterlblloc = lblmacdelimeter.Location
+            origmacdelimetercboloc = cbomacdelimeter.Location
+        End If
         lblmacdelimeter.Left = lblstationidtype.Left
         lblmacdelimeter.Top = lblstationidtype.Top
         cbomacdelimeter.Left = cbostationidtype.Left
@@ -553,13 +561,14 @@ Partial Public Class frmwirelesssimulator
             dgldap.Rows(j).Cells(0).Value = intindex
             dgldap.Rows(j).Cells(1).Value = strservaddress
             ' The port is shown as the fixed standard LDAP port, not read from the table.
-            dgldap.Rows(j).Cells(3).Value = "389"
+            dgldap.Rows(j).Cells(2).Value = "389"
 
             If blnstatus = True Then
-                dgldap.Rows(j).Cells(4).Value = "Enabled"
+                dgldap.Rows(j).Cells(3).Value = "Enabled"
             ElseIf blnstatus = False Then
-                dgldap.Rows(j).Cells(4).Value = "Disabled"
+                dgldap.Rows(j).Cells(3).Value = "Disabled"
             End If
+            dgldap.Rows(j).Cells(4).Value = strstate
             j += 1
         Loop
         dtraccreader.Close()
@@ -599,8 +608,15 @@ Partial Public Class frmwirelesssimulator
         butradiusback.Visible = False
         butradiusnew.Visible = True
         butradiusapply.Visible = True
+        restore_macdelimeterlocation()
         display_radiusserver_detailsingrid()
 
+    End Sub
+    Private Sub restore_macdelimeterlocation()
+        If origmacdelimeterlblloc.HasValue Then
+            lblmacdelimeter.Location = origmacdelimeterlblloc.Value
+            cbomacdelimeter.Location = origmacdelimetercboloc.Value
+        End If
     End Sub
     Private Sub proctovisible_radiusaccback()
 
