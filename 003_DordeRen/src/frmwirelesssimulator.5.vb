@@ -104,9 +104,9 @@ Partial Public Class frmwirelesssimulator
     End Sub
     Private Sub proctoinvisible_messagelogscontrols()
         Dim stroutputstring As String
-        ' "hh" is a 12-hour clock and the format has no AM/PM marker, so morning and evening times
-        ' look the same.
-        stroutputstring = Date.Now.ToString("ddd MMM dd hh:mm yyyy")
+        ' "HH" is a 24-hour clock, so morning and evening times are told apart without an AM/PM
+        ' marker.
+        stroutputstring = Date.Now.ToString("ddd MMM dd HH:mm yyyy")
         lblcommfiletype.Visible = True
         lblcommfiletype.BorderStyle = BorderStyle.FixedSingle
         ' Only the first two entries carry the current time; the third keeps its fixed timestamp.
