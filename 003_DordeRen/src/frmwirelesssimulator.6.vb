@@ -135,10 +135,11 @@ Partial Public Class frmwirelesssimulator
             blnserverstatus = False
         End If
 
-        tacacscmd = New OleDbCommand("update " & strtblname & " set sharedsecrettext=?,serverstatus=?,servertimeout=?", con)
+        tacacscmd = New OleDbCommand("update " & strtblname & " set sharedsecrettext=?,serverstatus=?,servertimeout=? where server_address=?", con)
         tacacscmd.Parameters.AddWithValue("@sharedsecret", txttacacssharedsecret.Text)
         tacacscmd.Parameters.AddWithValue("@serverstatus", blnserverstatus)
         tacacscmd.Parameters.AddWithValue("@servertimeout", txttacacsservertimeout.Text)
+        tacacscmd.Parameters.AddWithValue("@serveraddress", txttacacsserveradd.Text)
         tacacscmd.ExecuteNonQuery()
     End Sub
 
@@ -418,10 +419,12 @@ Partial Public Class frmwirelesssimulator
             End If
 
             Dim strtxtwanprofile As String = wlandr.Item("localnetwanprofile")
-            ' "NA" means no profile was saved. The combo then keeps its current text, and on this
+            ' "NA" means no profile was saved. The combo is then emptied, and on this
             ' Edit path the profile list is not reloaded.
             If strtxtwanprofile <> "NA" Then
                 cbonetwanprofile.Text = strtxtwanprofile
+            Else
+                cbonetwanprofile.Text = ""
             End If
 
             Dim strtxtdescprofile As String = wlandr.Item("localnetdescription")
