@@ -103,9 +103,9 @@ CHECK_FOR_EACH_ENTRY_IPv6:
                 iph = striparr(0)
                 ipv6p = Left(iph, 1)
                 ' The first character of the first group must be 2-9 or a-e/A-E. The per-group
-                ' scan below runs only when that first group has four characters.
+                ' scan below then checks every group.
                 bsts = ipv6p Like "[2-9 a-e A-E]"
-                If bsts = True And lengthofeachentry = 4 Then
+                If bsts = True Then
                     For iph1 = 0 To UBound(striparr)
                         iph = striparr(iph1)
                         Dim lengthofeachiphexentry As Integer = Len(iph)
@@ -124,6 +124,7 @@ CHECK_FOR_EACH_ENTRY_IPv6:
                                 End If
 
                             Next 'for iph2
+                            If bsts = False Then Exit For
 
                         Else
                             bsts = False
@@ -412,6 +413,7 @@ CHECK_FOR_EACH_ENTRY_IPv6:
 
             Dim strtempintname As String = scmds(1) + strsplitarr(0)
             If scmds(0) = "show" Then
+                strtempintname = scmds(2) + strsplitarr(0)
                 int_port = scmds(2) + strsplitarr(1)
             Else
                 int_port = scmds(1) + strsplitarr(1)
@@ -423,6 +425,7 @@ CHECK_FOR_EACH_ENTRY_IPv6:
             cmd.Parameters.AddWithValue("?", If(deviceused, ""))
 
             dr = cmd.ExecuteReader()
+            Try
             Do While dr.Read()
                 strdevintname = dr.Item(1)
                 ' A stored "FastEthernet0/0" is shortened to "FastEthernet0" so it can equal the
@@ -432,7 +435,7 @@ CHECK_FOR_EACH_ENTRY_IPv6:
                 End If
                 ' The sub-interface number is compared numerically through implicit conversion and
                 ' must lie between 1 and 429497293.
-                If StrComp(strdevintname, interface_type, CompareMethod.Text) = 0 And stripportdot(1) >= 1 And stripportdot(1) <= 429497293 Then
+                If StrComp(strdevintname, interface_type, CompareMethod.Text) = 0 AndAlso condtocheck_numeric(stripportdot(1)) = True AndAlso stripportdot(1) >= 1 AndAlso stripportdot(1) <= 429497293 Then
                     condfor_slotnumslashportnumdotsubintnum = True
                     int_num = strsplitarr(1)
                     subint_num = stripportdot(1)
@@ -442,7 +445,9 @@ CHECK_FOR_EACH_ENTRY_IPv6:
                     Exit Do
                 End If
             Loop
+            Finally
             dr.Close()
+            End Try
         ElseIf iposofdotasc <> 0 Then
             condfor_slotnumslashportnumdotsubintnum = False
         End If
@@ -528,7 +533,7 @@ CHECK_FOR_EACH_ENTRY_IPv6:
     Private Function checkphonenumindialermap(cmndvalue As String) As Boolean
         Dim btmp As Boolean
         Dim length1 As Integer = Len(cmndvalue)
-        Dim iphone1 As Integer = CInt(cmndvalue)
+        Dim iphone1 As String = cmndvalue
         Dim ipos1 As Integer
         Dim asciistr2 As String
         Dim strmid2 As String
