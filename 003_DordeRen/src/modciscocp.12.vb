@@ -141,7 +141,7 @@ Partial Module modciscocp
                                 If n > 0 And n <= 4 Then
                                     For j = 1 To n
                                         chk = Left(w, 1)
-                                        ret = chk Like "[a-f 0-9 A-F]"
+                                        ret = chk Like "[a-f0-9A-F]"
                                         If ret = False Then
                                             Exit For
                                         Else
@@ -191,7 +191,7 @@ Partial Module modciscocp
                     If n > 0 And n <= 4 Then
                         For j = 1 To n
                             chk = Left(w, 1)
-                            ret = chk Like "[0-9 a-f A-F]"
+                            ret = chk Like "[0-9a-fA-F]"
                             If ret = False Then
                                 Exit For
                             Else
@@ -344,7 +344,7 @@ Partial Module modciscocp
                                 If n > 0 And n <= 4 Then
                                     For j = 1 To n
                                         chk = Left(w, 1)
-                                        ret = chk Like "[a-f 0-9 A-F]"
+                                        ret = chk Like "[a-f0-9A-F]"
                                         If ret = False Then
                                             Exit For
                                         Else
@@ -489,7 +489,7 @@ Partial Module modciscocp
                                         ' loop thru each position
                                         For j = 1 To len2
                                             lb = Left(daddr, 1)
-                                            ret = lb Like "[a-f 0-9 A-F]"
+                                            ret = lb Like "[a-f0-9A-F]"
                                             If ret = False Then
                                                 Exit For
                                             Else
@@ -536,7 +536,7 @@ Partial Module modciscocp
                                 If len2 > 0 And len2 <= 4 Then
                                     For j = 1 To len2
                                         lb = Left(daddr, 1)
-                                        ret = lb Like "[a-f 0-9 A-F]"
+                                        ret = lb Like "[a-f0-9A-F]"
                                         If ret = False Then
                                             Exit For
                                         Else
@@ -621,10 +621,8 @@ Partial Module modciscocp
                 If ucntr = 3 Then ' File is a.b.c.d , so ucntr = 3, 0-a 1-b 2-c 4-d
                     For ucnt As Integer = 0 To ucntr
                         validateipaddandmask = False ' default, so if error it returns false
-                        ' An empty segment is skipped without a verdict. Because the line above
-                        ' resets the value to False on each pass, a trailing empty segment
-                        ' (1.2.3.) returns False, while an empty middle segment is decided by the
-                        ' segments after it.
+                        ' An empty segment ends the loop with the value left at False, so any
+                        ' empty segment makes the address invalid.
                         If Not pad_adr(ucnt) = "" Then
                             If pad_adr(ucnt) >= 0 And pad_adr(ucnt) <= 255 Then
                                 validateipaddandmask = True ' so the address is within the range if an array value, but not a blank
@@ -632,6 +630,8 @@ Partial Module modciscocp
                                 validateipaddandmask = False ' set the function return value to false if the address is not within the range
                                 Exit For ' exit the loop if the address is not within the specified range
                             End If
+                        Else
+                            Exit For
                         End If
                     Next
                 End If
