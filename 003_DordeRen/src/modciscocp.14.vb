@@ -178,6 +178,7 @@ Partial Module modciscocp
             remotemask = dr(9)
             strtxt = "local ident (addr/mask/prot/port): (" & localaddr & "/" & localmask & "/0/0)" & vbCrLf & "remote ident (addr/mask/prot/port): (" & remoteaddr & "/" & remotemask & "/0/0)" & vbCrLf
         Else
+            dr.Close()
             cmd = New OleDbCommand("select * from Namd_Aclist_Det where ref_dev=" & devnum, con)
             dr = cmd.ExecuteReader()
             If dr.HasRows = True Then
@@ -411,10 +412,10 @@ Partial Module modciscocp
                     strtxt1 = strtxt1 & strintname2 & " - Group " & CStr(intstdgrpno) & vbCrLf & "State is " & routerstate & vbCrLf & "Virtual IP address is " & straddr & vbCrLf & "Active Virtual MAC Address is " & strhsrpmac & vbCrLf & "Local Virtual MAC Address is " & strhsrpmac & vbCrLf & "Hello time 3 sec, hold time 10 sec" & vbCrLf & preemptenabled & vbCrLf & activeroutersummary & vbCrLf & standbyroutersummary & vbCrLf & "Priority " & intpriority1 & vbCrLf
                 End If
             Loop
-            dr.Close()
             ' The footer is added only when the device has HSRP rows.
             strtxt1 = strtxt1 & vbCrLf & "[output omitted for brevity]"
         End If
+        dr.Close()
         buffer1 = strtxt1 & vbCrLf
     End Sub
     ''' <summary>
@@ -470,22 +471,21 @@ Partial Module modciscocp
         Dim dr As OleDbDataReader
         Dim strsql As String
         Dim intpriority As Integer
+        Dim strpeerip As String = ""
         strsql = "select * from tbl_hsrpinfo where ref_dev <> " & intdevno & " and standby_grpno=" & intgrpno
         cmd = New OleDbCommand(strsql, con)
         dr = cmd.ExecuteReader()
         If dr.HasRows Then
-            ' Each row can overwrite the result, so with several peers a later equal-priority row
-            ' can turn Standby back into Active.
+            ' Once any peer wins over this device, the result stays Standby.
             While dr.Read
                 intpriority = dr(2)
                 If intpriority = 0 Then
                     intpriority = 100
                 End If
                 If intpriority = intpriority1 Then
-                    If strdevip <> "" And strdevip <> "UA" And strdevip1 <> "" And strdevip1 <> "UA" Then
-                        If strdevip.CompareTo(strdevip1) = 1 Then
-                            strtext = "Active"
-                        ElseIf strdevip.CompareTo(strdevip1) = -1 Then
+                    strpeerip = functoretdeviceip(CInt(dr(0)), CStr(dr(6)))
+                    If strdevip <> "" And strdevip <> "UA" And strpeerip <> "" And strpeerip <> "UA" Then
+                        If compare_ipaddr(strdevip, strpeerip) < 0 Then
                             strtext = "Standby"
                         End If
                     End If
@@ -496,6 +496,17 @@ Partial Module modciscocp
         End If
         dr.Close()
         hsrp_routerstate = strtext
+    End Function
+    Private Function compare_ipaddr(ByVal strip1 As String, ByVal strip2 As String) As Integer
+        Dim parts1() As String = strip1.Split("."c)
+        Dim parts2() As String = strip2.Split("."c)
+        Dim i As Integer
+        For i = 0 To Math.Min(parts1.Length, parts2.Length) - 1
+            If Val(parts1(i)) <> Val(parts2(i)) Then
+                Return Math.Sign(Val(parts1(i)) - Val(parts2(i)))
+            End If
+        Next
+        Return parts1.Length.CompareTo(parts2.Length)
     End Function
     Private Function functiontoret_otherhsrpdevip(ByVal intdevno As Integer, ByVal grpno As Integer) As String
         Dim cmd As OleDbCommand
@@ -582,11 +593,11 @@ Partial Module modciscocp
                 If intstdgrpno <> 0 And straddr <> "UA" Then
                     ' A name or summary longer than its width makes Space get a negative count and
                     ' raises an error.
-                    strtxt1 = strtxt1 & vbNewLine & strintname2 & Space(28 - Len(strintname2)) & CStr(intstdgrpno) & Space(3) & CStr(intpriority1) & Space(3) & preemptenabled & Space(13 - Len(preemptenabled)) & activeroutersummary & Space(22 - Len(activeroutersummary)) & standbyroutersummary & Space(22 - Len(standbyroutersummary)) & straddr
+                    strtxt1 = strtxt1 & vbNewLine & strintname2 & Space(28 - Len(strintname2)) & CStr(intstdgrpno) & Space(3) & CStr(intpriority1) & Space(3) & routerstate & Space(13 - Len(routerstate)) & activeroutersummary & Space(22 - Len(activeroutersummary)) & standbyroutersummary & Space(22 - Len(standbyroutersummary)) & straddr
                 End If
             Loop
-            dr.Close()
         End If
+        dr.Close()
         buffer1 = strtxt1 & vbCrLf
     End Sub
     Private Sub proctodisp_ipcefdet()
