@@ -77,6 +77,7 @@ Partial Module modciscocp
         Else
             priv_lev = "privilege level is not set"
         End If
+        dbread.Close()
         
         buffer1 = priv_lev & vbCrLf
     End Sub
@@ -121,6 +122,7 @@ Partial Module modciscocp
         Dim ipaddr, netmask As String
 
         Dim tmplabel As String
+        Dim mplsfound As Boolean = False
         ipaddr = ""
         netmask = ""
         finaldet = ""
@@ -140,12 +142,13 @@ Partial Module modciscocp
                 rout_negname = dbread(1)
                 rout_negip = dbread(2)
                 finaldet = finaldet & fetch_negipnetworkaddrdet(rout_negname, rout_negip, tempintname)
-            Else
-                finaldet = ""
-
+                mplsfound = True
             End If
         End While
         dbread.Close()
+        If mplsfound = False Then
+            finaldet = ""
+        End If
         'Selecting the connected interface net_ids'
         If finaldet <> "" Then
             dbcom = New OleDbCommand("select ip,mask from " & riptbl & " where ref=" & devno & " and ip<>'UA'", con)
