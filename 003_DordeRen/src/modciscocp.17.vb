@@ -28,6 +28,7 @@ Partial Module modciscocp
                 dr1.Read()
                 stpenable = dr1(0)
             End If
+            dr1.Close()
             If stpenable Then
                 cnt2 = cnt2 + 1
                 Dim stp As String = ""
@@ -65,6 +66,7 @@ Partial Module modciscocp
             End If
 
         Loop
+        dr.Close()
 
         ' No VLAN had spanning tree enabled. The "1 VLAN" row then uses whatever the counters hold
         ' after the loop.
@@ -81,7 +83,6 @@ Partial Module modciscocp
 
             ' The totals row counts one VLAN more than the rows this loop printed.
             cnt2 = cnt2 + 1
-            buffer1 = buffer1 + vbCrLf + stplbl
             stplbl = cnt2 & " VLANS   " & totblkdport & Space(11 - Len(CStr(totblkdport))) & "0           0         " & totfwdport & Space(13 - Len(CStr(totfwdport))) & int3
             buffer1 = buffer1 + vbCrLf + stplbl
 
@@ -127,8 +128,11 @@ Partial Module modciscocp
                 Else
                     otherfwdport = otherfwdport + 1
                 End If
+                dr3.Close()
             End If
+            dr2.Close()
         Loop
+        dr.Close()
         Return otherblkdport & "#" & otherfwdport
 
     End Function
@@ -202,7 +206,7 @@ Partial Module modciscocp
 
         End If
         dr.Close()
-        Return functoret_blkedandfwdport
+        Return strr
     End Function
     ''' <summary>
     ''' Same counting as func_tofindblockedportforpvst, but against tempstp instead of temppvst.
@@ -276,6 +280,7 @@ Partial Module modciscocp
             End If
         End If
 
+        dr.Close()
         frompvst = upfstate & "#" & bkfstate & "#" & prtfstate
         Return frompvst
     End Function
@@ -302,6 +307,7 @@ Partial Module modciscocp
 
                     display_spanningtree_pvstinfo(vlannum)
                 Else
+                    dr.Close()
                     Exit Sub
                 End If
 
@@ -381,6 +387,11 @@ Partial Module modciscocp
         Dim tmpdevind As Integer = functofnddevid(deviceused)
 
         Dim swprival As Long
+        Dim rtvals() As String = Split(strpvstinfo, "#")
+        helloval = rtvals(1)
+        fwdval = rtvals(2)
+        maxagevalue = rtvals(3)
+        swprival = rtvals(4)
         messagebuf = "VLAN000" & vlannum & vbCrLf & "Spanning tree enabled protocol ieee" & vbCrLf & "Root ID Priority " & swprival & vbCrLf & "Address " & rtmacaddr & vbCrLf & "Cost 19" & vbCrLf & "Hello Time " & helloval & " sec Max Age " & maxagevalue & " sec Forward Delay " & fwdval & " sec"
         buffer1 = buffer1 & vbCrLf & messagebuf
         Dim devmac As String
@@ -442,7 +453,7 @@ Partial Module modciscocp
             len1 = portprival
             ' len1 becomes the number of digits in the priority, so the Prio.Nbr column is 10
             ' wide. For example, 128 gives 3 digits and 7 spaces.
-            len1 = Len(len1)
+            len1 = Len(CStr(len1))
             cmd1 = New OleDbCommand("select next_hop_devname from temptbl where int_name=? and ref=" & tmpdevind, con)
             cmd1.Parameters.AddWithValue("?", rtportname)
             dr1 = cmd1.ExecuteReader
@@ -460,7 +471,9 @@ Partial Module modciscocp
                 End If
                 dr2.Close()
             End If
+            dr1.Close()
         Loop
+        dr.Close()
         strt1 = strt1 & vbCrLf & display_otherdesportdet(tmpdevind, vlannum)
         Return strt1
     End Function
@@ -502,7 +515,7 @@ Partial Module modciscocp
             End If
             dr1.Close()
             len1 = portprivl
-            len1 = Len(len1)
+            len1 = Len(CStr(len1))
             cmd1 = New OleDbCommand("select ports from temppvst where devname=? and ports=? and vlannum=" & vlannum, con)
             cmd1.Parameters.AddWithValue("?", If(deviceused, ""))
             cmd1.Parameters.AddWithValue("?", rtint(tmpint))
@@ -531,6 +544,7 @@ Partial Module modciscocp
                 dr2.Close()
 
             End If
+            dr1.Close()
         Next
 
     End Function
@@ -564,7 +578,7 @@ Partial Module modciscocp
             End If
             dr1.Close()
             len1 = portprival
-            len1 = Len(len1)
+            len1 = Len(CStr(len1))
             cmd1 = New OleDbCommand("select next_hop_devname from temptbl where int_name=? and ref=" & tmpdevind, con)
             cmd1.Parameters.AddWithValue("?", rtportname)
             dr1 = cmd1.ExecuteReader
@@ -580,7 +594,9 @@ Partial Module modciscocp
                 Else
                     strt1 = rtportname & Space(2) & "Altn    BLK   19    " & portprival & Space(10 - len1) & "P2p"
                 End If
+                dr2.Close()
             End If
+            dr1.Close()
         Loop
         dr.Close()
         Return strt1
@@ -628,7 +644,7 @@ Partial Module modciscocp
             End If
             dr.Close()
             len1 = portprival
-            len1 = Len(len1)
+            len1 = Len(CStr(len1))
             cmd = New OleDbCommand("select next_hop_devname from temptbl where int_name=? and ref=" & tmpdevind, con)
             cmd.Parameters.AddWithValue("?", rtportname)
             dr = cmd.ExecuteReader
