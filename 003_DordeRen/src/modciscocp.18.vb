@@ -102,8 +102,8 @@ Partial Module modciscocp
         Dim portname2 As String
         Dim cmd As OleDbCommand
         Dim dr As OleDbDataReader
-        Dim priorityval1 As Long
-        Dim priorityval2 As Long
+        Dim priorityval1 As Long = 32768
+        Dim priorityval2 As Long = 32768
         Dim macaddr1 As String
         Dim macaddr2 As String
 
@@ -134,8 +134,8 @@ Partial Module modciscocp
         dr.Close()
 
         ' The lower bridge priority wins. That device's port on this link is stored as the
-        ' designated port. If a device has no pvst_info row for this VLAN, its priority stays 0,
-        ' so it wins against any stored priority.
+        ' designated port. If a device has no pvst_info row for this VLAN, its priority is taken
+        ' as the default 32768.
         If priorityval1 < priorityval2 Then
             ' A delete always comes before the insert, so each device/port/VLAN keeps one
             ' designated-port row even if the same link is reached from both ends.
@@ -289,8 +289,8 @@ Partial Module modciscocp
                 End If
                 dr1.Close()
             End If
-            dr.Close()
         End If
+        dr.Close()
 
     End Sub
     ''' <summary>
@@ -352,6 +352,7 @@ Partial Module modciscocp
             dr.Read()
             tmpdevind = dr(0)
         Else
+            dr.Close()
             cmd = New OleDbCommand("select * from device where Device_Name = ?", con)
             cmd.Parameters.AddWithValue("?", If(deviceused, ""))
             dr = cmd.ExecuteReader()
@@ -423,9 +424,9 @@ Partial Module modciscocp
                     tmppriority = functo_retportpriority(rootswitchname, intrnm)
                     lenvar = CInt(CStr(tmppriority))
 
-                    ' Len of an Integer variable is not used here as a digit count. The Space(10 -
-                    ' lenvar) padding below depends on whatever Len returns for this value.
-                    lenvar = Len(lenvar)
+                    ' lenvar holds the digit count of the priority. The Space(10 - lenvar) padding
+                    ' below depends on it.
+                    lenvar = Len(CStr(lenvar))
 
                     tmpstr = intrnm & Space(2) & "Desg    FWD   19    " & tmppriority & Space(10 - lenvar) & "P2p"
                     buffer1 = buffer1 & vbCrLf & tmpstr & vbCrLf
@@ -500,7 +501,7 @@ Partial Module modciscocp
             dr1.Close()
 
             desportnums = CInt(CStr(tmpportpriority))
-            desportnums = Len(desportnums)
+            desportnums = Len(CStr(desportnums))
 
             buffer = buffer & vbCrLf & tmpportname & Space(2) & "Desg    FWD   19    " & tmpportpriority & Space(10 - desportnums) & "P2p"
 
@@ -532,7 +533,7 @@ Partial Module modciscocp
             dr1.Close()
 
             desportnums = CInt(CStr(tmpportpriority))
-            desportnums = Len(desportnums)
+            desportnums = Len(CStr(desportnums))
 
             cmd = New OleDbCommand("select ports from tempstp where devname=? and ports=?", con)
             cmd.Parameters.AddWithValue("?", If(deviceused, ""))
@@ -580,8 +581,9 @@ Partial Module modciscocp
             Else
                 tmpportpriority = &H80
             End If
+            dr1.Close()
             desportnums = CInt(CStr(tmpportpriority))
-            desportnums = Len(desportnums)
+            desportnums = Len(CStr(desportnums))
 
             tmpstr = rootportname & Space(2) & "RP      FWD   19    " & tmpportpriority & Space(10 - desportnums) & "P2p"
             buffer = buffer & vbCrLf & tmpstr
