@@ -18,6 +18,7 @@ Partial Module modciscocp
             ' 128 is the 802.1D default port priority, used when the port has no stp_portinfo row.
             functo_retportpriority = 128
         End If
+        rd_priority.Close()
     End Function
 
     ''' <summary>
@@ -81,6 +82,7 @@ Partial Module modciscocp
                 ' 32768 is the 802.1D default bridge priority.
                 port_priority = 32768
             End If
+            rd2.Close()
         End If
         rd1.Close()
         ' Returns "name#hello#forward#maxage#priority", for example "SW1#2#15#20#32768". With no
@@ -282,7 +284,7 @@ Partial Module modciscocp
         Dim cmd As OleDbCommand
         Dim rd As OleDbDataReader
         Dim dev_name As String
-        strsql = "select devname from stp_info where port_priority=" & priority
+        strsql = "select devname from stp_info where switch_priority=" & priority
         cmd = New OleDbCommand(strsql, con)
         rd = cmd.ExecuteReader
         If rd.HasRows Then
@@ -311,6 +313,7 @@ Partial Module modciscocp
             priority = 32768
             findswitchpriority = priority
         End If
+        rd.Close()
     End Function
 
 
@@ -356,6 +359,7 @@ Partial Module modciscocp
             rd.Read()
             swpriority2 = rd.Item(0)
         End If
+        rd.Close()
 
         ' The old row for the port is deleted before inserting, so a port is never listed twice in
         ' tempstp.
@@ -469,6 +473,7 @@ Partial Module modciscocp
             rd1 = cmd1.ExecuteReader
             ReDim sarr(0)
             While rd1.Read
+                fnd = False
                 For ind = 0 To UBound(sarr) - 1
                     fnd = False
                     ' On the first link sarr holds only its empty slot, so no comparison runs and
@@ -511,8 +516,10 @@ Partial Module modciscocp
                 ReDim Preserve sarr(UBound(sarr) + 1)
 
             End While
+            rd1.Close()
 
         End While
+        rd.Close()
     End Sub
 
     Private Function checkfor_switchpriority(ByVal devname As String, ByVal devname1 As String, ByVal tmpdevind As Integer) As String
@@ -553,7 +560,7 @@ Partial Module modciscocp
         ' is passed on as the smallest priority.
         smallpriority = priority(0)
 
-        For a = 0 To UBound(priority) - 1
+        For a = 1 To UBound(priority) - 1
             ' StrComp turns both Longs into text. Equal numbers give equal text, so this works as
             ' numeric equality.
             If StrComp(smallpriority, priority(a), vbTextCompare) = 0 Then
@@ -569,7 +576,7 @@ Partial Module modciscocp
         Else
             tmpint = functoret_switchinterface1(devname, devname1, tmpdevind, smallpriority)
         End If
-        Return checkfor_switchpriority
+        Return tmpint
     End Function
 
     ''' <summary>
@@ -610,7 +617,7 @@ Partial Module modciscocp
         rd.Close()
         smallpriority = priority(0)
 
-        For a = 0 To UBound(priority) - 1
+        For a = 1 To UBound(priority) - 1
             If StrComp(smallpriority, priority(a), vbTextCompare) = 0 Then
                 smallpriority = priority(a)
                 fnd = True
@@ -624,7 +631,7 @@ Partial Module modciscocp
         Else
             tmpint = functoret_switchinterface1(devname, devname1, tmpdevind, smallpriority)
         End If
-        Return checkfor_switchpriority1
+        Return tmpint
     End Function
     ''' <summary>
     ''' Returns "localport#neighbourport", for example "Gi0/1#Gi0/2". A part is empty when its
