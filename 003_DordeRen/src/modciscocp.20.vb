@@ -15,7 +15,7 @@ Partial Module modciscocp
         rsInt1 = cmdInt.ExecuteReader
         If rsInt1.HasRows Then
             rsInt1.Read()
-            intoneintname = rsInt1(0)
+            intoneintname = Convert.ToString(rsInt1(0))
         End If
         rsInt1.Close()
 
@@ -128,6 +128,7 @@ Partial Module modciscocp
                     rsspanenabled.Read()
                     booleanvalue = rsspanenabled(0)
                 End If
+                rsspanenabled.Close()
 
                 If booleanvalue = True Then
                     strbridgeid = strbridgeid & vbCrLf & strvlanname
@@ -232,6 +233,7 @@ Partial Module modciscocp
                         fwdelay = 15
                     End If
                 End If
+                rsstp.Close()
                 strrootswitchdet = functofindrootswitchdetforpvst(strrootswitch, spvlannum)
                 Dim strrootswitchdetarr
                 strrootswitchdetarr = Split(strrootswitchdet, "#")
@@ -310,10 +312,12 @@ Partial Module modciscocp
             functofind_rootswitchforpvst = finalinfo
             rsstp.Close()
         Else
+            rsstp.Close()
             ' Without a flagged root the lowest switch_priority decides. pcount below tells
             ' whether that priority is shared.
-            sqlstr = "select devnum,devname,switch_priority from pvst_info where switch_priority=(select min(switch_priority) from pvst_info where vlan_num=" & vlnum & ")"
+            sqlstr = "select devnum,devname,switch_priority from pvst_info where vlan_num=? and switch_priority=(select min(switch_priority) from pvst_info where vlan_num=" & vlnum & ")"
             cmdstp = New OleDbCommand(sqlstr, con)
+            cmdstp.Parameters.AddWithValue("?", vlnum)
             rsstp = cmdstp.ExecuteReader
             If rsstp.HasRows Then
                 rsstp.Read()
@@ -333,7 +337,8 @@ Partial Module modciscocp
             rsstp.Close()
             If pcount <> 0 Then
                 If pcount > 1 Then
-                    cmdstp = New OleDbCommand("select devname from pvst_info where vlan_num=" & vlnum, con)
+                    cmdstp = New OleDbCommand("select devname from pvst_info where vlan_num=" & vlnum & " and switch_priority=?", con)
+                    cmdstp.Parameters.AddWithValue("?", swpriority)
                     rsstp = cmdstp.ExecuteReader
                     Do While rsstp.Read
                         ' The array always keeps one empty slot at the end. After 3 rows
@@ -364,9 +369,9 @@ Partial Module modciscocp
                                 rsstp.Read()
                                 swpriorityarr(UBound(swpriorityarr)) = rsstp(0)
                             End If
+                            rsstp.Close()
                             ReDim Preserve swpriorityarr(UBound(swpriorityarr) + 1)
                         Next
-                        rsstp.Close()
                         macaddr = swpriorityarr(0)
                         ' On a priority tie the lowest MAC as text wins, and its dev_name is then
                         ' looked up from switch_macaddr.
@@ -598,6 +603,7 @@ Partial Module modciscocp
             functofind_rootswitch = finalinfo
             rsstp.Close()
         Else
+            rsstp.Close()
             sqlstr = "select devnum,devname,switch_priority from stp_info where switch_priority=(select min(switch_priority) from stp_info)"
             cmdstp = New OleDbCommand(sqlstr, con)
             rsstp = cmdstp.ExecuteReader
@@ -619,15 +625,17 @@ Partial Module modciscocp
             rsstp.Close()
             If pcount <> 0 Then
                 If pcount > 1 Then
-                    ' When more than one device shares the lowest priority, the device with the
-                    ' smallest mac_addr in switch_macaddr becomes root.
-                    cmdstp = New OleDbCommand("select dev_name,mac_addr from switch_macaddr where mac_addr=(select min(mac_addr) from switch_macaddr)", con)
+                    ' When more than one device shares the lowest priority, the one of them with
+                    ' the smallest mac_addr in switch_macaddr becomes root.
+                    cmdstp = New OleDbCommand("select dev_name,mac_addr from switch_macaddr where mac_addr=(select min(mac_addr) from switch_macaddr where dev_name in (select devname from stp_info where switch_priority=?))", con)
+                    cmdstp.Parameters.AddWithValue("?", swpriority)
                     rsstp = cmdstp.ExecuteReader
                     If rsstp.HasRows Then
                         rsstp.Read()
                         rootname = rsstp(0)
                         macaddr = rsstp(1)
                     End If
+                    rsstp.Close()
 
                 ElseIf pcount = 1 Then
                     'find the macaddress of the switch
