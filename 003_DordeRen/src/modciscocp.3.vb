@@ -92,6 +92,7 @@ Partial Module modciscocp
                     ' queries filter under it.
                     tblind(2) = CInt(dbReader1.Item(0))
                     Call checkthecommand_infourthlevel(cmdtypedsplit(3), prompttemp)
+                    If cmdfnd Then Exit Do
                 End If
             End If
         Loop
@@ -326,7 +327,7 @@ Partial Module modciscocp
 
     ''' <summary>
     ''' Looks for an "end_cmd" row under the level-3 match. If one exists, the command counts as
-    ''' complete and is applied with five words of scmds, so scmds needs at least five slots.
+    ''' complete and is applied with four words of scmds.
     ''' </summary>
     Private Sub checkfor_endcmd_infifthlevel(prompttemp As String)
         Dim spmt As String
@@ -369,7 +370,7 @@ Partial Module modciscocp
                 Loop
 
 
-                spmt = scmds(0) & " " & scmds(1) & " " & scmds(2) & " " & scmds(3) & " " & scmds(4)
+                spmt = scmds(0) & " " & scmds(1) & " " & scmds(2) & " " & scmds(3)
 
                 If (prompt = "(config-if)#" Or prompt = "(config-subif)#") And dev_used_ind <> 2 Then
                     add_int_details(rvbles, spmt)
@@ -454,12 +455,13 @@ Partial Module modciscocp
                 If (dbReader1.Item(2) = True And UBound(cmdtypedsplit) = 3) Then
                     incompcmd = False
                     cmdfnd = True
-                    checkfor_incompcommand_infourthlevel(strsql, prompttemp)
+                    checkfor_incompcommand_infourthlevel(strsql & " and tblsublabcmds3.tbl_index = " & CStr(dbReader1.Item(0)), prompttemp)
                     Exit Do
 
                 ElseIf dbReader1.Item(7) = True Then
                     tblind(3) = CInt(dbReader1.Item(0))
                     Call checkthecommand_infifthlevel(cmdtypedsplit(4), prompttemp)
+                    If cmdfnd Then Exit Do
                 End If
             End If
         Loop
