@@ -35,7 +35,6 @@ Partial Module modciscocp
         obcmd = New OleDbCommand("select * from " & modciscocp.rvblestble & " where Config_Variable = 'telnetsession_id' or Config_Variable = 'hostname' ", modciscocp.con)
 
         Dim obdrcmd As OleDbDataReader = obcmd.ExecuteReader()
-        obdrcmd.Read()
         totalfields = obdrcmd.FieldCount
         ' In routervariables every device column is compared. Other variable tables are compared
         ' on every second column, starting at 2.
@@ -408,8 +407,10 @@ Partial Module modciscocp
                 int_up = checkforsubinterface()
                 If (int_up = True) Then
                     response = vbNewLine & "Type escape sequence to abort." & vbNewLine & "Sending 5,100-byte ICMP Echos to  " & ip_add & " ," & vbNewLine & "Timeout is 2 seconds:" & vbNewLine & " !!!!! " & vbNewLine & "Success rate is 100 percent (5/5), round-trip min/avg/max = 6/6/6 ms"
+                    obdr.Close()
                     Return True
                 Else
+                    obdr.Close()
                     Return False
                 End If
             End If
@@ -523,9 +524,11 @@ Partial Module modciscocp
                 If (int_up = True) Then
                     response = vbNewLine & "Type escape sequence to abort." & vbNewLine & "Sending 5,100-byte ICMP Echos to  " & ip_add & " ," & vbNewLine & "Timeout is 2 seconds:" & vbNewLine & " !!!!! " & vbNewLine & "Success rate is 100 percent (5/5), round-trip min/avg/max = 6/6/6 ms"
                     pingsame_device = True
+                    obdr.Close()
                     Exit Function
                 Else
                     pingsame_device = False
+                    obdr.Close()
                     Exit Function
                 End If
             End If
@@ -568,7 +571,7 @@ Partial Module modciscocp
                 obcmd2 = New OleDbCommand("select * from device where Device_Name = ?", con)
                 obcmd2.Parameters.AddWithValue("?", If(nxtdev_used, ""))
                 Dim obdr2 As OleDbDataReader = obcmd2.ExecuteReader
-                Dim deviceused_ind As Integer
+                Dim deviceused_ind As Integer = 0
                 If obdr2.HasRows Then
                     obdr2.Read()
                     deviceused_ind = obdr2(0)
