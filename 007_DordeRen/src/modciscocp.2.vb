@@ -111,6 +111,7 @@ Partial Module modciscocp
 
                     ' Descends with token 3. The fourth level decides cmdfnd from here on.
                     checkthecommand_infourthlevel(cmdtypedsplit(3), prompttemp)
+                    If cmdfnd Then Exit While
 
                 End If
 
@@ -515,13 +516,14 @@ Partial Module modciscocp
                 If dr12(2) = True And UBound(cmdtypedsplit) = 3 Then
                     incompcmd = False
                     cmdfnd = True
-                    checkfor_incompcommand_infourthlevel(strsql, prompttemp)
+                    checkfor_incompcommand_infourthlevel(strsql & " and tblsublabcmds3.tbl_index = " & CStr(dr12(0)), prompttemp)
                     Exit While
                 ElseIf dr12(7) = True Then
 
                     tblind(3) = dr12(0)
 
                     checkthecommand_infifthlevel(cmdtypedsplit(4), prompttemp)
+                    If cmdfnd Then Exit While
 
                 End If
 
