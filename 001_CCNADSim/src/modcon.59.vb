@@ -507,7 +507,7 @@ Partial Module modcon
                 If dr12(2) = True And UBound(cmdtypedsplit) = 3 Then
                     incompcmd = False
                     cmdfnd = True
-                    checkfor_incompcommand_infourthlevel(strsql, prompttemp)
+                    checkfor_incompcommand_infourthlevel(strsql & " and tblsublabcmds3.tbl_index = " & CStr(dr12(0)), prompttemp)
                     Exit While
                 ElseIf dr12(7) = True Then
 
