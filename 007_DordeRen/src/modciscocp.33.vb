@@ -436,9 +436,6 @@ Partial Module modciscocp
         ch_arrav = Split(query_rec)
         Dim var_cmd As New OleDbCommand("select * from " + rvblestble + " where Config_Variable = 'telnetsession_id' or Config_Variable = 'hostname' ", con)
         rdr_resume = var_cmd.ExecuteReader()
-        ' This first Read consumes one row before the loops below, so those loops start from the
-        ' second returned row.
-        rdr_resume.Read()
         varfldcount = rdr_resume.FieldCount
 
         ' Router tables are scanned over every column after Config_Variable; other tables are
