@@ -313,6 +313,7 @@ Partial Module modciscocp
                 dev_objcmd.Parameters.AddWithValue("?", next_hop_dev)
 
                 dev_drr = dev_objcmd.ExecuteReader()
+                next_hop_id = 0
                 If dev_drr.HasRows = True Then
                     dev_drr.Read()
                     next_hop_id = dev_drr.Item(0)
