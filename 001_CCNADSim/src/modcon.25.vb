@@ -161,9 +161,6 @@ Partial Module modcon
         strquerysplit = Split(query_rec)
         cmd = New OleDbCommand("select * from " & rvblestble & " where Config_Variable = 'telnetsession_id' or Config_Variable = 'hostname' ", con)
         rs = cmd.ExecuteReader
-        ' This read consumes the first row, and the loops below never examine it. Only rows after
-        ' it are compared with the session id.
-        rs.Read()
         fields = rs.FieldCount
 
         If rvblestble = "routervariables" Then
@@ -680,6 +677,7 @@ Partial Module modcon
                 cmdd = New OleDbCommand("select * from device where Device_Name = ?", con)
                 cmdd.Parameters.AddWithValue("?", If(nxt_devname, ""))
                 rsd = cmdd.ExecuteReader
+                nxt_devid = 0
                 If rsd.HasRows = True Then
                     rsd.Read()
                     nxt_devid = rsd.Item(0)
