@@ -95,6 +95,7 @@ Partial Module modciscocp
             ping_again_for_rotingdevice = True
 
             If dev_used_ind <> 1 Then
+                ping_same = False
                 src_all_ips = mast_rout_lookup()
                 If UBound(src_all_ips) > 0 Then
                     For Rinti = 1 To UBound(src_all_ips)
@@ -249,25 +250,28 @@ Partial Module modciscocp
         Dim temp_src_dev As String
         ReDim src_all_ips(0)
         ReDim dest_all_ips(0)
+        Dim temp_ip_add As String
 
         If dev_used_ind <> 1 Then
+            ping_success = False
+            ping_same = False
             src_all_ips = mast_rout_lookup()
             If UBound(src_all_ips) > 0 Then
-                ' There is no Exit For after a success here, so every source address is traced and
-                ' ping_success holds the result of the last one.
+                ' The first source address with a successful trace ends the loop.
                 For Rinti = 1 To UBound(src_all_ips)
                     src_dev = src_all_ips(Rinti)
                     start_dev = src_all_ips(Rinti)
                     temp_src_dev = ip_add
+                    temp_ip_add = ip_add
                     dest_all_ips = mast_lookup(ip_add)
                     If UBound(dest_all_ips) > 0 Then
                         For Rintii = 1 To UBound(dest_all_ips)
-                            ip_add = dest_all_ips(Rintii)
-                            ping_success = route_trace(ip_add, temp_src_dev)
+                            temp_ip_add = dest_all_ips(Rintii)
+                            ping_success = route_trace(temp_ip_add, temp_src_dev)
                             If ping_success = True Then Exit For
                         Next
                     Else
-                        ping_success = route_trace(ip_add, temp_src_dev)
+                        ping_success = route_trace(temp_ip_add, temp_src_dev)
                     End If
                     If ping_success = True Then
                         If src_dev <> deviceused And ping_same <> True Then
@@ -282,8 +286,12 @@ Partial Module modciscocp
                             sw_command_reader.Close()
                             response = response + vbCrLf
                         End If
+                        Exit For
                     End If
                 Next
+            End If
+            If ping_success <> True Then
+                response = vbCrLf & "Trying " & ip_add & vbCrLf & "% Destination unreachable; gateway or host down"
             End If
         Else
             procfor_traceroute_whenipaddresstyped_forrouter(ip_add)
@@ -741,6 +749,7 @@ Partial Module modciscocp
         If count_index > 0 Then
             For curr_path_ind = 0 To UBound(ipv6CurrentNextHop)
                 rte_add = ipv6CurrentNextHop(curr_path_ind)
+                next_hop_connected_to_device = False
                 ReDim Preserve paths_ii(currenthip)
                 ReDim path(count_path)
                 For pathk = 0 To UBound(paths_ii)
