@@ -760,6 +760,7 @@ Partial Module modciscocp
             notfound_ipflag = True
             Dim ip_dest As String
             If (dev_used_ind <> 1) Then
+                ping_same = False
                 search_devip = mast_rout_lookup()
 
                 If UBound(search_devip) > 0 Then
