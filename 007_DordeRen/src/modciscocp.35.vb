@@ -119,6 +119,8 @@ Partial Module modciscocp
         ' dev_used_ind 1 restricts the source to deviceused; otherwise the same candidate scheme
         ' as for a host name applies.
         If dev_used_ind <> 1 Then
+            ping_success = False
+            ping_same = False
             spliinterface = mast_rout_lookup()
             If UBound(spliinterface, 1) > 0 Then
 
@@ -131,8 +133,7 @@ Partial Module modciscocp
                     src_detail = mast_lookup(ip_add)
                     If UBound(src_detail, 1) > 0 Then
                         For q1 As Integer = 1 To UBound(src_detail, 1)
-                            ip_add = src_detail(q1)
-                            ping_success = route_trace(ip_add, next_orginal_path)
+                            ping_success = route_trace(src_detail(q1), next_orginal_path)
                             If ping_success = True Then
                                 Exit For
                             End If
@@ -154,9 +155,12 @@ Partial Module modciscocp
                             rd2.Close()
                             response = response & vbNewLine
                         End If
-
+                        Exit For
                     End If
                 Next
+            End If
+            If ping_success = False Then
+                response = vbNewLine & "Trying " & ip_add & vbNewLine & "% Destination unreachable; gateway or host down"
             End If
         Else
             procfor_traceroute_whenipaddresstyped_forrouter(ip_add)
@@ -531,6 +535,7 @@ Partial Module modciscocp
             Dim ip_used_cond As Boolean
             For i As Integer = 0 To UBound(spliinterface, 1)
                 s1 = spliinterface(i)
+                ip_used_cond = False
                 ReDim Preserve used_ip(used_ip_len)
                 ReDim path(l)
 
