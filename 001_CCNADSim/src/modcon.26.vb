@@ -328,6 +328,7 @@ Partial Module modcon
         If strquerysplit1 <> "" And strquerysplit1 <> "UA" And StrComp(strquerysplit1, "Unassigned", vbTextCompare) <> 0 Then
             ch = True
             If dev_used_ind <> 1 Then
+                ping_same = False
                 sourcedev = mast_rout_lookup()
                 If (UBound(sourcedev)) > 0 Then
                     Dim sender_ip As String
@@ -500,6 +501,7 @@ Partial Module modcon
         ReDim arraylist(0)
         If dev_used_ind <> 1 Then
             ping_success = False
+            ping_same = False
             sourcedev = mast_rout_lookup()
             sender_ip = ip_add
             If (UBound(sourcedev)) > 0 Then
