@@ -264,9 +264,9 @@ skip5:
                 Dim uipad_index As Integer
                 Dim uipad_index1 As Integer
                 Dim tmp_res As Boolean
-                Dim found_res As Boolean
+                Dim found_res As Boolean = False
                 ' Locals declared without an initializer inside a loop body keep their values
-                ' between iterations in VB, so used_ips, found_res and the indexes carry over.
+                ' between iterations in VB, so used_ips and the indexes carry over.
                 Dim used_ips() As String
                 ReDim Preserve used_ips(uipad_index)
                 ' path restarts with one entry for each source address; fetch_nexthopdev_detail
