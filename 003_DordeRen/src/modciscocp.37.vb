@@ -37,8 +37,9 @@ Partial Module modciscocp
         ' Nothing is replaced by "" so the parameter always carries a value.
         cmd.Parameters.AddWithValue("?", If(srcint_ip, ""))
         rdr = cmd.ExecuteReader()
-        rdr.Read()
-        strSrcIFaceProt = rdr(0)
+        If rdr.Read() Then
+            strSrcIFaceProt = rdr(0)
+        End If
         rdr.Close()
         If dev_used_ind = 1 Then
             cmd = New OleDbCommand("SELECT [" & rdevtble & "].[dev_name], IPV_Info.ip_fulladd,IPV_Info.next_hopip,IPV_Info.next_hop_dev,IPV_Info.next_hop_intname,IPV_Info.next_hopmask,IPV_Info.int_name FROM " & rdevtble & " INNER JOIN IPV_Info ON [" & rdevtble & "].[dev_no]=IPV_Info.ref where IPV_Info.ip_fulladd = ? ", con)
@@ -230,9 +231,9 @@ Partial Module modciscocp
                     End If
                 End If
                 If rdr(1) = des_ip And routemode = "enable" And blninsideloopfunc = True Then
+                    rdr.Close()
                     calculatepath()
                     find_otherips = True
-                    rdr.Close()
                     Exit Function
                 End If
             End If
