@@ -567,10 +567,8 @@ Partial Module modciscocp
         Dim cmd2 As OleDbCommand = New OleDbCommand("SELECT nw_protocol from IPV_Info where ip_fulladd = ?  ", con)
         cmd2.Parameters.AddWithValue("?", If(srcint_ip, ""))
         rd1 = cmd2.ExecuteReader
-        rd1.Read()
-        ' Every source address must have a row in IPV_Info, since nw_protocol is read from it
-        ' without a row check.
-        Dim routingprot As String = rd1(0)
+        Dim routingprot As String = ""
+        If rd1.Read() Then routingprot = rd1(0)
         rd1.Close()
         cmd2 = New OleDbCommand("SELECT [" & rdevtble & "].[dev_name], IPV_Info.ip_fulladd,IPV_Info.next_hopip,IPV_Info.next_hop_dev,IPV_Info.next_hop_intname,IPV_Info.next_hopmask,IPV_Info.int_name FROM " & rdevtble & _
                                 " INNER JOIN IPV_Info ON [" & rdevtble & "].[dev_no]=IPV_Info.ref where IPV_Info.ip_fulladd = ? ", con)
