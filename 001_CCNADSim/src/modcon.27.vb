@@ -310,13 +310,10 @@ skip5:
         Dim nwstatmentfound As Boolean
         Dim hop_dev_name As String
 
-        ' Every source address must have an IPV_Info row, since read(0) is used without checking
-        ' the result of Read.
         cmd_get_status = New OleDbCommand("SELECT nw_protocol from IPV_Info where ip_fulladd = ?  ", con)
         cmd_get_status.Parameters.AddWithValue("@ip_fulladd", If(srcint_ip, ""))
         read = cmd_get_status.ExecuteReader
-        read.Read()
-        protocol_data = read(0)
+        If read.Read() Then protocol_data = read(0)
         read.Close()
 
         ' With dev_used_ind = 1 the next hop is the configured next_hopip; in any other case the
