@@ -696,9 +696,9 @@ Module modciscocp
         If rdrnew.HasRows Then
             rdrnew.Read()
             subnetmask = rdrnew(0)
-            ' Goes ahead unless both fields are "" or both are "UA". One filled field is enough to
+            ' Goes ahead only when both fields are filled and neither is "UA". Both are needed to
             ' attempt the comparison.
-            If (rdrnew(1) <> "" Or rdrnew(2) <> "") And (rdrnew(1) <> "UA" Or rdrnew(2) <> "UA") Then
+            If (rdrnew(1) <> "" And rdrnew(2) <> "") And (rdrnew(1) <> "UA" And rdrnew(2) <> "UA") Then
                 nexthopip = rdrnew(1)
                 binnexthopip = converttobinary(nexthopip)
                 nexthopmask = rdrnew(2)
