@@ -306,9 +306,9 @@ Partial Module modciscocp
             rec_cour.Read()
             cur_ipadd_mask = rec_cour.Item(0)
 
-            ' The check goes on when at least one of next_hopip and next_hopmask is non-empty and
-            ' at least one is not "UA".
-            If (rec_cour.Item(1) <> "" Or rec_cour.Item(2) <> "") And (rec_cour.Item(1) <> "UA" Or rec_cour.Item(2) <> "UA") Then
+            ' The check goes on only when both next_hopip and next_hopmask are filled and neither
+            ' is "UA".
+            If (rec_cour.Item(1) <> "" And rec_cour.Item(2) <> "") And (rec_cour.Item(1) <> "UA" And rec_cour.Item(2) <> "UA") Then
                 next_hopip = converttobinary(rec_cour.Item(1))
                 next_hopipmask = rec_cour.Item(2)
                 Dim first_string_iscomplete As String
