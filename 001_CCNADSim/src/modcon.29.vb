@@ -441,8 +441,8 @@ chk_add_check_end:
         If ReadProduct_rutsnw.HasRows Then
             ReadProduct_rutsnw.Read()
             str_subnetmask = ReadProduct_rutsnw.Item(0)
-            ' Gives False when both next-hop fields are empty or both are "UA".
-            If (((ReadProduct_rutsnw.Item(1) <> "") Or (ReadProduct_rutsnw.Item(2) <> "")) And ((ReadProduct_rutsnw.Item(1) <> "UA") Or (ReadProduct_rutsnw.Item(2) <> "UA"))) Then
+            ' Gives False when either next-hop field is empty or "UA".
+            If (((ReadProduct_rutsnw.Item(1) <> "") And (ReadProduct_rutsnw.Item(2) <> "")) And ((ReadProduct_rutsnw.Item(1) <> "UA") And (ReadProduct_rutsnw.Item(2) <> "UA"))) Then
                 str_nextipadd = converttobinary(ReadProduct_rutsnw.Item(1))
                 str_nexthopmask = ReadProduct_rutsnw.Item(2)
                 ' Left turns the mask text into a bit count. The addresses should already be fully
