@@ -95,7 +95,7 @@ Partial Module modciscocp
             ' Space throws on a negative count, so a MAC address longer than 18 characters, or a
             ' third-column value longer than 8, stops the listing. The third column is printed
             ' under Type and the fourth under Ports.
-            mactab = CStr(intf_indx) & Space(8 - Len(intf_indx)) & macadd & Space(18 - Len(macadd)) _
+            mactab = CStr(intf_indx) & Space(8 - Len(CStr(intf_indx))) & macadd & Space(18 - Len(macadd)) _
                 & mactake & Space(8 - Len(mactake)) & mactyp
             mac_buffer = mac_buffer + vbCrLf + mactab
         End While
@@ -375,6 +375,8 @@ Partial Module modciscocp
             commtry_stret.Parameters.AddWithValue("?", "" & reader1(3))
 
             reader2 = commtry_stret.ExecuteReader
+            retstr = ""
+            int_area_num = 0
             If reader2.HasRows Then
                 reader2.Read()
                 int_ip = reader2(2)
