@@ -63,6 +63,8 @@ Partial Module modciscocp
                     Loop
                     cmdrd3.Close()
                     lsatype = lsatype + vbCrLf & intname & Space(22 - Len(intname)) & intname & Space(22 - Len(intname)) & "128   0x80000007    0XCEFF         " & i
+                Else
+                    cmdrd2.Close()
                 End If
             End If
         Loop
@@ -124,6 +126,8 @@ Partial Module modciscocp
                         Loop
                         cmdrd2.Close()
                         ospfintdev = ospfintdev + vbCrLf & next12hopdevname & Space(22 - Len(next12hopdevname)) & next12hopdevname & Space(22 - Len(next12hopdevname)) & "128   0x80000007    0XCEFF         " & i
+                    Else
+                        cmdrd2.Close()
                     End If
                 End If
             Loop
