@@ -235,6 +235,8 @@ lbl_1:
             ' functocheck_waninterfaces is used only for display.
             add1.Parameters.AddWithValue("@int", rdr(3))
             rdr1 = add1.ExecuteReader()
+            ipadd = ""
+            area = 0
             If rdr1.HasRows = True Then
                 rdr1.Read()
                 ipadd = rdr1(2)
