@@ -375,6 +375,8 @@ lbl_1:
                     End While
                     rdr2.Close()
                     con_str = con_str & vbNewLine & nexthop_ip & Space(22 - Len(nexthop_ip)) & nexthop_ip & Space(22 - Len(nexthop_ip)) & "128   0x80000007    0XCEFF         " & i
+                Else
+                    rdr1.Close()
                 End If
             End If
         End While
