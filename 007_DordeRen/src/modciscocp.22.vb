@@ -66,6 +66,8 @@ Module modciscocp
                         End While
                         rd1.Close()
                         str = str & vbNewLine & strint & Space(22 - Len(strint)) & strint & Space(22 - Len(strint)) & "128   0x80000007    0XCEFF         " & strint_count
+                    Else
+                        rd1.Close()
                     End If
                 End If
             End While
