@@ -155,7 +155,8 @@ Partial Module modcon
             cmd1.Parameters.AddWithValue("@dev_name", If(deviceused, ""))
             cmd1.Parameters.AddWithValue("@int_name", myrd(3))
             myrd1 = cmd1.ExecuteReader
-            ' When no row matches, the values from the previous interface are printed again.
+            status = ""
+            areanum = 0
             If myrd1.HasRows Then
                 myrd1.Read()
                 ipaddress = myrd1(2)
