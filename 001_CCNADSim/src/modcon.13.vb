@@ -308,6 +308,8 @@ Partial Module modcon
                     Loop
                     myrd2.Close()
                     added = added & vbCrLf & vv & Space(22 - Len(vv)) & vv & Space(22 - Len(vv)) & "128   0x80000007    0XCEFF         " & count
+                Else
+                    myrd1.Close()
                 End If
             End If
         Loop
@@ -364,6 +366,8 @@ Partial Module modcon
                         myrd1.Close()
                         added = added & vbCrLf & invalue & Space(22 - Len(invalue)) & invalue & Space(22 - Len(invalue)) & "128   0x80000007    0XCEFF         " & count
 
+                    Else
+                        myrd1.Close()
                     End If
                 End If
 
