@@ -86,7 +86,7 @@ Public Class frmNATConfiguration
                     If dgnatdet.Rows(i).Selected Then
 
 
-                        Dim selectedrowindex As Integer = dgnatdet.CurrentRow.Index
+                        Dim selectedrowindex As Integer = i
                         s = i
                         Dim origin_ip As String = dgnatdet.Rows(selectedrowindex).Cells(0).Value
                         Dim translated_ip As String = dgnatdet.Rows(selectedrowindex).Cells(1).Value
@@ -99,7 +99,7 @@ Public Class frmNATConfiguration
                         ' removed.
                         outside_local = dgnatdet.Rows(selectedrowindex).Cells(2).Value
                         deleteoutsidelocal(outside_local)
-                        dgnatdet.Rows.Remove(dgnatdet.CurrentRow)
+                        dgnatdet.Rows.RemoveAt(selectedrowindex)
                         Exit For
                     End If
                 Next
