@@ -31,7 +31,7 @@ Public Class frmnataddresspools
                     Dim structname As String, structno As String, sslspecaction As String, structspecaction As String
                     Dim spacearr() As String
 
-                    lstring = dgnatpooldet.CurrentRow.Index
+                    lstring = intj
 
                     structindex = intj
 
@@ -56,7 +56,7 @@ Public Class frmnataddresspools
                     Call multicmdlevelcheck2()
 
 
-                    dgnatpooldet.Rows.Remove(dgnatpooldet.CurrentRow)
+                    dgnatpooldet.Rows.RemoveAt(lstring)
 
                     Exit For
 
