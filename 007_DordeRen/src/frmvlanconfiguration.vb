@@ -80,8 +80,8 @@ Public Class frmvlanconfiguration
         tmpcount = 0
 
         ' A VLAN is added only when the stored mode for this device is not client and the combo
-        ' box currently reads exactly "server".
-        If vtpmode_check() = True And cbovtpmode.Text = "server" Then
+        ' box currently reads "server" or "transparent".
+        If vtpmode_check() = True And (cbovtpmode.Text = "server" Or cbovtpmode.Text = "transparent") Then
 
             If txtvlanname.Text = "" Then
                 strvlanno = txtvlannumber.Text
@@ -320,7 +320,7 @@ Public Class frmvlanconfiguration
                         strsp = "delete#" & intvlannum
                         checkfor_userans(strsp)
                         delete_vlandetails(intvlannum)
-                        dgvlandet.Rows.Remove(dgvlandet.CurrentRow)
+                        dgvlandet.Rows.Remove(dgvlandet.Rows(i))
 
 
                         Exit For
@@ -344,7 +344,9 @@ Public Class frmvlanconfiguration
         Dim reader As OleDbDataReader
         Dim blnrecexists As Boolean
         blnrecexists = False
-        sqlcmd = New OleDbCommand("SELECT * from vlan_info  ", con)
+        Dim intdevindex As Integer = functoret_devindex()
+        sqlcmd = New OleDbCommand("SELECT * from vlan_info where ref_dev=?", con)
+        sqlcmd.Parameters.AddWithValue("?", intdevindex)
         reader = sqlcmd.ExecuteReader()
         While reader.Read()
             If intvlannum = reader.Item(0) Then
@@ -355,7 +357,8 @@ Public Class frmvlanconfiguration
         reader.Close()
 
         If blnrecexists = True Then
-            sqlcmd = New OleDbCommand("DELETE * from vlan_info where vlan_num = " & intvlannum, con)
+            sqlcmd = New OleDbCommand("DELETE * from vlan_info where vlan_num = " & intvlannum & " and ref_dev=?", con)
+            sqlcmd.Parameters.AddWithValue("?", intdevindex)
             sqlcmd.ExecuteNonQuery()
         End If
 
