@@ -99,8 +99,8 @@ Public Class frminterfacesandconnections
             dginterfacecon.Rows.Add()
             Dim wanint As String = rdr(2)
             wanint = functocheck_waninterfaces(wanint)
-            ' Tag keeps the raw database name and Value the converted display name; the edit and
-            ' summary handlers read Value.
+            ' Tag keeps the raw database name and Value the converted display name; the edit
+            ' handler reads Value and the encapsulation lookup reads Tag.
             dginterfacecon.Rows(rowind).Cells(0).Tag = rdr(2)
             dginterfacecon.Rows(rowind).Cells(0).Value = wanint
             dginterfacecon.Rows(rowind).Cells(1).Value = rdr(3)
@@ -385,7 +385,7 @@ Public Class frminterfacesandconnections
         ' When no mask is found this shows the IP followed by a bare "/".
         lblipaddsubnetmaskvalue.Text = intipadd & "/" & maskaddstr
         'get the encapvalue display in the lblencapvalue.text
-        lblencapvalue.Text = fetchencapfor_interface(intname)
+        lblencapvalue.Text = fetchencapfor_interface(CStr(dginterfacecon.Rows(selrowind).Cells(0).Tag))
         lblinterfacename.Text = intname
 
     End Sub
