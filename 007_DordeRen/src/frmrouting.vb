@@ -303,11 +303,6 @@ Public Class frmrouting
             Exit Sub
         End If
 
-        blnbutendis = True
-
-        butadd.Enabled = False
-        butedit.Enabled = False
-
         strprotsel = dgstaticrouting.Rows(selindex).Cells(0).Value
 
 
@@ -324,6 +319,11 @@ Public Class frmrouting
         ' Only a prefix containing a dot opens the edit form, passing "e" and the row's three
         ' cells.
         If pos1 > 0 Then
+
+            blnbutendis = True
+
+            butadd.Enabled = False
+            butedit.Enabled = False
 
             Dim objfrmstaticroute As frmipstaticroute
 
