@@ -265,6 +265,9 @@ Public Class frmtestconnectivity
                                             Exit For
                                         End If
                                     Next
+                                    If bln = False Then
+                                        Exit For
+                                    End If
                                 Else
                                     bln = False
                                     Exit For
