@@ -74,6 +74,7 @@ Public Class frmvpnwizard3
         Dim cmd As New Oledb.OleDbCommand("select * from tbl_vpninfo where dev_ref=" & intdevref & " and crypto_policyno <> 0", con)
         rdr = cmd.ExecuteReader
         Dim intcnt As Integer
+        Try
         Do While rdr.Read
             dgikepolicies.Rows.Add()
             Dim intpolicyno As Integer = rdr(1)
@@ -89,7 +90,9 @@ Public Class frmvpnwizard3
             dgikepolicies.Rows(intcnt).Cells(4).Value = strhash
             intcnt += 1
         Loop
+        Finally
         rdr.Close()
+        End Try
 
     End Sub
 
