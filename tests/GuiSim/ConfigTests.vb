@@ -64,6 +64,26 @@ Public Class ConfigTests
     End Sub
 
     <Fact>
+    Public Sub VlanDeleteRemovesTheSelectedVlan()
+        Dim cp = Open(2)
+        Node(cp, "VLAN Database")
+        Dim v = Form(Of frmvlanconfiguration)()
+        For Each n In {"10", "20"}
+            v.txtvlannumber.Text = n
+            Assert.Empty(Click(v, "butadd"))
+        Next
+        Click(v, "butok")
+        Done(cp, v)
+        Node(cp, "VLAN Database")
+        v = Form(Of frmvlanconfiguration)()
+        v.dgvlandet.ClearSelection()
+        v.dgvlandet.Rows(1).Selected = True
+        Assert.Empty(Click(v, "butdelete"))
+        Assert.Equal({"10"}, v.dgvlandet.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)))
+        Assert.Equal({"10"}, Db.Rows("select vlan_num from vlan_info"))
+    End Sub
+
+    <Fact>
     Public Sub PcAddressIsSetAndReachable()
         Dim cp = Open()
         Assert.Contains("Destination unreachable", Ping(cp, "192.168.1.20"))
