@@ -64,6 +64,17 @@ Public Class ConfigTests
     End Sub
 
     <Fact>
+    Public Sub VlanIsAddedInTransparentMode()
+        Dim cp = Open(2)
+        Node(cp, "VLAN Database")
+        Dim v = Form(Of frmvlanconfiguration)()
+        v.cbovtpmode.Text = "transparent"
+        v.txtvlannumber.Text = "30"
+        Assert.Empty(Click(v, "butadd"))
+        Assert.Equal("VLAN0030", v.dgvlandet.Rows(0).Cells(1).Value)
+    End Sub
+
+    <Fact>
     Public Sub VlanDeleteRemovesTheSelectedVlan()
         Dim cp = Open(2)
         Node(cp, "VLAN Database")
