@@ -20,6 +20,14 @@ Public Class TroubleshootingTests
     End Sub
 
     <Fact>
+    Public Sub PingRefusesAnIpv6AddressWithANonHexGroup()
+        Dim cp = Open()
+        Dim msgs As List(Of String) = Nothing
+        Ping(cp, "2001:0db8:00g0:0000:0000:0000:0000:0002/64", msgs)
+        Assert.Equal({"Enter the valid ipv6 address"}, msgs)
+    End Sub
+
+    <Fact>
     Public Sub ShowCommandIsGradedAndShowsTheRunningConfig()
         Dim cp = Open()
         Expect("show running-config")
