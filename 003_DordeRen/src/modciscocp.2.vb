@@ -71,6 +71,7 @@ Partial Module modciscocp
             End If
 
             ' If no exact row exists, nothing is set and the flags keep their earlier values.
+            cmdrd.Close()
             Return
 
         ElseIf cmdcount = 1 Then
@@ -283,7 +284,7 @@ Partial Module modciscocp
 
             Call checkthecondwhen_iiszero_forthirdlevel(cmdtoa1, prompttemp)
 
-        ElseIf (cmdcounter >= 2) And (Trim(temptyped) = "vlan") Then
+        ElseIf cmdcounter >= 2 Then
             incompcmd = False
             cmdfnd = True
             cmdstatus = True
