@@ -222,7 +222,7 @@ Partial Module modciscocp
 "From tblsublabcmds2 " &
 "WHERE tblsublabcmds2.command like '" & str1 & "' and ref in (" &
 "SELECT tblsublabcmds1.tbl_index  From tblsublabcmds1 WHERE tblsublabcmds1.tbl_index like '" & tblind(1) & "' and ref in(select tblsublabcmds.tbl_index from tblsublabcmds where tblsublabcmds.tbl_index like '" & tblind(0) & "' and tblsublabcmds.ref = " & dev_used_ind & " )) order by tblsublabcmds2.command ", prompttemp)
-        ElseIf cnt >= 2 And Trim(tstr) = "vlan" Then
+        ElseIf cnt >= 2 Then
             incompcmd = False
             cmdfnd = True
             cmdstatus = True
