@@ -251,9 +251,8 @@ Partial Module modcon
             strsql1 = "SELECT * From tblsublabcmds2 WHERE tblsublabcmds2.command like '" & seccmd & "' and ref in (SELECT tblsublabcmds1.tbl_index  From tblsublabcmds1 WHERE tblsublabcmds1.tbl_index like '" & tblind(1) & "' and ref in(select tblsublabcmds.tbl_index from tblsublabcmds where tblsublabcmds.tbl_index like '" & tblind(0) & "' and tblsublabcmds.ref = " & dev_used_ind & " )) order by tblsublabcmds2.command "
             checkthecondwhen_iiszero_forthirdlevel(strsql1, prompttemp)
         Else
-            ' At this level an ambiguous "vlan" is flagged as ambiguous. Any other ambiguous entry
-            ' leaves all flags unchanged.
-            If cmdcount >= 2 And Trim(secmdtyped) = "vlan" Then
+            ' Two or more prefix matches are flagged as ambiguous.
+            If cmdcount >= 2 Then
                 incompcmd = False
                 cmdfnd = True
                 cmdstatus = True
