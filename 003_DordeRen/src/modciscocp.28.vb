@@ -38,7 +38,10 @@ Partial Module modciscocp
                 While getdata.Read()
                     int1 = getdata(0)
                     int1 = functocheck_waninterfaces(int1)
-                    buffer = "RIP process " & getdata(1) & ", port 521, multicast-group FF02::9, pid 62" & vbNewLine & "    Administrative distance is 120. Maximum paths is UA" & vbNewLine & "    Updates every UA" & ", expire after UA" & vbNewLine & "    Holddown lasts  UA, garbage collect after UA" & vbNewLine & "    Split horizon is on; poison reverse is off" & vbNewLine & "    Default routes are generated" & vbNewLine & "    Periodic updates 223, trigger updates 1" & vbNewLine & "   Interfaces:" & vbNewLine & Space(5) & int1
+                    If buffer = "" Then
+                        buffer = "RIP process " & getdata(1) & ", port 521, multicast-group FF02::9, pid 62" & vbNewLine & "    Administrative distance is 120. Maximum paths is UA" & vbNewLine & "    Updates every UA" & ", expire after UA" & vbNewLine & "    Holddown lasts  UA, garbage collect after UA" & vbNewLine & "    Split horizon is on; poison reverse is off" & vbNewLine & "    Default routes are generated" & vbNewLine & "    Periodic updates 223, trigger updates 1" & vbNewLine & "   Interfaces:"
+                    End If
+                    buffer = buffer & vbNewLine & Space(5) & int1
                 End While
                 getdata.Close()
             End If
