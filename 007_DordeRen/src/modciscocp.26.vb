@@ -232,11 +232,14 @@ Partial Module modciscocp
                 While readerrip.Read()
                     riniface = readerrip(0)
                     riniface = functocheck_waninterfaces(riniface)
-                    ' Each row replaces strin, so only the last interface is listed.
-                    strin = "RIP process " & readerrip(1) & ", port 521, multicast-group FF02::9, pid 62" & _
-                        vbNewLine & "    Administrative distance is 120. Maximum paths is " & "UA" & vbNewLine & "    Updates every " & "UA" & ", expire after " & "UA" & _
-                        vbNewLine & "    Holddown lasts  " & "UA" & ", garbage collect after " & "UA" & vbNewLine & _
-                        "    Split horizon is on; poison reverse is off" & vbNewLine & "    Default routes are generated" & vbNewLine & "    Periodic updates 223, trigger updates 1" & vbNewLine & "   Interfaces:" & vbNewLine & Space(5) & riniface
+                    ' The first row gives the header; each row adds its interface.
+                    If strin = "" Then
+                        strin = "RIP process " & readerrip(1) & ", port 521, multicast-group FF02::9, pid 62" & _
+                            vbNewLine & "    Administrative distance is 120. Maximum paths is " & "UA" & vbNewLine & "    Updates every " & "UA" & ", expire after " & "UA" & _
+                            vbNewLine & "    Holddown lasts  " & "UA" & ", garbage collect after " & "UA" & vbNewLine & _
+                            "    Split horizon is on; poison reverse is off" & vbNewLine & "    Default routes are generated" & vbNewLine & "    Periodic updates 223, trigger updates 1" & vbNewLine & "   Interfaces:"
+                    End If
+                    strin = strin & vbNewLine & Space(5) & riniface
                 End While
                 readerrip.Close()
             End If
