@@ -108,19 +108,22 @@ Partial Module modcon
             Else
                 cmd = New OleDb.OleDbCommand("select * from IPV6_rip_info where ref=" & rou_ref, con)
                 rsos = cmd.ExecuteReader()
-                ' Each row overwrites ind_pname, so only the last interface row appears under
+                ' The first row gives the header; each row adds its interface under
                 ' "Interfaces:".
                 Do While rsos.Read()
                     intname = rsos.Item(0)
                     intname = functocheck_waninterfaces(intname)
-                    ind_pname = "RIP process " & rsos.Item(1) & ", port 521, multicast-group FF02::9, pid 62" & vbCrLf & _
-                    "    Administrative distance is 120. Maximum paths is UA" & vbCrLf & _
-                    "    Updates every UA" & _
-                    ", expire after UA" & vbCrLf & _
-                    "    Holddown lasts  UA, garbage collect after UA" & vbCrLf & _
-                    "    Split horizon is on; poison reverse is off" & vbCrLf & _
-                    "    Default routes are generated" & vbCrLf & _
-                    "    Periodic updates 223, trigger updates 1" & vbCrLf & "   Interfaces:" & vbCrLf & Space(5) & intname
+                    If ind_pname = "" Then
+                        ind_pname = "RIP process " & rsos.Item(1) & ", port 521, multicast-group FF02::9, pid 62" & vbCrLf & _
+                        "    Administrative distance is 120. Maximum paths is UA" & vbCrLf & _
+                        "    Updates every UA" & _
+                        ", expire after UA" & vbCrLf & _
+                        "    Holddown lasts  UA, garbage collect after UA" & vbCrLf & _
+                        "    Split horizon is on; poison reverse is off" & vbCrLf & _
+                        "    Default routes are generated" & vbCrLf & _
+                        "    Periodic updates 223, trigger updates 1" & vbCrLf & "   Interfaces:"
+                    End If
+                    ind_pname = ind_pname & vbCrLf & Space(5) & intname
                 Loop
                 rsos.Close()
             End If
