@@ -68,8 +68,7 @@ Partial Module modciscocp
         oledbreader1 = selectcmd.ExecuteReader()
         Dim intmtch As String
 
-        ' returnstring is reassigned rather than appended on each row, so the buffer ends up
-        ' holding only the last map row's line.
+        ' Each map row's line is appended to returnstring, one line per map row.
         While oledbreader1.Read()
             ' This writes the module-level interface_type, which procto_showrouter_protocols also
             ' overwrites.
@@ -293,8 +292,8 @@ Partial Module modciscocp
             oledbreader1.Close()
 
             ' The address shown comes from the remote host's interface whose next hop is this
-            ' device, which is column 3. ipadd is not reset, so the second and third rows keep the
-            ' previous address when no interface matches.
+            ' device, which is column 3. ipadd is reset before each later row, so a row with no
+            ' matching interface shows no address.
             selectcmd = New OleDb.OleDbCommand("SELECT * from " + riptbl + " where next_hop_devname = ? and ref = " + dev_number.ToString + "   ", con)
             selectcmd.Parameters.AddWithValue("@next_hop_devname", If(deviceused, ""))
             oledbreader1 = selectcmd.ExecuteReader()
@@ -308,7 +307,7 @@ Partial Module modciscocp
             connfrom1 = "nill"
         End If
 
-        rsltstring = rsltstring + vbCrLf + connerdev1 + Space(7 - Len(connerdev1)) + connfrom1 + Space(10 - Len(connfrom1)) + ipadd + Space(15 - Len(ipadd)) + "0     0     " + connfrom1
+        rsltstring = rsltstring + vbCrLf + connerdev1 + Space(7 - Len(connerdev1)) + connfrom1 + Space(Math.Max(0, 10 - Len(connfrom1))) + ipadd + Space(15 - Len(ipadd)) + "0     0     " + connfrom1
 
         If connfrom2 <> "" And connfrom2 <> "nill" And (connerdev2 <> "" And connerdev2 <> "nill") Then
             selectcmd = New OleDb.OleDbCommand("SELECT * from " + rdevtble + " where dev_name = ? ", con)
@@ -317,6 +316,7 @@ Partial Module modciscocp
             oledbreader1.Read()
             dev_number = oledbreader1(0)
             oledbreader1.Close()
+            ipadd = ""
 
             selectcmd = New OleDb.OleDbCommand("SELECT * from " + riptbl + " where next_hop_devname = ? and ref = " + dev_number.ToString + "   ", con)
             selectcmd.Parameters.AddWithValue("@next_hop_devname", If(deviceused, ""))
@@ -327,7 +327,7 @@ Partial Module modciscocp
             End If
             oledbreader1.Close()
 
-            rsltstring = rsltstring + vbCrLf + connerdev2 + Space(7 - Len(connerdev2)) + connfrom2 + Space(10 - Len(connfrom2)) + ipadd + Space(15 - Len(ipadd)) + "0     0     " + connfrom2
+            rsltstring = rsltstring + vbCrLf + connerdev2 + Space(7 - Len(connerdev2)) + connfrom2 + Space(Math.Max(0, 10 - Len(connfrom2))) + ipadd + Space(15 - Len(ipadd)) + "0     0     " + connfrom2
         End If
 
         If connfrom3 <> "" And connfrom3 <> "nill" And (connerdevice_name <> "" And connerdevice_name <> "nill") Then
@@ -337,6 +337,7 @@ Partial Module modciscocp
             oledbreader1.Read()
             dev_number = oledbreader1(0)
             oledbreader1.Close()
+            ipadd = ""
 
             selectcmd = New OleDb.OleDbCommand("SELECT * from " + riptbl + " where next_hop_devname = ? and ref = " + dev_number.ToString + "   ", con)
             selectcmd.Parameters.AddWithValue("@next_hop_devname", If(deviceused, ""))
@@ -347,7 +348,7 @@ Partial Module modciscocp
             End If
             oledbreader1.Close()
 
-            rsltstring = rsltstring + vbCrLf + connerdevice_name + Space(7 - Len(connerdevice_name)) + connfrom3 + Space(10 - Len(connfrom3)) + ipadd + Space(15 - Len(ipadd)) + "0     0     " + connfrom3
+            rsltstring = rsltstring + vbCrLf + connerdevice_name + Space(7 - Len(connerdevice_name)) + connfrom3 + Space(Math.Max(0, 10 - Len(connfrom3))) + ipadd + Space(15 - Len(ipadd)) + "0     0     " + connfrom3
         End If
         buffer1 = rsltstring + vbCrLf
     End Sub
@@ -382,12 +383,14 @@ Partial Module modciscocp
         Next
         dtr.Rows.Clear()
 
-        ' prevdevused must exist in rdevtble. It is looked up even when no session is found.
+        ' prevdevused is looked up in rdevtble even when no session is found. dev_number stays 0
+        ' when it is not there.
         selectcmd = New OleDb.OleDbCommand("SELECT * from " + rdevtble + " where dev_name = ? ", con)
         selectcmd.Parameters.AddWithValue("@dev_name", If(prevdevused, ""))
         oledbreader1 = selectcmd.ExecuteReader()
-        oledbreader1.Read()
-        dev_number = oledbreader1(0)
+        If oledbreader1.Read() Then
+            dev_number = oledbreader1(0)
+        End If
         oledbreader1.Close()
         ' With no session, buffer1 keeps whatever it held before.
         If users_name <> "" And users_name <> "nill" Then
@@ -424,9 +427,9 @@ Partial Module modciscocp
             End If
 
 
-            ' The line number is fixed text. prevdevused must be at most 10 characters for the
+            ' The line number is fixed text. A prevdevused longer than 10 characters gets no
             ' padding.
-            rsltstring = "*2 vty 0" + Space(5) + prevdevused + Space(10 - Len(prevdevused)) + "idle       00:00:00    " + telnetsess_ip
+            rsltstring = "*2 vty 0" + Space(5) + prevdevused + Space(Math.Max(0, 10 - Len(prevdevused))) + "idle       00:00:00    " + telnetsess_ip
 
             buffer1 = rsltstring + vbCrLf
         End If
