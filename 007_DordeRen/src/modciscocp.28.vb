@@ -132,7 +132,7 @@ Partial Module modciscocp
             rdr.Close()
             Dim cmddd9 As OleDbCommand
             ' This finds the telneted host's interface whose next hop is this device; column 3 is
-            ' the address printed. If no row matches, ipAd keeps whatever it held before.
+            ' the address printed. If no row matches, ipAd stays empty.
             cmddd9 = New OleDbCommand("SELECT * from " & riptbl & " where next_hop_devname = ? and ref = " & refe & "   ", con)
             ' With OleDb the ? placeholders bind by position and the name is ignored. If(…, "")
             ' passes "" when deviceused is Nothing.
@@ -149,9 +149,9 @@ Partial Module modciscocp
         End If
 
         ' Widths 7, 10 and 15 match the heading columns "Conn   ", "Host      " and "Address
-        ' ". For example, session "1" gets 6 spaces. Space throws on a negative count, so a value
-        ' longer than its column raises an error instead of being cut.
-        buff = buff & vbCrLf & ses1 & Space(7 - Len(ses1)) & dev1 & Space(10 - Len(dev1)) & ipAd & Space(15 - Len(ipAd)) & "0     0     " & dev1
+        ' ". For example, session "1" gets 6 spaces. A host name longer than its column gets no
+        ' padding.
+        buff = buff & vbCrLf & ses1 & Space(7 - Len(ses1)) & dev1 & Space(Math.Max(0, 10 - Len(dev1))) & ipAd & Space(15 - Len(ipAd)) & "0     0     " & dev1
 
         'for host 2
 
@@ -162,6 +162,7 @@ Partial Module modciscocp
             rdr.Read()
             refe = rdr(0)
             rdr.Close()
+            ipAd = ""
 
             Dim cmddd9 As OleDbCommand
             cmddd9 = New OleDbCommand("SELECT * from " & riptbl & " where next_hop_devname = ? and ref = " & refe & "   ", con)
@@ -173,7 +174,7 @@ Partial Module modciscocp
             End If
             rdr.Close()
 
-            buff = buff & vbCrLf & ses2 & Space(7 - Len(ses2)) & dev2 & Space(10 - Len(dev2)) & ipAd & Space(15 - Len(ipAd)) & "0     0     " & dev2
+            buff = buff & vbCrLf & ses2 & Space(7 - Len(ses2)) & dev2 & Space(Math.Max(0, 10 - Len(dev2))) & ipAd & Space(15 - Len(ipAd)) & "0     0     " & dev2
         End If
 
         If StrComp(dev3, "") <> 0 And StrComp(dev3, "nill") <> 0 And ((StrComp(ses3, "") <> 0) And StrComp(ses3, "nill") <> 0) Then
@@ -183,6 +184,7 @@ Partial Module modciscocp
             rdr.Read()
             refe = rdr(0)
             rdr.Close()
+            ipAd = ""
 
             Dim cmddd9 As OleDbCommand
             cmddd9 = New OleDbCommand("SELECT * from " & riptbl & " where next_hop_devname = ? and ref = " & refe & "   ", con)
@@ -193,7 +195,7 @@ Partial Module modciscocp
                 ipAd = rdr(3)
             End If
             rdr.Close()
-            buff = buff & vbCrLf & ses3 & Space(7 - Len(ses3)) & dev3 & Space(10 - Len(dev3)) & ipAd & Space(15 - Len(ipAd)) & "0     0     " & dev3
+            buff = buff & vbCrLf & ses3 & Space(7 - Len(ses3)) & dev3 & Space(Math.Max(0, 10 - Len(dev3))) & ipAd & Space(15 - Len(ipAd)) & "0     0     " & dev3
         End If
 
         ' The trailing line break is part of the output handed to the screen.
@@ -231,8 +233,9 @@ Partial Module modciscocp
         cmddd3 = New OleDbCommand("SELECT * from " & rdevtble & " where dev_name = ? ", con)
         cmddd3.Parameters.AddWithValue("@dev_name", If(prevdevused, ""))
         rdr = cmddd3.ExecuteReader()
-        rdr.Read()
-        refe = rdr(0)
+        If rdr.Read() Then
+            refe = rdr(0)
+        End If
         rdr.Close()
 
         ' Without a session for this device, buffer1 is not assigned here and keeps its earlier
@@ -272,8 +275,8 @@ Partial Module modciscocp
             End If
 
 
-            ' Space(10 - Len(prevdevused)) throws when the name is longer than 10 characters.
-            buffer1 = "*2 vty 0" & Space(5) & prevdevused & Space(10 - Len(prevdevused)) & "idle       00:00:00    " & ipAd2 & vbCrLf
+            ' A name longer than 10 characters gets no padding.
+            buffer1 = "*2 vty 0" & Space(5) & prevdevused & Space(Math.Max(0, 10 - Len(prevdevused))) & "idle       00:00:00    " & ipAd2 & vbCrLf
         End If
 
 
