@@ -282,8 +282,8 @@ Partial Module modcon
 
         End If
         ' Fields are padded to widths 7, 10 and 15. Conid "1" gets 6 spaces and session "R2" gets
-        ' 8. A value longer than its width gives Space a negative count, which throws.
-        sesslines = hd & vbCrLf & conid1 & Space(7 - Len(conid1)) & session1 & Space(10 - Len(session1)) & host & Space(15 - Len(host)) & "0     0     " & session1
+        ' 8. A host name longer than its width gets no padding.
+        sesslines = hd & vbCrLf & conid1 & Space(7 - Len(conid1)) & session1 & Space(Math.Max(0, 10 - Len(session1))) & host & Space(15 - Len(host)) & "0     0     " & session1
         If session2 <> "" And session2 <> "nill" And (conid2 <> "" And conid2 <> "nill") Then
             Dim cmd02 As New System.Data.OleDb.OleDbCommand("SELECT * from " & rdevtble & " where dev_name = ? ", con)
             cmd02.Parameters.AddWithValue("?", session2)
@@ -291,16 +291,17 @@ Partial Module modcon
             rreader2.Read()
             hopcount = CInt(rreader2(0))
             rreader2.Close()
+            host = ""
             Dim cmd03 As New System.Data.OleDb.OleDbCommand("SELECT * from " & riptbl & " where next_hop_devname = ? and ref = " & hopcount & "   ", con)
             cmd03.Parameters.AddWithValue("?", If(deviceused, ""))
             rreader2 = cmd03.ExecuteReader
             If rreader2.HasRows Then
                 rreader2.Read()
-                ' If no route matches, host keeps the value from the previous session line.
+                ' If no route matches, host stays empty.
                 host = CStr(rreader2(3))
             End If
             rreader2.Close()
-            sesslines = sesslines + vbCrLf + conid2 & Space(7 - Len(conid2)) & session2 & Space(10 - Len(session2)) & host & Space(15 - Len(host)) & "0     0     " & session2
+            sesslines = sesslines + vbCrLf + conid2 & Space(7 - Len(conid2)) & session2 & Space(Math.Max(0, 10 - Len(session2))) & host & Space(15 - Len(host)) & "0     0     " & session2
         End If
         If session3 <> "" And session3 <> "nill" And (conid3 <> "" And conid3 <> "nill") Then
             Dim cmd04 As New System.Data.OleDb.OleDbCommand("SELECT * from " & rdevtble & " where dev_name = ? ", con)
@@ -309,6 +310,7 @@ Partial Module modcon
             rreader2.Read()
             hopcount = CInt(rreader2(0))
             rreader2.Close()
+            host = ""
             Dim cmd05 As New System.Data.OleDb.OleDbCommand("SELECT * from " & riptbl & " where next_hop_devname = ? and ref = " & hopcount & "   ", con)
             cmd05.Parameters.AddWithValue("?", If(deviceused, ""))
             rreader2 = cmd05.ExecuteReader
@@ -317,7 +319,7 @@ Partial Module modcon
                 host = CStr(rreader2(3))
             End If
             rreader2.Close()
-            sesslines = sesslines + vbCrLf + conid3 & Space(7 - Len(conid3)) & session3 & Space(10 - Len(session3)) & host & Space(15 - Len(host)) & "0     0     " & session3
+            sesslines = sesslines + vbCrLf + conid3 & Space(7 - Len(conid3)) & session3 & Space(Math.Max(0, 10 - Len(session3))) & host & Space(15 - Len(host)) & "0     0     " & session3
         End If
 
         buffer1 = sesslines + vbCrLf
@@ -348,12 +350,13 @@ Partial Module modcon
         Next
         res.Rows.Clear()
         Dim cmd11 As New System.Data.OleDb.OleDbCommand("SELECT * from " & rdevtble & " where dev_name = ? ", con)
-        ' The hop reference is taken from prevdevused, not deviceused. That device must exist in
-        ' rdevtble, or reading column 0 throws.
+        ' The hop reference is taken from prevdevused, not deviceused. It stays 0 when that device
+        ' is not in rdevtble.
         cmd11.Parameters.AddWithValue("?", If(prevdevused, ""))
         rreader3 = cmd11.ExecuteReader
-        rreader3.Read()
-        hopcount = CInt(rreader3(0))
+        If rreader3.Read() Then
+            hopcount = CInt(rreader3(0))
+        End If
         rreader3.Close()
         ' Without a session id, buffer1 keeps its earlier content.
         If usersessionid <> "" And usersessionid <> "nill" Then
@@ -386,8 +389,8 @@ Partial Module modcon
                 End If
                 rreader3.Close()
             End If
-            ' prevdevused is padded to width 10, so a longer name makes Space throw.
-            showfile1 = "*2 vty 0" & Space(5) & prevdevused & Space(10 - Len(prevdevused)) & "idle       00:00:00    " & address & vbCrLf
+            ' prevdevused is padded to width 10; a longer name gets no padding.
+            showfile1 = "*2 vty 0" & Space(5) & prevdevused & Space(Math.Max(0, 10 - Len(prevdevused))) & "idle       00:00:00    " & address & vbCrLf
             buffer1 = showfile1
         End If
     End Sub
