@@ -511,9 +511,9 @@ Partial Module modciscocp
             End If
 
             ' Columns are padded to fixed widths of 28, 15 and 10 characters. For example,
-            ' "FastEthernet0/1" is 15 characters and gets 13 spaces. A longer name, address or
-            ' status gives Space a negative count, which throws.
-            strriiheading = strriiheading & vbCrLf & strstatInterface & Space(28 - Len(strstatInterface)) & strIp_address & Space(15 - Len(strIp_address)) & "YES   Manual     " & strstus & Space(10 - Len(strstus)) & strProtocol
+            ' "FastEthernet0/1" is 15 characters and gets 13 spaces. A longer name or address
+            ' gives Space a negative count, which throws. A longer status gets no padding.
+            strriiheading = strriiheading & vbCrLf & strstatInterface & Space(28 - Len(strstatInterface)) & strIp_address & Space(15 - Len(strIp_address)) & "YES   Manual     " & strstus & Space(Math.Max(0, 10 - Len(strstus))) & strProtocol
         End While
         dreaderipintdet.Close()
         buffer1 = strriiheading & vbCrLf
