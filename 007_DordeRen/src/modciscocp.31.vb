@@ -239,9 +239,9 @@ Partial Module modciscocp
             End If
 
             ' Space throws on a negative count, so the interface name must stay within 28
-            ' characters and the address within 15 (10 for line status). Example:
-            ' "FastEthernet0/1" is 15 characters and gets 13 spaces.
-            holder = holder & vbCrLf & temp2 & Space(28 - Len(temp2)) & intip & Space(15 - Len(intip)) & "YES   Manual     " & intline & Space(10 - Len(intline)) & intprot
+            ' characters and the address within 15; a line status over 10 gets no padding.
+            ' Example: "FastEthernet0/1" is 15 characters and gets 13 spaces.
+            holder = holder & vbCrLf & temp2 & Space(28 - Len(temp2)) & intip & Space(15 - Len(intip)) & "YES   Manual     " & intline & Space(Math.Max(0, 10 - Len(intline))) & intprot
 
         End While
         rd.Close()
