@@ -195,9 +195,9 @@ Partial Module modcon
 
             End If
             ' Columns are padded to fixed widths: 28 for the name, 15 for the address, 10 for the
-            ' status. For example, a 15-character name gets 13 spaces. A value longer than its
-            ' width makes Space throw.
-            intf_dets = intf_dets & vbCrLf & ipadd & Space(28 - Len(ipadd)) & intname & Space(15 - Len(intname)) & "YES   Manual     " & ipadd1 & Space(10 - Len(ipadd1)) & ipadd2
+            ' status. For example, a 15-character name gets 13 spaces. A name or address longer
+            ' than its width makes Space throw; a longer status gets no padding.
+            intf_dets = intf_dets & vbCrLf & ipadd & Space(28 - Len(ipadd)) & intname & Space(15 - Len(intname)) & "YES   Manual     " & ipadd1 & Space(Math.Max(0, 10 - Len(ipadd1))) & ipadd2
         Loop
         dbrcdread62.Close()
         buffer1 = intf_dets & vbCrLf
