@@ -392,6 +392,8 @@ Partial Module modciscocp
                 dev_cat = "Router"
             ElseIf devind = 2 Then
                 dev_cat = "Switch"
+            Else
+                dev_cat = ""
             End If
             config = "Current Configuration: 500 bytes" & vbNewLine & "version 12.0" & vbNewLine & "service timestamps debug uptime" & vbNewLine & "service timestamps log uptime" & vbNewLine & "no service password-encryption" & vbNewLine & "!"
 
@@ -425,34 +427,40 @@ Partial Module modciscocp
                     End If
                     rdr.Close()
 
-                    line_cons_pass = fetchlineconsolpass()
-
-                    line_aux_pass = fetchauxpass()
-                    line_vty_pass = fetchvtypass()
-
-                    If (line_cons_pass <> "nill") Then
-                        line_pass = line_pass & vbNewLine & "line cons 0" & vbNewLine & "Password " & line_cons_pass & vbNewLine & "login"
-                    Else
-                        line_pass = line_pass & vbNewLine & "line cons 0"
-                    End If
-
-                    If (line_aux_pass <> "nill") Then
-                        line_pass = line_pass & vbNewLine & "line aux 0" & vbNewLine & "Password " & line_aux_pass & vbNewLine & "login"
-                    Else
-                        line_pass = line_pass & vbNewLine & "line aux 0"
-                    End If
-
-                    If (line_vty_pass <> "nill") Then
-                        line_pass = line_pass & vbNewLine & "line vty 0 4 " & vbNewLine & "Password " & line_vty_pass & vbNewLine & "login"
-                    Else
-                        line_pass = line_pass & vbNewLine & "line vty 0 4"
-                    End If
-
-                    dev_config = vbNewLine & "hostname " & device & vbNewLine & "interface " & interface_type & vbNewLine & "ip address " & rsip4 & vbNewLine & "mask address " & rsmask & vbNewLine & "ipv6 address " & int_ipv6 & vbNewLine & "ipv6 mask address " & int_ipv6_sub & vbNewLine & "description " & intdescp
+                    dev_config = vbNewLine & "hostname " & tmpdevname & vbNewLine & "interface " & interface_type & vbNewLine & "ip address " & rsip4 & vbNewLine & "mask address " & rsmask & vbNewLine & "ipv6 address " & int_ipv6 & vbNewLine & "ipv6 mask address " & int_ipv6_sub & vbNewLine & "description " & intdescp
                     config = config & vbNewLine & dev_config
                 End While
 
                 rdr1.Close()
+
+                ' The line passwords are read from this device's column, not deviceused's.
+                Dim curdevused As String = deviceused
+                deviceused = tmpdevname
+                line_cons_pass = fetchlineconsolpass()
+                line_aux_pass = fetchauxpass()
+                line_vty_pass = fetchvtypass()
+                deviceused = curdevused
+
+                line_pass = ""
+                If (line_cons_pass <> "nill") Then
+                    line_pass = line_pass & vbNewLine & "line cons 0" & vbNewLine & "Password " & line_cons_pass & vbNewLine & "login"
+                Else
+                    line_pass = line_pass & vbNewLine & "line cons 0"
+                End If
+
+                If (line_aux_pass <> "nill") Then
+                    line_pass = line_pass & vbNewLine & "line aux 0" & vbNewLine & "Password " & line_aux_pass & vbNewLine & "login"
+                Else
+                    line_pass = line_pass & vbNewLine & "line aux 0"
+                End If
+
+                If (line_vty_pass <> "nill") Then
+                    line_pass = line_pass & vbNewLine & "line vty 0 4 " & vbNewLine & "Password " & line_vty_pass & vbNewLine & "login"
+                Else
+                    line_pass = line_pass & vbNewLine & "line vty 0 4"
+                End If
+
+                config = config & line_pass
 
                 da23 = New OleDb.OleDbDataAdapter("SELECT * from " & rvblestble & " where Config_Variable = 'startup-config' ", con)
                 da23.Fill(dtc23)
@@ -625,7 +633,7 @@ Partial Module modciscocp
 
         '-------------------------------------------config
 
-        config = "Building configuration..." & vbNewLine & "Current configuration:" & vbNewLine & "!" & vbNewLine & "Version 12.1" & vbNewLine & "no service pad" & vbNewLine & "service timestamps debug uptime" & vbNewLine & "service timestamps log uptime" & vbNewLine & "no service password-encryption!" & vbNewLine & "HostName" & vbNewLine & line00hostname & vbNewLine & "!" & vbNewLine & "!" & vbNewLine & "ip subnet - zero" & vbNewLine & "!" & vbNewLine & "spanning-tree extend system-id" & vbNewLine & "!" & vbNewLine & "!" & vbNewLine & "spanning-tree extend system-id" & vbNewLine & "!" & vbNewLine & "!" & vbNewLine
+        config = "Building configuration..." & vbNewLine & "Current configuration:" & vbNewLine & "!" & vbNewLine & "Version 12.1" & vbNewLine & "no service pad" & vbNewLine & "service timestamps debug uptime" & vbNewLine & "service timestamps log uptime" & vbNewLine & "no service password-encryption!" & vbNewLine & "HostName" & vbNewLine & line00hostname & vbNewLine & "!" & vbNewLine & line_11_14_13 & vbNewLine & "!" & vbNewLine & "ip subnet - zero" & vbNewLine & "!" & vbNewLine & "spanning-tree extend system-id" & vbNewLine & "!" & vbNewLine & "!" & vbNewLine & "spanning-tree extend system-id" & vbNewLine & "!" & vbNewLine & "!" & vbNewLine
         '--------------------------------------------for portadddet
         For k = 1 To 12
 
