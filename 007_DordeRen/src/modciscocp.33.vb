@@ -218,6 +218,8 @@ Partial Module modciscocp
                 devtype = "Router"
             ElseIf dev_usedindex = 2 Then
                 devtype = "Switch"
+            Else
+                devtype = ""
             End If
             runcfgdet = "Current Configuration: 500 bytes" + vbNewLine + "version 12.0" + vbNewLine + "service timestamps debug uptime" + vbNewLine + "service timestamps log uptime" + vbNewLine + "no service password-encryption" + vbNewLine + "!"
 
@@ -249,28 +251,35 @@ Partial Module modciscocp
                         subnetmask = "Not Set"
                     End If
                     rstipv6_rdr.Close()
-                    console_pass = fetchlineconsolpass()
-                    aux_pass = fetchauxpass()
-                    vty_pass = fetchvtypass()
-                    If console_pass <> "nill" Then
-                        str_temp = str_temp + vbNewLine + "line cons 0" + vbNewLine + "Password " + console_pass + vbNewLine + "login"
-                    Else
-                        str_temp = str_temp + vbNewLine + "line cons 0"
-                    End If
-                    If aux_pass <> "nill" Then
-                        str_temp = str_temp + vbNewLine + "line aux 0" + vbNewLine + "Password " + aux_pass + vbNewLine + "login"
-                    Else
-                        str_temp = str_temp + vbNewLine + "line aux 0"
-                    End If
-                    If vty_pass <> "nill" Then
-                        str_temp = str_temp + vbNewLine + "line vty 0 4 " + vbNewLine + "Password " + vty_pass + vbNewLine + "login"
-                    Else
-                        str_temp = str_temp + vbNewLine + "line vty 0 4"
-                    End If
-                    str_temprefvar = vbNewLine + "hostname " + device + vbNewLine + "interface " + interface_type + vbNewLine + "ip address " + ipv4_address + vbNewLine + "mask address " + ipv4_netmask + vbNewLine + "ipv6 address " + ipv6addr + vbNewLine + "ipv6 mask address " + subnetmask + vbNewLine + "description " + farrtemp(1)
+                    str_temprefvar = vbNewLine + "hostname " + devname + vbNewLine + "interface " + interface_type + vbNewLine + "ip address " + ipv4_address + vbNewLine + "mask address " + ipv4_netmask + vbNewLine + "ipv6 address " + ipv6addr + vbNewLine + "ipv6 mask address " + subnetmask + vbNewLine + "description " + farrtemp(1)
                     runcfgdet = runcfgdet + vbNewLine + str_temprefvar
                 End While
                 rst_rdr1.Close()
+
+                ' The line passwords are read from this device's column, not deviceused's.
+                Dim curdevused As String = deviceused
+                deviceused = devname
+                console_pass = fetchlineconsolpass()
+                aux_pass = fetchauxpass()
+                vty_pass = fetchvtypass()
+                deviceused = curdevused
+                str_temp = ""
+                If console_pass <> "nill" Then
+                    str_temp = str_temp + vbNewLine + "line cons 0" + vbNewLine + "Password " + console_pass + vbNewLine + "login"
+                Else
+                    str_temp = str_temp + vbNewLine + "line cons 0"
+                End If
+                If aux_pass <> "nill" Then
+                    str_temp = str_temp + vbNewLine + "line aux 0" + vbNewLine + "Password " + aux_pass + vbNewLine + "login"
+                Else
+                    str_temp = str_temp + vbNewLine + "line aux 0"
+                End If
+                If vty_pass <> "nill" Then
+                    str_temp = str_temp + vbNewLine + "line vty 0 4 " + vbNewLine + "Password " + vty_pass + vbNewLine + "login"
+                Else
+                    str_temp = str_temp + vbNewLine + "line vty 0 4"
+                End If
+                runcfgdet = runcfgdet + str_temp
 
                 Dim rstable_adp As New OleDbDataAdapter("SELECT * from " + rvblestble + " where Config_Variable = 'startup-config' ", con)
                 rstable_adp.Fill(rstable_datatable)
@@ -407,7 +416,7 @@ Partial Module modciscocp
             Exit For
         Next
 
-        strruncfgdet = "Building configuration..." + vbNewLine + "Current configuration:" + vbNewLine + "!" + vbNewLine + "Version 12.1" + vbNewLine + "no service pad" + vbNewLine + "service timestamps debug uptime" + vbNewLine + "service timestamps log uptime" + vbNewLine + "no service password-encryption!" + vbNewLine + "HostName" + vbNewLine + host_name + vbNewLine + "!" + vbNewLine + "!" + vbNewLine + "ip subnet - zero" + vbNewLine + "!" + vbNewLine + "spanning-tree extend system-id" + vbNewLine + "!" + vbNewLine + "!" + vbNewLine + "spanning-tree extend system-id" + vbNewLine + "!" + vbNewLine + "!" + vbNewLine
+        strruncfgdet = "Building configuration..." + vbNewLine + "Current configuration:" + vbNewLine + "!" + vbNewLine + "Version 12.1" + vbNewLine + "no service pad" + vbNewLine + "service timestamps debug uptime" + vbNewLine + "service timestamps log uptime" + vbNewLine + "no service password-encryption!" + vbNewLine + "HostName" + vbNewLine + host_name + vbNewLine + "!" + vbNewLine + enable_pass + vbNewLine + "!" + vbNewLine + "ip subnet - zero" + vbNewLine + "!" + vbNewLine + "spanning-tree extend system-id" + vbNewLine + "!" + vbNewLine + "!" + vbNewLine + "spanning-tree extend system-id" + vbNewLine + "!" + vbNewLine + "!" + vbNewLine
 
         ' A switch always lists ports FastEthernet0/1 through 0/12, each with its own switchport
         ' text.
