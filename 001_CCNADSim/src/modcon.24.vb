@@ -494,12 +494,13 @@ Partial Module modcon
             loopdevindex = rdrx.Item(0)
             device_used = rdrx.Item(1)
             Dim detdev = fetch_device_usedindex(device_used)
-            ' Category 1 is a router and 2 is a switch. Any other value leaves devcategory as it
-            ' was.
+            ' Category 1 is a router and 2 is a switch. Any other value clears devcategory.
             If (detdev = 1) Then
                 devcategory = "Router"
             ElseIf (detdev = 2) Then
                 devcategory = "Switch"
+            Else
+                devcategory = ""
             End If
             strb4editimplintdetail = "Current Configuration: 500 bytes" & vbNewLine & "version 12.0" & vbNewLine & "service timestamps debug uptime" & vbNewLine & "service timestamps log uptime" & vbNewLine & "no service password-encryption" & vbNewLine & "!"
             If devcategory = "Router" Then
@@ -529,32 +530,37 @@ Partial Module modcon
                         ipv6mask = "Not Set"
                     End If
                     rdrip.Close()
-                    strconpass = fetchlineconsolpass()
-                    straux = fetchauxpass()
-                    strvty = fetchvtypass()
-                    If strconpass <> "nill" Then
-
-                        ctxtstr = ctxtstr & vbNewLine & "line cons 0" & vbNewLine & "Password " & strconpass & vbNewLine & "login"
-                    Else
-                        ctxtstr = ctxtstr & vbNewLine & "line cons 0"
-                    End If
-
-                    If straux <> "nill" Then
-                        ctxtstr = ctxtstr & vbNewLine & "line aux 0" & vbNewLine & "Password " & straux & vbNewLine & "login"
-                    Else
-                        ctxtstr = ctxtstr & vbNewLine & "line aux 0"
-                    End If
-
-                    If strvty <> "nill" Then
-                        ctxtstr = ctxtstr & vbNewLine & "line vty 0 4 " & vbNewLine & "Password " & strvty & vbNewLine & "login"
-                    Else
-                        ctxtstr = ctxtstr & vbNewLine & "line vty 0 4"
-                    End If
-
-                    ipintdet = vbNewLine & "hostname " & device & vbNewLine & "interface " & interface_type & vbNewLine & "ip address " & ipaddress & vbNewLine & "mask address " & ipmask & vbNewLine & "ipv6 address " & ipv6add & vbNewLine & "ipv6 mask address " & ipv6mask & vbNewLine & "description " & ACLtoretstr
+                    ipintdet = vbNewLine & "hostname " & device_used & vbNewLine & "interface " & interface_type & vbNewLine & "ip address " & ipaddress & vbNewLine & "mask address " & ipmask & vbNewLine & "ipv6 address " & ipv6add & vbNewLine & "ipv6 mask address " & ipv6mask & vbNewLine & "description " & ACLtoretstr
                     strb4editimplintdetail = strb4editimplintdetail & vbNewLine & ipintdet
                 Loop
                 rdr2.Close()
+                ' The line passwords are read from this device's column, not deviceused's.
+                Dim curdevused As String = deviceused
+                deviceused = device_used
+                strconpass = fetchlineconsolpass()
+                straux = fetchauxpass()
+                strvty = fetchvtypass()
+                deviceused = curdevused
+                ctxtstr = ""
+                If strconpass <> "nill" Then
+
+                    ctxtstr = ctxtstr & vbNewLine & "line cons 0" & vbNewLine & "Password " & strconpass & vbNewLine & "login"
+                Else
+                    ctxtstr = ctxtstr & vbNewLine & "line cons 0"
+                End If
+
+                If straux <> "nill" Then
+                    ctxtstr = ctxtstr & vbNewLine & "line aux 0" & vbNewLine & "Password " & straux & vbNewLine & "login"
+                Else
+                    ctxtstr = ctxtstr & vbNewLine & "line aux 0"
+                End If
+
+                If strvty <> "nill" Then
+                    ctxtstr = ctxtstr & vbNewLine & "line vty 0 4 " & vbNewLine & "Password " & strvty & vbNewLine & "login"
+                Else
+                    ctxtstr = ctxtstr & vbNewLine & "line vty 0 4"
+                End If
+                strb4editimplintdetail = strb4editimplintdetail & ctxtstr
                 dsaa = New OleDbDataAdapter("SELECT * from " & rvblestble & " where Config_Variable = 'startup-config' ", con)
                 dsaa.Fill(dt8)
                 For Each dtrow In dt8.Rows
