@@ -130,7 +130,7 @@ Partial Module modcon
         Next
 
 
-        total_config = "Building configuration..." & vbCrLf & "Current configuration:" & vbCrLf & "!" & vbCrLf & "Version 12.1" & vbCrLf & "no service pad" & vbCrLf & "service timestamps debug uptime" & vbCrLf & "service timestamps log uptime" & vbCrLf & "no service password-encryption!" & vbCrLf & "HostName" & vbCrLf & hostnameval & vbCrLf & "!" & vbCrLf & "!" & vbCrLf & "ip subnet - zero" & vbCrLf & "!" & vbCrLf & "spanning-tree extend system-id" & vbCrLf & "!" & vbCrLf & "!" & vbCrLf & "spanning-tree extend system-id" & vbCrLf & "!" & vbCrLf & "!" & vbCrLf
+        total_config = "Building configuration..." & vbCrLf & "Current configuration:" & vbCrLf & "!" & vbCrLf & "Version 12.1" & vbCrLf & "no service pad" & vbCrLf & "service timestamps debug uptime" & vbCrLf & "service timestamps log uptime" & vbCrLf & "no service password-encryption!" & vbCrLf & "HostName" & vbCrLf & hostnameval & vbCrLf & "!" & vbCrLf & enandsecpsswrd & vbCrLf & "!" & vbCrLf & "ip subnet - zero" & vbCrLf & "!" & vbCrLf & "spanning-tree extend system-id" & vbCrLf & "!" & vbCrLf & "!" & vbCrLf & "spanning-tree extend system-id" & vbCrLf & "!" & vbCrLf & "!" & vbCrLf
         ' Twelve ports, FastEthernet0/1 through FastEthernet0/12. Each gets "no ip address"
         ' followed by its switchport lines.
         For i = 1 To 12
