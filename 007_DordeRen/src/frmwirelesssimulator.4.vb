@@ -444,7 +444,7 @@ Partial Public Class frmwirelesssimulator
         End If
 
         ' Both RADIUS types need a secret and its confirmation, and the secret must be letters and
-        ' digits only. The two are compared after UCase, so "Abc1" and "ABC1" count as matching.
+        ' digits only. The two must match exactly, letter case included.
         If strtemptext = "auth" Or strtemptext = "acc" Then
             If txtsharedsecret.Text = "" Then
                 MsgBox("Shared secret attribute is mandatory,please specify it")
@@ -463,7 +463,7 @@ Partial Public Class frmwirelesssimulator
             End If
             strorig = txtsharedsecret.Text
             struser = txtconfirmsharedsecret.Text
-            If UCase(strorig) <> UCase(struser) Then
+            If strorig <> struser Then
                 MsgBox("Shared secret doesn't match with confirm shared secret")
                 validate_radius_server_controls = False
                 Exit Function
@@ -640,6 +640,10 @@ Partial Public Class frmwirelesssimulator
         lblaeskeywrap1.Visible = True
         lblmacdelimeter.Visible = True
         cbomacdelimeter.Visible = True
+        ' The accounting list moves the MAC delimiter controls onto the station ID row; they go
+        ' back to their own row here.
+        lblmacdelimeter.Location = New Point(29, 148)
+        cbomacdelimeter.Location = New Point(155, 145)
         dgradiusserver.Visible = True
         lblstationidtype1.Visible = True
         butradiusback.Visible = False
