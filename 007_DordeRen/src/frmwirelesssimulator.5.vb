@@ -86,12 +86,13 @@ Partial Public Class frmwirelesssimulator
             dgldap.Rows(conti).Cells(0).Value = server_index
             dgldap.Rows(conti).Cells(1).Value = server_addr
             ' The port shown is always 389, whatever the table holds.
-            dgldap.Rows(conti).Cells(3).Value = "389"
+            dgldap.Rows(conti).Cells(2).Value = "389"
             If serv_status = True Then
-                dgldap.Rows(conti).Cells(4).Value = "Enabled"
+                dgldap.Rows(conti).Cells(3).Value = "Enabled"
             ElseIf serv_status = False Then
-                dgldap.Rows(conti).Cells(4).Value = "Disabled"
+                dgldap.Rows(conti).Cells(3).Value = "Disabled"
             End If
+            dgldap.Rows(conti).Cells(4).Value = usebind
             conti = conti + 1
         End While
 
@@ -126,6 +127,10 @@ Partial Public Class frmwirelesssimulator
         lblaeskeywrap1.Visible = True
         lblmacdelimeter.Visible = True
         cbomacdelimeter.Visible = True
+        ' The accounting list moves the MAC delimiter controls onto the station ID row; they go
+        ' back to their own row here.
+        lblmacdelimeter.Location = New Point(29, 148)
+        cbomacdelimeter.Location = New Point(155, 145)
         dgradiusserver.Visible = True
         lblstationidtype1.Visible = True
         butradiusback.Visible = False
