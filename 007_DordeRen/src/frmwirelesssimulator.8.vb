@@ -384,9 +384,9 @@ Partial Public Class frmwirelesssimulator
     Private Sub proctoinvisible_messagelogscontrols()
 
         Dim strdate As String
-        ' "hh" is the 12-hour clock and the pattern has no AM/PM marker, so 14:05 shows as 02:05.
-        ' Day and month names follow the current culture.
-        strdate = System.DateTime.Now.ToString("ddd MMM dd hh:mm yyyy")
+        ' "HH" is the 24-hour clock, so 14:05 shows as 14:05. Day and month names follow the
+        ' current culture.
+        strdate = System.DateTime.Now.ToString("ddd MMM dd HH:mm yyyy")
         lblcommfiletype.Visible = True
         lblcommfiletype.BorderStyle = BorderStyle.FixedSingle
         lblcommfiletype.Text = "*fp_main_task:" + strdate + ": %CNFGR-3-INV_COMP_ID: cnfgr.c:2221 Invalid Component Id :" + vbCrLf _
