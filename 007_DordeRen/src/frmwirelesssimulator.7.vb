@@ -570,10 +570,9 @@ Partial Public Class frmwirelesssimulator
     End Sub
     Private Sub proctoinvisible_clearrebootcontrols()
         Dim dt As Date = Date.Now
-        ' hh is the 12-hour clock and the format has no AM/PM part, so 14:05 and 02:05 both show
-        ' as 02:05. The value is read once when the screen is built and does not update while it
-        ' stays open.
-        Dim date1 As String = dt.ToString("ddd MMM dd hh:mm yyyy")
+        ' HH is the 24-hour clock, so 14:05 and 02:05 are told apart. The value is read once when
+        ' the screen is built and does not update while it stays open.
+        Dim date1 As String = dt.ToString("ddd MMM dd HH:mm yyyy")
         lblcommfiletype.Visible = True
         lblcommfiletype.BorderStyle = BorderStyle.None
         lblcommfiletype.Text = "Scheduled Reset Information" & vbNewLine & "-------------------------------------------------------------"
@@ -659,9 +658,8 @@ Partial Public Class frmwirelesssimulator
         lblcommcurtime1.Left = 176
         lblcommcurtime1.Top = 47
         Dim dt As Date = Date.Now
-        ' Same format as the scheduled reset screen: 12-hour hh with no AM/PM marker, read once
-        ' when the screen opens.
-        Dim date1 As String = dt.ToString("ddd MMM dd hh:mm yyyy")
+        ' Same format as the scheduled reset screen: 24-hour HH, read once when the screen opens.
+        Dim date1 As String = dt.ToString("ddd MMM dd HH:mm yyyy")
         lblcommcurtime1.Text = date1
         lblcommdate.Visible = True
         lblcommdate.Text = "Date"
