@@ -630,9 +630,11 @@ Partial Public Class frmwirelesssimulator
                 chknetguestuser.Checked = False
             End If
             Dim strwanprofile As String = datrdr.Item("localnetwanprofile")
-            ' "NA" means no profile was chosen, and the combo box text is then left as it was.
+            ' "NA" means no profile was chosen, and the combo box is then emptied.
             If strwanprofile <> "NA" Then
                 cbonetwanprofile.Text = strwanprofile
+            Else
+                cbonetwanprofile.Text = ""
             End If
             Dim strdes As String = datrdr.Item("localnetdescription")
             If strdes = "NA" Then
