@@ -91,9 +91,9 @@ Partial Module modciscocp
                 cmd3.Parameters.AddWithValue("@dev_name", If(deviceused, ""))
                 Dim dr3 As OleDbDataReader = cmd3.ExecuteReader
                 While dr3.Read
-                    ' An empty part after the dot, as in "0.", is rejected here before CDbl sees
-                    ' it.
-                    If va(1) <> "" Then
+                    ' An empty or non-numeric part after the dot, as in "0." or "0.a", is
+                    ' rejected here before CDbl sees it.
+                    If va(1) <> "" AndAlso IsNumeric(va(1)) Then
                         ' The sub-interface number must lie between 1 and 429497293, and the
                         ' interface must exist on the device.
                         If StrComp(dr3(1), interface_type, vbTextCompare) = 0 And (CDbl(va(1)) >= 1 And CDbl(va(1)) <= 429497293) Then
@@ -245,23 +245,23 @@ Partial Module modciscocp
         insval3 = UBound(va)
         If insval3 = 2 Then
             Dim intascval As Integer
-            intascval = If(va(0) <> "", Asc(va(0)), 0)
-            ' Only the first character of each field is tested as a digit (48 to 57); CDbl handles
-            ' the rest.
+            intascval = If(IsNumeric(va(0)), Asc(va(0)), 0)
+            ' Each field must be numeric and start with a digit (48 to 57) before CDbl converts
+            ' it.
             If intascval >= 48 And intascval <= 57 Then
                 If CDbl(va(0)) >= 0 And CDbl(va(0)) <= 23 Then
                     h = True
                 End If
             End If
             m = False
-            intascval = Asc(va(1))
+            intascval = If(IsNumeric(va(1)), Asc(va(1)), 0)
             If intascval >= 48 And intascval <= 57 Then
                 If CDbl(va(1)) >= 0 And CDbl(va(1)) <= 59 Then
                     m = True
                 End If
             End If
             s = False
-            If va(2) <> "" Then intascval = Asc(va(2)) Else intascval = 0
+            intascval = If(IsNumeric(va(2)), Asc(va(2)), 0)
             If intascval >= 48 And intascval <= 57 Then
                 If CDbl(va(2)) >= 0 And CDbl(va(2)) <= 59 Then
                     s = True
@@ -294,9 +294,9 @@ Partial Module modciscocp
         Dim intascval As Integer
         condfor_portnumcheck = False
         If UBound(va) = 1 Then
-            intascval = Asc(va(0))
+            intascval = If(IsNumeric(va(0)), Asc(va(0)), 0)
             If intascval >= 48 And intascval <= 57 Then
-                intascval = Asc(va(1))
+                intascval = If(IsNumeric(va(1)), Asc(va(1)), 0)
                 If intascval >= 48 And intascval <= 57 Then
                     If CDbl(va(0)) = 0 And (CDbl(va(1)) >= 1 And CDbl(va(1)) <= 12) Then
                         interface_type = scmds(1) + cmndvalue
@@ -331,6 +331,7 @@ Partial Module modciscocp
         Dim untportval As Integer
         Dim spnval As Integer
         untportval = va(1)
+        If Not IsNumeric(cmndvalue) Then Exit Function
         spnval = cmndvalue
         ' The end must not be below the start, the start must be at least 1, and the end at most
         ' 12.
@@ -364,6 +365,7 @@ Partial Module modciscocp
             dr3.Read()
             device = dr3(0)
         Else
+            dr3.Close()
             cmd3 = New OleDbCommand("select * from device where " &
                         "Device_Name = ?", con)
             cmd3.Parameters.AddWithValue("@Device_Name", If(deviceused, ""))
@@ -571,6 +573,7 @@ Partial Module modciscocp
             strbannmsg = Left(strbannmsg, intasccharval - 1)
             strbannmsg = LTrim(strbannmsg)
             strbannmsg = RTrim(strbannmsg)
+            strstrmsglen = Len(strbannmsg)
             If strstrmsglen <= 255 Then
                 condfor_bannercommand = True
                 routvalues(rval) = strbannmsg
@@ -643,8 +646,6 @@ Partial Module modciscocp
         Dim strstrmsglen As Integer
         strstrmsglen = Len(cmndvalue)
 
-        routvalues(rval) = cmndvalue
-        rval = rval + 1
         Dim terminatingchar As String
         Dim intasccharval As Integer
         Dim strdomainname As String
@@ -665,6 +666,8 @@ Partial Module modciscocp
         condfor_domainnamecommand = False
         If strstrmsglen <= 40 And allowedchar = True Then
             condfor_domainnamecommand = True
+            routvalues(rval) = cmndvalue
+            rval = rval + 1
         End If
     End Function
     ''' <summary>
