@@ -470,14 +470,17 @@ Partial Module modciscocp
                 ping_success = route_ping(tstrreference_add)
                 If (ping_success = True) Then
                     ' A server appears only when route_ping succeeds, so an unreachable server
-                    ' produces no row. The legend text is added after every row that appears.
-                    tri = tri & "*~" & tstrreference_add & Space(20 - hlen) & tdevipaddress & Space(18 - Len(tdevipaddress)) & thstratum & Space(5 - Len(CStr(thstratum))) & "-     -     -      -      -       -" & vbCrLf & "* master (synced)   # master (unsynced)"
+                    ' produces no row. The legend text is added once after the rows, if any.
+                    tri = tri & "*~" & tstrreference_add & Space(20 - hlen) & tdevipaddress & Space(18 - Len(tdevipaddress)) & thstratum & Space(5 - Len(CStr(thstratum))) & "-     -     -      -      -       -" & vbCrLf
                 End If
             End If
         End While
 
         rdt.Close()
 
+        If tri <> "" Then
+            tri = tri & "* master (synced)   # master (unsynced)"
+        End If
         buffer1 = hfi & tri & vbCrLf
 
     End Sub
