@@ -90,12 +90,16 @@ Partial Module modcon
             If strnxthopip <> "" And strnxthopip <> "UA" Then
                 ping_success = route_ping(strnxthopip)
                 If ping_success = True Then
-                    middledata = middledata & "*~" & strnxthopip & Space(20 - extrainfo) & strna & Space(18 - Len(strna)) & intstratum & Space(5 - Len(CStr(intstratum))) & "-     -     -      -      -       -" & vbCrLf & "* master (synced)   # master (unsynced)"
+                    middledata = middledata & "*~" & strnxthopip & Space(20 - extrainfo) & strna & Space(18 - Len(strna)) & intstratum & Space(5 - Len(CStr(intstratum))) & "-     -     -      -      -       -" & vbCrLf
                 End If
             End If
 
         End While
         dr.Close()
+        ' The legend is added once after the rows, if any.
+        If middledata <> "" Then
+            middledata = middledata & "* master (synced)   # master (unsynced)"
+        End If
         total = firstdata & middledata & vbCrLf
         buffer1 = total
 
