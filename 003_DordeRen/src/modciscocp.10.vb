@@ -116,7 +116,7 @@ CHECK_FOR_EACH_ENTRY_IPv6:
                             ' after each pass.
                             For iph2 = 1 To lengthofeachiphexentry
                                 ipv6p = Left(iph, 1)
-                                bsts = ipv6p Like "[a-f 0-9 A-F]"
+                                bsts = ipv6p Like "[a-f0-9A-F]"
                                 If bsts = True Then
                                     iph = Right(iph, Len(iph) - 1)
                                 Else
