@@ -133,7 +133,7 @@ Partial Module modciscocp
                         len1 = Len(mlist(0))
                         Dim chk As String = Left(mlist(0), 1)
                         ret = chk Like "[2-9 a-e A-E]"
-                        If ret = True And len1 = 4 Then
+                        If ret = True Then
                             For i = 0 To UBound(mlist)
                                 Dim w As String
                                 w = mlist(i)
@@ -523,6 +523,8 @@ Partial Module modciscocp
                                         Exit For
                                     End If
                                 Next
+                            Else
+                                ret = False
                             End If
                             'length of each entry shd be less than or equal to 4
                         ElseIf UBound(mlist) = 0 Then
