@@ -145,6 +145,7 @@ Partial Module modciscocp
             Dim lstcmd1 As String() = Split(lstcmd(0), "/")
             Dim inf_typ As String = scmds(1) & lstcmd1(0)
             If scmds(0) = "show" Then
+                inf_typ = scmds(2) & lstcmd1(0)
                 int_port = scmds(2) & lstcmd1(1)
             Else
                 int_port = scmds(1) & lstcmd1(1)
@@ -159,11 +160,9 @@ Partial Module modciscocp
                 If tmp_port = "FastEthernet0/0" Then
                     tmp_port = "FastEthernet0"
                 End If
-                ' And does not short-circuit, so lstcmd(1) is converted to a number for every row
-                ' read, even rows whose name does not match. A part after the dot that is not
-                ' numeric raises a conversion error instead of returning False. Accepted
-                ' subinterface numbers run from 1 to 429497293.
-                If StrComp(tmp_port, interface_type, CompareMethod.Text) = 0 And lstcmd(1) >= 1 And lstcmd(1) <= 429497293 Then
+                ' A part after the dot that is not numeric is rejected before it is converted.
+                ' Accepted subinterface numbers run from 1 to 429497293.
+                If StrComp(tmp_port, interface_type, CompareMethod.Text) = 0 AndAlso condtocheck_numeric(lstcmd(1)) AndAlso lstcmd(1) >= 1 AndAlso lstcmd(1) <= 429497293 Then
                     condfor_slotnumslashportnumdotsubintnum = True
                     int_num = lstcmd1(1)
                     subint_num = lstcmd(1)
@@ -171,6 +170,7 @@ Partial Module modciscocp
                     Exit While
                 End If
             End While
+            rdr_llopst_chk.Close()
         End If
     End Function
     Private Function condfor_dot1q(ByVal cmndvalue As String) As Boolean
