@@ -406,8 +406,9 @@ Partial Module modciscocp
                 cmd_llopst_chk.Parameters.AddWithValue("?", If(deviceused, ""))
                 Dim rdr_llopst_chk As OleDbDataReader = cmd_llopst_chk.ExecuteReader
                 While rdr_llopst_chk.Read
-                    ' An empty part after the dot is skipped here, before any numeric conversion.
-                    If Not lst(1) = "" Then
+                    ' An empty or non-numeric part after the dot is skipped here, before any
+                    ' numeric conversion.
+                    If Not lst(1) = "" AndAlso IsNumeric(lst(1)) Then
                         If StrComp(rdr_llopst_chk.Item(1), interface_type, CompareMethod.Text) = 0 And lst(1) >= 1 And lst(1) <= 429497293 Then
                             portnumdotsubintnum = True
                             int_num = lst(0)
