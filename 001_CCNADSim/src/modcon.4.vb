@@ -176,6 +176,7 @@ Partial Module modcon
             child_val = Split(int_val(0), "/")
             Dim str2 As String = scmds(1) & child_val(0)
             If scmds(0) = "show" Then
+                str2 = scmds(2) & child_val(0)
                 int_port = scmds(2) & child_val(1)
             Else
                 int_port = scmds(1) & child_val(1)
@@ -197,8 +198,8 @@ Partial Module modcon
                 End If
 
                 ' The subinterface number must be from 1 to 429497293. The string is converted to
-                ' a number for the comparison.
-                If StrComp(str, interface_type, CompareMethod.Text) = 0 And (int_val(1) >= 1 And int_val(1) <= 429497293) Then
+                ' a number for the comparison only once it is known to be numeric.
+                If StrComp(str, interface_type, CompareMethod.Text) = 0 AndAlso condtocheck_numeric(int_val(1)) AndAlso (int_val(1) >= 1 And int_val(1) <= 429497293) Then
                     condfor_slotnumslashportnumdotsubintnum = True
                     int_num = child_val(1)
                     subint_num = int_val(1)
@@ -207,6 +208,7 @@ Partial Module modcon
                 End If
 
             End While
+            sdr4.Close()
 
         End If
     End Function
