@@ -485,9 +485,9 @@ Partial Module modcon
                 Dim sdr1 As System.Data.OleDb.OleDbDataReader = sqlcmd.ExecuteReader()
 
                 While sdr1.Read()
-                    ' An empty suffix, as in "0.", is skipped before the numeric comparison,
-                    ' because "" cannot be converted to a number.
-                    If int_val(1) <> "" Then
+                    ' An empty or non-numeric suffix, as in "0." or "0.a", is skipped before the
+                    ' numeric comparison, because it cannot be converted to a number.
+                    If int_val(1) <> "" AndAlso IsNumeric(int_val(1)) Then
                         If StrComp(sdr1.Item(1), interface_type, CompareMethod.Text) = 0 And (int_val(1) >= 1 And int_val(1) <= 429497293) Then
                             portnumdotsubintnum = True
                             int_num = int_val(0)
