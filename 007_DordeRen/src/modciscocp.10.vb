@@ -9,9 +9,8 @@ Partial Module modciscocp
 
     ''' <summary>
     ''' Accepts a time as hh:mm:ss, with hours 0-23 and minutes and seconds 0-59. For example,
-    ''' "08:30:15" is accepted. For each field only the first character is checked as a digit, and
-    ''' the range test then converts the whole field to a number. Only an accepted value is appended
-    ''' to routvalues.
+    ''' "08:30:15" is accepted. Each field must be numeric and start with a digit before the range
+    ''' test converts it to a number. Only an accepted value is appended to routvalues.
     ''' </summary>
     Private Function condfor_timeformatcheck(ByVal cmndvalue As String) As Boolean
         Dim data() As String, nval As Boolean
@@ -21,19 +20,19 @@ Partial Module modciscocp
         ' Exactly three colon-separated fields are required. For any other count all three flags
         ' stay False.
         If UBound(data) = 2 Then
-            If data(0) <> "" AndAlso Asc(data(0)) >= 48 And Asc(data(0)) <= 57 Then
+            If IsNumeric(data(0)) AndAlso (Asc(data(0)) >= 48 And Asc(data(0)) <= 57) Then
                 If data(0) >= 0 And data(0) <= 23 Then
                     nval = True
                 End If
             End If
             nval1 = False
-            If Asc(data(1)) >= 48 And Asc(data(1)) <= 57 Then
+            If IsNumeric(data(1)) AndAlso (Asc(data(1)) >= 48 And Asc(data(1)) <= 57) Then
                 If data(1) >= 0 And data(1) <= 59 Then
                     nval1 = True
                 End If
             End If
             nval2 = False
-            If data(2) <> "" AndAlso Asc(data(2)) >= 48 And Asc(data(2)) <= 57 Then
+            If IsNumeric(data(2)) AndAlso (Asc(data(2)) >= 48 And Asc(data(2)) <= 57) Then
                 If data(2) >= 0 And data(2) <= 59 Then
                     nval2 = True
                 End If
@@ -67,8 +66,8 @@ Partial Module modciscocp
         data = Split(cmndvalue, "/")
         condfor_portnumcheck = False
         If UBound(data) = 1 Then
-            If Asc(data(0)) >= 48 And Asc(data(0)) <= 57 Then
-                If Asc(data(1)) >= 48 And Asc(data(1)) <= 57 Then
+            If IsNumeric(data(0)) AndAlso (Asc(data(0)) >= 48 And Asc(data(0)) <= 57) Then
+                If IsNumeric(data(1)) AndAlso (Asc(data(1)) >= 48 And Asc(data(1)) <= 57) Then
                     If data(0) = 0 And (data(1) >= 1 And data(1) <= 12) Then
                         interface_type = scmds(1) + cmndvalue
                         If scmds(0) <> "show" Then
@@ -95,6 +94,7 @@ Partial Module modciscocp
         data(0) = Trim(data(0))
         data(1) = CStr(Val(data(1)))
         num2 = data(1)
+        If Not IsNumeric(cmndvalue) Then Exit Function
         nvalue = cmndvalue
         condfor_portnumcheck1 = False
         If Val(nvalue) >= num2 Then
@@ -369,10 +369,6 @@ Partial Module modciscocp
         Dim flag As Boolean
         Dim var2, var1 As Integer
         var1 = Len(cmndvalue)
-        ' The value is appended before the character check, so rval advances even when the
-        ' function returns False.
-        routvalues(rval) = cmndvalue
-        rval = rval + 1
         Dim num As String
         num = cmndvalue
         For i = 1 To Len(cmndvalue)
@@ -389,6 +385,8 @@ Partial Module modciscocp
         condfor_domainnamecommand = False
         If var1 <= 40 And flag Then
             condfor_domainnamecommand = True
+            routvalues(rval) = cmndvalue
+            rval = rval + 1
         End If
     End Function
 #Region "keywords related to routing protocols,ospf,eigrp"
