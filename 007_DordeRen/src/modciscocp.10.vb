@@ -561,14 +561,14 @@ Partial Module modciscocp
                         nval = False
                     End If
                 Else
-                    ' The full form needs eight groups. The first group must be exactly 4
-                    ' characters and start with 2-9 or a-e. Every group must have 1-4 hex digits.
+                    ' The full form needs eight groups. The first group must start with 2-9 or
+                    ' a-e. Every group must have 1-4 hex digits.
                     ' For example, "2001:db8:0:0:0:0:0:1" passes.
                     data1 = Split(strv, ":")
                     If UBound(data1) > 0 And UBound(data1) = 7 Then
                         num = Len(data1(0))
                         nval = Left(data1(0), 1) Like "[2-9 a-e A-E]"
-                        If nval And num = 4 Then
+                        If nval Then
                             For i = 0 To UBound(data1)
                                 str = data1(i)
                                 num1 = Len(str)
