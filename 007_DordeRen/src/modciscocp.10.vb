@@ -574,7 +574,7 @@ Partial Module modciscocp
                                 num1 = Len(str)
                                 If num1 > 0 And num1 <= 4 Then
                                     For j = 1 To num1
-                                        nval = Left(str, 1) Like "[a-f 0-9 A-F]"
+                                        nval = Left(str, 1) Like "[a-f0-9A-F]"
                                         If nval = False Then Exit For
                                         str = Right(str, Len(str) - 1)
                                     Next
