@@ -22,7 +22,7 @@ Partial Module modciscocp
                     t3 = Len(strv6a)
                     If t3 > 0 And t3 <= 4 Then
                         For t2 = 1 To t3
-                            vright = Left(strv6a, 1) Like "[0-9 a-f A-F]"
+                            vright = Left(strv6a, 1) Like "[0-9a-fA-F]"
                             If vright Then
                                 strv6a = Right(strv6a, Len(strv6a) - 1)
                             Else
@@ -166,7 +166,7 @@ Partial Module modciscocp
                                 t3 = Len(strv6a)
                                 If t3 > 0 And t3 <= 4 Then
                                     For t2 = 1 To t3
-                                        vright = Left(strv6a, 1) Like "[a-f 0-9 A-F]"
+                                        vright = Left(strv6a, 1) Like "[a-f0-9A-F]"
                                         If vright Then
                                             strv6a = Right(strv6a, Len(strv6a) - 1)
                                         Else
@@ -296,7 +296,7 @@ Partial Module modciscocp
                                     t3 = Len(v6)
                                     If t3 > 0 And t3 <= 4 Then
                                         For t2 = 1 To t3
-                                            vright = Left(v6, 1) Like "[a-f 0-9 A-F]"
+                                            vright = Left(v6, 1) Like "[a-f0-9A-F]"
                                             If vright Then
                                                 v6 = Right(v6, Len(v6) - 1)
                                             Else
@@ -334,7 +334,7 @@ Partial Module modciscocp
                                 t3 = Len(v6)
                                 If t3 > 0 And t3 <= 4 Then
                                     For t2 = 1 To t3
-                                        vright = Left(v6, 1) Like "[a-f 0-9 A-F]"
+                                        vright = Left(v6, 1) Like "[a-f0-9A-F]"
                                         If vright Then
                                             v6 = Right(v6, Len(v6) - 1)
                                         Else
@@ -416,6 +416,9 @@ Partial Module modciscocp
                         validateipaddandmask = False
                         Exit Function
                     End If
+                Else
+                    ' An empty part, as in 1..3.4, makes the address invalid.
+                    Exit Function
                 End If
             Next i4
         End If
