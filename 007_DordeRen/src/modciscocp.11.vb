@@ -325,6 +325,8 @@ Partial Module modciscocp
                                         i1 = i1 + v6 + ":"
                                     End If
                                 Next t1
+                            Else
+                                vright = False
                             End If
                         ElseIf UBound(a) = 0 Then
                             t2 = Len(strv6)
