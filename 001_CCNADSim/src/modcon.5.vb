@@ -90,23 +90,22 @@ Partial Module modcon
         tempvalue1 = Split(cmndvalue, ":")
         tmptime = False
         If (UBound(tempvalue1) = 2) Then
-            checkform = If(tempvalue1(0) <> "", Asc(tempvalue1(0)), 0)
-            ' The leading digit is checked before CDbl so an obviously non-numeric part is turned
-            ' away before conversion.
+            checkform = If(IsNumeric(tempvalue1(0)), Asc(tempvalue1(0)), 0)
+            ' Each part must be numeric and start with a digit before CDbl converts it.
             If (checkform >= 48 And checkform <= 57) Then
                 If (CDbl(tempvalue1(0)) >= 0 And CDbl(tempvalue1(0)) <= 23) Then
                     tmptime = True
                 End If
             End If
             Dim tmptime1 As Boolean = False
-            checkform = Asc(tempvalue1(1))
+            checkform = If(IsNumeric(tempvalue1(1)), Asc(tempvalue1(1)), 0)
             If (checkform >= 48 And checkform <= 57) Then
                 If (CDbl(tempvalue1(1)) >= 0 And CDbl(tempvalue1(1)) <= 59) Then
                     tmptime1 = True
                 End If
             End If
             Dim tmptime2 As Boolean = False
-            If (tempvalue1(2) <> "") Then checkform = Asc(tempvalue1(2)) Else checkform = 0
+            checkform = If(IsNumeric(tempvalue1(2)), Asc(tempvalue1(2)), 0)
             If (checkform >= 48 And checkform <= 57) Then
                 If (CDbl(tempvalue1(2)) >= 0 And CDbl(tempvalue1(2)) <= 59) Then
                     tmptime2 = True
@@ -139,7 +138,7 @@ Partial Module modcon
         tmpsplit = Split(cmndvalue, "/")
         condfor_portnumcheck = False
         If (UBound(tmpsplit) = 1) Then
-            checkform = Asc(tmpsplit(0))
+            checkform = If(IsNumeric(tmpsplit(0)), Asc(tmpsplit(0)), 0)
             If (checkform >= 48 And checkform <= 57) Then
                 If (tmpsplit(1) <> "") Then
                     If (condtocheck_numeric(tmpsplit(1)) = True) Then
@@ -514,24 +513,21 @@ last:
         Dim chkdomain As Boolean
         Dim chkascii As Integer
         chklength = Len(cmndvalue)
-        ' The value is recorded before it is validated, so rval advances even when the name is
-        ' rejected.
-        routvalues(rval) = cmndvalue
-        rval = rval + 1
         chkdomain = Nothing
         For i = 1 To Len(cmndvalue)
-            chkascii = Asc(Left(cmndvalue, 1))
+            chkascii = Asc(Mid(cmndvalue, i, 1))
             If (chkascii >= 48 And chkascii <= 57 Or chkascii >= 65 And chkascii <= 90 Or chkascii >= 97 And chkascii <= 122 Or chkascii = 46) Then
                 chkdomain = True
             Else
                 chkdomain = False
                 Exit For
             End If
-            cmndvalue = Right(cmndvalue, Len(cmndvalue) - 1)
         Next
         condfor_domainnamecommand = False
         If (chklength <= 40 And chkdomain = True) Then
             condfor_domainnamecommand = True
+            routvalues(rval) = cmndvalue
+            rval = rval + 1
         End If
     End Function
     ''' <summary>
