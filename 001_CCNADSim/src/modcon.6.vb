@@ -68,10 +68,10 @@ Partial Module modcon
             If UBound(strarraycolon) > 0 And UBound(strarraycolon) = 7 Then
                 'code to check for the correct hex value entry
                 lennofcltstr = Len(strarraycolon(0))
-                ' The first group must be exactly four characters and must start with 2-9 or a-e
-                ' (either case).
+                ' The first group must start with 2-9 or a-e (either case); every group is then
+                ' scanned.
                 ipv6aclboolval = CBool(Left(strarraycolon(0), 1) Like "[2-9 a-e A-E]")
-                If ipv6aclboolval = True And lennofcltstr = 4 Then
+                If ipv6aclboolval = True Then
                     For colnindex = 0 To UBound(strarraycolon)
                         indcolstr = strarraycolon(colnindex)
                         Dim k As Integer
@@ -198,7 +198,7 @@ Partial Module modcon
                         Dim indvalm1 As Integer
                         m2 = Len(strparts(0))
                         chkboolval = CBool(Left(strparts(0), 1) Like "[2-9 a-e A-E]")
-                        If chkboolval = True And m2 = 4 Then
+                        If chkboolval = True Then
                             For indvalm = 0 To UBound(strparts)
                                 strhex = strparts(indvalm)
                                 indvalm1 = Len(strhex)
@@ -544,6 +544,8 @@ Partial Module modcon
                                         valaddr = valaddr & hexstrv & ":"
                                     End If
                                 Next indv
+                            Else
+                                boolval1 = False
                             End If
                         ElseIf UBound(splitstrs) = 0 Then
                             str1 = Len(strvalueaaa)
