@@ -78,7 +78,7 @@ Partial Module modcon
                         k = Len(indcolstr)
                         If k > 0 And k <= 4 Then
                             For k1 As Integer = 1 To k
-                                ipv6aclboolval = CBool(Left(indcolstr, 1) Like "[a-f 0-9 A-F]")
+                                ipv6aclboolval = CBool(Left(indcolstr, 1) Like "[a-f0-9A-F]")
                                 If ipv6aclboolval = False Then
                                     Exit For
                                 Else
@@ -204,7 +204,7 @@ Partial Module modcon
                                 indvalm1 = Len(strhex)
                                 If indvalm1 > 0 And indvalm1 <= 4 Then
                                     For n1 As Integer = 1 To indvalm1
-                                        chkboolval = CBool(Left(strhex, 1) Like "[a-f 0-9 A-F]")
+                                        chkboolval = CBool(Left(strhex, 1) Like "[a-f0-9A-F]")
                                         If chkboolval = False Then
                                             Exit For
                                         Else
@@ -247,7 +247,7 @@ Partial Module modcon
                     j = Len(strhex)
                     If j > 0 And j <= 4 Then
                         For k1 As Integer = 1 To j
-                            boolval = CBool(Left(strhex, 1) Like "[0-9 a-f A-F]")
+                            boolval = CBool(Left(strhex, 1) Like "[0-9a-fA-F]")
                             If Not boolval Then
                                 Exit For
                             Else
@@ -385,7 +385,7 @@ Partial Module modcon
                                 m3 = Len(str1)
                                 If m3 > 0 And m3 <= 4 Then
                                     For n As Integer = 1 To m3
-                                        chkvalid = CBool(Left(str1, 1) Like "[a-f 0-9 A-F]")
+                                        chkvalid = CBool(Left(str1, 1) Like "[a-f0-9A-F]")
                                         If chkvalid = False Then
                                             Exit For
                                         Else
@@ -518,7 +518,7 @@ Partial Module modcon
                                     indv1 = Len(hexstrv)
                                     If indv1 > 0 And indv1 <= 4 Then
                                         For k As Integer = 1 To indv1
-                                            boolval1 = CBool(Left(hexstrv, 1) Like "[a-f 0-9 A-F]")
+                                            boolval1 = CBool(Left(hexstrv, 1) Like "[a-f0-9A-F]")
                                             If boolval1 = False Then
                                                 Exit For
                                             Else
@@ -555,7 +555,7 @@ Partial Module modcon
                                 indv1 = Len(hexstrv)
                                 If indv1 > 0 And indv1 <= 4 Then
                                     For k1 As Integer = 1 To indv1
-                                        boolval1 = CBool(Left(hexstrv, 1) Like "[a-f 0-9 A-F]")
+                                        boolval1 = CBool(Left(hexstrv, 1) Like "[a-f0-9A-F]")
                                         If boolval1 = False Then
                                             Exit For
                                         Else
