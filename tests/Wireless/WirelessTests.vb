@@ -169,6 +169,25 @@ Partial Public Class WirelessTests
         Assert.True(f.dgtacacs.Visible)
     End Sub
 
+    ' Local Net Users: editing a user saved without a WAN profile right after one saved with a
+    ' profile shows no profile, and Apply keeps the user's "NA".
+    <Fact>
+    Public Sub LocalNetUserEditKeepsNoWanProfile()
+        Dim f = OpenWlc()
+        Db.Sql("insert into tbl_localnetusers(localnetusername, localnetpassword, localnetwanprofile, localnetdescription) values('user1', 'pass1', 'guest', 'NA')")
+        Db.Sql("insert into tbl_localnetusers(localnetusername, localnetpassword, localnetwanprofile, localnetdescription) values('user2', 'pass2', 'NA', 'NA')")
+        f.butsecurity.PerformClick()
+        ClickNode(f, "AAA", "Local Net Users")
+        ClickCell(f.dglocalnetusers, 0, 0)
+        Assert.Equal("guest", f.cbonetwanprofile.Text)
+        f.butlocnetusernew.PerformClick()
+        ClickCell(f.dglocalnetusers, 1, 0)
+        Assert.Equal("user2", f.txtnetusername.Text)
+        Assert.Equal("", f.cbonetwanprofile.Text)
+        f.butlocnetuserapply.PerformClick()
+        Assert.Equal("NA", Db.Sql("select localnetwanprofile from tbl_localnetusers where localnetusername='user2'"))
+    End Sub
+
     ' Local Net Users and Local EAP: New and Apply write their rows; Telnet-SSH Apply writes its row.
     <Fact>
     Public Sub LocalUsersLocalEapAndTelnetSsh()
