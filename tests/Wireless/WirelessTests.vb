@@ -169,6 +169,20 @@ Partial Public Class WirelessTests
         Assert.True(f.dgtacacs.Visible)
     End Sub
 
+    ' RADIUS: a confirmation that differs from the shared secret only in letter case is refused.
+    <Fact>
+    Public Sub RadiusSecretConfirmationMustMatchCase()
+        Dim f = OpenWlc()
+        f.butsecurity.PerformClick()
+        ClickNode(f, "AAA", "RADIUS", "Authentication")
+        f.butradiusnew.PerformClick()
+        f.txtserveripadd.Text = "10.1.1.1"
+        f.txtsharedsecret.Text = "Secret1"
+        f.txtconfirmsharedsecret.Text = "SECRET1"
+        Assert.Equal({"Shared secret doesn't match with confirm shared secret"}, Ui.Closing(Sub() ClickHidden(f.butradiusapply)))
+        Assert.Equal(0, Db.Sql("select count(*) from tbl_radiusauthentication"))
+    End Sub
+
     ' Local Net Users: editing a user saved without a WAN profile right after one saved with a
     ' profile shows no profile, and Apply keeps the user's "NA".
     <Fact>
