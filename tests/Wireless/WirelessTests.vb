@@ -169,6 +169,23 @@ Partial Public Class WirelessTests
         Assert.True(f.dgtacacs.Visible)
     End Sub
 
+    ' LDAP: the server list shows the port and the simple bind under their own column headers.
+    <Fact>
+    Public Sub LdapListShowsPortAndBindUnderTheirHeaders()
+        Dim f = OpenWlc()
+        f.butsecurity.PerformClick()
+        ClickNode(f, "AAA", "LDAP")
+        f.butradiusnew.PerformClick()
+        f.txtserveripadd.Text = "10.1.1.1"
+        f.txtsharedsecret.Text = "dn1"
+        f.txtconfirmsharedsecret.Text = "uid"
+        f.txtuserobjecttype.Text = "person"
+        ClickHidden(f.butradiusapply)
+        Dim cell = Function(header As String) f.dgldap.Rows(0).Cells(f.dgldap.Columns.Cast(Of DataGridViewColumn).Single(Function(c) c.HeaderText = header).Index).Value
+        Assert.Equal("389", cell("Port"))
+        Assert.Equal("Anonymous", cell("Bind"))
+    End Sub
+
     ' RADIUS: a confirmation that differs from the shared secret only in letter case is refused.
     <Fact>
     Public Sub RadiusSecretConfirmationMustMatchCase()
