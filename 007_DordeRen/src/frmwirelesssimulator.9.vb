@@ -240,8 +240,8 @@ Partial Public Class frmwirelesssimulator
         Else
             strshrdsec = txttacacssharedsecret.Text
             strconfirmsharedsec = txttacacsconfirmsharedsecret.Text
-            ' The comparison ignores case, so "Abc1" and "ABC1" count as matching.
-            If UCase(strshrdsec) <> UCase(strconfirmsharedsec) Then
+            ' The two must match exactly, letter case included.
+            If strshrdsec <> strconfirmsharedsec Then
                 MsgBox("Shared secret doesn't match with confirm shared secret")
                 blnflag = False
                 Return blnflag
@@ -699,7 +699,7 @@ Partial Public Class frmwirelesssimulator
             MsgBox("Password is alphanumeric")
             txtnetpassword.Focus()
             Exit Sub
-        ElseIf UCase(txtnetpassword.Text) <> UCase(txtnetconfirmpassword.Text) Then
+        ElseIf txtnetpassword.Text <> txtnetconfirmpassword.Text Then
             MsgBox("Password and confirm password should match")
             Exit Sub
         End If
