@@ -33,9 +33,9 @@ Partial Public Class frmwirelesssimulator
                             Dim strsharedsecret As String = txttacacssharedsecret.Text
                             Dim strconfpassword As String = txttacacsconfirmsharedsecret.Text
 
-                            ' Both values are upper-cased before comparing, so "Secret1" and
-                            ' "SECRET1" count as matching.
-                            If UCase(strsharedsecret) <> UCase(strconfpassword) Then
+                            ' The comparison is case-sensitive, so "Secret1" and "SECRET1" do
+                            ' not match.
+                            If strsharedsecret <> strconfpassword Then
                                 MsgBox("Shared secret doesn't match with confirm shared secret")
                                 validate_tacacsdetails = False
                             Else
@@ -493,9 +493,9 @@ Partial Public Class frmwirelesssimulator
                     Dim strpassword As String = txtnetpassword.Text
                     Dim strconfpassword As String = txtnetconfirmpassword.Text
 
-                    ' As with the shared secret, the comparison ignores case: "Pass1" matches
-                    ' "PASS1".
-                    If UCase(strpassword) = UCase(strconfpassword) Then
+                    ' As with the shared secret, the comparison is case-sensitive: "Pass1" does
+                    ' not match "PASS1".
+                    If strpassword = strconfpassword Then
                         If lbllocalnetusers.Text = "Local Net Users > New" Then
                             proctoinsertlocalnetuserdetails()
                         ElseIf lbllocalnetusers.Text = "Local Net Users > Edit" Then
