@@ -244,7 +244,7 @@ Public Class frmipv6staticroute
                         If intchk > 0 And intchk <= 4 Then
                             For strcnt = 1 To intchk
                                 strchk = Microsoft.VisualBasic.Left(strtm, 1)
-                                chk = strchk Like "[a-f 0-9 A-F]"
+                                chk = strchk Like "[a-f0-9A-F]"
                                 If chk = False Then Exit For
                                 strtm = Microsoft.VisualBasic.Right(strtm, Len(strtm) - 1)
                             Next
@@ -277,7 +277,7 @@ Public Class frmipv6staticroute
 
                         For strcnt = 1 To intchk
                             strchk = Microsoft.VisualBasic.Left(strhex, 1)
-                            chk = strchk Like "[0-9 a-f A-F]"
+                            chk = strchk Like "[0-9a-fA-F]"
                             If chk = False Then Exit For
                             strhex = Microsoft.VisualBasic.Right(strhex, Len(strhex) - 1)
 
