@@ -270,7 +270,7 @@ Public Class frmtestconnectivity
                             For f = 1 To lenh
 
                                 fg = Microsoft.VisualBasic.Left(cjh, 1)                   'checking for two byte address,the blocks should contain only hex entries
-                                blnv = fg Like "[a-f 0-9 A-F]"
+                                blnv = fg Like "[a-f0-9A-F]"
                                 If blnv = False Then
                                     Exit For
 
@@ -383,7 +383,7 @@ Public Class frmtestconnectivity
                     If ltx > 0 And ltx <= 4 Then
                         For mij = 1 To ltx
                             flpb = Microsoft.VisualBasic.Left(flx, 1)
-                            blnresult = flpb Like "[0-9 a-f A-F]"
+                            blnresult = flpb Like "[0-9a-fA-F]"
                             If blnresult = False Then
                                 Exit For
                             End If
@@ -466,7 +466,7 @@ Public Class frmtestconnectivity
                                 If ingr > 0 And ingr <= 4 Then
                                     For jh = 1 To ingr
                                         fg = Microsoft.VisualBasic.Left(blk, 1)
-                                        blnv = fg Like "[a-f 0-9 A-F]"
+                                        blnv = fg Like "[a-f0-9A-F]"
                                         If blnv = False Then
                                             Exit For
                                         End If
