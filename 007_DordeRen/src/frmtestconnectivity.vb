@@ -171,7 +171,7 @@ Public Class frmtestconnectivity
                     itemlen = Len(strz)
                     If (itemlen > 0 And itemlen <= 4) Then
                         For j = 1 To itemlen
-                            bln = Microsoft.VisualBasic.Left(strz, 1) Like "[0-9 a-f A-F]"
+                            bln = Microsoft.VisualBasic.Left(strz, 1) Like "[0-9a-fA-F]"
                             If (bln = True) Then
                                 strz = Microsoft.VisualBasic.Right(strz, Microsoft.VisualBasic.Len(strz) - 1)
                             Else
@@ -258,7 +258,7 @@ Public Class frmtestconnectivity
                                 len1 = Len(str1)
                                 If (len1 > 0 And len1 <= 4) Then
                                     For j = 1 To len1
-                                        bln = Microsoft.VisualBasic.Left(str1, 1) Like "[a-f 0-9 A-F]"
+                                        bln = Microsoft.VisualBasic.Left(str1, 1) Like "[a-f0-9A-F]"
                                         If (bln = True) Then
                                             str1 = Microsoft.VisualBasic.Right(str1, Microsoft.VisualBasic.Len(str1) - 1)
                                         Else
