@@ -271,7 +271,7 @@ Public Class frmipv6configuration
                                     If (j > 0) And (j <= 4) Then
 
                                         For k = 1 To j
-                                            blnflgshipv6 = Strings.Left(tmp, 1) Like "[a-f 0-9 A-F]"
+                                            blnflgshipv6 = Strings.Left(tmp, 1) Like "[a-f0-9A-F]"
 
                                             If blnflgshipv6 = False Then
                                                 Exit For
@@ -326,7 +326,7 @@ Public Class frmipv6configuration
                                 If (i > 0) And (i <= 4) Then
 
                                     For k = 1 To i
-                                        blnflgshipv6 = Strings.Left(tmp, 1) Like "[a-f 0-9 A-F]"
+                                        blnflgshipv6 = Strings.Left(tmp, 1) Like "[a-f0-9A-F]"
 
                                         If blnflgshipv6 = False Then
                                             Exit For
@@ -542,7 +542,7 @@ Public Class frmipv6configuration
                                 If (j > 0) And (j <= 4) Then
 
                                     For k = 1 To j
-                                        blnflgshipv6 = Strings.Left(tmp, 1) Like "[a-f 0-9 A-F]"
+                                        blnflgshipv6 = Strings.Left(tmp, 1) Like "[a-f0-9A-F]"
 
                                         If blnflgshipv6 = False Then
                                             Exit For
@@ -633,7 +633,7 @@ Public Class frmipv6configuration
                     If (j > 0) And (j <= 4) Then
 
                         For k = 1 To j
-                            blnflgshipv6 = Strings.Left(tmp, 1) Like "[0-9 a-f A-F]"
+                            blnflgshipv6 = Strings.Left(tmp, 1) Like "[0-9a-fA-F]"
 
                             If blnflgshipv6 = False Then
                                 Exit For
