@@ -255,10 +255,13 @@ Partial Public Class frmconsole
                             supcmds = supcmds & vbCrLf & tempstri & Space(40 - Len(tempstri)) & tempstrc
                         End If
                     End While
+                    cndrde1.Close()
                 End If
+                cndrde.Close()
                 Return
             End If
         End While
+        cndrde.Close()
     End Sub
     Private Sub anglebrac_checkin_thirdlevel()
         Dim angstr As String = "<%"
@@ -297,10 +300,13 @@ Partial Public Class frmconsole
                             supcmds = supcmds & vbCrLf & tempstri & Space(40 - Len(tempstri)) & tempstrc
                         End If
                     End While
+                    cndrde1.Close()
                 End If
+                cndrde.Close()
                 Return
             End If
         End While
+        cndrde.Close()
     End Sub
     Private Sub anglebrac_checkin_fourthlevel()
         Dim str, percentsym As String
@@ -336,10 +342,13 @@ Partial Public Class frmconsole
                             supcmds = supcmds & vbCrLf & tempstri & Space(40 - Len(tempstri)) & tempstrc
                         End If
                     End While
+                    cndrde1.Close()
                 End If
+                cndrde.Close()
                 Return
             End If
         End While
+        cndrde.Close()
     End Sub
     Private Sub anglebrac_checkin_fifthlevel()
         Dim str, percentsym As String
@@ -375,9 +384,12 @@ Partial Public Class frmconsole
                             supcmds = supcmds & vbCrLf & tempstri & Space(40 - Len(tempstri)) & tempstrc
                         End If
                     End While
+                    cndrde1.Close()
                 End If
+                cndrde.Close()
                 Return
             End If
         End While
+        cndrde.Close()
     End Sub
 End Class
