@@ -117,8 +117,12 @@ Partial Public Class frmconsole
             ctltop1 = Reader18.Item(3)
             ' The hover area is 30 by 30, smaller than the 50 by 50 area that a click accepts.
             If (clickx >= ctlleft1 And clickx <= ctlleft1 + 30 And clicky >= ctltop1 And clicky <= ctltop1 + 30) Then
-                memoryhand1 = New MemoryStream(My.Resources.Hand)       'initialize the cursor object
-                picnetdgm.Cursor = New Cursor(memoryhand1)
+                If handcursor Is Nothing Then
+                    memoryhand1 = New MemoryStream(My.Resources.Hand)       'initialize the cursor object
+                    handcursor = New Cursor(memoryhand1)
+                    memoryhand1.Dispose()
+                End If
+                picnetdgm.Cursor = handcursor
                 Exit While
             Else
                 picnetdgm.Cursor = Cursors.Default
