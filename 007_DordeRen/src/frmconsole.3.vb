@@ -29,6 +29,8 @@ cont:
         Return imgname
     End Function
 
+    Private handcursor As Cursor
+
     Private Sub picnetdgm_MouseMove(sender As Object, e As MouseEventArgs) Handles picnetdgm.MouseMove
         Dim clickx As Single, clicky As Single, ctltop As Single, cmd As OleDbCommand, dread As OleDbDataReader, ctlleft As Single, ctlheight As Single
         Dim ctlwidth As Single
@@ -49,8 +51,8 @@ cont:
                 ctlwidth = dread.Item("CtlWidth")
                 ' Bounds are inclusive on all four edges.
                 If (clickx >= ctlleft And clickx <= ctlleft + ctlwidth And clicky >= ctltop And clicky <= ctltop + ctlheight) Then
-                    Dim memstream As New System.IO.MemoryStream(My.Resources.Hand)
-                    picnetdgm.Cursor = New Cursor(memstream)
+                    If handcursor Is Nothing Then handcursor = New Cursor(New System.IO.MemoryStream(My.Resources.Hand))
+                    picnetdgm.Cursor = handcursor
                     Exit Do
                 Else
                     picnetdgm.Cursor = Cursors.Default
@@ -74,8 +76,8 @@ cont:
             dx = dread.Item(2)
             dy = dread.Item(3)
             If (clickx >= dx And clickx <= dx + 30 And clicky >= dy And clicky <= dy + 30) Then
-                Dim memstream As New System.IO.MemoryStream(My.Resources.Hand)
-                picnetdgm.Cursor = New Cursor(memstream)
+                If handcursor Is Nothing Then handcursor = New Cursor(New System.IO.MemoryStream(My.Resources.Hand))
+                picnetdgm.Cursor = handcursor
                 Exit Do
             Else
                 picnetdgm.Cursor = Cursors.Default
