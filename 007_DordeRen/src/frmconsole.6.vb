@@ -203,7 +203,7 @@ Partial Public Class frmconsole
             Exit Sub
         End If
 
-        If moredisp And Not (Asc(32) = 32) Then
+        If moredisp And keyas <> Keys.Space Then
             lineno = 19
             moredisp = False
             txtconsole.SelectionStart = 0
@@ -520,16 +520,21 @@ Partial Public Class frmconsole
         If i Then '  to check whether command is there or not
             If i >= 2 Then ' if command is available more than one time
                 If modciscocp.cmds(0) = "ip" Or modciscocp.cmds(0) = "dial" Or modciscocp.cmds(0) = "dialer" Then '6-4-07
-                    cmds = New OleDb.OleDbCommand("SELECT * From tblsublabcmds WHERE command = ? and commandprompt = '" & prompt & "' and ref = " & dev_used_ind & " order by command ", con)
+                    cmds = New OleDb.OleDbCommand("SELECT * From tblsublabcmds WHERE command = ? and commandprompt = ? and ref = " & dev_used_ind & " order by command ", con)
                     cmds.Parameters.AddWithValue("?", modciscocp.cmds(0))
+                    cmds.Parameters.AddWithValue("?", cmdpmt)
                     cmds1 = cmds.ExecuteReader
-                    cmds1.Read() ' temporary solution for single readings in mdi child
+                    If Not cmds1.Read() Then ' temporary solution for single readings in mdi child
+                        cmds1.Close()
+                        Exit Sub
+                    End If
 
                     cmdfnd1 = False
                     ' tblind(0) keeps column 0 of the matched row; the second-level lookup keeps
                     ' only tblsublabcmds1 rows whose ref equals it.
                     tblind(0) = cmds1(0) 'to set the index while multiple loop as to retrieve additional data
                     scmds(0) = cmds1(3)
+                    cmds1.Close()
                     If cmdlevel > 0 Then
 
                         Call checkthe_helpcommandin_seclevel1()
@@ -553,14 +558,16 @@ Partial Public Class frmconsole
 
                 tblind(0) = cmds1(0)
                 strn = cmds1(3)
+                Dim hassub As Boolean = cmds1(13)
+                cmds1.Close()
                 'command found in case of simgle command string
 
-                If cmds1(13) = True And cmdlevel > 0 Then ' command located at aft3er first level
+                If hassub = True And cmdlevel > 0 Then ' command located at aft3er first level
                     cmdfnd1 = False
                     Call checkthe_helpcommandin_seclevel1()
                     Exit Sub
-                ElseIf cmds1(13) = False And cmdlevel = 0 Then '21-4-07--to avoid the retrieval of at aft3er first level commands if not necessary
-                ElseIf cmds1(13) = True And cmdlevel = 0 Then
+                ElseIf hassub = False And cmdlevel = 0 Then '21-4-07--to avoid the retrieval of at aft3er first level commands if not necessary
+                ElseIf hassub = True And cmdlevel = 0 Then
                     cmdfnd1 = True
                     ' Cleared first so the second-level list does not add to results from an
                     ' earlier help request.
@@ -568,7 +575,7 @@ Partial Public Class frmconsole
 
                     Call checkthe_helpcommandin_seclevel()
                     Exit Sub
-                ElseIf cmds1(13) = False And cmdlevel > 0 Then
+                ElseIf hassub = False And cmdlevel > 0 Then
                 End If
 
             End If
