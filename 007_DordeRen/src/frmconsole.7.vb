@@ -30,6 +30,7 @@ Partial Public Class frmconsole
         While rdr3.Read()
             scmdsli = scmdsli + 1
         End While
+        rdr3.Close()
         ' Only exactly one match goes on. With two or more, for example "s" matching two commands,
         ' neither branch runs, and supcmds and cmdfnd1 keep their earlier values.
         If scmdsli = 0 Then
@@ -172,6 +173,7 @@ Partial Public Class frmconsole
         While rdr3.Read()
             scmdsli = scmdsli + 1
         End While
+        rdr3.Close()
 
         If scmdsli = 0 Then
             anglebrac_checkin_fourthlevel()
@@ -188,6 +190,7 @@ Partial Public Class frmconsole
 
                 If (rdr3(7) = True And cmdlevel > 3) Then
                     cmdfnd1 = False
+                    rdr3.Close()
                     checkthe_commandforhelp_infifthlevel()
                     ' The deeper level has handled the request, so nothing more runs here.
                     Return
@@ -214,6 +217,7 @@ Partial Public Class frmconsole
                     rdr4.Close()
                 ElseIf (rdr3(7) = False And cmdlevel > 3) Then
                 End If
+                rdr3.Close()
             End If
         End If
     End Sub
@@ -233,6 +237,7 @@ Partial Public Class frmconsole
         While rdr3.Read()
             scmdsli = scmdsli + 1
         End While
+        rdr3.Close()
 
         If scmdsli = 0 Then
             anglebrac_checkin_fifthlevel()
@@ -248,6 +253,7 @@ Partial Public Class frmconsole
 
                 If (rdr3(7) = True And cmdlevel > 4) Then
                     cmdfnd1 = False
+                    rdr3.Close()
                     checkthe_commandforhelp_insixthlevel()
                     Return
                 ElseIf (rdr3(7) = False And cmdlevel = 4) Then
@@ -270,9 +276,11 @@ Partial Public Class frmconsole
                         End If
                     End While
                     rdr4.Close()
+                    rdr3.Close()
                     Return
                 ElseIf (rdr3(7) = False And cmdlevel > 4) Then
                 End If
+                rdr3.Close()
 
             End If
         End If
