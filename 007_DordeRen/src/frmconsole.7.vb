@@ -397,12 +397,15 @@ Partial Public Class frmconsole
                             supcmds = supcmds + vbCrLf + cmds1 + Space(40 - Len(cmds1)) + name1
                         End If
                     End While
+                    rdr4.Close()
+                    rdr3.Close()
                     Return
                 End If
 
                 Exit While
             End If
         End While
+        rdr3.Close()
 
     End Sub
 
