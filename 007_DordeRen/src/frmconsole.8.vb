@@ -63,10 +63,12 @@ Partial Public Class frmconsole
                             supcmds = supcmds & vbNewLine & cmdval & Space(40 - Len(cmdval)) & refindex
                         End If
                     End While
+                    trdr.Close()
                 End If
                 Exit While
             End If
         End While
+        srdr.Close()
     End Sub
     ''' <summary>
     ''' Matches the third typed word against placeholder rows in tblsublabcmds2. It either hands on
@@ -111,10 +113,12 @@ Partial Public Class frmconsole
                             supcmds = supcmds & vbNewLine & cmdvalue & Space(40 - Len(cmdvalue)) & refindex
                         End If
                     End While
+                    trdr.Close()
                 End If
                 Exit While
             End If
         End While
+        srdr.Close()
 
 
     End Sub
@@ -161,10 +165,12 @@ Partial Public Class frmconsole
                         End If
 
                     End While
+                    trdr.Close()
                 End If
                 Exit While
             End If
         End While
+        srdr.Close()
 
     End Sub
 
