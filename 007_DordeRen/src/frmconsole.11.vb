@@ -196,12 +196,14 @@ Partial Public Class frmconsole
                         End If
 
                     End While
+                    cmdrdsub6.Close()
 
 
                 End If
                 Exit While
             End If
         End While
+        quesreader6.Close()
     End Sub
 
     ''' <summary>
