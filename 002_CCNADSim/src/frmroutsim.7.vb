@@ -494,7 +494,10 @@ label2:
                     i99.Parameters.AddWithValue("?", modcon.dev_used_ind)
 
                     Dim odr2 As OleDbDataReader = i99.ExecuteReader()
-                    odr2.Read()
+                    If Not odr2.Read() Then
+                        odr2.Close()
+                        Exit Sub
+                    End If
                     cmdfnd1 = False
                     tblind(0) = odr2(0)
                     modcon.scmds(0) = odr2(3)
