@@ -1052,10 +1052,10 @@ Module modsave
 
 
                 rstable2 = strcmd2.ExecuteReader()
+                strdevname = ""
                 If rstable2.HasRows Then
                     rstable2.Read()
-                    ' If no device matches, the name from the previous column is written again, or
-                    ' an empty name on the first column.
+                    ' If no device matches, an empty name is written.
                     strdevname = CStr(rstable2(1))
                 End If
                 rstable2.Close()
@@ -1092,6 +1092,7 @@ Module modsave
 
 
                 rstable2 = strcmd2.ExecuteReader()
+                strdevname = ""
                 If rstable2.HasRows Then
                     rstable2.Read()
                     strdevname = CStr(rstable2(1))
@@ -1255,6 +1256,7 @@ Module modsave
         Else
             checkdata_existsin_bgpdevtable = False
         End If
+        rstable.Close()
     End Function
     Private Function checkdata_existsin_bgptable(ByVal intdevnum As Integer, ByVal strdevintname As String) As Boolean
         Dim rstable As OleDbDataReader
@@ -1266,6 +1268,7 @@ Module modsave
         Else
             checkdata_existsin_bgptable = False
         End If
+        rstable.Close()
     End Function
     ''' <summary>
     ''' Only strings containing "WAN Slot" are rewritten. Anything else is returned unchanged.
