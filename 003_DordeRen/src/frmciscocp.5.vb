@@ -380,6 +380,7 @@ Partial Public Class frmciscocp
         If System.IO.File.Exists(fname) Then
             Dim fsopen As New FileStream(fname, FileMode.Open, FileAccess.Read)
             Dim st As New StreamReader(fsopen)
+            Try
             Do While st.Peek <> -1
                 str = st.ReadLine
                 str = Trim(str)
@@ -419,7 +420,9 @@ Partial Public Class frmciscocp
                 End If
 
             Loop
-            st.Close()
+            Finally
+                st.Close()
+            End Try
         End If
 
     End Sub
