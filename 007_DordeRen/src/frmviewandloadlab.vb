@@ -387,6 +387,7 @@ Public Class frmviewandloadlab
         If File.Exists(fname) Then
             Dim fs As FileStream = File.OpenRead(fname)
             Dim sr As New StreamReader(fs)
+            Try
             Do While sr.Peek() <> -1
                 st = sr.ReadLine()
                 st = Trim(st)
@@ -437,6 +438,7 @@ Public Class frmviewandloadlab
                     varc = 0
                     Exit Do
                 End If
+                If st = "<switchmacaddress>" Then Exit Do
                 'Lines containing <R or <PC or <SW or <WS or <2950 hold the device name, which is added to the bgp device table
                 If InStr(st, "<R") Or InStr(st, "<PC") Or InStr(st, "<SW") Or InStr(st, "<WS") Or InStr(st, "<2950") Then
                     cmd1 = New OleDb.OleDbCommand("select * from " & bgpdevtbl & " where dev_no = " & delim & " ", con)
@@ -480,7 +482,10 @@ Public Class frmviewandloadlab
                 End If
 
             Loop
-            sr.Close()
+            Finally
+                If bgpcmd IsNot Nothing AndAlso Not bgpcmd.IsClosed Then bgpcmd.Close()
+                sr.Close()
+            End Try
         End If
 
         procto_addnexthopdet()
