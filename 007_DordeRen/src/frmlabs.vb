@@ -925,6 +925,7 @@ Public Class frmlabs
             fs = New FileStream(fname, FileMode.Open, FileAccess.Read)
             Dim sr As StreamReader
             sr = New StreamReader(fs)
+            Try
             While sr.Peek <> -1
                 strline = sr.ReadLine()
                 strline = Trim(strline)
@@ -970,6 +971,8 @@ Public Class frmlabs
                     strtmp = ""
                     intinpcnt = 0
 
+                    Exit Do
+                ElseIf strline = "<switchmacaddress>" Then
                     Exit Do
                 ElseIf (InStr(strline, "<R") Or InStr(strline, "<PC") Or InStr(strline, "<SW") Or InStr(strline, "<WS") Or InStr(strline, "<2950")) = 0 Then
                     Dim sr1 As StreamReader
@@ -1030,7 +1033,10 @@ Public Class frmlabs
                 End If
             Loop
 
-            sr.Close()
+            Finally
+                If reader IsNot Nothing AndAlso Not reader.IsClosed Then reader.Close()
+                sr.Close()
+            End Try
         End If
         ' Runs even when the lab file does not exist, working on whatever rows the BGP tables
         ' already hold.
