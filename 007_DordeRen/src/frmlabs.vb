@@ -38,10 +38,11 @@ Public Class frmlabs
 
             blnlabmanual = False
 
+            Me.Panel2.Controls.Remove(adobereader)
+            If adobereader IsNot Nothing Then adobereader.Dispose()
             ' A failure to delete the folder is shown as a message and does not stop the form from
             ' closing.
             Call procto_deleteafile()
-            Me.Controls.Remove(adobereader)
 
         End If
     End Sub
