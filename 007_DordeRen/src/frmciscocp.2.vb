@@ -441,6 +441,7 @@ Partial Public Class frmciscocp
         If File.Exists(fname) Then
             fs = New FileStream(fname, FileMode.Open, FileAccess.Read)
             rf = New StreamReader(fs)
+            Try
             ' Skips ahead to the BGP section. If the marker is missing, the reader is already at
             ' end of file and no rows are inserted.
             Do While rf.Peek <> -1
@@ -484,6 +485,7 @@ Partial Public Class frmciscocp
                     incr = 0
                     Exit Do
                 End If
+                If ltmp = "<switchmacaddress>" Then Exit Do
                 ' Or here combines the InStr positions bitwise, so the result is zero only when
                 ' none of the device tags appears in the line. Such lines are either a new row tag
                 ' or a plain field value.
@@ -538,7 +540,10 @@ Partial Public Class frmciscocp
                     dr1.Close()
                 End If
             Loop
-            rf.Close()
+            Finally
+                If dr1 IsNot Nothing AndAlso Not dr1.IsClosed Then dr1.Close()
+                rf.Close()
+            End Try
         End If
         Call procto_addnexthopdet()
     End Sub
