@@ -548,6 +548,7 @@ Public Class frmviewandloadlab
 
             Dim fs As New System.IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
             Dim strm As New System.IO.StreamReader(fs)
+            Try
             While strm.Peek <> -1
                 strline = strm.ReadLine
                 strline = Trim(strline)
@@ -630,7 +631,10 @@ Public Class frmviewandloadlab
 
 
             End While
-            strm.Close()
+            Finally
+                If reader IsNot Nothing AndAlso Not reader.IsClosed Then reader.Close()
+                strm.Close()
+            End Try
         End If
 
         procto_addnexthopdet()
