@@ -43,8 +43,8 @@ Partial Public Class frmciscocp
                 ' device row becomes the "<...>" header.
                 cmddev2.Parameters.AddWithValue("@Device_Name", str)
                 ds2 = cmddev2.ExecuteReader
-                ' When no device row matches, devname keeps the value from the previous column, or
-                ' stays empty on the first column.
+                ' When no device row matches, devname stays empty.
+                devname = ""
                 If ds2.HasRows Then
                     ds2.Read()
                     devname = ds2(1)
@@ -84,6 +84,7 @@ Partial Public Class frmciscocp
                 Dim cmddev2 As New OleDbCommand("select * from device where Device_Name = ? ", con)
                 cmddev2.Parameters.AddWithValue("@Device_Name", str)
                 ds2 = cmddev2.ExecuteReader
+                devname = ""
                 If ds2.HasRows Then
                     ds2.Read()
                     devname = ds2(1)
