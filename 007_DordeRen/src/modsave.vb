@@ -703,6 +703,7 @@ Module modsave
                 Dim cmd1 As New OleDbCommand("select * from device where Device_Name = ? ", con)
                 cmd1.Parameters.AddWithValue("?", fieldname)
                 dr2 = cmd1.ExecuteReader
+                devno = ""
                 If dr2.HasRows Then
                     dr2.Read()
                     devno = dr2(1)
@@ -738,6 +739,7 @@ Module modsave
                 Dim cmd1 As New OleDbCommand("select * from device where Device_Name = ? ", con)
                 cmd1.Parameters.AddWithValue("?", fieldname)
                 dr2 = cmd1.ExecuteReader
+                devno = ""
                 If dr2.HasRows Then
                     dr2.Read()
                     devno = dr2(1)
