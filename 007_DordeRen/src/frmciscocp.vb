@@ -312,7 +312,7 @@ Partial Public Class frmciscocp
                     If gintlabcomplete = 1 Then
                         ProgressBar1.Value = ProgressBar1.Maximum
 
-                        procto_increment_labprogresstext_forlabsuccess()
+                        procto_increment_labprogresstext_forcompletion()
                         gblnlabsuccess = False
                         Dim cmd As New OleDbCommand("update Lab_DemoGUIExercises set lab_reset=no", con)
                         cmd.ExecuteNonQuery()
