@@ -284,6 +284,7 @@ Public Class frmnetworkdgm
                 If InStr(int_name, ".", vbBinaryCompare) = 0 Then
                     ' Abbreviates the name: "FastEthernet0/1" gives prefix "F0" and "1", shown as
                     ' "F0/1"; "Serial0" has no "/" and becomes "S0".
+                    strprefix = ""
                     spltarr = Split(int_name, "/")
                     If UBound(spltarr) > 0 Then
                         strprefix = Strings.Left(spltarr(0), 1)
@@ -677,6 +678,7 @@ Public Class frmnetworkdgm
             If InStr(int_name, ".", vbBinaryCompare) = 0 Then
                 Dim straddr As String
 
+                strprefix = ""
                 spltarr = Split(int_name, "/")
                 If UBound(spltarr) > 0 Then
                     strprefix = Strings.Left(spltarr(0), 1)
@@ -899,6 +901,7 @@ Public Class frmnetworkdgm
         If File.Exists(st) = True Then
             Dim f As New FileStream(st, FileMode.Open, FileAccess.Read)
             Dim fr As New StreamReader(f)
+            Try
 
             Do While fr.Peek <> -1
 
@@ -964,7 +967,9 @@ Public Class frmnetworkdgm
 ' Values read after the last "EOR" are never inserted.
 lab2:
             Loop
-            fr.Close()
+            Finally
+                fr.Close()
+            End Try
 
         End If
 
