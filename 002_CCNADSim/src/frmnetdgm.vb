@@ -208,6 +208,7 @@ Public Class frmnetdgm
                     ' Example: a name reaching here as "FastEthernet0/1" gives the prefix "F0"
                     ' (first and last characters before '/') plus "1", so its lines start "F0/1_".
                     ' A name without '/', such as "Ethernet0", becomes "E0".
+                    con_ipout = ""
                     myarray = Split(mystring, "/")
                     If UBound(myarray) > 0 Then
                         con_ipout = Microsoft.VisualBasic.Left(myarray(0), 1)
@@ -672,6 +673,7 @@ Public Class frmnetdgm
 
             tmp = functocheck_waninterfaces(tmp)
             If InStr(tmp, ".") = 0 Then
+                con_ipout = ""
                 myarray = Split(tmp, "/")
                 Dim twochar As String
                 If UBound(myarray) > 0 Then
