@@ -568,6 +568,7 @@ Partial Public Class frmciscocp
             'open a file stream and attach the streamreader to it
             Dim fs_nw As New FileStream(fname, FileMode.Open, FileAccess.Read)
             Dim sr_ninfo As New StreamReader(fs_nw)
+            Try
             'read upto the node
             While sr_ninfo.Peek() <> -1
                 line1 = sr_ninfo.ReadLine()
@@ -626,7 +627,9 @@ Partial Public Class frmciscocp
                     irec = irec + 1
                 End If
             End While
-            sr_ninfo.Close()
+            Finally
+                sr_ninfo.Close()
+            End Try
         End If
     End Sub
     Private Sub macadd_fromfile(fname As String)
