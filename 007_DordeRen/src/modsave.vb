@@ -1295,6 +1295,7 @@ Module modsave
             '******************
             Dim myfile As New System.IO.FileStream(fname, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             Dim reader As New System.IO.StreamReader(myfile)
+            Try
 
             Do While reader.Peek <> -1
                 tmpstr = reader.ReadLine
@@ -1353,7 +1354,9 @@ Module modsave
                 End If
 
             Loop
-            reader.Close()
+            Finally
+                reader.Close()
+            End Try
 
         End If
     End Sub
