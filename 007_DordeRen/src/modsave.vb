@@ -2695,6 +2695,9 @@ Module modsave
                     ind = 0
                     Exit Do
 
+                ElseIf tmpstr = "BGPneg-Information" Then
+                    Exit Do
+
                 ElseIf (InStr(tmpstr, "<R") Or InStr(tmpstr, "<PC") Or InStr(tmpstr, "<SW") Or InStr(tmpstr, "<WS") Or InStr(tmpstr, "<2950")) = 0 Then
                     If InStr(tmpstr, "<") > 0 Then
                         If Trim(strtblinfo) <> "" Then
