@@ -763,6 +763,7 @@ Public Class frmlabs
             ' Create an instance of StreamReader to read from a file.
             Dim fs As New System.IO.FileStream(fname, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             Dim sr As New System.IO.StreamReader(fs)
+            Try
             Do While sr.Peek <> -1
                 strline = sr.ReadLine()
                 strline = Trim(strline)
@@ -797,6 +798,7 @@ Public Class frmlabs
                     intcolcnt = 0
                     Exit While
                 End If
+                If strline = "<switchmacaddress>" Then Exit While
 
                 intret = InStr(strline, "<R") Or InStr(strline, "<PC") Or InStr(strline, "<SW") Or _
                     InStr(strline, "<WS") Or InStr(strline, "<2950")
@@ -839,8 +841,11 @@ Public Class frmlabs
                     objdr_frdev.Close()
                 End If
             End While
-            'Closing the stream reader
-            sr.Close()
+            Finally
+                If objdr_frdev IsNot Nothing AndAlso Not objdr_frdev.IsClosed Then objdr_frdev.Close()
+                'Closing the stream reader
+                sr.Close()
+            End Try
         End If
         'Add the next hop ip and mask to the table Bgp_ip
         procto_addnexthopdet()
