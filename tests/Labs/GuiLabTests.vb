@@ -72,6 +72,25 @@ Public Class GuiLabTests
         Assert.True(IO.File.Exists(IO.Path.Combine(Ui.Folder, "user_guiconf", CStr(Db.Sql("select lab_conf_filename from Lab_DemoGUIExercises where labind=1")))))
     End Sub
 
+    ' A lab whose answers were all given in an earlier session, but whose completion was not yet recorded, is found
+    ' complete when the router GUI is active again: its progress bars show each step once (5 px plus 3 per step).
+    <Fact>
+    Public Sub LabAnsweredInAnEarlierSessionShowsEachStepOnce()
+        Dim f = OpenGuiLabs()
+        Db.Sql("update Lab_DemoGUIExercises set last_attempted=-1 where labind=1")
+        Db.Sql("update Lab_DemoGUIAnswers set labsuccess=-1 where labind=1")
+        Db.Sql("update LabDemoGUI_CorAnswers set userans=-1 where labind=1")
+        Dim cp As New DordeRen.CalranexCP
+        cp.callingmainform()
+        Ui.Click(f.trlabexercise, Ui.Node(f.trlabexercise, "GUI Lab 1 Save Configuration"), MouseButtons.Right)
+        Ui.Closing(Sub() f.mnuloadlab.PerformClick())
+        Dim gui = Application.OpenForms.OfType(Of DordeRen.frmciscocp).Single()
+        Ui.Run(gui, "OnActivated", EventArgs.Empty)
+        Dim bars = CType(GetType(DordeRen.frmciscocp).GetField("txtincsteps", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(gui), TextBox())
+        Assert.Equal(8, bars.First(Function(b) CStr(b.Tag) = "R1#0").Width)
+        Assert.Equal(1, Db.Sql("select count(*) from Lab_DemoGUIExercises where labind=1 and lab_completed<>0"))
+    End Sub
+
     <Fact>
     Public Sub WirelessAndJsonLabsLoadAndTheJsonAnswerIsChecked()
         Dim f = OpenGuiLabs()
