@@ -320,6 +320,8 @@ Partial Module modciscocp
             recvalues.Clear()
             cind = 0
             Exit While
+         ElseIf inputstring = "<description>" Then
+            Exit While
          ElseIf InStr(inputstring, "<") > 0 Then
             If Trim(recordstring) <> "" Then
                recordstring = Left(recordstring, (Len(recordstring) - 1))
