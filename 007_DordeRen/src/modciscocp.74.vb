@@ -402,6 +402,8 @@ Partial Module modciscocp
                     lstrtemp = ""
                     j = 0
                     Exit While
+                ElseIf lstrline = "<switchmacaddress>" Then
+                    Exit While
                 ElseIf (InStr(lstrline, "<R") Or InStr(lstrline, "<PC") Or InStr(lstrline, "<SW") Or InStr(lstrline, "<WS") Or InStr(lstrline, "<2950")) = 0 Then
                     If InStr(lstrline, "<") > 0 Then
                         ''FOR every change in device
