@@ -88,6 +88,7 @@ Partial Module modcon
                 lineno = 0
                 Exit While
             End If
+            If str = "<description>" Then Exit While
 
             If InStr(str, "<") > 0 Then
                 If Trim(operstr) <> "" Then
