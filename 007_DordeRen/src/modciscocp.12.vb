@@ -365,6 +365,7 @@ Partial Module modciscocp
                                                      ""
         Else
 
+            dbrp.Close()
             aclcmd = New OleDbCommand("select * from Namd_Aclist_Det where ref_dev=" & devnum, con)
             dbrp = aclcmd.ExecuteReader
             If dbrp.HasRows Then
