@@ -247,6 +247,7 @@ Partial Module modciscocp
     Private Function hsrp_routerstate(ByVal intdevno As Integer, ByVal intpriority1 As Integer, ByVal strdevip As String, ByVal intgrpno As Integer, ByVal strdevip1 As String) As String
         Dim dr As OleDbDataReader
         Dim strrstate As String = "Active"
+        Dim strpeerip As String = ""
         Dim cmd As New OleDbCommand("select * from tbl_hsrpinfo where ref_dev <> " & intdevno & " and standby_grpno=" & intgrpno, con)
         dr = cmd.ExecuteReader
 
@@ -263,12 +264,12 @@ Partial Module modciscocp
                         strrstate = "Standby"
                     End If
                 ElseIf relintpriority = intpriority1 Then
-                    ' When either address is empty or holds the "UA" marker, an equal-priority row
-                    ' leaves the current result unchanged.
-                    If strdevip <> "" And strdevip <> "UA" And strdevip1 <> "" And strdevip1 <> "UA" Then
-                        If functoipnum(strdevip) > functoipnum(strdevip1) Then
-                            strrstate = "Active"
-                        ElseIf functoipnum(strdevip) < functoipnum(strdevip1) Then
+                    ' Each peer is compared by its own address. When either address is empty or
+                    ' holds the "UA" marker, an equal-priority row leaves the current result
+                    ' unchanged.
+                    strpeerip = functoretdeviceip(dr.Item(0), dr.Item(6))
+                    If strdevip <> "" And strdevip <> "UA" And strpeerip <> "" And strpeerip <> "UA" Then
+                        If functoipnum(strdevip) < functoipnum(strpeerip) Then
                             strrstate = "Standby"
                         End If
 
