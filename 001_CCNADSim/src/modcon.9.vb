@@ -233,6 +233,7 @@ Partial Module modcon
     End Function
     Private Function hsrp_routerstate(ByVal intdevno As Integer, ByVal intpriority1 As Integer, ByVal strdevip As String, ByVal intgrpno As Integer, ByVal strdevip1 As String) As String
         Dim strstate As String = "Active"
+        Dim strpeerip As String = ""
         Dim cmdhsrp As OleDbCommand
 
         Dim rdr123 As OleDbDataReader
@@ -257,11 +258,11 @@ Partial Module modcon
                     End If
                 ElseIf intpriority = intpriority1 Then
 
-                    ' If either IP is empty or "UA", a tie leaves the state as it already is.
-                    If strdevip <> "" And strdevip <> "UA" And strdevip1 <> "" And strdevip1 <> "UA" Then
-                        If functoipnum(strdevip) > functoipnum(strdevip1) Then
-                            strstate = "Active"
-                        ElseIf functoipnum(strdevip) < functoipnum(strdevip1) Then
+                    ' Each peer is compared by its own IP. If either IP is empty or "UA", a tie
+                    ' leaves the state as it already is.
+                    strpeerip = functoretdeviceip(rdr123(0), rdr123(6))
+                    If strdevip <> "" And strdevip <> "UA" And strpeerip <> "" And strpeerip <> "UA" Then
+                        If functoipnum(strdevip) < functoipnum(strpeerip) Then
                             strstate = "Standby"
                         End If
                     End If
