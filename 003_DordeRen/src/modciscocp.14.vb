@@ -610,6 +610,7 @@ Partial Module modciscocp
         Dim strnexthopmask As String = ""
         Dim strbuffer As String = ""
         Dim stradd, strothints, strintname, strnexthop As String
+        Dim mplsfound As Boolean = False
         ' Both arrays are reset to one empty element on every call.
         ReDim stripaddarr(0)
         ReDim deviceinfoarr(0)
@@ -619,17 +620,20 @@ Partial Module modciscocp
         strbuffer = "Prefix                Next Hop              Interface" & vbCrLf
         While dr.Read
             strintname = dr(0)
-            ' Any interface where checkmplsenabled returns 0 wipes everything built so far, header
-            ' included. If the last row is such an interface, the display is empty.
+            ' Interfaces where checkmplsenabled returns 0 add nothing. With none enabled, the
+            ' display is empty.
             intcheck = checkmplsenabled(dr(0), intdevno, deviceused)
             If intcheck Then
                 strnextipdevname = dr(1)
                 strnexthop = dr(2)
                 strbuffer = strbuffer & fetch_negipnetworkaddrdet1(strnextipdevname, strnexthop, strintname) 'geting disp string
-            Else : strbuffer = ""
+                mplsfound = True
             End If
         End While
         dr.Close()
+        If mplsfound = False Then
+            strbuffer = ""
+        End If
         ' The extra addresses are added only when CEF lines exist. Otherwise strothints stays
         ' Nothing, which & treats as an empty string.
         If strbuffer <> "" Then
