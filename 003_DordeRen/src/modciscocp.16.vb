@@ -346,9 +346,10 @@ Partial Module modciscocp
         While dr.Read()
 
             cecount(UBound(cecount)) = dr(1)
-            cm = New OleDbCommand("insert into temppvst(rootswitch,devname,ports,desport,vlannum) values(" & True & ",?,?," & True & "," & spvlannum & ")")
+            cm = New OleDbCommand("insert into temppvst(rootswitch,devname,ports,desport,vlannum) values(" & True & ",?,?," & True & "," & spvlannum & ")", con)
             cm.Parameters.AddWithValue("@devname", If(brdgdevname, ""))
             cm.Parameters.AddWithValue("@ports", dr(0).ToString())
+            cm.ExecuteNonQuery()
             ReDim Preserve cecount(UBound(cecount) + 1)
         End While
         dr.Close()
@@ -403,6 +404,7 @@ Partial Module modciscocp
                                     ReDim Preserve value_cmptor1(UBound(value_cmptor1) + 1)
                                     addresses_cmp(UBound(addresses_cmp)) = functofndmacadd(CStr(dr1(1)))
                                     ReDim Preserve addresses_cmp(UBound(addresses_cmp) + 1)
+                                    dr2.Close()
                                     Exit For
                                 End If
                                 dr2.Close()
@@ -477,8 +479,10 @@ Partial Module modciscocp
                                     cm.Parameters.AddWithValue("@ports", dr2(0).ToString())
                                     cm.ExecuteNonQuery()
                                 End If
+                                dr2.Close()
                             End If
                         End If
+                        dr1.Close()
 
                     Else
                         counterpart_indx = functofinddevname(priority)
@@ -494,6 +498,7 @@ Partial Module modciscocp
                                 cm.Parameters.AddWithValue("@ports", dr2(0).ToString())
                                 cm.ExecuteNonQuery()
                             End If
+                            dr2.Close()
                         End If
                     End If
 
@@ -676,7 +681,6 @@ Partial Module modciscocp
 
         End If
         buffer1 = output
-        buffer1 = buffer1 + vbCrLf + output
 
         output = functoret_blkedandfwdport()
 
