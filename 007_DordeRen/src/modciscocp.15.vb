@@ -24,7 +24,8 @@ Partial Module modciscocp
         While dsb.Read
             nexthopnod(UBound(nexthopnod)) = dsb(1)
             cmd = New OleDb.OleDbCommand("insert into temppvst(rootswitch,devname,ports,desport,vlannum) values(" & True & ",'" & brdgdevname & "','" & dsb(0) & "'," & True & "," _
-           & spvlannum & ")")
+           & spvlannum & ")", con)
+            cmd.ExecuteNonQuery()
             ReDim Preserve nexthopnod(UBound(nexthopnod) + 1)
         End While
         dsb.Close()
@@ -74,6 +75,7 @@ Partial Module modciscocp
                                     ReDim Preserve brdgge_pathcosttbl(UBound(brdgge_pathcosttbl) + 1)
                                     macaddr(UBound(macaddr)) = functofndmacadd(dss_altbrdg(1))
                                     ReDim Preserve macaddr(UBound(macaddr) + 1)
+                                    dsb3.Close()
                                     Exit For
                                 End If
                                 dsb3.Close()
@@ -132,8 +134,10 @@ Partial Module modciscocp
                                     cmd.Parameters.AddWithValue("?", dsb3(0) & "")
                                     cmd.ExecuteNonQuery()
                                 End If
+                                dsb3.Close()
                             End If
                         End If
+                        dss_altbrdg.Close()
                     ElseIf functofinddevname(lowestpathc) = nexthopnod(nodei) Then
                         ' The table name comes from riptbl. That table must have the int_name,
                         ' next_hop_intname, next_hop_devname and ref columns used here.
@@ -148,6 +152,7 @@ Partial Module modciscocp
                             cmd.Parameters.AddWithValue("?", dsb3(0) & "")
                             cmd.ExecuteNonQuery()
                         End If
+                        dsb3.Close()
                     End If
                 End If
             End While
@@ -302,7 +307,6 @@ Partial Module modciscocp
             gpgrtdisp = gpgrtdisp & "Backbonefast is " & tcmres & vbCrLf & vbCrLf & "Summary of connected spanning tree ports by vlan" & vbCrLf & "Name      Blocking   Listening   Learning  Forwarding   STP Active"
         End If
         buffer1 = gpgrtdisp
-        buffer1 = buffer1 & vbCrLf & gpgrtdisp
         gpgrtdisp = functoret_blkedandfwdport()
         buffer1 = buffer1 & vbCrLf & gpgrtdisp
         ' This call appends the per-VLAN rows and the totals line directly to buffer1.
