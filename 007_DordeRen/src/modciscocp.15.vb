@@ -338,6 +338,7 @@ Partial Module modciscocp
                 dss.Read()
                 spe = dss(0)
             End If
+            dss.Close()
             If spe Then
                 pvstvlan = pvstvlan + 1
                 myres = Split(func_tofindfwdandblkedports(spvlannum), "#")
@@ -362,6 +363,7 @@ Partial Module modciscocp
                 buffer1 = buffer1 & vbCrLf & gpgrtdisp
             End If
         End While
+        dsb.Close()
         If pvstvlan = 0 Then
             reco = tblkd + tfwd
             buffer1 = buffer1 & vbCrLf & gpgrtdisp
@@ -372,7 +374,6 @@ Partial Module modciscocp
             ' The VLAN count is one more than the enabled PVST VLANs. For example, 2 enabled VLANs
             ' print "3 VLANS".
             pvstvlan = pvstvlan + 1
-            buffer1 = buffer1 & vbCrLf & gpgrtdisp
             gpgrtdisp = pvstvlan & " VLANS   " & tblkd & Space(11 - Len(CStr(tblkd))) & "0           0         " & tfwd & Space(13 - Len(CStr(tfwd))) & reco
             buffer1 = buffer1 & vbCrLf & gpgrtdisp
         End If
@@ -402,6 +403,7 @@ Partial Module modciscocp
                 dss.Read()
                 ' This variable holds the neighbour's device name, not an address.
                 macaddr = dss(0)
+                dss.Close()
                 cmd = New OleDb.OleDbCommand("select devname from pvst_info where devname=? and vlan_num=" & spvlannum, con)
                 cmd.Parameters.AddWithValue("?", macaddr & "")
                 dss = cmd.ExecuteReader
@@ -412,7 +414,9 @@ Partial Module modciscocp
                     blkcnt = blkcnt + 1
                 End If
             End If
+            dss.Close()
         End While
+        dsb.Close()
         func_tofindfwdandblkedports = fwdcnt & "#" & blkcnt
     End Function
     ''' <summary>
@@ -466,6 +470,7 @@ Partial Module modciscocp
             gpgrtdispdet = "VLAN1     " & blkport & Space(11 - Len(CStr(blkport))) & "0           0         " & portfwd & Space(13 - Len(CStr(portfwd))) & total
         End If
         dsb.Close()
+        functoret_blkedandfwdport = gpgrtdispdet
     End Function
     ''' <summary>
     ''' Same count as func_tofindblockedportforpvst, but checked against tempstp instead of
@@ -532,6 +537,7 @@ Partial Module modciscocp
                 pf = "disabled"
             End If
         End If
+        dsb.Close()
         fetch_fromstptable = uf & "#" & bf & "#" & pf
     End Function
     Private Sub display_pvst_vlaninfo(vlannum As Integer)
@@ -548,6 +554,7 @@ Partial Module modciscocp
                     proctosel_desport_forpvst1(vlannum)
                     display_spanningtree_pvstinfo(vlannum)
                 Else
+                    dsb.Close()
                     Exit Sub
                 End If
             End If
