@@ -61,6 +61,11 @@ Partial Module modciscocp
         Dim tmpdevind As Integer
         tmpdevind = functofnddevid(deviceused)
         Dim rootswp As Long
+        Dim rtvals() As String = Split(strpvstinfo, "#")
+        RootHell = CInt(rtvals(1))
+        RootFdelay = CInt(rtvals(2))
+        rootMagage = CInt(rtvals(3))
+        rootswp = CLng(rtvals(4))
         Dim buf As String
         buf = "VLAN000" & vlannum & vbNewLine & "Spanning tree enabled protocol ieee" & vbNewLine & "Root ID " & _
                 "Priority " & rootswp & vbNewLine & "Address " & rtmacaddr & vbNewLine & _
@@ -127,7 +132,7 @@ Partial Module modciscocp
             ' rtspace ends up as the digit count of the priority, so Space(10 - rtspace) pads the
             ' Prio.Nbr column to ten characters; for priority 128 that is Space(7).
             rtspace = rtswprior
-            rtspace = Len(rtspace)
+            rtspace = Len(CStr(rtspace))
             ' display the information
             rtsccmd = New OleDbCommand("select next_hop_devname from temptbl where int_name=? and ref=" & tmpdevind, con)
             rtsccmd.Parameters.AddWithValue("@int_name", tmpintname)
@@ -149,8 +154,10 @@ Partial Module modciscocp
                 End If
                 rtdr2.Close()
             End If
+            rtdr1.Close()
 
         Loop
+        rtdr.Close()
 
         st_dp = st_dp & vbNewLine & display_otherdesportdet(tmpdevind, vlannum)
         Return st_dp
@@ -190,7 +197,7 @@ Partial Module modciscocp
             End If
             rtdr.Close()
             rtspace = rtswprior
-            rtspace = Len(rtspace)
+            rtspace = Len(CStr(rtspace))
             rtsccmd = New OleDbCommand("select ports from temppvst where devname=? and ports=? and vlannum=" & vlannum, con)
             rtsccmd.Parameters.AddWithValue("@devname", If(deviceused, ""))
             rtsccmd.Parameters.AddWithValue("@ports", rtswintname(tmpidx))
@@ -220,6 +227,7 @@ Partial Module modciscocp
                 End If
                 rtdr1.Close()
             End If
+            rtdr.Close()
         Next tmpidx
 
 
@@ -255,7 +263,7 @@ Partial Module modciscocp
             End If
             rtdr1.Close()
             rtspace = rtswprior
-            rtspace = Len(rtspace)
+            rtspace = Len(CStr(rtspace))
             ' display the information
             rootsccmd = New OleDbCommand("select next_hop_devname from temptbl where int_name=? and ref=" & tmpdevind, con)
             rootsccmd.Parameters.AddWithValue("@int_name", tmpprtname)
@@ -274,7 +282,9 @@ Partial Module modciscocp
                     st_ins_rp = tmpprtname & Space(2) & "Altn    BLK   19    " & rtswprior & Space(10 - rtspace) & "P2p"
 
                 End If
+                rtdr2.Close()
             End If
+            rtdr1.Close()
 
         Loop
         rtdr.Close()
@@ -331,7 +341,7 @@ Partial Module modciscocp
             End If
             rtdr.Close()
             rtspace = rtswprior
-            rtspace = Len(rtspace)
+            rtspace = Len(CStr(rtspace))
 
             ' display the information
             rtccmd = New OleDbCommand("select next_hop_devname from temptbl where int_name=? and ref=" & tmpdevind, con)
