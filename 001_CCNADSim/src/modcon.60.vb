@@ -67,6 +67,7 @@ Partial Module modcon
                     proctosel_desport_forpvst1(vlannum)
                     display_spanningtree_pvstinfo(vlannum)
                 Else
+                    dsb.Close()
                     Exit Sub
                 End If
             End If
@@ -133,6 +134,11 @@ Partial Module modcon
         Dim tmpdevind As Integer
         tmpdevind = functofnddevid(deviceused)
         Dim rootswp As Long
+        Dim rtvals() As String = Split(strpvstinfo, "#")
+        RootHell = CInt(rtvals(1))
+        RootFdelay = CInt(rtvals(2))
+        rootMagage = CInt(rtvals(3))
+        rootswp = CLng(rtvals(4))
         Dim buf As String
         buf = "VLAN000" & vlannum & vbNewLine & "Spanning tree enabled protocol ieee" & vbNewLine & "Root ID " & _
                 "Priority " & rootswp & vbNewLine & "Address " & rtmacaddr & vbNewLine & _
@@ -199,7 +205,7 @@ Partial Module modcon
             ' rtspace ends up as the digit count of the priority, so Space(10 - rtspace) pads the
             ' Prio.Nbr column to ten characters; for priority 128 that is Space(7).
             rtspace = rtswprior
-            rtspace = Len(rtspace)
+            rtspace = Len(CStr(rtspace))
             ' display the information
             rtsccmd = New OleDbCommand("select next_hop_devname from temptbl where int_name=? and ref=" & tmpdevind, con)
             rtsccmd.Parameters.AddWithValue("@int_name", tmpintname)
@@ -221,8 +227,10 @@ Partial Module modcon
                 End If
                 rtdr2.Close()
             End If
+            rtdr1.Close()
 
         Loop
+        rtdr.Close()
 
         st_dp = st_dp & vbNewLine & display_otherdesportdet(tmpdevind, vlannum)
         Return st_dp
@@ -262,7 +270,7 @@ Partial Module modcon
             End If
             rtdr.Close()
             rtspace = rtswprior
-            rtspace = Len(rtspace)
+            rtspace = Len(CStr(rtspace))
             rtsccmd = New OleDbCommand("select ports from temppvst where devname=? and ports=? and vlannum=" & vlannum, con)
             rtsccmd.Parameters.AddWithValue("@devname", If(deviceused, ""))
             rtsccmd.Parameters.AddWithValue("@ports", rtswintname(tmpidx))
@@ -292,6 +300,7 @@ Partial Module modcon
                 End If
                 rtdr1.Close()
             End If
+            rtdr.Close()
         Next tmpidx
 
 
@@ -327,7 +336,7 @@ Partial Module modcon
             End If
             rtdr1.Close()
             rtspace = rtswprior
-            rtspace = Len(rtspace)
+            rtspace = Len(CStr(rtspace))
             ' display the information
             rootsccmd = New OleDbCommand("select next_hop_devname from temptbl where int_name=? and ref=" & tmpdevind, con)
             rootsccmd.Parameters.AddWithValue("@int_name", tmpprtname)
@@ -346,7 +355,9 @@ Partial Module modcon
                     st_ins_rp = tmpprtname & Space(2) & "Altn    BLK   19    " & rtswprior & Space(10 - rtspace) & "P2p"
 
                 End If
+                rtdr2.Close()
             End If
+            rtdr1.Close()
 
         Loop
         rtdr.Close()
@@ -402,7 +413,7 @@ Partial Module modcon
             End If
             rtdr.Close()
             rtspace = rtswprior
-            rtspace = Len(rtspace)
+            rtspace = Len(CStr(rtspace))
 
             ' display the information
             rtccmd = New OleDbCommand("select next_hop_devname from temptbl where int_name=? and ref=" & tmpdevind, con)
