@@ -515,7 +515,7 @@ Partial Module modciscocp
         Dim tmpdev1, tmpdev2, tmpmac1 As String
 
         Dim tmp_prt1, tmp_prt2, tmp_mac2 As String
-        Dim prior1, prior2 As Long
+        Dim prior1 As Long = 32768, prior2 As Long = 32768
 
         tmp_sten1 = Split(s1, "#")
         tmpdev1 = tmp_sten1(0)
@@ -528,8 +528,7 @@ Partial Module modciscocp
         rtcon = New OleDbCommand("select switch_priority from pvst_info where devname=? and vlan_num=" & vlannum, con)
         rtcon.Parameters.AddWithValue("@devname", tmpdev1)
         rtdr = rtcon.ExecuteReader
-        ' With no pvst_info row, prior1 stays 0 and so beats any positive priority on the other
-        ' side.
+        ' With no pvst_info row, a priority stays at the default 32768.
         If rtdr.HasRows Then
             rtdr.Read()
             prior1 = rtdr(0)
