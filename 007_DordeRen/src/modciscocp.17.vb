@@ -34,8 +34,8 @@ Partial Module modciscocp
                 End If
                 intdr.Close()
             End If
-            macdr.Close()
         End If
+        macdr.Close()
     End Sub
 
     ''' <summary>
@@ -102,6 +102,7 @@ Partial Module modciscocp
             devdr.Read()
             refdevnum = devdr(0)
         Else
+            devdr.Close()
             Dim deviceindstr As String = "select * from device where Device_Name = ?"
             Dim device_ind As New OleDb.OleDbCommand(deviceindstr, con)
             device_ind.Parameters.AddWithValue("?", deviceused)
@@ -186,9 +187,9 @@ Partial Module modciscocp
                     portprior = nxthopdevname(i)
                     tempportpriority = functo_retportpriority(rootdevname, portprior)
                     tmplen = tempportpriority
-                    ' Len on an Integer returns its storage size in bytes, 4, not its digit count,
-                    ' so Space(10 - tmplen) always pads with six spaces whatever the priority is.
-                    tmplen = Len(tmplen)
+                    ' tmplen becomes the digit count of the priority, so Space(10 - tmplen) pads
+                    ' the Prio.Nbr column to ten characters.
+                    tmplen = Len(CStr(tmplen))
                     s = portprior & Space(2) & "Desg    FWD   19    " & tempportpriority & Space(10 - tmplen) & "P2p"
                     buffer1 = buffer1 & vbCrLf & s & vbCrLf
                 Next
@@ -265,9 +266,8 @@ Partial Module modciscocp
             dp.Close()
             'Here find the port priority for the device
             tmplen = portprior
-            ' As with the root table, Len of an Integer is 4 here, so every row gets the same
-            ' six-space gap after the priority.
-            tmplen = Len(tmplen)
+            ' As with the root table, tmplen becomes the digit count of the priority.
+            tmplen = Len(CStr(tmplen))
             If tempstr1 <> "" Then tempstr1 = tempstr1 & vbCrLf
             tempstr1 = tempstr1 & devname & Space(2) & "Desg    FWD   19    " & portprior & Space(10 - tmplen) & "P2p"
         End While
@@ -301,7 +301,7 @@ Partial Module modciscocp
             rp.Close()
             'Here find the port priority for the device
             tmplen = portprior
-            tmplen = Len(tmplen)
+            tmplen = Len(CStr(tmplen))
             Dim findstpnondesstr As String = "select ports from tempstp where devname=? and ports=?"
             Dim findnondesstp As New OleDb.OleDbCommand(findstpnondesstr, con)
             findnondesstp.Parameters.AddWithValue("?", deviceused)
@@ -355,8 +355,9 @@ Partial Module modciscocp
             Else
                 portprior = 128
             End If
+            rp1.Close()
             tmplen = portprior
-            tmplen = Len(tmplen)
+            tmplen = Len(CStr(tmplen))
             tempportstr = devname & Space(2) & "RP      FWD   19    " & portprior & Space(10 - tmplen) & "P2p"
             tempstr1 = tempstr1 & vbCrLf & tempportstr
         End While
