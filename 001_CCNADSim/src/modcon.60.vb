@@ -587,7 +587,7 @@ Partial Module modcon
         Dim tmpdev1, tmpdev2, tmpmac1 As String
 
         Dim tmp_prt1, tmp_prt2, tmp_mac2 As String
-        Dim prior1, prior2 As Long
+        Dim prior1 As Long = 32768, prior2 As Long = 32768
 
         tmp_sten1 = Split(s1, "#")
         tmpdev1 = tmp_sten1(0)
@@ -600,8 +600,7 @@ Partial Module modcon
         rtcon = New OleDbCommand("select switch_priority from pvst_info where devname=? and vlan_num=" & vlannum, con)
         rtcon.Parameters.AddWithValue("@devname", tmpdev1)
         rtdr = rtcon.ExecuteReader
-        ' With no pvst_info row, prior1 stays 0 and so beats any positive priority on the other
-        ' side.
+        ' With no pvst_info row, a priority stays at the default 32768.
         If rtdr.HasRows Then
             rtdr.Read()
             prior1 = rtdr(0)
@@ -776,8 +775,8 @@ Partial Module modcon
                 End If
                 intdr.Close()
             End If
-            macdr.Close()
         End If
+        macdr.Close()
     End Sub
     ''' <summary>
     ''' Marks the bridge device as root switch for the VLAN, with every non-UA link as a designated
@@ -841,6 +840,7 @@ Partial Module modcon
             devdr.Read()
             refdevnum = devdr(0)
         Else
+            devdr.Close()
             Dim deviceindstr As String = "select * from device where Device_Name = ?"
             Dim device_ind As New OleDb.OleDbCommand(deviceindstr, con)
             device_ind.Parameters.AddWithValue("?", deviceused)
@@ -924,9 +924,9 @@ Partial Module modcon
                     portprior = nxthopdevname(i)
                     tempportpriority = functo_retportpriority(rootdevname, portprior)
                     tmplen = tempportpriority
-                    ' Len on an Integer returns its storage size in bytes, 4, not its digit count,
-                    ' so Space(10 - tmplen) always pads with six spaces whatever the priority is.
-                    tmplen = Len(tmplen)
+                    ' tmplen becomes the digit count of the priority, so Space(10 - tmplen) pads
+                    ' the Prio.Nbr column to ten characters.
+                    tmplen = Len(CStr(tmplen))
                     s = portprior & Space(2) & "Desg    FWD   19    " & tempportpriority & Space(10 - tmplen) & "P2p"
                     buffer1 = buffer1 & vbCrLf & s & vbCrLf
                 Next
@@ -997,9 +997,8 @@ Partial Module modcon
             dp.Close()
             'Here find the port priority for the device
             tmplen = portprior
-            ' As with the root table, Len of an Integer is 4 here, so every row gets the same
-            ' six-space gap after the priority.
-            tmplen = Len(tmplen)
+            ' As with the root table, tmplen becomes the digit count of the priority.
+            tmplen = Len(CStr(tmplen))
             If tempstr1 <> "" Then tempstr1 = tempstr1 & vbCrLf
             tempstr1 = tempstr1 & devname & Space(2) & "Desg    FWD   19    " & portprior & Space(10 - tmplen) & "P2p"
         End While
@@ -1033,7 +1032,7 @@ Partial Module modcon
             rp.Close()
             'Here find the port priority for the device
             tmplen = portprior
-            tmplen = Len(tmplen)
+            tmplen = Len(CStr(tmplen))
             Dim findstpnondesstr As String = "select ports from tempstp where devname=? and ports=?"
             Dim findnondesstp As New OleDb.OleDbCommand(findstpnondesstr, con)
             findnondesstp.Parameters.AddWithValue("?", deviceused)
@@ -1086,8 +1085,9 @@ Partial Module modcon
             Else
                 portprior = 128
             End If
+            rp1.Close()
             tmplen = portprior
-            tmplen = Len(tmplen)
+            tmplen = Len(CStr(tmplen))
             tempportstr = devname & Space(2) & "RP      FWD   19    " & portprior & Space(10 - tmplen) & "P2p"
             tempstr1 = tempstr1 & vbCrLf & tempportstr
         End While
