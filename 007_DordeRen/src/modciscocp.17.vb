@@ -483,6 +483,7 @@ Partial Module modciscocp
         Else
             portprior = 128
         End If
+        rp.Close()
         functo_retportpriority = portprior
     End Function
 
@@ -542,6 +543,7 @@ Partial Module modciscocp
                 fd = 15
                 priority = 32768
             End If
+            rp1.Close()
         End If
         rp.Close()
         functoret_rootswitchdet = rootdevname & "#" & hello & "#" & fd & "#" & maxage & "#" & priority
