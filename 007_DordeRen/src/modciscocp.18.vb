@@ -72,7 +72,7 @@ Partial Module modciscocp
     ''' Only the first row is used. When no row matches, the function returns Nothing.
     ''' </summary>
     Private Function functofinddevname(ByVal priority As Long) As String
-        Dim cmd1 As OleDb.OleDbCommand = New OleDb.OleDbCommand("select devname from stp_info where port_priority=" & priority, con)
+        Dim cmd1 As OleDb.OleDbCommand = New OleDb.OleDbCommand("select devname from stp_info where switch_priority=" & priority, con)
         Dim rd As OleDb.OleDbDataReader = cmd1.ExecuteReader
         If rd.HasRows Then
             rd.Read()
@@ -91,6 +91,7 @@ Partial Module modciscocp
             ' A device missing from stp_info gets the priority 32768.
             findswitchpriority = 32768
         End If
+        rd.Close()
     End Function
     ''' <summary>
     ''' s1 and s2 must each have the form devname#interface. With fewer than two parts, the indexing
@@ -128,6 +129,7 @@ Partial Module modciscocp
             rd.Read()
             tmppriority1 = rd(0)
         End If
+        rd.Close()
         If tmppriority < tmppriority1 Then
             ' Any earlier row for this port is deleted before the insert, so each device and port
             ' pair ends with a single row marked desport.
@@ -225,6 +227,7 @@ Partial Module modciscocp
             ReDim tmpbrdgname(0)
             Dim exeoneloop As Boolean
             Do While rd1.Read
+                exeoneloop = False
                 ' tmpbrdgname always ends with one unfilled slot, so the loop stops at UBound - 1
                 ' and checks only the neighbours already seen. On the first neighbour, UBound is 0
                 ' and the loop does not run.
@@ -259,7 +262,9 @@ Partial Module modciscocp
                 End If
                 ReDim Preserve tmpbrdgname(UBound(tmpbrdgname) + 1)
             Loop
+            rd1.Close()
         Loop
+        rd.Close()
     End Sub
     ''' <summary>
     ''' Picks the link between devname and devname1 by the port priorities of devname's ports toward
@@ -293,12 +298,11 @@ Partial Module modciscocp
         Loop
         rd.Close()
         smallpriority = tmppriority(0)
-        For i = 0 To UBound(tmppriority) - 1
+        For i = 1 To UBound(tmppriority) - 1
             ' StrComp turns both Longs into decimal text, so this test is plain numeric equality.
-            ' Index 0 always matches itself, so prioritymatch ends True unless a strictly lower
-            ' value comes later and is not matched again. For example {128,128} and {64,128} both
-            ' fall back to the lowest interface name, while {128,64} picks the port with priority
-            ' 64.
+            ' Index 0 is the starting value and is not compared with itself. For example {128,128}
+            ' falls back to the lowest interface name, while {64,128} and {128,64} pick the port
+            ' with priority 64.
             If StrComp(smallpriority, tmppriority(i), CompareMethod.Text) = 0 Then
                 smallpriority = tmppriority(i)
                 prioritymatch = True
@@ -345,9 +349,9 @@ Partial Module modciscocp
         Loop
         rd.Close()
         smallpriority = tmppriority(0)
-        For i = 0 To UBound(tmppriority) - 1
-            ' Same matching rule as in checkfor_switchpriority. {64,128} counts as a match and
-            ' uses the lowest interface name; {128,64} picks the port with priority 64.
+        For i = 1 To UBound(tmppriority) - 1
+            ' Same matching rule as in checkfor_switchpriority. {128,128} uses the lowest
+            ' interface name; {64,128} and {128,64} pick the port with priority 64.
             If StrComp(smallpriority, tmppriority(i), CompareMethod.Text) = 0 Then
                 smallpriority = tmppriority(i)
                 prioritymatch = True
