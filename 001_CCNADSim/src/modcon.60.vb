@@ -1210,6 +1210,7 @@ Partial Module modcon
         Else
             portprior = 128
         End If
+        rp.Close()
         functo_retportpriority = portprior
     End Function
     Private Function functoret_desportinterfaces(ByVal strdevname As String) As String()
@@ -1267,6 +1268,7 @@ Partial Module modcon
                 fd = 15
                 priority = 32768
             End If
+            rp1.Close()
         End If
         rp.Close()
         functoret_rootswitchdet = rootdevname & "#" & hello & "#" & fd & "#" & maxage & "#" & priority
@@ -1455,7 +1457,7 @@ Partial Module modcon
     ''' Only the first row is used. When no row matches, the function returns Nothing.
     ''' </summary>
     Private Function functofinddevname(ByVal priority As Long) As String
-        Dim cmd1 As OleDb.OleDbCommand = New OleDb.OleDbCommand("select devname from stp_info where port_priority=" & priority, con)
+        Dim cmd1 As OleDb.OleDbCommand = New OleDb.OleDbCommand("select devname from stp_info where switch_priority=" & priority, con)
         Dim rd As OleDb.OleDbDataReader = cmd1.ExecuteReader
         If rd.HasRows Then
             rd.Read()
@@ -1474,6 +1476,7 @@ Partial Module modcon
             ' A device missing from stp_info gets the priority 32768.
             findswitchpriority = 32768
         End If
+        rd.Close()
     End Function
     ''' <summary>
     ''' s1 and s2 must each have the form devname#interface. With fewer than two parts, the indexing
@@ -1511,6 +1514,7 @@ Partial Module modcon
             rd.Read()
             tmppriority1 = rd(0)
         End If
+        rd.Close()
         If tmppriority < tmppriority1 Then
             ' Any earlier row for this port is deleted before the insert, so each device and port
             ' pair ends with a single row marked desport.
@@ -1608,6 +1612,7 @@ Partial Module modcon
             ReDim tmpbrdgname(0)
             Dim exeoneloop As Boolean
             Do While rd1.Read
+                exeoneloop = False
                 ' tmpbrdgname always ends with one unfilled slot, so the loop stops at UBound - 1
                 ' and checks only the neighbours already seen. On the first neighbour, UBound is 0
                 ' and the loop does not run.
@@ -1642,7 +1647,9 @@ Partial Module modcon
                 End If
                 ReDim Preserve tmpbrdgname(UBound(tmpbrdgname) + 1)
             Loop
+            rd1.Close()
         Loop
+        rd.Close()
     End Sub
     ''' <summary>
     ''' Picks the link between devname and devname1 by the port priorities of devname's ports toward
@@ -1676,12 +1683,11 @@ Partial Module modcon
         Loop
         rd.Close()
         smallpriority = tmppriority(0)
-        For i = 0 To UBound(tmppriority) - 1
+        For i = 1 To UBound(tmppriority) - 1
             ' StrComp turns both Longs into decimal text, so this test is plain numeric equality.
-            ' Index 0 always matches itself, so prioritymatch ends True unless a strictly lower
-            ' value comes later and is not matched again. For example {128,128} and {64,128} both
-            ' fall back to the lowest interface name, while {128,64} picks the port with priority
-            ' 64.
+            ' Index 0 is the starting value and is not compared with itself. For example {128,128}
+            ' falls back to the lowest interface name, while {64,128} and {128,64} pick the port
+            ' with priority 64.
             If StrComp(smallpriority, tmppriority(i), CompareMethod.Text) = 0 Then
                 smallpriority = tmppriority(i)
                 prioritymatch = True
@@ -1727,9 +1733,9 @@ Partial Module modcon
         Loop
         rd.Close()
         smallpriority = tmppriority(0)
-        For i = 0 To UBound(tmppriority) - 1
-            ' Same matching rule as in checkfor_switchpriority. {64,128} counts as a match and
-            ' uses the lowest interface name; {128,64} picks the port with priority 64.
+        For i = 1 To UBound(tmppriority) - 1
+            ' Same matching rule as in checkfor_switchpriority. {128,128} uses the lowest
+            ' interface name; {64,128} and {128,64} pick the port with priority 64.
             If StrComp(smallpriority, tmppriority(i), CompareMethod.Text) = 0 Then
                 smallpriority = tmppriority(i)
                 prioritymatch = True
