@@ -403,7 +403,7 @@ Partial Module modciscocp
         rd = cmd.ExecuteReader
         If rd.HasRows Then
             rd.Read()
-            tmpport = rd(0)
+            tmpport = Convert.ToString(rd(0))
         End If
         rd.Close()
         Dim cmd1 As OleDb.OleDbCommand = New OleDb.OleDbCommand("select next_hop_intname from " & riptbl & " where ref=" & tmpdevind & " and next_hop_devname=? and int_name=?", con)
@@ -494,6 +494,7 @@ Partial Module modciscocp
                     rd1.Read()
                     tmpendis = rd1(0)
                 End If
+                rd1.Close()
                 ' Only VLANs with spanning tree enabled are appended, even though display_pvstinfo
                 ' runs for every VLAN.
                 If tmpendis = True Then
