@@ -1787,7 +1787,7 @@ Partial Module modcon
         rd = cmd.ExecuteReader
         If rd.HasRows Then
             rd.Read()
-            tmpport = rd(0)
+            tmpport = Convert.ToString(rd(0))
         End If
         rd.Close()
         Dim cmd1 As OleDb.OleDbCommand = New OleDb.OleDbCommand("select next_hop_intname from " & riptbl & " where ref=" & tmpdevind & " and next_hop_devname=? and int_name=?", con)
@@ -1878,6 +1878,7 @@ Partial Module modcon
                     rd1.Read()
                     tmpendis = rd1(0)
                 End If
+                rd1.Close()
                 ' Only VLANs with spanning tree enabled are appended, even though display_pvstinfo
                 ' runs for every VLAN.
                 If tmpendis = True Then
@@ -1963,6 +1964,7 @@ Partial Module modcon
                     fwdtime = pvstdr.Item(3)
                     If fwdtime = 0 Then fwdtime = 15
                 End If
+                pvstdr.Close()
 
                 rtswdet1 = functofindrootswitchdetforpvst(rootswdevname, spvlannum)
                 Dim rswdecap() As String
@@ -2049,11 +2051,13 @@ Partial Module modcon
 
             Exit Function
         Else
+            rootswdetdr.Close()
 
             ' Election: the lowest switch_priority wins, and the count below decides whether a tie
             ' must be broken by MAC.
-            querystring1 = "select devnum,devname,switch_priority from pvst_info where switch_priority=(select min(switch_priority) from pvst_info where vlan_num=" & vlnum & ")"
+            querystring1 = "select devnum,devname,switch_priority from pvst_info where vlan_num=? and switch_priority=(select min(switch_priority) from pvst_info where vlan_num=" & vlnum & ")"
             rootswdetcmd = New OleDbCommand(querystring1, con)
+            rootswdetcmd.Parameters.AddWithValue("@vlan_num", vlnum)
 
             rootswdetdr = rootswdetcmd.ExecuteReader()
             If rootswdetdr.HasRows Then
@@ -2077,7 +2081,8 @@ Partial Module modcon
             ' A count of 0 leaves the name from the priority query in place with an empty MAC.
             If switchcount <> 0 Then
                 If switchcount > 1 Then
-                    rootswdetcmd1 = New OleDbCommand("select devname from pvst_info where vlan_num=" & vlnum, con)
+                    rootswdetcmd1 = New OleDbCommand("select devname from pvst_info where vlan_num=" & vlnum & " and switch_priority=?", con)
+                    rootswdetcmd1.Parameters.AddWithValue("@switch_priority", funcfindswitchpriority)
                     rootswdetdr = rootswdetcmd1.ExecuteReader()
                     Do While rootswdetdr.Read()
                         rootswsetara(UBound(rootswsetara)) = rootswdetdr.Item(0)
@@ -2108,9 +2113,9 @@ Partial Module modcon
                                 rootswdetdr.Read()
                                 rootswsetara1(UBound(rootswsetara1)) = rootswdetdr.Item(0)
                             End If
+                            rootswdetdr.Close()
                             ReDim Preserve rootswsetara1(UBound(rootswsetara1) + 1)
                         Next
-                        rootswdetdr.Close()
                         rootswmacaddr = rootswsetara1(0)
                         For switchforloop = 0 To UBound(rootswsetara1) - 1
                             ' MAC addresses are compared as strings, so the lowest one wins only
@@ -2304,8 +2309,7 @@ Partial Module modcon
     End Function
     ''' <summary>
     ''' This is the same election as the per-VLAN finder, but over all of stp_info. On a priority
-    ''' tie, the lowest MAC in the whole switch_macaddr table wins, whatever the priorities of the
-    ''' other switches.
+    ''' tie, the tied switch with the lowest MAC in switch_macaddr wins.
     ''' </summary>
     Private Function functofind_rootswitch() As String
         Dim rootswname As String
@@ -2338,6 +2342,7 @@ Partial Module modcon
 
             Exit Function
         Else
+            rootswdetdr.Close()
 
             querystring1 = "select devnum,devname,switch_priority from stp_info where switch_priority=(select min(switch_priority) from stp_info)"
             rootswdetcmd = New OleDbCommand(querystring1, con)
@@ -2363,13 +2368,15 @@ Partial Module modcon
 
             If switchcount <> 0 Then
                 If switchcount > 1 Then
-                    rootswdetcmd = New OleDbCommand("select dev_name,mac_addr from switch_macaddr where mac_addr=(select min(mac_addr) from switch_macaddr)", con)
+                    rootswdetcmd = New OleDbCommand("select dev_name,mac_addr from switch_macaddr where mac_addr=(select min(mac_addr) from switch_macaddr where dev_name in (select devname from stp_info where switch_priority=?))", con)
+                    rootswdetcmd.Parameters.AddWithValue("@switch_priority", funcfindswitchpriority)
                     rootswdetdr = rootswdetcmd.ExecuteReader()
                     If rootswdetdr.HasRows Then
                         rootswdetdr.Read()
                         rootswname = rootswdetdr.Item(0)
                         rootswmacaddr = rootswdetdr.Item(1)
                     End If
+                    rootswdetdr.Close()
                 ElseIf switchcount = 1 Then
                     rootswmacaddr = find_macaddressof_switch(rootswname)
                 End If
