@@ -68,7 +68,7 @@ Partial Module modciscocp
         ' A transparent neighbour does not take part in the domain itself, so the values it is
         ' compared against are gathered from the link one hop beyond it.
         If (subordmode = "transparent") Then
-            cmd12 = New OleDbCommand("SELECT int_name,next_hop_devname,next_hop_intname,next_hopip FROM " + rvblestble + " INNER JOIN " + riptbl + " ON [" + rvblestble + "].[dev_no]=[" + riptbl + "].[ref] where [" + rvblestble + "].[dev_name] = ? and next_hop_devname <>'UA'", con)
+            cmd12 = New OleDbCommand("SELECT int_name,next_hop_devname,next_hop_intname,next_hopip FROM " + rdevtble + " INNER JOIN " + riptbl + " ON [" + rdevtble + "].[dev_no]=[" + riptbl + "].[ref] where [" + rdevtble + "].[dev_name] = ? and next_hop_devname <>'UA'", con)
             cmd12.Parameters.AddWithValue("@dev_name", If(nxtdev, ""))
             rdr12 = cmd12.ExecuteReader
             While rdr12.Read
@@ -81,10 +81,11 @@ Partial Module modciscocp
                 If ssdevid = 2 Then
                     varsuppmode = fetch_vtpmode(nxtdev)
                     varsupname = fetch_vtpdomainname(snxtdev)
-                    varsuppassw = fetch_vtppass(nxtdev)
-                    varsubordintmode = fetch_trunkmode(snxtdev, trunken)
+                    varsuppassw = fetch_vtppass(snxtdev)
+                    varsubordintmode = fetch_trunkmode(snxtdev, strunken)
                 End If
             End While
+            rdr12.Close()
         End If
         If subordmode = "transparent" Then
             ' On the transparent path all three trunk ends must read "trunk". With no matching
