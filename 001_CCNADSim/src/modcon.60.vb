@@ -2454,7 +2454,7 @@ Partial Module modcon
 
         'If Next hop is transparent mode then assign value to the connecting devices
         If nxtdevvtpmode = "transparent" Then
-            vtpippathcmd = New OleDbCommand("SELECT " & "int_name" & "," & "next_hop_devname" & "," & "next_hop_intname" & "," & "next_hopip" & " FROM " & rvblestble & " INNER JOIN " & riptbl & " ON [" & rvblestble & "].[dev_no]=[" & riptbl & "].[ref] where [" & rvblestble & "].[dev_name] = ? and next_hop_devname <>'UA'", con)
+            vtpippathcmd = New OleDbCommand("SELECT " & "int_name" & "," & "next_hop_devname" & "," & "next_hop_intname" & "," & "next_hopip" & " FROM " & rdevtble & " INNER JOIN " & riptbl & " ON [" & rdevtble & "].[dev_no]=[" & riptbl & "].[ref] where [" & rdevtble & "].[dev_name] = ? and next_hop_devname <>'UA'", con)
             vtpippathcmd.Parameters.AddWithValue("@dev_name", If(nextdevname, ""))
 
             sshdr1 = vtpippathcmd.ExecuteReader()
@@ -2467,10 +2467,11 @@ Partial Module modcon
                 If fetch_deviceid(trunknxtdevice) = 2 Then
                     myvtpmode = fetch_vtpmode(nextdevname)
                     nxtdevvtpdomain = fetch_vtpdomainname(trunknxtdevice)
-                    nxtdevvtppass = fetch_vtppass(nextdevname)
-                    deviceotdtrunkmode = fetch_trunkmode(trunknxtdevice, curdevinterface)
+                    nxtdevvtppass = fetch_vtppass(trunknxtdevice)
+                    deviceotdtrunkmode = fetch_trunkmode(trunknxtdevice, nextdevinname)
                 End If
             Loop
+            sshdr1.Close()
         End If
         ' return true if domain name, password and trunk modes match
         If nxtdevvtpmode = "transparent" Then
