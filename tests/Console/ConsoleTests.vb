@@ -119,4 +119,28 @@ Public Class ConsoleTests
             frm.Dispose()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub SpanningTreeRootTieGoesToTheTiedSwitchWithTheLowestMac()
+        Dim frm = Cli.Open()
+        Try
+            Cli.Line(frm, "")
+            Ui.Closing(Sub() frm.cmdnetwdgm.PerformClick(), Sub(f)
+                                                                CType(f, CCNADSim.frmnetdgm).cmbodevlist.SelectedItem = "SW1"
+                                                                CType(f, CCNADSim.frmnetdgm).butselandexit.PerformClick()
+                                                            End Sub)
+            Cli.Line(frm, "enable")
+            ' The seeded tree lacks "show spanning-tree". SW1 and SW2 tie on the lowest priority; SW3, with a higher
+            ' priority, has the lowest MAC.
+            Db.Sql("insert into tblsublabcmds1 values (990,'spanning-tree',0,0,NULL,NULL,NULL,0,NULL,'Spanning tree topology',35,NULL)")
+            Db.Sql("insert into stp_info (devnum, devname, switch_priority, hello_time, max_age, forward_time) values (4, 'SW1', 4096, '2', '20', '15'), (5, 'SW2', 4096, '2', '20', '15'), (6, 'SW3', 32768, '2', '20', '15')")
+            Db.Sql("insert into switch_macaddr (mac_addr, dev_name) values ('0000.0c00.0002', 'SW1'), ('0000.0c00.0003', 'SW2'), ('0000.0c00.0001', 'SW3')")
+            Assert.Contains("This bridge is the root", Cli.Line(frm, "show spanning-tree"))
+        Finally
+            Db.Sql("delete from tblsublabcmds1 where tbl_index = 990")
+            Db.Sql("delete from stp_info")
+            Db.Sql("delete from switch_macaddr")
+            frm.Dispose()
+        End Try
+    End Sub
 End Class
