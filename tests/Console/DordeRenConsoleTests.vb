@@ -43,4 +43,23 @@ Public Class DordeRenConsoleTests
         Assert.True(cp.trdevconf.Enabled)
         Ui.CloseAll()
     End Sub
+
+    <Fact>
+    Public Sub StandbyTieIsSettledByEachPeersOwnAddress()
+        Dim c = OpenConsole()
+        Db.Con = Function() modciscocp.con
+        Try
+            Cli.Line(c, "")
+            Cli.Line(c, "enable")
+            ' The seeded tree lacks "show standby". R1 (192.168.1.1) ties on priority with two peers in group 1: the
+            ' first one found has a lower address (R2, 10.1.1.2), the second a higher one (192.168.1.10).
+            Db.Sql("insert into tblsublabcmds1 values (991,'standby',0,0,NULL,NULL,NULL,0,NULL,'Hot standby protocol information',9,NULL)")
+            Db.Sql("insert into tbl_hsrpinfo (ref_dev, standby_ip, standby_grpno, interface_name, virtual_macaddr, ref_devip) values (1, '192.168.1.254', 1, 'FastEthernet0/0', '0000.0c07.ac01', '192.168.1.1'), (2, '192.168.1.254', 1, 'Serial0/0', '0000.0c07.ac01', 'UA'), (4, '192.168.1.254', 1, 'Ethernet0', '0000.0c07.ac01', 'UA')")
+            Assert.Contains("State is Standby", Cli.Line(c, "show standby"))
+        Finally
+            Db.Sql("delete from tblsublabcmds1 where tbl_index = 991")
+            Db.Sql("delete from tbl_hsrpinfo")
+            Ui.CloseAll()
+        End Try
+    End Sub
 End Class
