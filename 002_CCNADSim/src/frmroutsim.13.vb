@@ -394,8 +394,8 @@ Partial Public Class frmroutsim
                 oleDbCmd = New OleDb.OleDbCommand("select * from device where Device_Name = ? ", con)
                 oleDbCmd.Parameters.AddWithValue("?", devname)
                 oledbdr1 = oleDbCmd.ExecuteReader()
-                ' If no device row has that name, devstr keeps the previous device's value, or ""
-                ' for the first device.
+                ' If no device row has that name, devstr is written empty.
+                devstr = ""
                 If oledbdr1.HasRows = True Then
                     oledbdr1.Read()
                     devstr = oledbdr1.Item(1)
@@ -429,6 +429,7 @@ Partial Public Class frmroutsim
                 oleDbCmd = New OleDb.OleDbCommand("select * from device where Device_Name = ? ", con)
                 oleDbCmd.Parameters.AddWithValue("?", devname)
                 oledbdr1 = oleDbCmd.ExecuteReader()
+                devstr = ""
                 If oledbdr1.HasRows = True Then
                     oledbdr1.Read()
                     devstr = oledbdr1.Item(1)
