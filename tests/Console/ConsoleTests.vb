@@ -143,4 +143,23 @@ Public Class ConsoleTests
             frm.Dispose()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub EnableSecretIsAskedForWhenTheConsoleStartsAgain()
+        Dim frm = Cli.Open()
+        Try
+            Cli.Line(frm, "")
+            Cli.Line(frm, "enable")
+            Cli.Line(frm, "configure terminal")
+            Cli.Line(frm, "enable secret cisco")
+            Cli.Line(frm, "end")
+            Cli.Line(frm, "disable")
+            Cli.Line(frm, "exit")
+            Cli.Line(frm, "")
+            Assert.Equal("password:", Cli.Line(frm, "enable").Trim())
+            Assert.Equal("R1#", Cli.Line(frm, "cisco").Trim())
+        Finally
+            frm.Dispose()
+        End Try
+    End Sub
 End Class
