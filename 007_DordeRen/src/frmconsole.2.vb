@@ -149,6 +149,7 @@ Partial Public Class frmconsole
                 cmdins.Parameters.AddWithValue("?", inname)
                 cmdins.Parameters.AddWithValue("?", nexthopdev)
                 cmdins.Parameters.AddWithValue("?", nexthopint)
+                cmdins.ExecuteNonQuery()
             End While
             dtrdt.Close()
         End While
@@ -318,9 +319,11 @@ Partial Public Class frmconsole
         cmdigrp = New OleDbCommand("UPDATE " & eiiptbl & " SET nw_protocol = 'd',ip = 'UA',mask = 'UA',next_hopip = 'UA',next_hopmask = 'UA',nwnum = 'UA',metric = 0,int_status = false,in_acl_num=-1,out_acl_num=-1,nat_outside_int= false ", con)
         cmdigrp.ExecuteNonQuery()
 
-        cmdigrp = New OleDbCommand("UPDATE " & eiiptbl & " SET int_status = true where ref = 4  ")
+        cmdigrp = New OleDbCommand("UPDATE " & eiiptbl & " SET int_status = true where ref = 4  ", con)
+        cmdigrp.ExecuteNonQuery()
 
         cmddelrip = New OleDbCommand("DELETE * From " & eiiptbl & " where int_name like '" & intname & "' ", con)
+        cmddelrip.ExecuteNonQuery()
 
         ' 100 is the standard BGP default local preference.
         cmdbgp = New OleDbCommand("update " & bgpiptbl & " set nw_protocol = 'd',ip_add = 'UA',mask_add = 'UA',next_hopip = 'UA',next_hopmask = 'UA',as_number=0,metric=0,int_status =false,local_pref=100", con)
@@ -484,7 +487,7 @@ Partial Public Class frmconsole
         fname = gstrpath & expfilepath
         If (File.Exists(fname)) Then
             Dim fp As New FileStream(fname, FileMode.Open, FileAccess.Read)
-            Dim sr As New StreamReader(fp)
+            Using sr As New StreamReader(fp)
             While sr.Peek() <> -1
                 data = sr.ReadLine()
                 data = Trim(data)
@@ -542,7 +545,7 @@ Partial Public Class frmconsole
                 End If
             End While
             ' A last record with no closing "EOR" line is never inserted.
-            sr.Close()
+            End Using
         End If
     End Sub
 
