@@ -403,6 +403,7 @@ Partial Public Class frmconsole
         Dim adp As OleDb.OleDbDataAdapter
         Dim dt As New DataTable
         adp = New OleDb.OleDbDataAdapter("select * from " & rvblestble & " where Config_Variable = 'secret_password'", con)
+        adp.Fill(dt)
 
         For Each tmprow As DataRow In dt.Rows
 
