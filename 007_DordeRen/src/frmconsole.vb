@@ -248,6 +248,7 @@ Partial Public Class frmconsole
         If System.IO.File.Exists(fname) Then
             Dim fs As System.IO.FileStream = New System.IO.FileStream(fname, System.IO.FileMode.Open, IO.FileAccess.Read)
             Dim sr As System.IO.StreamReader = New System.IO.StreamReader(fs)
+            Try
 
 
             Do While sr.Peek <> -1
@@ -328,7 +329,9 @@ Partial Public Class frmconsole
 
             Loop
 
-            sr.Close()
+            Finally
+                sr.Close()
+            End Try
         End If
         procto_addnexthopdet()
     End Sub
