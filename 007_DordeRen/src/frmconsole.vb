@@ -284,6 +284,9 @@ Partial Public Class frmconsole
                     intcount = 0
                     Exit Do
                 End If
+                If strline = "<switchmacaddress>" Then
+                    Exit Do
+                End If
 
 
                 If InStr(strline, "<R") = 0 And InStr(strline, "<PC") = 0 And InStr(strline, "<SW") = 0 And InStr(strline, "<WS") = 0 And InStr(strline, "<2950") = 0 Then
