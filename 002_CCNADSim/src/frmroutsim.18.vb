@@ -393,6 +393,9 @@ L1:
                     i = 0
                     Exit While
                 End If
+                If strline = "<switchmacaddress>" Then
+                    Exit While
+                End If
                 If (InStr(strline, "<R", CompareMethod.Binary) Or InStr(strline, "<PC", CompareMethod.Binary) Or InStr(strline, "<SW", CompareMethod.Binary) Or InStr(strline, "<WS", CompareMethod.Binary) Or InStr(strline, "<2950", CompareMethod.Binary)) = 0 Then
                     If InStr(strline, "<", CompareMethod.Binary) > 0 Then
                         If Trim(fname1) <> "" Then
