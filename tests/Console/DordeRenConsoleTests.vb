@@ -62,4 +62,20 @@ Public Class DordeRenConsoleTests
             Ui.CloseAll()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub EnableSecretIsAskedForWhenTheConsoleStartsAgain()
+        Dim c = OpenConsole()
+        Cli.Line(c, "")
+        Cli.Line(c, "enable")
+        Cli.Line(c, "configure terminal")
+        Cli.Line(c, "enable secret cisco")
+        Cli.Line(c, "end")
+        Cli.Line(c, "disable")
+        Cli.Line(c, "exit")
+        Cli.Line(c, "")
+        Assert.Equal("password:", Cli.Line(c, "enable").Trim())
+        Assert.Equal("R1#", Cli.Line(c, "cisco").Trim())
+        Ui.CloseAll()
+    End Sub
 End Class
