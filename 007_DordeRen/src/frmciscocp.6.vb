@@ -117,6 +117,7 @@ Partial Public Class frmciscocp
 
             Dim fs As New FileStream(fname, FileMode.Open, FileAccess.Read)
             Dim sr As New StreamReader(fs)
+            Try
 
             Do While sr.Peek() <> -1
                 line = sr.ReadLine()
@@ -174,7 +175,9 @@ Partial Public Class frmciscocp
 
             Loop
 
-            sr.Close()
+            Finally
+                sr.Close()
+            End Try
         End If
     End Sub
     ''' <summary>
@@ -263,7 +266,7 @@ Partial Public Class frmciscocp
 
         Dim line As String
         Dim sdevname As String
-        Dim rd As OleDbDataReader
+        Dim rd As OleDbDataReader = Nothing
         Dim cnt As Integer
         Dim col_cnt As Integer
         Dim column_name As String
@@ -272,6 +275,7 @@ Partial Public Class frmciscocp
         If File.Exists(fname) Then
             Dim fs As New FileStream(fname, FileMode.Open, FileAccess.Read)
             Dim sr As New StreamReader(fs)
+            Try
 
             Do While sr.Peek() <> -1
                 line = sr.ReadLine()
@@ -359,8 +363,10 @@ Partial Public Class frmciscocp
                 End If
 
             Loop
-            rd.Close()
-            sr.Close()
+            Finally
+                If rd IsNot Nothing Then rd.Close()
+                sr.Close()
+            End Try
         End If
 
 
@@ -373,7 +379,7 @@ Partial Public Class frmciscocp
 
         Dim line As String
         Dim sdevname As String
-        Dim rd As OleDbDataReader
+        Dim rd As OleDbDataReader = Nothing
         Dim cnt As Integer
         Dim col_cnt As Integer
         Dim column_name As String
@@ -382,6 +388,7 @@ Partial Public Class frmciscocp
         If File.Exists(fname) Then
             Dim fs As New FileStream(fname, FileMode.Open, FileAccess.Read)
             Dim sr As New StreamReader(fs)
+            Try
 
             Do While sr.Peek() <> -1
                 line = sr.ReadLine()
@@ -460,8 +467,10 @@ Partial Public Class frmciscocp
                 End If
 
             Loop
-            rd.Close()
-            sr.Close()
+            Finally
+                If rd IsNot Nothing Then rd.Close()
+                sr.Close()
+            End Try
         End If
 
 
