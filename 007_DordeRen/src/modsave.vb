@@ -1616,6 +1616,7 @@ Module modsave
             '******************
             Dim myfile As New System.IO.FileStream(fname, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             Dim reader As New System.IO.StreamReader(myfile)
+            Try
 
             Do While reader.Peek <> -1
                 tmpstr = reader.ReadLine
@@ -1678,7 +1679,9 @@ Module modsave
                 End If
 
             Loop
-            reader.Close()
+            Finally
+                reader.Close()
+            End Try
 
         End If
     End Sub
@@ -1780,6 +1783,8 @@ Module modsave
             '-------------
             Dim myfile As New System.IO.FileStream(fname, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             Dim reader As New System.IO.StreamReader(myfile)
+            Dim cmd5 As OleDbDataReader = Nothing
+            Try
 
             Dim tmpstr As String
 
@@ -1815,7 +1820,6 @@ Module modsave
 
             Dim rowid As Integer = 2
             Dim cmd501 As New OleDbCommand("select * from " & osdevtble & " ", con)
-            Dim cmd5 As OleDbDataReader
             cmd5 = cmd501.ExecuteReader
             cmd5.Read()
             Dim intnocols As Integer = cmd5.FieldCount
@@ -1867,8 +1871,10 @@ Module modsave
                 End If
 
             Loop
-            cmd5.Close()
-            reader.Close()
+            Finally
+                If cmd5 IsNot Nothing Then cmd5.Close()
+                reader.Close()
+            End Try
 
         End If
 
@@ -1880,6 +1886,8 @@ Module modsave
 
             Dim myfile As New System.IO.FileStream(fname, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             Dim reader As New System.IO.StreamReader(myfile)
+            Dim cmd5 As OleDbDataReader = Nothing
+            Try
 
             Dim tmpstr As String
 
@@ -1913,7 +1921,6 @@ Module modsave
 
             Dim rowid As Integer = 2
             Dim cmd501 As New OleDbCommand("select * from " & tbl_nat_dev & " ", con)
-            Dim cmd5 As OleDbDataReader
             cmd5 = cmd501.ExecuteReader
             cmd5.Read()
 
@@ -1969,8 +1976,10 @@ Module modsave
                 End If
 
             Loop
-            cmd5.Close()
-            reader.Close()
+            Finally
+                If cmd5 IsNot Nothing Then cmd5.Close()
+                reader.Close()
+            End Try
         End If
 
     End Sub
