@@ -182,6 +182,8 @@ Partial Public Class frmciscocp
                 BGPInfoStr = ""
                 intcnt = 0
                 Exit While
+            ElseIf strline = "BGPneg-Information" Then
+                Exit While
             Else
                 If (InStr(strline, "<R") Or InStr(strline, "<PC") Or InStr(strline, "<SW") Or InStr(strline, "<WS") Or InStr(strline, "<2950")) = 0 Then
                     If InStr(strline, "<") > 0 Then
