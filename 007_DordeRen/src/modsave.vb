@@ -3216,6 +3216,7 @@ Module modsave
             If intexppathstartind > 0 Then
                 expfilepath = Mid(expfilepath, intexppathstartind)
                 expfilepath = "\" & expfilepath
+                intexppathendind = InStr(expfilepath, "certsim")
             End If
 
 
