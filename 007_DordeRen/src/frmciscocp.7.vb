@@ -584,6 +584,7 @@ Partial Public Class frmciscocp
         If idx > 0 Then
             expfilepath = Mid(expfilepath, idx)
             expfilepath = "\" + expfilepath
+            idx1 = InStr(expfilepath, "certsim")
         End If
         If (idx1 > 0) Then
             expfilepath = Mid(expfilepath, idx1)
