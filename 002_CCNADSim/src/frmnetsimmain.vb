@@ -43,7 +43,8 @@ Public Class frmnetsimmain
 
             If blngot_ccp = False And blnisfrunning = False And blngot_netdes = False Then
                 Try
-                    For Each objfrm In Application.OpenForms
+                    For i As Integer = Application.OpenForms.Count - 1 To 0 Step -1
+                        objfrm = Application.OpenForms(i)
                         If objfrm.name = "frmlabs" Then
                             objfrm.close()
                         End If
