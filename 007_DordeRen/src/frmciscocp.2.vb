@@ -190,7 +190,8 @@ Partial Public Class frmciscocp
                     gstrprevlabname = ""
                     ' Errors while closing frmlabs are ignored, so the main form still closes.
                     Try
-                        For Each fm As Object In Application.OpenForms
+                        For i As Integer = Application.OpenForms.Count - 1 To 0 Step -1
+                            Dim fm As Object = Application.OpenForms(i)
                             If fm.name = "frmlabs" Then
                                 fm.close()
                                 fm.dispose()
