@@ -104,7 +104,7 @@ Public Class ConsoleTests
     End Sub
 
     <Fact>
-    Public Sub SwitchBriefShowsTheVlan1LineAndProtocolStates()
+    Public Sub SwitchShowsTheVlan1StatesAndItsRunningConfig()
         Dim frm = Cli.Open()
         Try
             Cli.Line(frm, "")
@@ -115,6 +115,7 @@ Public Class ConsoleTests
             Cli.Line(frm, "enable")
             Dim vlan1 = Cli.Line(frm, "show ip interface brief").Split({vbCrLf}, StringSplitOptions.None).First(Function(l) l.StartsWith("vlan 1 "))
             Assert.EndsWith("Manual administratively down down", String.Join(" ", vlan1.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)))
+            Assert.Contains("interface FastEthernet0/12", Cli.Line(frm, "show running-config"))
         Finally
             frm.Dispose()
         End Try
