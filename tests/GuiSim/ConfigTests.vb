@@ -48,6 +48,9 @@ Public Class ConfigTests
         r.cbodirection.Text = "From inside to outside"
         Assert.Empty(Click(r, "butok"))
         Assert.Equal({"192.168.1.10|10.1.1.5"}, Db.Rows("select inside_local, inside_global from nat_inout"))
+        Done(cp, Form(Of frmNATConfiguration)())
+        Node(cp, "Basic NAT")
+        Assert.Equal("10.1.1.5", Form(Of frmNATConfiguration)().dgnatdet.Rows(0).Cells(1).Value)
     End Sub
 
     <Fact>
