@@ -19,6 +19,14 @@ Friend NotInheritable Class Cli
         Process.Start("twm").WaitForExit(1000)
     End Sub
 
+    ' Picks a device in N/W Diagram and presses Select & Exit, as the user does.
+    Shared Sub Pick(frm As CCNADSim.frmroutsim, device As String)
+        Ui.Closing(Sub() frm.cmdnetwdgm.PerformClick(), Sub(f)
+                                                            CType(f, CCNADSim.frmnetdgm).cmbodevlist.SelectedItem = device
+                                                            CType(f, CCNADSim.frmnetdgm).butselandexit.PerformClick()
+                                                        End Sub)
+    End Sub
+
     Shared Function Box(frm As Form) As TextBox
         Return CType(frm.GetType().GetProperty("txtconsole", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm), TextBox)
     End Function

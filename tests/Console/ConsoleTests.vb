@@ -91,10 +91,7 @@ Public Class ConsoleTests
     Public Sub NetworkDiagramPicksTheDeviceAndExitCloses()
         Dim frm = Cli.Open()
         Cli.Line(frm, "")
-        Ui.Closing(Sub() frm.cmdnetwdgm.PerformClick(), Sub(f)
-                                                            CType(f, CCNADSim.frmnetdgm).cmbodevlist.SelectedItem = "R2"
-                                                            CType(f, CCNADSim.frmnetdgm).butselandexit.PerformClick()
-                                                        End Sub)
+        Cli.Pick(frm, "R2")
         Assert.EndsWith(vbCrLf & "R2>", Cli.Box(frm).Text)
         Assert.Equal("R2#", Cli.Line(frm, "enable").Trim())
         CCNADSim.modsave.blnisfrunning = True
@@ -108,10 +105,7 @@ Public Class ConsoleTests
         Dim frm = Cli.Open()
         Try
             Cli.Line(frm, "")
-            Ui.Closing(Sub() frm.cmdnetwdgm.PerformClick(), Sub(f)
-                                                                CType(f, CCNADSim.frmnetdgm).cmbodevlist.SelectedItem = "SW1"
-                                                                CType(f, CCNADSim.frmnetdgm).butselandexit.PerformClick()
-                                                            End Sub)
+            Cli.Pick(frm, "SW1")
             Cli.Line(frm, "enable")
             Dim vlan1 = Cli.Line(frm, "show ip interface brief").Split({vbCrLf}, StringSplitOptions.None).First(Function(l) l.StartsWith("vlan 1 "))
             Assert.EndsWith("Manual administratively down down", String.Join(" ", vlan1.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)))
@@ -126,10 +120,7 @@ Public Class ConsoleTests
         Dim frm = Cli.Open()
         Try
             Cli.Line(frm, "")
-            Ui.Closing(Sub() frm.cmdnetwdgm.PerformClick(), Sub(f)
-                                                                CType(f, CCNADSim.frmnetdgm).cmbodevlist.SelectedItem = "SW1"
-                                                                CType(f, CCNADSim.frmnetdgm).butselandexit.PerformClick()
-                                                            End Sub)
+            Cli.Pick(frm, "SW1")
             Cli.Line(frm, "enable")
             ' The seeded tree lacks "show spanning-tree". SW1 and SW2 tie on the lowest priority; SW3, with a higher
             ' priority, has the lowest MAC.
