@@ -47,12 +47,12 @@ Partial Module modciscocp
                     cmd = New OleDbCommand("update aaaservtbl set tacacshost=?,tacacskey=? where dev_no=" & devnum, con)
                     ' For "tacacs-server host H key K" the host is word 2 and the key is word 4.
                     cmd.Parameters.AddWithValue("@tacacshost", rec1(2))
-                    cmd.Parameters.AddWithValue("@tacacskey", rec1(4))
+                    cmd.Parameters.AddWithValue("@tacacskey", If(UBound(rec1) > 3, rec1(4), ""))
                     cmd.ExecuteNonQuery()
                 Else
                     cmd = New OleDbCommand("insert into aaaservtbl(dev_no,tacacshost,tacacskey) values(" & devnum & ",?,?)", con)
                     cmd.Parameters.AddWithValue("@tacacshost", rec1(2))
-                    cmd.Parameters.AddWithValue("@tacacskey", rec1(4))
+                    cmd.Parameters.AddWithValue("@tacacskey", If(UBound(rec1) > 3, rec1(4), ""))
                     cmd.ExecuteNonQuery()
                 End If
                 dtread.Close()
@@ -240,7 +240,9 @@ Partial Module modciscocp
         cmd = New OleDbCommand("select * from MPLS_prot_det  where interface_name=? and dev_num=" & intdev_num, con)
         cmd.Parameters.AddWithValue("@interface_name", If(strintname, ""))
         dtread = cmd.ExecuteReader()
-        If (dtread.HasRows) Then
+        Dim blnexists As Boolean = dtread.HasRows
+        dtread.Close()
+        If (blnexists) Then
             Return True
         Else
             Return False
@@ -435,6 +437,7 @@ Partial Module modciscocp
                 Else
                     response = "Peer group name doesn't exist"
                 End If
+                dtread.Close()
             End If
         End If
     End Sub
