@@ -469,6 +469,7 @@ Partial Module modciscocp
             If rs4(1) = des_ip And rs4(0) = start_dev And rs4(1) <> "UA" And b_cefenabled = True Then
                 response = vbCrLf & "Sending 5, 100-byte MPLS Echos to " & des_ip & " ," & vbCrLf & "timeout is 2 seconds, send interval is 0 msec:" & vbCrLf & vbCrLf & "Codes '!' - success, 'Q' - request not sent, '.' - timeout," & vbCrLf & vbCrLf & "'L' - labeled output interface, 'B' - unlabeled output interface," & vbCrLf & "'D' - DS Map mismatch, 'F' - no FEC mapping, 'f' - FEC mismatch," & vbCrLf & "'M' - malformed request, 'm' - unsupported tlvs, 'N' - no label entry," & vbCrLf & "'P' - no rx intf label prot, 'p' - premature termination of LSP," & vbCrLf & "'R' - transit router, 'I' - unknown upstream index," & vbCrLf & "'X' - unknown return code, 'x' - return code 0" & vbCrLf & vbCrLf & "Type escape sequence to abort." & vbCrLf & "!!!!!!" & vbCrLf & "Success rate is 100 percent (5/5)"
                 b_ping_success = True
+                rs4.Close()
                 Return b_ping_success
             End If
         Loop
@@ -558,6 +559,7 @@ Partial Module modciscocp
                     pingsuccess = True
                 Else
                     pingsuccess = False
+                    rs.Close()
                     Exit For
 
                 End If
