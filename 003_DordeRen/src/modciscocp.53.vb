@@ -43,6 +43,7 @@ Partial Module modciscocp
                 src_intip = nxt_level(count)
                 ReDim Preserve used_ip(uipcntr)
                 ReDim path(intcntr)
+                blnused_ipfnd = False
                 For l = 0 To UBound(used_ip, 1)
                     If src_intip = used_ip(l) Then
                         blnused_ipfnd = True
@@ -85,7 +86,7 @@ Partial Module modciscocp
 
             dr.Close()
         ElseIf dev_used_ind <> 1 Then
-            myCom = New OleDbCommand("SELECT [" & rdevtble & "].[dev_name], [" & riptbl & "].[mask] FROM " & rdevtble & " INNER JOIN " & riptbl & " ON [" & rdevtble & "].[dev_no]=[" & riptbl & "].[ref] where [" & riptbl & "].[ip] = ? ", con)
+            myCom = New OleDbCommand("SELECT [" & rdevtble & "].[dev_name], [" & riptbl & "].[mask], [" & riptbl & "].[int_name] FROM " & rdevtble & " INNER JOIN " & riptbl & " ON [" & rdevtble & "].[dev_no]=[" & riptbl & "].[ref] where [" & riptbl & "].[ip] = ? ", con)
             myCom.Parameters.AddWithValue("@ip", If(srcint_ip, ""))
             dr = myCom.ExecuteReader
             If dr.HasRows Then
@@ -94,7 +95,7 @@ Partial Module modciscocp
                 nexthop_ip = srcint_ip
                 nexthop_mask = dr.Item(1)
                 current_dev = dr.Item(0)
-                nxt_int_name = dr.Item(4)
+                nxt_int_name = dr.Item(2)
             End If
             dr.Close()
 
@@ -173,11 +174,11 @@ Partial Module modciscocp
                 If dr.Item(1) <> "" And dr.Item(1) <> "UA" Then
                     nxt_ip_add = dr.Item(1)
                     nxt_int_name = dr.Item(2)
-                    o = functoret_devnumfrom_routdevtable(dr.Item(2))
-                    mplsen = checkmplsenabled(nxt_int_name, o, dr.Item(2))
+                    o = functoret_devnumfrom_routdevtable(dr.Item(0))
+                    mplsen = checkmplsenabled(nxt_int_name, o, dr.Item(0))
                     blnifupip = interfaceup_check(nxt_ip_add)
                 End If
-                If dr.Item(1) <> nexthop_ip And (dr.Item(1) <> "UA" And dr.Item(1) <> "") And StrComp(dr.Item(1), "Unassigned", CompareMethod.Text) <> 0 And dr.Item(1) <> ip_current And dr.Item(1) <> ip_prev Then
+                If dr.Item(1) <> nexthop_ip And (dr.Item(1) <> "UA" And dr.Item(1) <> "") And StrComp(dr.Item(1), "Unassigned", CompareMethod.Text) <> 0 And dr.Item(1) <> ip_current And dr.Item(1) <> ip_prev And mplsen = True And blnifupip = True Then
                     If InStr(UCase(nxt_int_name), "LOOPBACK") = 0 Then
                         strarymshpsrcdevs0(lcntr) = dr.Item(1)
                         lcntr = lcntr + 1
@@ -267,13 +268,14 @@ Partial Module modciscocp
                 dr.Read()
                 If nexthop_dev1 <> dr.Item(0) Then
                     strdev = dr.Item(0)
+                    dr.Close()
                     Exit For
                 End If
             End If
 
             dr.Close()
         Next
-        nexthop = dr.Item(0)
+        nexthop = strdev
     End Sub
     Private Function fetch_therecords_forsrc1_ip_formpls(ByVal src1_ip As String, ByVal used_ip() As String, ByVal uip_index As Integer, ByVal k As Integer, ByVal ipaddress() As String) As String
 
@@ -382,10 +384,12 @@ Partial Module modciscocp
                 blnintup = interfaceup_check(int_ip)
             End If
             If dr.Item(1) = des_ip And mplsen = True Then
+                dr.Close()
                 calculatepath()
                 GoTo next_nexthop
             End If
         End While
+        dr.Close()
         Dim l As Integer
         l = condfor_l_check1_formpls(strsql, nexthop_ip1, used_ip, mplsen)
         strval = condfor_l_check2_formpls(l, strsql, ipaddress, nexthop_ip1, used_ip, k, nexthop_dev1, nexthop_mask1, blnvalidnxt, uip_index, mplsen)
