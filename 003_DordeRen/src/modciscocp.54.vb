@@ -6,7 +6,8 @@ Imports System.Runtime.InteropServices.Marshal
 Partial Module modciscocp
 
     Private Sub procto_elsecheckfor_l_formpls(ByVal ipaddress() As String, ByVal k As Integer, ByVal used_ip() As String, ByVal nexthop_dev1 As String, ByVal uip_index As Integer)
-        Dim k1, i, j As Integer
+        Dim i, j As Integer
+        Dim k1 As String
         Dim nexthop_devname1, strsql As String
         Dim ip As String
         Dim cmd As OleDbCommand
@@ -33,7 +34,7 @@ Partial Module modciscocp
                              "FROM " & rdevtble & " INNER JOIN " & riptbl &
                              " ON [" & rdevtble & "].[dev_no]=[" & riptbl & "].[ref] where [" & riptbl & "].[ip] = ?"
             cmd = New OleDbCommand(strsql, con)
-            cmd.Parameters.AddWithValue("@ip", CStr(k1))
+            cmd.Parameters.AddWithValue("@ip", ip)
             rsippath = cmd.ExecuteReader
             If rsippath.HasRows Then
                 rsippath.Read()
@@ -109,6 +110,7 @@ Partial Module modciscocp
                 End If
             End If
         Loop
+        rs.Close()
         Return l
     End Function
 
@@ -197,6 +199,7 @@ Partial Module modciscocp
                 blnintfc_check = interfaceup_check(l_ip)
             End If
             If (rs(1) = des_ip) And (blnmplsenabled = True) Then
+                rs.Close()
                 calculatepath()
                 fetch_otheripsformpls = True
                 Exit Function
@@ -213,6 +216,7 @@ Partial Module modciscocp
         nexthop_intname = ""
         cmd = New OleDbCommand(strsql, con)
         devname_path = cmd.ExecuteReader
+        devname_path.Close()
         Dim IpAddress() As String
         ' IpAddress gets l slots, so l must be at least the number of rows that pass the filter
         ' below. With l = 3 the slots are 0 to 2; with l = 0 the array is empty.
@@ -266,6 +270,7 @@ Partial Module modciscocp
             k = -1
             ReDim path(0)
             uip_index1 = 0
+            devname_path.Close()
         End If
         condfor_pathfindformpls_when_kgreaterthanzero(k, IpAddress, uip_index, uip_index1, used_ip, src_ipaddress)
     End Sub
@@ -332,7 +337,7 @@ Partial Module modciscocp
                 Exit Do
             End If
             k = condforpathfind_for_nexthopip_formpls(Ip, src_ipaddress, uip_index, uip_index1, used_ip, k, IpAddress)
-            ReDim IpAddress(0)
+            If k < 0 Then ReDim IpAddress(0)
 
             '''''''''''here count is taken to check the present level branch is completed or not 
             '''''''''''If it is then remove that as well
@@ -418,7 +423,8 @@ Partial Module modciscocp
             ''''''''''destination if true then the desination path is calculated and function got exit
             If (nexthop_ip1 = des_ip) And blnmplsen Then
                 calculatepath()
-                ' The result has not been assigned yet, so this early exit returns 0.
+                ' A negative result tells the caller the walk is complete.
+                condforpathfind_for_nexthopip_formpls = -1
                 Exit Function
             Else
                 ''''''''''''' here next hop ip is send to find whether any other ip is having connection with next hop ip
@@ -439,9 +445,13 @@ Partial Module modciscocp
             '''''''''''' turns to the previous recursive condition if the next hop ip is traveled before
 
             k = k - 1
-            ' Drops the last hop. A one-entry path becomes an empty array.
-            path_cnt = UBound(path) - 1
-            ReDim Preserve path(path_cnt)
+            ' Drops the last hop. A one-entry path becomes a single empty slot.
+            If UBound(path) > 0 Then
+                path_cnt = UBound(path) - 1
+                ReDim Preserve path(path_cnt)
+            Else
+                ReDim path(0)
+            End If
         End If
         condforpathfind_for_nexthopip_formpls = k
     End Function
