@@ -82,7 +82,7 @@ Partial Module modciscocp
                         newname += 1
                     Next
 
-                    newcommand = scmds(0) & " " & scmds(1) & " " & scmds(2) & " " & scmds(3) & " " & scmds(4) & " " & scmds(5) & " " & scmds(6) & " " & scmds(7) & " " & scmds(8)
+                    newcommand = scmds(0) & " " & scmds(1) & " " & scmds(2) & " " & scmds(3) & " " & scmds(4) & " " & scmds(5) & " " & scmds(6) & " " & scmds(7) & " " & scmds(8) & " " & scmds(9)
                     ' Interface and subinterface modes go to add_int_details, except for device
                     ' index 2, which goes through ConfigureDevice like every other mode.
                     If (prompt = "(config-if)#" Or prompt = "(config-subif)#") And dev_used_ind <> 2 Then
@@ -252,7 +252,7 @@ Partial Module modciscocp
                     index += 1
                     newname += 1
                 Next
-                newcommand = scmds(0) & " " & scmds(1) & " " & scmds(2) & " " & scmds(3) & " " & scmds(4) & " " & scmds(5) & " " & scmds(6) & " " & scmds(7) & " " & scmds(8)
+                newcommand = scmds(0) & " " & scmds(1) & " " & scmds(2) & " " & scmds(3) & " " & scmds(4) & " " & scmds(5) & " " & scmds(6) & " " & scmds(7)
 
                 If (prompt = "(config-if)#" Or prompt = "(config-subif)#") And dev_used_ind <> 2 Then
                     Call add_int_details(rvbles, newcommand)
