@@ -70,6 +70,7 @@ Partial Module modciscocp
             For k = routlen To 0 Step -1
                 da1 = New OleDbDataAdapter("SELECT * from " & rvblestble & " where Config_Variable = ? ", con)
                 da1.SelectCommand.Parameters.AddWithValue("?", If(routvbles(k), ""))
+                dt1.Clear()
                 da1.Fill(dt1)
                 For Each r As DataRow In dt1.Rows
                     For Each c As DataColumn In dt1.Columns
@@ -110,7 +111,7 @@ Partial Module modciscocp
             strcmd = New OleDbCommand("select * from device where Device_Name = ?", con)
             strcmd.Parameters.AddWithValue("?", strdevName)
             Dim ds3 As OleDbDataReader = strcmd.ExecuteReader()
-            Dim ios_verno As Integer
+            Dim ios_verno As Integer = 0
             If ds3.HasRows Then
                 ds3.Read()
                 ios_verno = ds3.Item(0)
@@ -290,8 +291,8 @@ Partial Module modciscocp
 
                                 If Not ds3.HasRows Then
                                     ds3.Read()
-                                    rowoccd = True
                                     If strdevname1 <> "UA" Then
+                                        rowoccd = True
 
                                         ' Devices found during the walk are recorded against the
                                         ' outer row's device, interface and address, so every
@@ -442,9 +443,9 @@ Partial Module modciscocp
 
         ElseIf countval = 1 Then
 
-            ' Without a wildcard, this LIKE matches the stored command text exactly.
+            ' The prefix pattern finds the single command that starts with the typed word.
             strcmd = New OleDbCommand("SELECT * From tblsublabcmds WHERE command like ? and commandprompt = ? and ref = " & dev_used_ind & " order by command ", con)
-            strcmd.Parameters.AddWithValue("?", If(cmds(0), ""))
+            strcmd.Parameters.AddWithValue("?", srchvble)
             strcmd.Parameters.AddWithValue("?", If(prompt, ""))
             ds1 = strcmd.ExecuteReader()
             ds1.Read()
