@@ -128,7 +128,7 @@ Partial Module modciscocp
         Dim strval
         Select Case fldtype
             Case "System.String"
-                strval = "'" & fldval & "'"
+                strval = "'" & Replace(fldval & "", "'", "''") & "'"
             Case "System.Int32"
                 strval = Val(fldval)
             Case "System.Boolean"
