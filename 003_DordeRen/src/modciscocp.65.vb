@@ -16,6 +16,7 @@ Partial Module modciscocp
         If IO.File.Exists(fname) Then
             Dim fs As New IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
             Dim sfile As New IO.StreamReader(fs)
+            Try
             ' Lines before the marker are skipped. Without the marker the whole stream is consumed
             ' and the section loop reads nothing.
             Do While sfile.Peek() <> -1
@@ -32,6 +33,7 @@ Partial Module modciscocp
             ' end so the table keeps its usual columns.
             cmd = New OleDb.OleDbCommand("ALTER TABLE " & frmaptble & " ADD COLUMN rec_index NUMBER ", con) ' added this column to keep the records in the right index 
             cmd.ExecuteNonQuery()
+            Try
             cmd = New OleDb.OleDbCommand("select * from " & frmaptble & " ", con)
             dataread = cmd.ExecuteReader()
             dataread.Read()
@@ -80,7 +82,7 @@ Partial Module modciscocp
 
                     ' Value lines fill columns in table order, starting at index 1. rc goes back
                     ' to 1 at each header, and lines past the last column are ignored.
-                    If rc < k Then
+                    If rc < k - 1 Then
                         s2 = dataread.GetName(rc)
                         ' Boolean text goes into the SQL unquoted as a Jet literal, and every
                         ' other value is bound as a parameter. The column name comes from the
@@ -99,8 +101,15 @@ Partial Module modciscocp
             Loop
             dataread.Close()
             sfile.Close()
+            Finally
+            If dataread IsNot Nothing Then dataread.Close()
+            If dataread2 IsNot Nothing Then dataread2.Close()
             cmd = New OleDb.OleDbCommand("ALTER TABLE " & frmaptble & " DROP COLUMN rec_index ", con)
             cmd.ExecuteNonQuery()
+            End Try
+            Finally
+            sfile.Close()
+            End Try
 
         End If
     End Sub
@@ -117,6 +126,7 @@ Partial Module modciscocp
         If IO.File.Exists(fname) Then
             Dim ft As New IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
             Dim sr As New IO.StreamReader(ft)
+            Try
             Dim k As Integer
             Do While sr.Peek() <> -1
                 s = sr.ReadLine()
@@ -175,7 +185,9 @@ Partial Module modciscocp
                     count = count + 1
                 End If
             Loop
+            Finally
             sr.Close()
+            End Try
         End If
     End Sub
     ' populateing the tbl_devicenames for storing the coordinates 
