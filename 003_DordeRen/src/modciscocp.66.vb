@@ -334,6 +334,10 @@ Partial Module modciscocp
             ' occurrence, then the next candidate is tried.
             While crifsr >= 0
                 l_1_ip = temp_array(crifsr)
+                out_check = in_out_bound_check(l_1_ip, "outbound_check")
+                out_check1 = in_out_bound_check1(l_1_ip, des_ip, "outbound_check")
+                outcheckforname = inoutboundcheckfornamedaclist(l_1_ip, des_ip, "outbound_check")
+                ref_to_l2_route = l2_routechecking1(l_1_ip)
                 For count = 0 To UBound(used_ip)
                     If l_1_ip = used_ip(count) Then
                         already_used_ip = True
@@ -344,7 +348,11 @@ Partial Module modciscocp
                     already_used_ip = False
                     For count = 0 To UBound(path)
                         If path(count) = l_1_ip Then
-                            ReDim Preserve path(count - 1)
+                            If count > 0 Then
+                                ReDim Preserve path(count - 1)
+                            Else
+                                ReDim path(0)
+                            End If
                             Exit For
                         End If
                     Next
@@ -415,19 +423,20 @@ Partial Module modciscocp
         For count1 As Integer = k To UBound(ipaddress)
             nexte_ip_sourcedev = ipaddress(count1)
             cmd = New OleDbCommand("SELECT [" & rdevtble & "].[dev_name], [" & riptbl & "].[ip] FROM " & rdevtble & " INNER JOIN " & riptbl & " ON [" & rdevtble & "].[dev_no]=[" & riptbl & "].[ref] where [" & riptbl & "].[ip] = ?", con)
-            cmd.Parameters.AddWithValue("?", If(nextipaddress, ""))
+            cmd.Parameters.AddWithValue("?", If(nexte_ip_sourcedev, ""))
             rdr = cmd.ExecuteReader
             If rdr.HasRows Then
                 rdr.Read()
+                rdr_srcip_devname = rdr.Item(0)
                 If sourcedevwithlastipadd <> rdr.Item(0) Then
                     nextip_devname = rdr.Item(0)
+                    rdr.Close()
                     Exit For
                 End If
             End If
             rdr.Close()
 
         Next
-        rdr_srcip_devname = rdr.Item(0)
         def_exist = condtocheck_defaultgateway1(used_ip, sourcedevwithlastipadd, rdr_srcip_devname, nextip_devname, nexthop_dev)
         If def_exist = True Then
             ping_success = False
