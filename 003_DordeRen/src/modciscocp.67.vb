@@ -233,6 +233,7 @@ Partial Module modciscocp
             If osrd.Item(1) = des_ip Then
                 retstr = functoret_destipintname(des_ip)
                 If (InStr(UCase(retstr), "LOOPBACK") > 0) Then
+                    osrd.Close()
                     calculatepath()
                     Exit Function
                 End If
@@ -244,6 +245,7 @@ Partial Module modciscocp
             ' another interface needs int_area_match; the same interface needs equal area numbers.
             ' Inbound list and tunnel tests are waived when the next hop is des_ip itself.
             If ((osrd.Item(1) = des_ip And dest_nat = False And src_nat = False) Or (dest_nat = True And destnat = True) Or (osrd.Item(1) = des_ip And out_glob_des = True)) And l2_strdestrt = True And interfaceup = True And l2_route = True And ((nexthop_ip1 <> osrd.Item(1) And int_area_match = True) Or (nexthop_ip1 = osrd.Item(1) And (nxt_int_area_num = int_area_num))) And (in_check = True Or nexthop_ip1 = des_ip) And (in_check1 = True Or nexthop_ip1 = des_ip) And (incheckforname = True Or nexthop_ip1 = des_ip) And (scasnum = dcasnum) And (ipsectunnel = True Or nexthop_ip1 = des_ip) Then
+                osrd.Close()
                 calculatepath()
                 Exit Function
             End If
