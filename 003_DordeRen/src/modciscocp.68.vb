@@ -12,7 +12,7 @@ Partial Module modciscocp
         Dim nipaddress, present_dev, nexthop_dev As String
         Dim Ipcommand As OleDb.OleDbCommand
         Dim ipDr As OleDb.OleDbDataReader
-        Dim dest_ip As Integer
+        Dim dest_ip As String
         Dim path1 As String
         Dim check_condition1 As Boolean
         present_dev = ""
@@ -29,12 +29,13 @@ Partial Module modciscocp
 
         For ipct As Integer = k To UBound(ipaddress)
             nipaddress = ipaddress(ipct)
-            Ipcommand = New OleDb.OleDbCommand("SELECT [" & rdevtble & "].[dev_name], [" & riptbl & "].[ip] FROM " & rdevtble & " INNER JOIN " & riptbl & " ON [" & rdevtble & "].[dev_no]=[" & riptbl & "].[ref] where [" & riptbl & "].[ip] = '" & dest_ip & "'", con)
+            Ipcommand = New OleDb.OleDbCommand("SELECT [" & rdevtble & "].[dev_name], [" & riptbl & "].[ip] FROM " & rdevtble & " INNER JOIN " & riptbl & " ON [" & rdevtble & "].[dev_no]=[" & riptbl & "].[ref] where [" & riptbl & "].[ip] = '" & nipaddress & "'", con)
             ipDr = Ipcommand.ExecuteReader
             If ipDr.HasRows Then
                 ipDr.Read()
                 If present_dev <> ipDr(0) Then
                     nexthop_dev = ipDr(0)
+                    ipDr.Close()
                     Exit For
                 End If
             End If
@@ -222,6 +223,7 @@ Partial Module modciscocp
                     End If
                 End If
             End If
+            ip11.Close()
         ElseIf InStr(nexthop_int1, "IsdnBri") <> 0 Then
             check_l2 = False
             If l2_isdn_val = True Then
@@ -324,6 +326,7 @@ Partial Module modciscocp
             End If
 
         End While
+        ipdr4.Close()
         Return uip_index
     End Function
 
@@ -364,6 +367,7 @@ Partial Module modciscocp
                     End If
                 End If
             End If
+            ipdr1.Close()
         ElseIf InStr(nexthop_int1, "IsdnBri") <> 0 Then
             l2_status_int = False
             If l2_isdn1 = True Then
@@ -453,6 +457,7 @@ Partial Module modciscocp
                     End If
                 End If
             End If
+            ipdr1.Close()
         ElseIf InStr(current_int1, "IsdnBri") <> 0 Then
             check_nameofint = False
             If check_isdn1 = True Then
@@ -562,7 +567,7 @@ Partial Module modciscocp
                 check_ipDr1.Close()
 
                 ' The first qualifying route wins, and the remaining rows are not read.
-                If StrComp(stnxthopip, "UA", 1) <> 0 And Not (check_used_ip) And def_dev <> current_dev And Not (check_devinterface) And Not (check_source_dev_int) And check_int_status And nexhop_string And ValnDPresStatus Then
+                If StrComp(stnxthopip, "UA", 1) <> 0 And Not (check_used_ip) And sta_dev <> current_dev And Not (check_devinterface) And Not (check_source_dev_int) And check_int_status And nexhop_string And ValnDPresStatus Then
                     condfor_staticcheck1 = True
                     check_ipDr.Close()
                     Exit While
