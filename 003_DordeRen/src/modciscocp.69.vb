@@ -322,6 +322,7 @@ Partial Module modciscocp
             If reader01(1) = des_ip Then
                 Dim ifname As String = functoret_destipintname(des_ip)
                 If InStr(UCase(ifname), "LOOPBACK") > 0 Then
+                    reader01.Close()
                     calculatepath()
                     fetch_otherips = True
                     Exit Function
@@ -335,6 +336,7 @@ Partial Module modciscocp
                     Or reader01(1) = des_ip And out_glob_des) And ip_check _
                     And ip_int_status And area_check And in_check And
                     in_check1 And incheckforname And nextasnumber = nxtdevasnum And ipsectunnel Then
+                reader01.Close()
                 calculatepath()
                 fetch_otherips = True
                 Exit Function
