@@ -159,10 +159,6 @@ Partial Module modciscocp
                     cmdfnd = True
                     checkfor_incompcommand_insixthlevel(strsql, prompttemp)
                     Exit While
-                ElseIf cmdreader.Item(7) = True Then
-                    tblind(5) = cmdreader.Item(0)
-                    checkthecommand_inseventhlevel(cmdtypedsplit(6), prompttemp)
-
                 End If
 
             End If
