@@ -83,6 +83,7 @@ Module modciscocp
                         ' what stops the outer loop.
                         Exit Do
                     End If
+                    dbread1.Close()
                 Loop
                 dbread0.Close()
                 If (same_subnet = True) Then
