@@ -429,8 +429,7 @@ conbin13:
         protocols_route.Parameters.AddWithValue("@ip", If(ipadd, ""))
         Dim proto_reader As OleDb.OleDbDataReader = protocols_route.ExecuteReader
 
-        proto_reader.Read()
-        If proto_reader.Item(0) = prot Then
+        If proto_reader.Read() AndAlso proto_reader.Item(0) = prot Then
             check_routing = True
         End If
         proto_reader.Close()
@@ -499,10 +498,10 @@ conbin13:
 
                             comp_ip = local_int
                             Dim nat_ipsplit() As String = Split(natoutside_ip, ".")
-                            net_check = nat_ipsplit(0)
+                            net_check = Format(CLng(nat_ipsplit(0)), "000")
 
                             For cnt_ip As Integer = 1 To 3
-                                net_check = net_check & nat_ipsplit(cnt_ip)
+                                net_check = net_check & Format(CLng(nat_ipsplit(cnt_ip)), "000")
                             Next cnt_ip
 
                             ' The first pass tests local_int itself. Later passes, entered through
@@ -514,8 +513,11 @@ conjump:
                                 nw_iptemp = Split(comp_ip, ".")
 
                                 If (CDbl(nw_iptemp(3)) + 1) > 255 Then
+                                    nw_iptemp(3) = 0
                                     If CDbl(nw_iptemp(2)) + 1 > 255 Then
+                                        nw_iptemp(2) = 0
                                         If CDbl(nw_iptemp(1)) + 1 > 255 Then
+                                            nw_iptemp(1) = 0
                                             nw_iptemp(0) = CDbl(nw_iptemp(0)) + 1
                                         Else
                                             nw_iptemp(1) = CDbl(nw_iptemp(1)) + 1
@@ -527,9 +529,9 @@ conjump:
                                     nw_iptemp(3) = CDbl(nw_iptemp(3)) + 1
                                 End If
 
-                                net_ip = nw_iptemp(0)
+                                net_ip = Format(CLng(nw_iptemp(0)), "000")
                                 For c As Integer = 1 To 3
-                                    net_ip = net_ip & nw_iptemp(c)
+                                    net_ip = net_ip & Format(CLng(nw_iptemp(c)), "000")
                                 Next c
 
                                 ' Once the candidate passes natoutside_ip by this comparison, the
@@ -565,6 +567,7 @@ conjump:
                             If addr_reader(2) = nat_in_ip And nat_in_ip <> "d" Then
                                 nat_mappedips(UBound(nat_mappedips)) = src_ip1
                                 ReDim Preserve nat_mappedips(UBound(nat_mappedips) + 1)
+                                Continue While
                             End If
                             GoTo conjump
                         End While
