@@ -109,6 +109,7 @@ Partial Module modciscocp
             If valid_check.HasRows Then
                 valid_check.Read()
                 retres = True
+                valid_check.Close()
                 Exit Do
             End If
             valid_check.Close()
@@ -163,8 +164,10 @@ Partial Module modciscocp
                 Loop
                 rread2.Close()
             End If
+            rread1.Close()
 
         Loop
+        rread.Close()
         fetch_interface_iponnatdev = source_dev_int1
     End Function
 
@@ -220,6 +223,8 @@ Partial Module modciscocp
 
                 End If
             Loop
+            rread.Close()
+        Else
             rread.Close()
         End If
         master_ipcheckfor_natdevice = source_dev_int1
