@@ -7,7 +7,7 @@ Partial Module modciscocp
     ''' candidate interface is found, or there are no candidates and no usable default gateway, in
     ''' which case k is set to -1.
     ''' </summary>
-    Private Function default_gateway(ByVal ipaddress1() As String, ByVal current_dev_int1() As String, ByVal ip_add1 As String, ByVal uip_index As Integer, ByVal uip_index1 As Integer, ByVal used_ip() As String, ByVal path() As String, ByVal def_dev1 As String, ByVal current_dev As String, ByVal k As Integer)
+    Private Function default_gateway(ByRef ipaddress1() As String, ByVal current_dev_int1() As String, ByVal ip_add1 As String, ByVal uip_index As Integer, ByRef uip_index1 As Integer, ByVal used_ip() As String, ByRef path() As String, ByVal def_dev1 As String, ByVal current_dev As String, ByRef k As Integer)
         Dim interface_up_check As Boolean
         Dim next_hopip_add, ip7, current_dev7 As String
         ip7 = ""
@@ -118,6 +118,7 @@ Partial Module modciscocp
                 If drd2(1) = des_ip And interface_up_check = True And int_ospf_area_check = True Then
                     ping_success = True
                     calculatepath()
+                    drd2.Close()
                     Exit Do
                 End If
             End While
@@ -168,6 +169,7 @@ Partial Module modciscocp
                     count = count + 1
                 End If
             End While
+            drd2.Close()
             ' This runs even when candidates exist, so defgateip_add is refreshed on every pass.
             Dim default_gw_adch As Boolean = condfor_defgatewayaddress(def_dev1, used_ip, current_dev_int1, current_dev, current_dev7)
             If count > 0 Then
