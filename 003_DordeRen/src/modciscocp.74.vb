@@ -107,6 +107,7 @@ Partial Module modciscocp
                 ' First pass: stops as soon as any interface of def_dev1 is des_ip and passes the
                 ' protocol, up and area checks.
                 If dsr1.Item(1) = des_ip And prot_chk = True And interface_uporno = True And condcheckarea = True Then
+                    dsr1.Close()
                     ping_success = True
                     calculatepath()
                     Return Nothing
@@ -205,7 +206,13 @@ Partial Module modciscocp
                 ' No next-hop interface qualified, but the device's default gateway did, so the
                 ' loop runs again with the device and address set here.
                 current_dev1 = current_dev
+                retip = functoret_defgatewayaddress1(def_dev1)
                 ip_add1 = retip
+                cmd9 = New OleDb.OleDbCommand("SELECT [" & rdevtble & "].[dev_name] FROM " & rdevtble & " INNER JOIN " & riptbl & " ON [" & rdevtble & "].[dev_no]=[" & riptbl & "].[ref] where [" & riptbl & "].[ip] = ? ", con)
+                cmd9.Parameters.AddWithValue("@ip", If(retip, ""))
+                dsr = cmd9.ExecuteReader
+                If dsr.Read() Then def_dev1 = dsr.Item(0)
+                dsr.Close()
             Else
                 ' Dead end: drops the newest address from ipaddress1 and cuts path just before
                 ' that address. If it was path(0), path becomes an empty array.
@@ -224,6 +231,23 @@ Partial Module modciscocp
             End If
         Loop
 
+    End Function
+    ''' <summary>
+    ''' Returns the default gateway address configured for def_dev1, or "" when none is found.
+    ''' </summary>
+    Private Function functoret_defgatewayaddress1(ByVal def_dev1 As String) As String
+        Dim dat_adap6 As OleDb.OleDbDataAdapter
+        Dim datset1 As New System.Data.DataTable
+        dat_adap6 = New OleDb.OleDbDataAdapter(" SELECT * from " & rvblestble & " where Config_Variable = 'default_gateway' ", con)
+        dat_adap6.Fill(datset1)
+        For Each dr As System.Data.DataRow In datset1.Rows
+            For Each dc As System.Data.DataColumn In datset1.Columns
+                If dc.ColumnName = def_dev1 Then
+                    Return dr.Item(dc)
+                End If
+            Next
+        Next
+        Return ""
     End Function
     ''' <summary>
     ''' True only when the default gateway configured for def_dev1 can be used as the next hop.
