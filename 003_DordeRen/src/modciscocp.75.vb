@@ -233,6 +233,7 @@ Partial Module modciscocp
             Else
                 ' With no pcipv4prop row, the output falls back to the first assigned interface in
                 ' the interface table.
+                reader.Close()
                 pcipcfgall = dispdefipv4prop(ehtname, des)
             End If
             Return pcipcfgall
@@ -329,6 +330,7 @@ Partial Module modciscocp
             readerdevtbl.Read()
             devid = readerdevtbl.Item(0)
         End If
+        readerdevtbl.Close()
         Return devid
     End Function
 
