@@ -445,6 +445,7 @@ Partial Module modciscocp
                 checkfor_interesting_traffic = True
             End If
         Else
+            reader.Close()
             If check_interesting_traffic_inextendeacclist(destdevid, dip) = True Then
                 blnirres = check_vpn_configured("e", sintip, dip, destdevid)
                 If blnirres = True Then
@@ -514,6 +515,7 @@ Partial Module modciscocp
         End If
 
 lbl0:
+        reader.Close()
         Return blnvpnconfiguredcheck
 
     End Function
@@ -628,8 +630,10 @@ lbl0:
         command.Parameters.AddWithValue("@transformset_name", If(strsrctrnssetname, ""))
         reader = command.ExecuteReader
         If reader.HasRows Then
+            reader.Close()
             Return True
         Else
+            reader.Close()
             Return False
         End If
     End Function
@@ -642,8 +646,10 @@ lbl0:
         command.Parameters.AddWithValue("@crypto_peeraddress", If(strsrcpeeradd, ""))
         reader = command.ExecuteReader
         If reader.HasRows Then
+            reader.Close()
             Return True
         Else
+            reader.Close()
             Return False
         End If
 
@@ -793,6 +799,7 @@ lbl0:
                 strdestaclname1 = reader(5)
                 Dim strdestmapnamemain As String
                 strdestmapnamemain = reader(9)
+                reader.Close()
 
 
                 If strdestmapname <> strdestmapnamemain Then
@@ -811,6 +818,7 @@ lbl0:
                 blnvpnpeersort = check_peeraddress_withsrc(strdestpeeraddress, srcdevid, desdevid)
 
             Else
+                reader.Close()
                 check_dest_vpncond = False
                 GoTo lbl3
             End If
