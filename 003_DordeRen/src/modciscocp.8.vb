@@ -145,6 +145,7 @@ Partial Module modciscocp
             End If
 
         End If
+        rst_objNext.Close()
 
     End Sub ' end procedure for checking incomp_command in level>1 
 
