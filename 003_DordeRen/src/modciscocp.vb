@@ -87,6 +87,7 @@ Partial Module modciscocp
                 End If
             Else
                 cmdfnd = False
+                rec.Close()
                 Exit Sub
             End If
             rec.Close()
@@ -122,6 +123,7 @@ Partial Module modciscocp
                 incompcmd = True
                 cmdno = rec(0)
                 cmdstatus = True
+                rec.Close()
                 checkcondfor_incompcommand(end_cmd, cmdno)
                 Exit Sub
             End If
@@ -301,6 +303,7 @@ Partial Module modciscocp
             If rec(13) Then
                 incompcmd = True
                 tblind(0) = rec(0)
+                rec.Close()
                 cmdqury = New OleDb.OleDbCommand("SELECT * From tblsublabcmds1 WHERE tblsublabcmds1.command like '" & end_cmd & "' and ref in(select tblsublabcmds.tbl_index from tblsublabcmds where tblsublabcmds.tbl_index like '" & tblind(0) & "' and tblsublabcmds.ref = " & dev_used_ind & ") ", con)
                 rec1 = cmdqury.ExecuteReader
                 If rec1.HasRows = True Then
@@ -364,6 +367,7 @@ Partial Module modciscocp
                 End If
                 rec.Close()
             Else
+                rec.Close()
             End If
         Else
 
@@ -600,6 +604,8 @@ Partial Module modciscocp
                     scmds(0) = rec(3)
                     rec.Close()
                     checkthecommand_inseclevel(cmdtypedsplit(1), tblind(0), cmdqurytype, strdocmd, docmdpmt)
+                Else
+                    rec.Close()
                 End If
             Else
                 incompcmd = False
