@@ -454,7 +454,7 @@ Module modwirelesssim
             Dim m As Integer
             Dim ret As Integer
 
-            Dim objfstream As New IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
+            Using objfstream As New IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
             Dim sr As New System.IO.StreamReader(objfstream)
             While sr.Peek <> -1
                 line = sr.ReadLine
@@ -498,6 +498,7 @@ Module modwirelesssim
                 End If
             End While
             sr.Close()
+            End Using
         End If
     End Sub
     Private Sub radiusauthentication_detailsfromfile(ByVal fname As String)
@@ -840,7 +841,7 @@ Module modwirelesssim
                 If ret = 1 Then
                     fieldvalue = Microsoft.VisualBasic.Left(fieldvalue, Len(fieldvalue) - 1)
                     'row update..-split the string values of column names and values
-                    arrvals = Split(fieldvalue, ",")
+                    arrvals = Split(fieldvalue, vbLf)
                     'get the qos record serial no
                     qosrecordsno = arrvals(0)
                     strdesc = arrvals(2)
@@ -857,7 +858,7 @@ Module modwirelesssim
                 Else
                     'get the value as per fieldtype
                     confstr = configstr(line, arrfldtype(j))
-                    fieldvalue = fieldvalue & confstr & ","
+                    fieldvalue = fieldvalue & confstr & vbLf
                     j = j + 1
                 End If
             End While
