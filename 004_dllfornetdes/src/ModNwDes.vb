@@ -23,12 +23,12 @@ Module ModNwDes
 
     Public Sub procto_accdatabase()
         Try
-            ' gstrpath must be set first. Any failure is swallowed, leaving con unopened or
+            ' gstrpath must be set first. Any failure is shown to the user, leaving con unopened or
             ' Nothing, so later queries fail instead.
             con = New OleDbConnection("provider=microsoft.jet.oledb.4.0;Data Source=" & gstrpath & "\commandsbackup.mdb;Persist Security Info=True;Jet OLEDB:Database Password=<DATABASE_PASSWORD>")
             con.Open()
         Catch ex As Exception
-
+            MsgBox("Unable to open the database: " & ex.Message)
         End Try
 
     End Sub
@@ -74,7 +74,7 @@ Module ModNwDes
             Select Case fldtype
                 Case "System.String"
                     'for string fields,blank values in the database,instead of null are used,hence no need to check for null
-                    configstr = "'" & CStr(fldval) & "'"
+                    configstr = "'" & Replace(CStr(fldval), "'", "''") & "'"
                 Case "System.Int32"
                     ' Val reads leading digits only: "12ab" gives 12, "ab" gives 0.
                     configstr = Val(fldval)
