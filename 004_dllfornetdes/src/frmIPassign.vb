@@ -103,7 +103,7 @@ Public Class frmIPassign
         If validate_data() Then
             ' Subinterface rows in sub_int_det point at the ip row through ref = ip_index. If the
             ' chosen interface has any, the assignment is refused.
-            If Not ipassign_dev = "2950" And Not ipassign_dev = "1912" And Not ipassign_dev = "2960-24TT-L" And Not ipassign_dev = "2960-8TC-L" And Not ipassign_dev = "2960S-24PS-L" And Not ipassign_dev = "3550" Then
+            If Not ipassign_dev = "2950" And Not ipassign_dev = "1912" And Not ipassign_dev = "2960-24TT-L" And Not ipassign_dev = "2960-8TC-L" And Not ipassign_dev = "2970G-24T" And Not ipassign_dev = "2960S-24PS-L" And Not ipassign_dev = "3550" Then
                 ' The interface name comes from the label. The label is set at load or when a list
                 ' item is clicked.
                 strintname = lblintname.Text
@@ -127,7 +127,8 @@ Public Class frmIPassign
                 strintname = "FastEthernet1"
             ElseIf ipassign_dev = "2960-8TC-L" Then
                 strintname = "FastEthernet1"
-
+            ElseIf ipassign_dev = "2970G-24T" Then
+                strintname = "FastEthernet1"
             ElseIf ipassign_dev = "2960S-24PS-L" Then
                 strintname = "FastEthernet1"
             ElseIf ipassign_dev = "3550" Then
@@ -171,7 +172,7 @@ Public Class frmIPassign
             End If
             txtipaddress.Text = ""
             txtmaskaddress.Text = ""
-            If Not ipassign_dev = "2950" And Not ipassign_dev = "1912" And Not ipassign_dev = "2960-24TT-L" And Not ipassign_dev = "2960-8TC-L" And Not ipassign_dev = "2960S-24PS-L" And Not ipassign_dev = "3550" Then
+            If Not ipassign_dev = "2950" And Not ipassign_dev = "1912" And Not ipassign_dev = "2960-24TT-L" And Not ipassign_dev = "2960-8TC-L" And Not ipassign_dev = "2970G-24T" And Not ipassign_dev = "2960S-24PS-L" And Not ipassign_dev = "3550" Then
                 ' The three list boxes are kept aligned by index. Only the entry at list_sel_index
                 ' is replaced, so the interface, IP and mask at that position still describe the
                 ' same row.
