@@ -42,7 +42,7 @@ Public Class frmSlotSel
         Dim intintl As Integer
         intintl = 0
         Dim selint, selintarr() As String
-        For i = 0 To UBound(cmbwanslot) - 1
+        For i = 0 To UBound(cmbwanslot)
             selint = cmbwanslot(i).Text
             selintarr = Split(selint, "and")
             If selint <> "(empty)" And selint <> "" Then
