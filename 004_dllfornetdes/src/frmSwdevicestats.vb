@@ -32,8 +32,8 @@ Public Class frmSwdevicestats
         dr.Close()
 
 
-        ' GigabitEthernet1 rows are not excluded here and also appear as ports.
-        Dim cmd As New OleDbCommand("select * from ip where hostname = ? and interfacetype <> 'FastEthernet1' and interfacetype <> 'Ethernet0' ", con)
+        ' GigabitEthernet1 rows are excluded here like the other management interfaces.
+        Dim cmd As New OleDbCommand("select * from ip where hostname = ? and interfacetype <> 'FastEthernet1' and interfacetype <> 'Ethernet0' and interfacetype <> 'GigabitEthernet1' ", con)
         cmd.Parameters.AddWithValue("@hostname", If(devicenet, ""))
         dr = cmd.ExecuteReader()
         While dr.Read()
