@@ -6,6 +6,8 @@ Imports System.Runtime.InteropServices
 Imports Microsoft.VisualBasic.PowerPacks
 Partial Public Class frmdesmain
     Inherits System.Windows.Forms.Form
+    Private dragfeedcursor As Cursor
+    Private dragfeedcursorpath As String
 
     Private Sub procto_restoreformsettings()
         'gets the values stored in registry, if exists
@@ -52,10 +54,16 @@ Partial Public Class frmdesmain
     Private Sub treDevices_GiveFeedback(ByVal sender As Object, ByVal e As System.Windows.Forms.GiveFeedbackEventArgs) Handles treDevices.GiveFeedback
         Try
             e.UseDefaultCursors = False
+            If dragfeedcursor Is Nothing OrElse dragfeedcursorpath <> strico Then
+                If dragfeedcursor IsNot Nothing Then dragfeedcursor.Dispose()
+                dragfeedcursor = Nothing
+                dragfeedcursor = New Cursor(strico)
+                dragfeedcursorpath = strico
+            End If
             If (e.Effect And DragDropEffects.Move) = DragDropEffects.Move Then
-                Cursor.Current = New Cursor(strico)
+                Cursor.Current = dragfeedcursor
             Else
-                Cursor.Current = New Cursor(strico)
+                Cursor.Current = dragfeedcursor
             End If
         Catch ex As Exception
             MessageBox.Show("Give feed back error")
@@ -105,6 +113,7 @@ Partial Public Class frmdesmain
                 ' strico is set before this call, so GiveFeedback draws the icon of the dragged
                 ' device while the drag runs.
                 tree.DoDragDrop(bm, DragDropEffects.Copy)
+                bm.Dispose()
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message)
