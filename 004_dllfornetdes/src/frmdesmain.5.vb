@@ -169,7 +169,7 @@ Partial Public Class frmdesmain
                     Call checkfornetlable(strtxtnt)
                 End If
 
-                Do
+                Do While txt.Peek() <> -1
                     strline = txt.ReadLine
                     strline = Trim(strline)
                     If strline = "<connectors>" Then
@@ -181,7 +181,7 @@ Partial Public Class frmdesmain
                 txt.Close()
 
 
-                If txtnetdes.Text = "Please enter the Description of the Network here" & vbNewLine Then
+                If strtxtnt = "Please enter the Description of the Network here" Then
                     init_txtclk = False
                 End If
 
