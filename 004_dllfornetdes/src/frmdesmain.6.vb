@@ -287,7 +287,7 @@ Partial Public Class frmdesmain
     Private Sub save_netdestofile(ByVal sw As StreamWriter)
 
         sw.WriteLine("<description>")
-        If txtnetdes.Text = "Enter the Lab Title here" Or txtnetdes.Text = "" Then
+        If txtnetdes.Text = "Please enter the description of the lab here" Or txtnetdes.Text = "" Then
             If txtnetlabel.Text <> "" And txtnetlabel.Text <> "Enter the Lab Title here" Then
                 sw.WriteLine(" #" & txtnetlabel.Text)
             Else
@@ -295,7 +295,7 @@ Partial Public Class frmdesmain
             End If
 
         ElseIf txtnetdes.Text <> "Please enter the description of the lab here" And txtnetdes.Text <> "" Then
-            If txtnetlabel.Text <> "" And txtnetlabel.Text <> "Enter the lab title here" Then
+            If txtnetlabel.Text <> "" And txtnetlabel.Text <> "Enter the Lab Title here" Then
                 sw.WriteLine(txtnetdes.Text & "#" & txtnetlabel.Text)
             Else
                 sw.WriteLine(txtnetdes.Text)
