@@ -20,10 +20,9 @@ Partial Public Class frmdesmain
         Dim rscom As OleDbCommand = New OleDbCommand("SELECT * FROM config_template", con)
         Dim rsread As OleDbDataReader = rscom.ExecuteReader
         While rsread.Read()
-            ' Assigning a NULL column value to a String raises an error, which stops the copy with
-            ' only some rows inserted.
+            ' A NULL default value is passed on to the insert as NULL.
             Dim constr As String = rsread(0)
-            Dim defstr As String = rsread(1)
+            Dim defstr As Object = rsread(1)
             update_cmd = New OleDbCommand("INSERT INTO configdata  (Config_Variable,default1) VALUES (?,?)", con)
             update_cmd.Parameters.AddWithValue("?", constr)
             update_cmd.Parameters.AddWithValue("?", defstr)
@@ -488,6 +487,17 @@ Partial Public Class frmdesmain
 
             End If
         Loop
+        If x1 > x2 Then
+            Me.picnetwork.Left = x1 + dx
+        Else
+            Me.picnetwork.Left = x1 - dx
+        End If
+
+        If y1 > y2 Then
+            Me.picnetwork.Top = y1 + dy
+        Else
+            Me.picnetwork.Top = y1 - dy
+        End If
         lbldx = Me.picnetwork.Left
         lbldy = Me.picnetwork.Top
 
@@ -721,6 +731,7 @@ Partial Public Class frmdesmain
         ' it.
         Dim newgraph As Graphics = dropToThisPicBox.CreateGraphics
         newgraph.DrawImage(newimg, tmppoint)
+        newgraph.Dispose()
 
 
     End Sub
@@ -820,12 +831,14 @@ Partial Public Class frmdesmain
                 ' repainting.
                 If loc_int = 0 And Not isintconnected And seldev = "Cloud" Then
                     Dim cloudiconfile As String = gstrpath & "\imgCloud.ico"
+                    frm.Dispose()
                     Exit Sub
                 ElseIf loc_int = 0 And Not isintconnected Then
                     MsgBox("There are no free interfaces for this device", vbCritical)
                     booldoinvoke = False
                     Me.picnetwork.Invalidate()
                     Me.picnetwork.Refresh()
+                    frm.Dispose()
 
                     Exit Sub
                 Else
@@ -840,6 +853,7 @@ Partial Public Class frmdesmain
                         Me.picnetwork.Refresh()
 
                         concancel = False
+                        frm.Dispose()
                         Exit Sub
                     Else
 
@@ -867,6 +881,7 @@ Partial Public Class frmdesmain
                 End If
             End If
         Next
+        frm.Dispose()
         booldoinvoke = False
         Me.picnetwork.Invalidate()
         Me.picnetwork.Refresh()
