@@ -3,6 +3,8 @@ Imports System.Data.OleDb
 Partial Public Class frmdesmain
     Inherits System.Windows.Forms.Form
 
+    Private frmsubinter As frminterfaces
+
     Private Sub insert_devicenamestable()
         Dim datareader As OleDbDataReader
         Dim strseldev_indx As Integer 'used for selecting device index
@@ -265,7 +267,7 @@ Partial Public Class frmdesmain
                 ' strico of the previous call.
                 If seldev = "2501" Or seldev = "2503" Or seldev = "2610" Or seldev = "2620" Or seldev = "805" Or seldev = "806" Or seldev = "1710" Or seldev = "1720" Or seldev = "2621" Or seldev = "3620" Or seldev = "3640" Or seldev = "2610XM" Or seldev = "2620XM" Or seldev = "1905" Or seldev = "1921" Or seldev = "1941" Or seldev = "2611XM" Or seldev = "2621XM" Then
                     strico = gstrpath & "\router.ico"
-                ElseIf seldev = "2950" Or seldev = "1912" Or seldev = "2960-24TT-L" Or seldev = "2960-8TC-l" Or seldev = "2970G-24T" Or seldev = "2960S-24PS-L" Or seldev = "3550" Then
+                ElseIf seldev = "2950" Or seldev = "1912" Or seldev = "2960-24TT-L" Or seldev = "2960-8TC-L" Or seldev = "2970G-24T" Or seldev = "2960S-24PS-L" Or seldev = "3550" Then
                     strico = gstrpath & "\switch.ico"
                 ElseIf seldev = "PC" Then
                     strico = gstrpath & "\Pc04.ico"
@@ -352,7 +354,12 @@ Partial Public Class frmdesmain
                         booldoinvoke = False
                         picnetwork.Invalidate()
                         picnetwork.Refresh()
+                        If seldev = "Frame Relay" Then
+                            frminter.lstFreeInterfaces.Items.AddRange(frmsubinter.lstFreeInterfaces.Items)
+                            frmsubinter.Dispose()
+                        End If
                         frminter.ShowDialog()
+                        frminter.Dispose()
 
                     End If
                     Exit For
@@ -427,6 +434,7 @@ Partial Public Class frmdesmain
         Dim subbool As Boolean
 
         Dim frminter As New frminterfaces
+        frmsubinter = frminter
         sub_int_ref = 0
         cmdfindsub = New OleDbCommand("SELECT [sub_int_det].ref FROM  ip INNER JOIN sub_int_det ON [ip].[ip_index]=[sub_int_det].[ref] where [ip].[hostname] = ?  order by ref ", con)
         cmdfindsub.Parameters.AddWithValue("?", If(useddev(3, tmpi), ""))
