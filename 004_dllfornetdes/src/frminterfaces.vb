@@ -125,9 +125,9 @@ Public Class frminterfaces
         End If
         adors.Close()
 
-        rsCmd = New OleDbCommand("SELECT sun_int_num,lineno FROM sub_int_det where ref = " & refind & " ORDER BY sun_int_num ", con)
+        rsCmd = New OleDbCommand("SELECT sun_int_num,lineno FROM sub_int_det where ref = " & refind & " ORDER BY sun_int_num DESC ", con)
         adors = rsCmd.ExecuteReader
-        ' Only the first row in ascending order is read. With no rows subintno is 0, so the
+        ' Only the first row in descending order is read. With no rows subintno is 0, so the
         ' interface is marked connected and gets sub-interface 1.
         If adors.HasRows = True Then
             adors.Read()
