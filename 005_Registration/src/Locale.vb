@@ -10,8 +10,8 @@ Module Locale
     Public Const LOCALE_SNATIVECURRNAME& = &H1008     '  Native currency name
     Public Const LOCALE_IDEFAULTEBCDICCODEPAGE& = &H1012       '  Default EBCDIC code page
     Public Const LOCALE_SSORTNAME& = &H1013       '  Sort Name (OS2/Win3.1 specific)
-    Declare Function GetThreadLocale Lib "kernel32" () As Long
-    Declare Function GetSystemDefaultLCID Lib "kernel32" () As Long
+    Declare Function GetThreadLocale Lib "kernel32" () As Integer
+    Declare Function GetSystemDefaultLCID Lib "kernel32" () As Integer
 
     Declare Function GetLocaleInfo Lib "kernel32"  _
         Alias "GetLocaleInfoA" (ByVal Locale As Integer, _
