@@ -107,15 +107,15 @@ Namespace My
                 request = CType(WebRequest.Create(uri), HttpWebRequest)
 
                 ' Build the post data, replacing & characters.
-                Dim postData As String = "log=" + data.Replace("&", "#")
+                Dim postData As String = "log=" + WebUtility.UrlEncode(data.Replace("&", "#"))
 
                 ' Convert the string into a byte array.
                 Dim byteArray As Byte() = Encoding.UTF8.GetBytes(postData)
 
                 ' Set the ContentType property of the WebRequest.
                 request.Method = WebRequestMethods.Http.Post
-                ' The log text is not URL-encoded. Replacing & with # keeps it from being split
-                ' into separate form fields, so it arrives as the single log value.
+                ' The log text is URL-encoded, with & replaced by #, so it arrives as the single
+                ' log value.
                 request.ContentType = "application/x-www-form-urlencoded"
 
                 ' Get the request stream.
