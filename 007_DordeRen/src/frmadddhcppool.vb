@@ -193,9 +193,9 @@ Public Class frmadddhcppool
             Exit Sub
         End If
 
-        If txtnet1.Text <> "" Then
-            ' The box accepts only typed digits, so the split yields one element holding the whole
-            ' text. The empty checks above make sure CDbl has something to convert.
+        If Isnumeric(txtnet1.Text) Then
+            ' Pasted text can bypass the key filter, so only an all-digit entry is converted, and
+            ' the split yields one element holding the whole text.
             strarr = Split(txtnet1.Text, ".", , CompareMethod.Binary)
             If CDbl(strarr(0)) >= 0 And CDbl(strarr(0)) <= 127 Then
                 txtsubmask1.Text = "255"
