@@ -123,11 +123,14 @@ Public Class Frmaddikepolicy
             cmd5.Parameters.AddWithValue("@policyno", CInt(txtpriority.Text))
             cmd5.ExecuteNonQuery()
         Else
-            ' With no policy number in the filter, this sets crypto_policyno on every row of the
-            ' device. The insert branch runs only when the device has no row at all.
-            Dim cmd5 As New OleDbCommand("update tbl_vpninfo set crypto_policyno=? where dev_ref=" + CStr(intdevnum), con)
+            ' Only the row that holds just the pre-shared key (policy number 0) takes the number;
+            ' without one, a further row is added for the new policy number.
+            Dim cmd5 As New OleDbCommand("update tbl_vpninfo set crypto_policyno=? where dev_ref=" + CStr(intdevnum) + " and crypto_policyno=0", con)
             cmd5.Parameters.AddWithValue("@policyno", CInt(txtpriority.Text))
-            cmd5.ExecuteNonQuery()
+            If cmd5.ExecuteNonQuery() = 0 Then
+                cmd5.CommandText = "insert into tbl_vpninfo(dev_ref,crypto_policyno) values(" + CStr(intdevnum) + ",?)"
+                cmd5.ExecuteNonQuery()
+            End If
         End If
         'check for lab success
         Dim tmpuservalue As String
@@ -281,11 +284,11 @@ Public Class Frmaddikepolicy
             txtpriority.Text = CStr(strtmptext1)
             ' Columns are read by position: 2 authentication, 3 encryption, 4 hash, 5 group, 6
             ' lifetime.
-            cboencryption.Text = dr.Item(3)
-            cboauthentication.Text = dr.Item(2)
-            cbohash.Text = dr.Item(4)
-            cbodhgroup.Text = dr.Item(5)
-            txtlifetime.Text = dr.Item(6)
+            cboencryption.Text = dr.Item(3).ToString()
+            cboauthentication.Text = dr.Item(2).ToString()
+            cbohash.Text = dr.Item(4).ToString()
+            cbodhgroup.Text = dr.Item(5).ToString()
+            txtlifetime.Text = dr.Item(6).ToString()
         End If
         dr.Close()
     End Sub
