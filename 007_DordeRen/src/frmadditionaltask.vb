@@ -120,11 +120,11 @@ Public Class frmadditionaltask
         dgaclprop.Columns.Add("col4", "Service")
         dgaclprop.Columns(3).Width = 150
         dgaclprop.Columns.Add("col5", "Log")
-        dgaclprop.Columns(3).Width = 150
+        dgaclprop.Columns(4).Width = 150
         dgaclprop.Columns.Add("col6", "Attribute")
-        dgaclprop.Columns(3).Width = 150
+        dgaclprop.Columns(5).Width = 150
         dgaclprop.Columns.Add("col7", "Description")
-        dgaclprop.Columns(3).Width = 150
+        dgaclprop.Columns(6).Width = 150
 
     End Sub
 
@@ -296,7 +296,7 @@ Public Class frmadditionaltask
             isloetdest = dbreader(2)
             ' A "UA" value in column 1 or 2 selects which direction text is shown.
             If islotsrce <> "UA" And isloetdest <> "UA" Then
-                strinboundandoutbound = strinboundandoutbound & " " & dbreader(0) & " both inbound and outbound"
+                strinboundandoutbound = strinboundandoutbound & " " & dbreader(2) & " both inbound and outbound"
             ElseIf islotsrce <> "UA" And isloetdest = "UA" Then
                 strinboundandoutbound = strinboundandoutbound & " " & dbreader(4) & " inbound"
             ElseIf islotsrce = "UA" And isloetdest <> "UA" Then
@@ -317,6 +317,7 @@ Public Class frmadditionaltask
         While dbreader.Read()
 
             blndeny = dbreader(1)
+            blnpermit = dbreader(0)
             iaclnum = dbreader(0)
             sttypemode = dbreader(2)
             strsrcip = dbreader(3)
@@ -430,7 +431,7 @@ Public Class frmadditionaltask
         For Each row As DataRow In dt.Rows
             For Each column As DataColumn In dt.Columns
                 If StrComp(column.ColumnName, deviceused, CompareMethod.Text) = 0 Then
-                    strtexttoset = row(column)
+                    strtexttoset = IIf(IsDBNull(row(column)), "", row(column))
                     ' Leaves both loops at once; Exit For would leave only the inner one.
                     GoTo 100
                 End If
@@ -554,7 +555,7 @@ Public Class frmadditionaltask
         For Each row As DataRow In dt.Rows
             For Each column As DataColumn In dt.Columns
                 If StrComp(column.ColumnName, deviceused, CompareMethod.Text) = 0 Then
-                    strtexttoset = row(column)
+                    strtexttoset = IIf(IsDBNull(row(column)), "", row(column))
                     GoTo 100
                 End If
             Next
@@ -577,7 +578,7 @@ Public Class frmadditionaltask
         For Each row As DataRow In dt.Rows
             For Each column As DataColumn In dt.Columns
                 If StrComp(column.ColumnName, deviceused, CompareMethod.Text) = 0 Then
-                    strtexttoset = row(column)
+                    strtexttoset = IIf(IsDBNull(row(column)), "", row(column))
                     GoTo 100
                 End If
             Next
@@ -600,7 +601,7 @@ Public Class frmadditionaltask
         For Each row As DataRow In dt.Rows
             For Each column As DataColumn In dt.Columns
                 If StrComp(column.ColumnName, deviceused, CompareMethod.Text) = 0 Then
-                    strtexttoset = row(column)
+                    strtexttoset = IIf(IsDBNull(row(column)), "", row(column))
                     GoTo 100
                 End If
             Next
@@ -623,7 +624,7 @@ Public Class frmadditionaltask
         For Each row As DataRow In dt.Rows
             For Each column As DataColumn In dt.Columns
                 If StrComp(column.ColumnName, deviceused, CompareMethod.Text) = 0 Then
-                    strtexttoset = row(column)
+                    strtexttoset = IIf(IsDBNull(row(column)), "", row(column))
                     GoTo 100
                 End If
 
