@@ -23,6 +23,7 @@ Partial Public Class frmciscocp
 
             Dim fs As New FileStream(fname, FileMode.Open, FileAccess.Read)
             Dim sr As New StreamReader(fs)
+            Try
 
             ' Every loader reopens the file and scans from the start, so the loaders do not depend
             ' on the order they are called in. If the header is missing, the reader reaches end of
@@ -93,8 +94,11 @@ Partial Public Class frmciscocp
 
             Loop
 
+            Finally
+            If rd IsNot Nothing AndAlso Not rd.IsClosed Then rd.Close()
             ' Closing the StreamReader also closes the FileStream it wraps.
             sr.Close()
+            End Try
         End If
     End Sub
     ''' <summary>
@@ -290,7 +294,7 @@ Partial Public Class frmciscocp
             ' changed.
             line = sr.ReadLine()               'dev_name
             line = Trim(line)
-            If line = "nat device" Then
+            If line = "nat device" OrElse line = "" Then
                 sr.Close()
                 Exit Sub
             End If
@@ -401,7 +405,7 @@ Partial Public Class frmciscocp
 
             line = sr.ReadLine()               'dev_name
             line = Trim(line)
-            If line = "nat mapping" Then
+            If line = "nat mapping" OrElse line = "" Then
                 sr.Close()
                 Exit Sub
             End If
@@ -508,6 +512,7 @@ Partial Public Class frmciscocp
             ' already has a rec_index column.
             Dim cmd1 As New System.Data.OleDb.OleDbCommand("ALTER TABLE " & tbl_nat_inout & " ADD COLUMN rec_index NUMBER ", con)
             cmd1.ExecuteNonQuery()
+            Try
 
             ' Row 1 is created up front so the first record's values have a row to update before
             ' any EOR is seen.
@@ -562,10 +567,19 @@ Partial Public Class frmciscocp
             ' exist, and row 3, still empty, is removed here.
             Dim cmd5 As New System.Data.OleDb.OleDbCommand("DELETE * from " & tbl_nat_inout & " where rec_index = " & CStr(rec_index), con)
             cmd5.ExecuteNonQuery()
+            Catch
+                If rd IsNot Nothing AndAlso Not rd.IsClosed Then rd.Close()
+                Dim cmd8 As New System.Data.OleDb.OleDbCommand("DELETE * from " & tbl_nat_inout & " where rec_index IS NOT NULL", con)
+                cmd8.ExecuteNonQuery()
+                Throw
+            Finally
+                If rd IsNot Nothing AndAlso Not rd.IsClosed Then rd.Close()
+                sr.Close()
 
             ' Drops the helper column so the table is left with its original layout.
             Dim cmd6 As New System.Data.OleDb.OleDbCommand("ALTER TABLE " & tbl_nat_inout & " DROP COLUMN rec_index ", con)
             cmd6.ExecuteNonQuery()
+            End Try
         End If
     End Sub
     ''' <summary>
