@@ -20,6 +20,7 @@ Partial Public Class frmciscocp
         End If
         Dim fs As FileStream = New FileStream(fname, FileMode.Open, FileAccess.Read)
         Dim sr As StreamReader = New StreamReader(fs)
+        Try
 
         Do While sr.Peek() <> -1
             strline = sr.ReadLine()
@@ -62,7 +63,9 @@ Partial Public Class frmciscocp
             End If
         Loop
 
-        sr.Close()
+        Finally
+            sr.Close()
+        End Try
 
     End Sub
 
@@ -225,6 +228,7 @@ Partial Public Class frmciscocp
                         strDevno = ""
 
                     End If
+                    dr.Close()
 
                 End If
             End If
