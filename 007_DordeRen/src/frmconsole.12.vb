@@ -104,7 +104,7 @@ Partial Public Class frmconsole
                 tblind(8) = drninelevelcounturicp.Item(0)
 
                 If drninelevelcounturicp.Item(7) = False And cmdlevel = 8 Then
-
+                    cmdfnd1 = True
                 ElseIf drninelevelcounturicp.Item(7) = True And cmdlevel = 8 Then
 
 
@@ -229,6 +229,7 @@ Partial Public Class frmconsole
             atents = drselectaaaservtblvar.Item(5)
             atensh = drselectaaaservtblvar.Item(6)
             aaaen = drselectaaaservtblvar.Item(7)
+            drselectaaaservtblvar.Close()
 
             If usnme = "" Then
                 MsgBox("User with privilege level is not created")
@@ -274,8 +275,8 @@ Partial Public Class frmconsole
                     End If
 
                 End While
-                drip.Close()
             End If
+            drip.Close()
             If ripaddress <> "UA" And ripaddress <> "" Then
                 Dim cfform As New frmciscocp
                 cfform.Show()
@@ -286,6 +287,7 @@ Partial Public Class frmconsole
             End If
 
         Else
+            drselectaaaservtblvar.Close()
             MsgBox("Calranex CP require the some basic configuration in order to connect to the router and manage it. ")
             Me.txtconsole.Focus()
         End If
