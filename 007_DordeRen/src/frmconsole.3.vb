@@ -601,7 +601,7 @@ cont:
 
         his1 = UBound(cmdhis)
         his = his + 1
-        hisd = 0
+        hisd = 1
         ' The prompt is saved before commandcheck1 can change it. The echo built in
         ' condition_progressbarcheckfor_consolelab uses this saved value, so the line shows the
         ' prompt it was typed at.
