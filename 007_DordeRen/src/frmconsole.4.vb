@@ -558,8 +558,9 @@ Partial Public Class frmconsole
             modciscocp.prompt = "#"
         Else
             MsgBox("File already exists give a diffrent name")
+            Exit Sub
         End If
-        ' This runs whether or not the copy above happened. Each line is prefixed with vbCrLf, so
+        ' This runs only when the copy above happened. Each line is prefixed with vbCrLf, so
         ' lines "a" and "b" give vbCrLf & "a" & vbCrLf & "b". A missing backup file leaves
         ' startupconfig empty, and the empty text is what gets stored.
         If File.Exists(My.Application.Info.DirectoryPath & "\backup_cfg_for_router.txt") Then
