@@ -500,7 +500,7 @@ Partial Public Class frmconsole
             total_lines = UBound(a)
             ' "password:" is 9 characters, so a line of 9 or fewer means nothing has been typed
             ' after the prompt and backspace would start erasing the prompt itself.
-            If Len(a(total_lines - 1)) <= 9 Then
+            If Len(If(a(total_lines) <> "", a(total_lines), a(total_lines - 1))) <= 9 Then
                 txtconsole.ReadOnly = True
                 Exit Sub
             Else
