@@ -37,8 +37,6 @@ Public Class frmdeliverconftorouter
         blnisfrunning = False
 
         If e.CloseReason = CloseReason.UserClosing Then
-            Dispose()
-            Dispose(False)
             Return
 
         End If
