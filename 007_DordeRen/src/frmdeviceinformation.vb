@@ -57,12 +57,15 @@ Public Class frmdeviceinformation
         Dim datareader As OleDbDataReader = command.ExecuteReader
 
         ' An unknown device leaves the platform empty.
-        If datareader.HasRows Then
-            datareader.Read()
-            plateform = datareader.Item(0)
+        Try
+            If datareader.HasRows Then
+                datareader.Read()
+                plateform = datareader.Item(0)
 
-        End If
-        datareader.Close()
+            End If
+        Finally
+            datareader.Close()
+        End Try
 
 
         Return plateform
