@@ -27,7 +27,7 @@ Public Class frmdevproperties
                 Exit Sub
             Else
                 Dim tmpBcount As String
-                Dim tmpbannercommand As Boolean = condfor_bannercommand(txtbanner.Text)
+                Dim tmpbannercommand As Boolean = condfor_bannercommand("banner motd " & txtbanner.Text)
                 ' Without its own delimiters, the text is wrapped in "#": "Welcome" becomes
                 ' "banner motd #Welcome#".
                 If tmpbannercommand = False Then
@@ -131,11 +131,11 @@ Public Class frmdevproperties
         End If
     End Sub
     ''' <summary>
-    ''' Reads query_rec rather than cmndvalue, so the result depends on what query_rec holds when
-    ''' this is called. It splits on spaces and takes the third word onward. The first character of
+    ''' Reads the full banner command from cmndvalue.
+    ''' It splits on spaces and takes the third word onward. The first character of
     ''' that text acts as the delimiter, and the function returns True only if that character
-    ''' appears again later. For "banner motd #Hi#", the delimiter is "#", the rest is "Hi#", and
-    ''' InStr returns 3, so the result is True.
+    ''' appears again later and ends the text. For "banner motd #Hi#", the delimiter is "#", the rest
+    ''' is "Hi#", and InStr returns 3, so the result is True.
     ''' </summary>
     Private Function condfor_bannercommand(ByVal cmndvalue As String) As Boolean
         Dim tmpbanner As String = ""
@@ -144,7 +144,7 @@ Public Class frmdevproperties
         Dim tmpptr, bancount As Integer
         bancount = Len(cmndvalue)
         Dim barr() As String
-        barr = Split(query_rec, " ", -1)
+        barr = Split(cmndvalue, " ", -1)
         If UBound(barr) > 0 Then
             If UBound(barr) > 1 Then
                 tmpbanner = barr(2)
@@ -159,7 +159,7 @@ Public Class frmdevproperties
             tmpptr = InStr(tmpbanneroption1, tmpbanneroption)
         End If
         condfor_bannercommand = False
-        If tmpptr <> 0 Then
+        If tmpptr <> 0 And Strings.Right(tmpbanner, 1) = tmpbanneroption Then
             tmpbanneroption1 = Strings.Left(tmpbanneroption1, (tmpptr - 1))
             tmpbanneroption1 = LTrim(tmpbanneroption1)
             tmpbanneroption1 = RTrim(tmpbanneroption1)
@@ -223,6 +223,7 @@ Public Class frmdevproperties
                 MsgBox("Enter valid password")
                 txtnewpassword.Text = ""
                 txtnewpassword.Focus()
+                Exit Sub
             End If
 
             If txtnewpassword.Text <> "" And txtconfirmpassword.Text = "" Then
@@ -232,8 +233,9 @@ Public Class frmdevproperties
             End If
             If validate_hostname(txtconfirmpassword.Text) = False Then
                 MsgBox("Enter valid password", , "CYDEVEX")
-                txtnewpassword.Text = ""
-                txtnewpassword.Focus()
+                txtconfirmpassword.Text = ""
+                txtconfirmpassword.Focus()
+                Exit Sub
             End If
 
             If txtconfirmpassword.Text <> txtnewpassword.Text Then
@@ -242,6 +244,10 @@ Public Class frmdevproperties
                 Exit Sub
             End If
 
+        Else
+            MsgBox("Please enter the username", , "CYDEVEX")
+            txtusername.Focus()
+            Exit Sub
         End If
 
         ' Both forms are sent, for example "username admin password abc" followed by "username
@@ -505,7 +511,11 @@ label0:
                 txtbanner.Focus()
                 Exit Sub
             End If
-            query_rec = "banner motd " & txtbanner.Text
+            If condfor_bannercommand("banner motd " & txtbanner.Text) = False Then
+                query_rec = "banner motd #" & txtbanner.Text & "#"
+            Else
+                query_rec = "banner motd " & txtbanner.Text
+            End If
             multicmdlevelcheck2()
         End If
         ' Answers are checked only after the commands have been sent, and before the form closes.
