@@ -78,6 +78,7 @@ Public Class frmdhcppools
         sqldhcpquery = "select * from dhcp_info_tbl where ref=" & intrefid & " and next_hop_dev<>'UA'"
         ocmd = New OleDbCommand(sqldhcpquery, con)
         drOledb = ocmd.ExecuteReader
+        Try
 
         If drOledb.HasRows Then
 
@@ -100,7 +101,9 @@ Public Class frmdhcppools
             End If
         End If
 
-        drOledb.Close()
+        Finally
+            drOledb.Close()
+        End Try
 
     End Sub
 
@@ -131,9 +134,18 @@ Public Class frmdhcppools
 
         Dim ocmd As OleDbCommand
 
-        ocmd = New OleDbCommand("delete * from dhcp_info_tbl", con)
+        Dim intrefid As Integer
+        ocmd = New OleDbCommand("SELECT * from " & rdevtble & " where dev_name = ? ", con)
+        ocmd.Parameters.AddWithValue("@dev_name", deviceused & "")
+        Dim drOledb As OleDbDataReader = ocmd.ExecuteReader
+        If drOledb.Read() Then intrefid = drOledb(0)
+        drOledb.Close()
+
+        ocmd = New OleDbCommand("update dhcp_info_tbl set pool_name='UA',ip_add_range='UA',mask_add='UA',dns_serv_addr='UA',default_gate_addr='UA',domain_name='UA',lease='UA',dhcp_type='UA' where ref=? and next_hop_dev<>'UA'", con)
+        ocmd.Parameters.AddWithValue("@ref", intrefid)
 
         ocmd.ExecuteNonQuery()
+        fetch_dhcp_details()
 
     End Sub
 
