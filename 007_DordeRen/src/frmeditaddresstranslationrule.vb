@@ -202,6 +202,7 @@ Public Class frmeditaddresstranslationrule
         Dim stranstype As String
         readlabans_cmd = New OleDbCommand("select * from LabDemoGUI_CorAnswers where labind=" & gintlabind & " and devname=?", con)
         readlabans_cmd.Parameters.AddWithValue("@devname", deviceused)
+        Dim matchedans As New System.Collections.Generic.List(Of String)
         readlabans_Db = readlabans_cmd.ExecuteReader()
         While readlabans_Db.Read
             strdevicename = readlabans_Db.Item(1)
@@ -211,21 +212,24 @@ Public Class frmeditaddresstranslationrule
             If strdevicename = deviceused Then
                 ' The comparison ignores case on both sides.
                 If UCase(tmpuservalue) = UCase(strcorans) Then
-                    Dim readlabans2_cmd As OleDbCommand
-                    readlabans2_cmd = New OleDbCommand("update LabDemoGUI_CorAnswers set userans= true where labind=" & gintlabind & " and devname=? and corans=?", con)
-                    readlabans2_cmd.Parameters.AddWithValue("@devname", deviceused)
-                    readlabans2_cmd.Parameters.AddWithValue("@corans", strcorans)
-                    readlabans2_cmd.ExecuteNonQuery()
-
-                    ' This runs after each answer is marked, so the lab counts as solved on the
-                    ' entry that completes the set.
-                    If checkfor_corans() = True Then
-                        update_labanswerstable()
-                    End If
+                    matchedans.Add(strcorans)
                 End If
             End If
         End While
         readlabans_Db.Close()
+        For Each strcorans In matchedans
+            Dim readlabans2_cmd As OleDbCommand
+            readlabans2_cmd = New OleDbCommand("update LabDemoGUI_CorAnswers set userans= true where labind=" & gintlabind & " and devname=? and corans=?", con)
+            readlabans2_cmd.Parameters.AddWithValue("@devname", deviceused)
+            readlabans2_cmd.Parameters.AddWithValue("@corans", strcorans)
+            readlabans2_cmd.ExecuteNonQuery()
+
+            ' This runs after each answer is marked, so the lab counts as solved on the
+            ' entry that completes the set.
+            If checkfor_corans() = True Then
+                update_labanswerstable()
+            End If
+        Next
 
     End Sub
     ''' <summary>
