@@ -360,8 +360,8 @@ Public Class frmeditdynamicrouting
 
                 strtmpnet = strnetadd
             End While
-            r.Close()
         End If
+        r.Close()
     End Sub
     Private Sub fetch_networklist_forbgp()
         Dim strnetadd, strtmpnet As String
@@ -388,8 +388,8 @@ Public Class frmeditdynamicrouting
 
                 strtmpnet = strnetadd
             End While
-            r.Close()
         End If
+        r.Close()
     End Sub
     Private Sub fetch_bgpneighborlist()
         Dim intdevind As Integer
@@ -446,8 +446,8 @@ Public Class frmeditdynamicrouting
 
                 strtmpnet = strnetadd
             End While
-            r.Close()
         End If
+        r.Close()
     End Sub
     Private Function functoret_netnum(ByVal stripadd As String, ByVal strmaskadd As String) As String
         Dim tmpipadd() As String
