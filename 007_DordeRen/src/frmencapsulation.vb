@@ -131,13 +131,16 @@ Public Class frmencapsulation
         mycmd.Parameters.AddWithValue("?", If(deviceused, ""))
         mycmd.Parameters.AddWithValue("?", If(interface_type, ""))
         myreader = mycmd.ExecuteReader()
-        If myreader.HasRows Then
-            myreader.Read()
-            ' Column 11 is read by position in the joined SELECT *, so it depends on the column
-            ' order of both tables. Only the first matching row is used.
-            tmpencap_type = myreader(11)
-        End If
-        myreader.Close()
+        Try
+            If myreader.HasRows Then
+                myreader.Read()
+                ' Column 11 is read by position in the joined SELECT *, so it depends on the column
+                ' order of both tables. Only the first matching row is used.
+                tmpencap_type = myreader(11)
+            End If
+        Finally
+            myreader.Close()
+        End Try
         If UCase(tmpencap_type) = "FRAMERELAY" Then
             rdoframerelay.Checked = True
         ElseIf UCase(tmpencap_type) = "HDLC" Then
