@@ -282,7 +282,7 @@ Partial Public Class frmroutsim
 
             ' While a password is being typed, the line before the last holds the entry, and its
             ' first 9 characters are kept from being erased.
-            length = Len(strcurrline(l - 1))
+            length = Len(If(strcurrline(l) <> "", strcurrline(l), strcurrline(l - 1)))
             If length <= 9 Then txtconsole.ReadOnly = True : Exit Sub
 
             procto_passcheck(keyas)
