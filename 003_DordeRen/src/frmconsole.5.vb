@@ -481,7 +481,7 @@ Partial Public Class frmconsole
 
             size = UBound(strr)
             Dim len123 As Integer
-            len123 = Len(strr(size - 1))
+            len123 = Len(If(strr(size) <> "", strr(size), strr(size - 1)))
 
             If len123 <= 9 Then
                 txtconsole.ReadOnly = True
