@@ -44,6 +44,7 @@ Partial Public Class frmroutsim
             ' Column 7 of the matched row decides whether the next level's keywords are listed. It
             ' only applies when the cursor is at level 8.
             If dtareader(7) = False And cmdlevel = 8 Then
+                cmdfnd1 = True
             ElseIf dtareader(7) = True And cmdlevel = 8 Then
 
                 cmdfnd1 = True
