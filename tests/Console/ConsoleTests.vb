@@ -137,6 +137,25 @@ Public Class ConsoleTests
     End Sub
 
     <Fact>
+    Public Sub HelpAfterANinthWordThatEndsTheCommandOffersCarriageReturn()
+        Dim frm = Cli.Open()
+        Try
+            Cli.Line(frm, "")
+            Cli.Line(frm, "enable")
+            ' The seeded tree is not that deep: eight words under "show", of which only the last takes no further word.
+            For n = 1 To 8
+                Db.Sql("insert into tblsublabcmds" & n & " values (?,?,0,0,NULL,NULL,NULL,?,NULL,'Word',?,NULL)", 990 + n, "word" & n, If(n < 8, -1, 0), If(n = 1, 9, 989 + n))
+            Next
+            Assert.Contains("<carriage return>", Cli.Line(frm, "show word1 word2 word3 word4 word5 word6 word7 word8 ", "?"c))
+        Finally
+            For n = 1 To 8
+                Db.Sql("delete from tblsublabcmds" & n & " where tbl_index = ?", 990 + n)
+            Next
+            frm.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub EnableSecretIsAskedForWhenTheConsoleStartsAgain()
         Dim frm = Cli.Open()
         Try

@@ -64,6 +64,26 @@ Public Class DordeRenConsoleTests
     End Sub
 
     <Fact>
+    Public Sub HelpAfterANinthWordThatEndsTheCommandOffersCarriageReturn()
+        Dim c = OpenConsole()
+        Db.Con = Function() modciscocp.con
+        Try
+            Cli.Line(c, "")
+            Cli.Line(c, "enable")
+            ' The seeded tree is not that deep: eight words under "show", of which only the last takes no further word.
+            For n = 1 To 8
+                Db.Sql("insert into tblsublabcmds" & n & " values (?,?,0,0,NULL,NULL,NULL,?,NULL,'Word',?,NULL)", 990 + n, "word" & n, If(n < 8, -1, 0), If(n = 1, 9, 989 + n))
+            Next
+            Assert.Contains("<carriage return>", Cli.Line(c, "show word1 word2 word3 word4 word5 word6 word7 word8 ", "?"c))
+        Finally
+            For n = 1 To 8
+                Db.Sql("delete from tblsublabcmds" & n & " where tbl_index = ?", 990 + n)
+            Next
+            Ui.CloseAll()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub EnableSecretIsAskedForWhenTheConsoleStartsAgain()
         Dim c = OpenConsole()
         Cli.Line(c, "")
