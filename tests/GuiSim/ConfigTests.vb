@@ -38,6 +38,20 @@ Public Class ConfigTests
     End Sub
 
     <Fact>
+    Public Sub RouterOptionsPasswordWithoutUsernameIsRefused()
+        Dim cp = Open()
+        Node(cp, "Router Options")
+        Dim a = Form(Of frmadditionaltask)()
+        a.dgdeviceprop.Rows(0).Selected = True
+        Click(a, "butedit")
+        Dim p = Form(Of frmdevproperties)()
+        p.TabControl1.SelectedTab = p.TabPage2
+        p.txtnewpassword.Text = "abc" : p.txtconfirmpassword.Text = "abc"
+        Assert.Equal({"Please enter the username"}, Click(p, "butsavepass"))
+        Assert.Empty(Db.Rows("select * from aaaservtbl"))
+    End Sub
+
+    <Fact>
     Public Sub NatStaticRuleLandsInTranslations()
         Dim cp = Open()
         Node(cp, "Basic NAT")
