@@ -523,6 +523,7 @@ Partial Public Class frmconsole
             prompt = "#"
         Else
             MsgBox("File already exists give a diffrent name")
+            Exit Sub
         End If
         Dim FS As FileStream
         Dim readrd As StreamReader
@@ -540,8 +541,8 @@ Partial Public Class frmconsole
 
             readrd.Close()
         End If
-        ' This runs whether or not the copy above succeeded, so the stored startup configuration
-        ' is replaced even when the name was refused.
+        ' This runs only when the copy above succeeded, so a refused name leaves the stored
+        ' startup configuration as it was.
         da = New OleDbDataAdapter("SELECT * from " & rvblestble & " where Config_Variable = 'startup-config' ", con)
         da.Fill(dt)
         ' Nothing is written unless the table has a column named after deviceused; the match
