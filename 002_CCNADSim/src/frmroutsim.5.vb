@@ -761,6 +761,7 @@ Partial Public Class frmroutsim
             prompt = "#"
         Else
             MsgBox("File already exists give a diffrent name")
+            Exit Sub
         End If
 
 
