@@ -799,7 +799,7 @@ Partial Public Class frmroutsim
 
         his = his + 1
 
-        hisd = 0
+        hisd = 1
         ' The prompt is saved before commandcheck1 runs, because that call may change it.
         prevprompt = prompt
 
