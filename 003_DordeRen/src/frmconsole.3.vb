@@ -604,7 +604,7 @@ Partial Public Class frmconsole
         cmdhis(his) = query_rec
         his1 = UBound(cmdhis)
         his = his + 1
-        hisd = 0
+        hisd = 1
         prevprompt = prompt
         commandcheck1()
 
