@@ -110,6 +110,7 @@ Partial Public Class frmconsole
             mask = sqlred(2)
             Dim cmdseldev As New OleDbCommand("select * from device where Device_Name = ?", con)
             cmdseldev.Parameters.AddWithValue("?", dev_name)
+            intstat = 0
             dtrdt = cmdseldev.ExecuteReader
             dtrdt.Read()
             If dtrdt.HasRows Then
@@ -511,6 +512,7 @@ Partial Public Class frmconsole
             Next i
             ' Drops the trailing comma, so "a,b,c," becomes "a,b,c".
             clmnlist = Microsoft.VisualBasic.Left(clmnlist, Len(clmnlist) - 1)
+            rdr.Close()
 
             cnt = 0
 
