@@ -148,6 +148,7 @@ Partial Public Class frmconsole
             Dim dr1 As OleDbDataReader
             dr1 = com.ExecuteReader()
             Dim devind As Integer
+            devind = 0
             dr1.Read()
             If dr1.HasRows Then
                 devind = dr1.Item(0)
@@ -584,6 +585,7 @@ Partial Public Class frmconsole
                 strtype(i) = dr2.GetFieldType(i).ToString
             Next
             fld = Strings.Left(fld, Len(fld) - 1)
+            dr2.Close()
             j = 0
             ' Existing coordinates are deleted only after the schema is read and just before the
             ' new records are inserted.
