@@ -25,6 +25,7 @@ Partial Public Class frmroutsim
             mask1 = dr2(2)
             cmd3 = New OleDbCommand("select * from device where Device_Name = ?", con)
             cmd3.Parameters.AddWithValue("?", devnme)
+            devind = 0
 
             dr3 = cmd3.ExecuteReader
             dr3.Read()
