@@ -436,6 +436,7 @@ Partial Module modciscocp
          mask = readerrec(2)
          cmd1 = New OleDb.OleDbCommand("select * from device where Device_Name = ?", con)
          cmd1.Parameters.AddWithValue("?", dev_name)
+         dev_index = 0
 
          readerrec1 = cmd1.ExecuteReader
          If readerrec1.HasRows Then
