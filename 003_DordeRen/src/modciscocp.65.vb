@@ -510,11 +510,10 @@ Partial Module modciscocp
             mask = dataread(2)
             cmd = New OleDb.OleDbCommand("select * from device where Device_Name = ?", con)
             cmd.Parameters.AddWithValue("@Device_Name", dev_name)
+            index = 0
             dataread2 = cmd.ExecuteReader()
             If dataread2.HasRows Then
                 dataread2.Read()
-                ' index is not reset for each row. A device missing from the device table reuses
-                ' the previous row's index.
                 index = dataread2(0)
 
             End If
