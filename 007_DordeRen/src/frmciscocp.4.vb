@@ -74,8 +74,8 @@ Partial Public Class frmciscocp
         Else
 
             ' In other tables the device columns sit only at even positions, and odd columns are
-            ' not written. Fld_Count = 6 visits columns 2, 4 and 6.
-            For index = 2 To Fld_Count Step +2
+            ' not written. Fld_Count = 7 visits columns 2, 4 and 6.
+            For index = 2 To Fld_Count - 1 Step +2
 
                 Dim cmddev1 As New OleDbCommand("select * from " & rvblestble & "", con)
                 ds1 = cmddev1.ExecuteReader
