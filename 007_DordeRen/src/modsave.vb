@@ -730,7 +730,7 @@ Module modsave
                 cmd2.Close()
             Next
         Else
-            For index = 2 To rvblestbllen Step 2
+            For index = 2 To rvblestbllen - 1 Step 2
                 Dim cmd As New OleDbCommand("select * from " & rvblestble & "", con)
                 cmd2 = cmd.ExecuteReader
 
