@@ -1080,7 +1080,7 @@ Module modsave
 
             Next
         Else
-            For intdevcntr = 2 To intcount Step 2
+            For intdevcntr = 2 To intcount - 1 Step 2
 
                 Dim strcmd As New OleDbCommand("select * from " & rvblestble & "" & "", con)
                 rstable = strcmd.ExecuteReader()
