@@ -610,7 +610,7 @@ Partial Public Class frmciscocp
         Else
             ' In tables other than "routervariables", device columns sit at even indexes 2, 4, 6
             ' and so on, matching filldevin_combobox.
-            For intcnt = 2 To intcntnumber Step 2
+            For intcnt = 2 To intcntnumber - 1 Step 2
                 dbdevcommand = New OleDbCommand("select * from " & rvblestble & "", con)
                 dbdevreader = dbdevcommand.ExecuteReader
                 dbdevreader.Read()
