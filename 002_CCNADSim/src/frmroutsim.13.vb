@@ -419,7 +419,7 @@ Partial Public Class frmroutsim
             End While
 
         Else
-            maxdevcnt = maxtblfieldcnt
+            maxdevcnt = maxtblfieldcnt - 1
             counter2 = 2
             While counter2 <= maxdevcnt
                 oleDbCmd = New OleDb.OleDbCommand("select * from " & rvblestble & "", con)
