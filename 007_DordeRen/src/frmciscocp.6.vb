@@ -203,6 +203,7 @@ Partial Public Class frmciscocp
 
             Dim fs As New FileStream(fname, FileMode.Open, FileAccess.Read)
             Dim sr As New StreamReader(fs)
+            Try
 
 
             Do While sr.Peek() <> -1
@@ -258,7 +259,9 @@ Partial Public Class frmciscocp
 
             Loop
 
-            sr.Close()
+            Finally
+                sr.Close()
+            End Try
         End If
     End Sub
     ''' <summary>
@@ -597,6 +600,7 @@ Partial Public Class frmciscocp
 
             Dim fs As New FileStream(fname, FileMode.Open, FileAccess.Read)
             Dim sr As New StreamReader(fs)
+            Try
 
             Do While sr.Peek() <> -1
                 line = sr.ReadLine()
@@ -652,7 +656,9 @@ Partial Public Class frmciscocp
 
             Loop
 
-            sr.Close()
+            Finally
+                sr.Close()
+            End Try
         End If
     End Sub
     ''' <summary>
@@ -669,6 +675,7 @@ Partial Public Class frmciscocp
         If File.Exists(fname) Then
             Dim fs As New FileStream(fname, FileMode.Open, FileAccess.Read)
             Dim sr As New StreamReader(fs)
+            Try
             Do While sr.Peek() <> -1
                 line = sr.ReadLine()
                 line = Trim(line)
@@ -713,7 +720,9 @@ Partial Public Class frmciscocp
                     fcount = fcount + 1
                 End If
             Loop
-            sr.Close()
+            Finally
+                sr.Close()
+            End Try
         End If
     End Sub
 
@@ -734,6 +743,7 @@ Partial Public Class frmciscocp
 
             Dim fs As New FileStream(fname, FileMode.Open, FileAccess.Read)
             Dim sr As New StreamReader(fs)
+            Try
 
             Do While sr.Peek() <> -1
                 line = sr.ReadLine()
@@ -804,7 +814,9 @@ Partial Public Class frmciscocp
                 End If
 
             Loop
-            sr.Close()
+            Finally
+                sr.Close()
+            End Try
         End If
     End Sub
     ''' <summary>
@@ -825,6 +837,7 @@ Partial Public Class frmciscocp
 
             Dim fs As New FileStream(fname, FileMode.Open, FileAccess.Read)
             Dim sr As New StreamReader(fs)
+            Try
 
             Do While sr.Peek() <> -1
 
@@ -901,7 +914,9 @@ Partial Public Class frmciscocp
 
             Loop
 
-            sr.Close()
+            Finally
+                sr.Close()
+            End Try
         End If
     End Sub
     ''' <summary>
@@ -918,6 +933,7 @@ Partial Public Class frmciscocp
 
             Dim fs As New FileStream(fname, FileMode.Open, FileAccess.Read)
             Dim sr As New StreamReader(fs)
+            Try
 
             Do While sr.Peek() <> -1
 
@@ -984,7 +1000,9 @@ Partial Public Class frmciscocp
 
             Loop
 
-            sr.Close()
+            Finally
+                sr.Close()
+            End Try
         End If
 
     End Sub
