@@ -83,6 +83,7 @@ Partial Public Class frmciscocp
         End If
         Dim fs As FileStream = New FileStream(fname, FileMode.Open, FileAccess.Read)
         Dim sr As StreamReader = New StreamReader(fs)
+        Try
 
         Do While sr.Peek() <> -1
             strline = sr.ReadLine()
@@ -129,7 +130,9 @@ Partial Public Class frmciscocp
 
         Loop
 
-        sr.Close()
+        Finally
+            sr.Close()
+        End Try
     End Sub
 
     Private Sub bgpinfo_fromfile(fname As String)
@@ -148,6 +151,7 @@ Partial Public Class frmciscocp
         End If
         Dim fs As FileStream = New FileStream(fname, FileMode.Open, FileAccess.Read)
         Dim sr As StreamReader = New StreamReader(fs)
+        Try
 
         Do While sr.Peek() <> -1
             strline = sr.ReadLine()
@@ -234,8 +238,10 @@ Partial Public Class frmciscocp
             End If
         End While
 
-        dr.Close()
-        sr.Close()
+        Finally
+            If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
+            sr.Close()
+        End Try
 
     End Sub
 
@@ -252,6 +258,7 @@ Partial Public Class frmciscocp
         End If
         Dim fs As FileStream = New FileStream(fname, FileMode.Open, FileAccess.Read)
         Dim sr As StreamReader = New StreamReader(fs)
+        Try
 
         Do While sr.Peek() <> -1
             strline = sr.ReadLine()
@@ -297,7 +304,9 @@ Partial Public Class frmciscocp
             End If
         End While
 
-        sr.Close()
+        Finally
+            sr.Close()
+        End Try
 
     End Sub
 
@@ -315,6 +324,7 @@ Partial Public Class frmciscocp
         End If
         Dim fs As FileStream = New FileStream(fname, FileMode.Open, FileAccess.Read)
         Dim sr As StreamReader = New StreamReader(fs)
+        Try
 
         Do While sr.Peek() <> -1
             strline = sr.ReadLine()
@@ -357,7 +367,9 @@ Partial Public Class frmciscocp
             End If
         End While
 
-        sr.Close()
+        Finally
+            sr.Close()
+        End Try
 
     End Sub
 
@@ -372,6 +384,7 @@ Partial Public Class frmciscocp
         If (File.Exists(fname) = True) Then
             Dim fs As FileStream = New FileStream(fname, FileMode.Open, FileAccess.Read)
             Dim sr As StreamReader = New StreamReader(fs)
+            Try
 
             Do While sr.Peek() <> -1
                 strline = sr.ReadLine()
@@ -415,7 +428,9 @@ Partial Public Class frmciscocp
 
             End While
 
-            sr.Close()
+            Finally
+                sr.Close()
+            End Try
         End If
 
         'Check for devices in coordinat eand fetch all devices
@@ -444,6 +459,7 @@ Partial Public Class frmciscocp
         End If
         Dim fs As FileStream = New FileStream(fname, FileMode.Open, FileAccess.Read)
         Dim sr As StreamReader = New StreamReader(fs)
+        Try
 
         Do While sr.Peek() <> -1
             strline = sr.ReadLine()
@@ -488,7 +504,9 @@ Partial Public Class frmciscocp
 
         End While
 
-        sr.Close()
+        Finally
+            sr.Close()
+        End Try
     End Sub
 
     Private Sub deviceconntype_fromfile(fname As String)
@@ -504,6 +522,7 @@ Partial Public Class frmciscocp
         End If
         Dim fs As FileStream = New FileStream(fname, FileMode.Open, FileAccess.Read)
         Dim sr As StreamReader = New StreamReader(fs)
+        Try
 
         Do While sr.Peek() <> -1
             strline = sr.ReadLine()
@@ -547,7 +566,9 @@ Partial Public Class frmciscocp
             End If
         End While
 
-        sr.Close()
+        Finally
+            sr.Close()
+        End Try
 
     End Sub
 
@@ -611,6 +632,7 @@ Partial Public Class frmciscocp
         End If
         Dim fs As FileStream = New FileStream(fname, FileMode.Open, FileAccess.Read)
         Dim sr As StreamReader = New StreamReader(fs)
+        Try
 
         Do While sr.Peek() <> -1
             strline = sr.ReadLine()
@@ -652,7 +674,9 @@ Partial Public Class frmciscocp
 
         End While
 
-        sr.Close()
+        Finally
+            sr.Close()
+        End Try
 
     End Sub
 
@@ -682,6 +706,7 @@ Partial Public Class frmciscocp
         recidxcnt = 0
         Dim cmd1 As OleDbCommand = New OleDbCommand("ALTER TABLE nat_pool ADD COLUMN rec_index NUMBER ", con)
         cmd1.ExecuteNonQuery()
+        Try
         recidxcnt = recidxcnt + 1
         Dim cmdins As OleDbCommand = New OleDbCommand("INSERT INTO nat_pool (rec_index) VALUES (" & recidxcnt & ")", con)
         cmdins.ExecuteNonQuery()
@@ -724,9 +749,18 @@ Partial Public Class frmciscocp
         dr.Close()
         Dim cmddel As OleDbCommand = New OleDbCommand("DELETE * from nat_pool where rec_index = " & recidxcnt, con)
         cmddel.ExecuteNonQuery()
+        Catch
+            If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
+            Dim cmddelall As OleDbCommand = New OleDbCommand("DELETE * from nat_pool where rec_index IS NOT NULL", con)
+            cmddelall.ExecuteNonQuery()
+            Throw
+        Finally
+            If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
+            sr.Close()
 
         Dim cmddrp As OleDbCommand = New OleDbCommand("ALTER TABLE nat_pool DROP COLUMN rec_index ", con)
         cmddrp.ExecuteNonQuery()
+        End Try
 
     End Sub
 
