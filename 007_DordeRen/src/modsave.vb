@@ -1532,6 +1532,7 @@ Module modsave
 
             Dim myfile As New System.IO.FileStream(fname, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             Dim reader As New System.IO.StreamReader(myfile)
+            Try
 
             Do While reader.Peek <> -1
                 tmpstr = reader.ReadLine
@@ -1593,7 +1594,9 @@ Module modsave
                 End If
 
             Loop
-            reader.Close()
+            Finally
+                reader.Close()
+            End Try
 
         End If
 
@@ -1706,6 +1709,7 @@ Module modsave
             '******************
             Dim myfile As New System.IO.FileStream(fname, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             Dim reader As New System.IO.StreamReader(myfile)
+            Try
 
             Do While reader.Peek <> -1
                 tmpstr = reader.ReadLine
@@ -1768,7 +1772,9 @@ Module modsave
                 End If
 
             Loop
-            reader.Close()
+            Finally
+                reader.Close()
+            End Try
 
         End If
     End Sub
@@ -2013,6 +2019,7 @@ Module modsave
 
             Dim cmd14 As New OleDbCommand("ALTER TABLE " & tbl_nat_inout & " ADD COLUMN rec_index NUMBER ", con)
             cmd14.ExecuteNonQuery()
+            Try
             acllist_index = acllist_index + 1
             Dim cmd15 As New OleDbCommand("INSERT INTO " & tbl_nat_inout & " (rec_index) VALUES (" & acllist_index & ")", con)
             cmd15.ExecuteNonQuery()
@@ -2068,9 +2075,18 @@ Module modsave
 
             cmd11 = New OleDbCommand("DELETE * from " & tbl_nat_inout & " where rec_index = " & acllist_index, con)
             cmd11.ExecuteNonQuery()
+            Catch
+                If cmd7 IsNot Nothing AndAlso Not cmd7.IsClosed Then cmd7.Close()
+                cmd11 = New OleDbCommand("DELETE * from " & tbl_nat_inout & " where rec_index IS NOT NULL", con)
+                cmd11.ExecuteNonQuery()
+                Throw
+            Finally
+                If cmd7 IsNot Nothing AndAlso Not cmd7.IsClosed Then cmd7.Close()
+                reader.Close()
 
             cmd11 = New OleDbCommand("ALTER TABLE " & tbl_nat_inout & " DROP COLUMN rec_index ", con)
             cmd11.ExecuteNonQuery()
+            End Try
 
 
 
@@ -2092,6 +2108,7 @@ Module modsave
             '******************
             Dim myfile As New System.IO.FileStream(fname, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             Dim reader As New System.IO.StreamReader(myfile)
+            Try
 
             Do While reader.Peek <> -1
                 tmpstr = reader.ReadLine
@@ -2152,7 +2169,9 @@ Module modsave
 
             Loop
 
-            reader.Close()
+            Finally
+                reader.Close()
+            End Try
 
         End If
     End Sub
@@ -2172,6 +2191,7 @@ Module modsave
             '******************
             Dim myfile As New System.IO.FileStream(fname, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             Dim reader As New System.IO.StreamReader(myfile)
+            Try
 
             Do While reader.Peek <> -1
                 tmpstr = reader.ReadLine
@@ -2230,7 +2250,9 @@ Module modsave
                 End If
 
             Loop
-            reader.Close()
+            Finally
+                reader.Close()
+            End Try
 
         End If
     End Sub
@@ -2250,6 +2272,7 @@ Module modsave
             '******************
             Dim myfile As New System.IO.FileStream(fname, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             Dim reader As New System.IO.StreamReader(myfile)
+            Try
 
             Do While reader.Peek <> -1
                 tmpstr = reader.ReadLine
@@ -2306,7 +2329,9 @@ Module modsave
                 End If
 
             Loop
-            reader.Close()
+            Finally
+                reader.Close()
+            End Try
 
         End If
 
@@ -2328,6 +2353,7 @@ Module modsave
             '******************
             Dim myfile As New System.IO.FileStream(fname, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             Dim reader As New System.IO.StreamReader(myfile)
+            Try
 
             Do While reader.Peek <> -1
                 tmpstr = reader.ReadLine
@@ -2387,7 +2413,9 @@ Module modsave
                 End If
 
             Loop
-            reader.Close()
+            Finally
+                reader.Close()
+            End Try
 
         End If
 
@@ -2406,6 +2434,7 @@ Module modsave
             '******************
             Dim myfile As New System.IO.FileStream(fname, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             Dim reader As New System.IO.StreamReader(myfile)
+            Try
 
             Do While reader.Peek <> -1
                 tmpstr = reader.ReadLine
@@ -2467,7 +2496,9 @@ Module modsave
 
             Loop
 
-            reader.Close()
+            Finally
+                reader.Close()
+            End Try
 
         End If
     End Sub
@@ -2487,6 +2518,7 @@ Module modsave
             '******************
             Dim myfile As New System.IO.FileStream(fname, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             Dim reader As New System.IO.StreamReader(myfile)
+            Try
 
             Do While reader.Peek <> -1
                 tmpstr = reader.ReadLine
@@ -2551,7 +2583,9 @@ Module modsave
                 End If
 
             Loop
-            reader.Close()
+            Finally
+                reader.Close()
+            End Try
 
         End If
 
@@ -2568,6 +2602,7 @@ Module modsave
 
             Dim myfile As New System.IO.FileStream(fname, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             Dim reader As New System.IO.StreamReader(myfile)
+            Try
 
             Do While reader.Peek <> -1
                 tmpstr = reader.ReadLine
@@ -2632,7 +2667,9 @@ Module modsave
                 End If
 
             Loop
-            reader.Close()
+            Finally
+                reader.Close()
+            End Try
 
         End If
 
@@ -2657,6 +2694,7 @@ Module modsave
             '******************
             Dim myfile As New System.IO.FileStream(fname, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             Dim reader As New System.IO.StreamReader(myfile)
+            Try
 
             Do While reader.Peek <> -1
                 tmpstr = reader.ReadLine
@@ -2756,14 +2794,15 @@ Module modsave
                         strrtrname = ""
 
                     End If
+                    cmd2.Close()
 
                 End If
 
             Loop
-            cmd2.Close()
-
-
-            reader.Close()
+            Finally
+                If cmd2 IsNot Nothing AndAlso Not cmd2.IsClosed Then cmd2.Close()
+                reader.Close()
+            End Try
         End If
 
     End Sub
@@ -2784,6 +2823,7 @@ Module modsave
             '******************
             Dim myfile As New System.IO.FileStream(fname, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             Dim reader As New System.IO.StreamReader(myfile)
+            Try
 
             Do While reader.Peek <> -1
                 tmpstr = reader.ReadLine
@@ -2844,7 +2884,9 @@ Module modsave
                 End If
 
             Loop
-            reader.Close()
+            Finally
+                reader.Close()
+            End Try
         End If
     End Sub
     Public Sub routeredistinfo_fromfile(ByVal fname As String)
@@ -2863,6 +2905,7 @@ Module modsave
             '******************
             Dim myfile As New System.IO.FileStream(fname, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             Dim reader As New System.IO.StreamReader(myfile)
+            Try
 
             Do While reader.Peek <> -1
                 tmpstr = reader.ReadLine
@@ -2924,7 +2967,9 @@ Module modsave
                 End If
 
             Loop
-            reader.Close()
+            Finally
+                reader.Close()
+            End Try
         End If
 
     End Sub
@@ -2944,6 +2989,7 @@ Module modsave
             '******************
             Dim myfile As New System.IO.FileStream(fname, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             Dim reader As New System.IO.StreamReader(myfile)
+            Try
 
             Do While reader.Peek <> -1
                 tmpstr = reader.ReadLine
@@ -3005,7 +3051,9 @@ Module modsave
                 End If
 
             Loop
-            reader.Close()
+            Finally
+                reader.Close()
+            End Try
 
 
         End If
@@ -3035,6 +3083,7 @@ Module modsave
             '******************
             Dim myfile As New System.IO.FileStream(fname, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             Dim reader As New System.IO.StreamReader(myfile)
+            Try
 
             Do While reader.Peek <> -1
                 tmpstr = reader.ReadLine
@@ -3096,7 +3145,9 @@ Module modsave
                 End If
 
             Loop
-            reader.Close()
+            Finally
+                reader.Close()
+            End Try
 
         End If
     End Sub
@@ -3116,6 +3167,7 @@ Module modsave
             '******************
             Dim myfile As New System.IO.FileStream(fname, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             Dim reader As New System.IO.StreamReader(myfile)
+            Try
 
             Do While reader.Peek <> -1
                 tmpstr = reader.ReadLine
@@ -3177,7 +3229,9 @@ Module modsave
                 End If
 
             Loop
-            reader.Close()
+            Finally
+                reader.Close()
+            End Try
 
         End If
     End Sub
@@ -3245,6 +3299,7 @@ Module modsave
             '******************
             Dim myfile As New System.IO.FileStream(fname, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             Dim reader As New System.IO.StreamReader(myfile)
+            Try
             Do While reader.Peek <> -1
                 tmpstr = reader.ReadLine
                 tmpstr = Trim(tmpstr)
@@ -3302,7 +3357,9 @@ Module modsave
                 End If
 
             Loop
-            reader.Close()
+            Finally
+                reader.Close()
+            End Try
 
         End If
     End Sub
@@ -3333,6 +3390,7 @@ Module modsave
 
             Dim cmd14 As New OleDbCommand("ALTER TABLE nat_pool ADD COLUMN rec_index NUMBER ", con)
             cmd14.ExecuteNonQuery()
+            Try
             acllist_index = acllist_index + 1
             Dim cmd15 As New OleDbCommand("INSERT INTO nat_pool (rec_index) VALUES (" & acllist_index & ")", con)
             cmd15.ExecuteNonQuery()
@@ -3386,9 +3444,18 @@ Module modsave
             cmd2.Close()
             cmd11 = New OleDbCommand("DELETE * from nat_pool where rec_index = " & acllist_index, con)
             cmd11.ExecuteNonQuery()
+            Catch
+                If cmd2 IsNot Nothing AndAlso Not cmd2.IsClosed Then cmd2.Close()
+                cmd11 = New OleDbCommand("DELETE * from nat_pool where rec_index IS NOT NULL", con)
+                cmd11.ExecuteNonQuery()
+                Throw
+            Finally
+                If cmd2 IsNot Nothing AndAlso Not cmd2.IsClosed Then cmd2.Close()
+                reader.Close()
 
             cmd11 = New OleDbCommand("ALTER TABLE nat_pool DROP COLUMN rec_index ", con)
             cmd11.ExecuteNonQuery()
+            End Try
 
         End If
     End Sub
