@@ -496,6 +496,7 @@ Partial Public Class frmroutsim
         If File.Exists(fname) Then
             fs = New FileStream(fname, FileMode.Open, FileAccess.Read)
             sr = New StreamReader(fs)
+            Try
 
             While sr.Peek <> -1
                 strstr = sr.ReadLine
@@ -537,7 +538,9 @@ Partial Public Class frmroutsim
                     indarr = indarr + 1
                 End If
             End While
-            sr.Close()
+            Finally
+                sr.Close()
+            End Try
         End If
 
     End Sub
@@ -628,6 +631,7 @@ Partial Public Class frmroutsim
         If File.Exists(fname) Then
             fs = New FileStream(fname, FileMode.Open, FileAccess.Read)
             sr = New StreamReader(fs)
+            Try
 
             While sr.Peek <> -1
                 strstr = sr.ReadLine
@@ -669,7 +673,9 @@ Partial Public Class frmroutsim
                     indarr = indarr + 1
                 End If
             End While
-            sr.Close()
+            Finally
+                sr.Close()
+            End Try
         End If
     End Sub
     ''' <summary>
