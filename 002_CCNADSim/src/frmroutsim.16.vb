@@ -141,6 +141,7 @@ Partial Public Class frmroutsim
             Dim fs As New FileStream(fname, FileMode.Open, FileAccess.Read)
 
             Dim str_read As New StreamReader(fs)
+            Try
 
             Do While str_read.Peek <> -1
 
@@ -210,7 +211,9 @@ Partial Public Class frmroutsim
 
             Loop
 
-            str_read.Close()
+            Finally
+                str_read.Close()
+            End Try
 
         End If
 
@@ -232,6 +235,7 @@ Partial Public Class frmroutsim
             Dim fs As New FileStream(fname, FileMode.Open, FileAccess.Read)
 
             Dim str_read As New StreamReader(fs)
+            Try
 
             Do While str_read.Peek <> -1
 
@@ -301,7 +305,9 @@ Partial Public Class frmroutsim
 
             Loop
 
-            str_read.Close()
+            Finally
+                str_read.Close()
+            End Try
 
         End If
 
@@ -323,6 +329,7 @@ Partial Public Class frmroutsim
             Dim fs As New FileStream(fname, FileMode.Open, FileAccess.Read)
 
             Dim str_read As New StreamReader(fs)
+            Try
 
             Do While str_read.Peek <> -1
 
@@ -393,7 +400,9 @@ Partial Public Class frmroutsim
 
             Loop
 
-            str_read.Close()
+            Finally
+                str_read.Close()
+            End Try
 
         End If
 
@@ -415,6 +424,7 @@ Partial Public Class frmroutsim
             Dim fs As New FileStream(fname, FileMode.Open, FileAccess.Read)
 
             Dim str_read As New StreamReader(fs)
+            Try
 
             Do While str_read.Peek <> -1
 
@@ -485,7 +495,9 @@ Partial Public Class frmroutsim
 
             Loop
 
-            str_read.Close()
+            Finally
+                str_read.Close()
+            End Try
 
         End If
 
@@ -505,6 +517,7 @@ Partial Public Class frmroutsim
             Dim fs As New FileStream(fname, FileMode.Open, FileAccess.Read)
 
             Dim str_read As New StreamReader(fs)
+            Try
 
             Do While str_read.Peek <> -1
 
@@ -574,7 +587,9 @@ Partial Public Class frmroutsim
 
             Loop
 
-            str_read.Close()
+            Finally
+                str_read.Close()
+            End Try
 
         End If
 
@@ -594,6 +609,7 @@ Partial Public Class frmroutsim
             Dim fs As New FileStream(fname, FileMode.Open, FileAccess.Read)
 
             Dim str_read As New StreamReader(fs)
+            Try
 
             Do While str_read.Peek <> -1
 
@@ -666,7 +682,9 @@ Partial Public Class frmroutsim
 
             Loop
 
-            str_read.Close()
+            Finally
+                str_read.Close()
+            End Try
 
         End If
 
@@ -687,6 +705,7 @@ Partial Public Class frmroutsim
             Dim fs As New FileStream(fname, FileMode.Open, FileAccess.Read)
 
             Dim str_read As New StreamReader(fs)
+            Try
 
             Do While str_read.Peek <> -1
 
@@ -762,7 +781,9 @@ Partial Public Class frmroutsim
 
             Loop
 
-            str_read.Close()
+            Finally
+                str_read.Close()
+            End Try
 
         End If
 
@@ -787,6 +808,7 @@ Partial Public Class frmroutsim
             Dim fs As New FileStream(fname, FileMode.Open, FileAccess.Read)
 
             Dim str_read As New StreamReader(fs)
+            Try
 
             Do While str_read.Peek <> -1
 
@@ -933,7 +955,9 @@ Partial Public Class frmroutsim
 
             ocdr.Close()
 
-            str_read.Close()
+            Finally
+                str_read.Close()
+            End Try
 
         End If
 
@@ -956,6 +980,7 @@ Partial Public Class frmroutsim
             Dim fs As New FileStream(fname, FileMode.Open, FileAccess.Read)
 
             Dim str_read As New StreamReader(fs)
+            Try
 
             Do While str_read.Peek <> -1
 
@@ -1029,7 +1054,9 @@ Partial Public Class frmroutsim
 
             Loop
 
-            str_read.Close()
+            Finally
+                str_read.Close()
+            End Try
 
         End If
 
@@ -1050,6 +1077,7 @@ Partial Public Class frmroutsim
             Dim fs As New FileStream(fname, FileMode.Open, FileAccess.Read)
 
             Dim str_read As New StreamReader(fs)
+            Try
 
             Do While str_read.Peek <> -1
 
@@ -1123,7 +1151,9 @@ Partial Public Class frmroutsim
 
             Loop
 
-            str_read.Close()
+            Finally
+                str_read.Close()
+            End Try
 
         End If
 
