@@ -18,6 +18,7 @@ Partial Public Class frmroutsim
         If File.Exists(fname) = True Then
             Dim fsconfig As New FileStream(fname, FileMode.Open, FileAccess.Read)
             Dim strmreadconfig As New StreamReader(fsconfig)
+            Try
             Do While strmreadconfig.Peek <> -1
                 cfgscript_temp = strmreadconfig.ReadLine
                 cfgscript_temp = Trim(cfgscript_temp)
@@ -61,7 +62,9 @@ Partial Public Class frmroutsim
                     field_index = field_index + 1
                 End If
             Loop
-            strmreadconfig.Close()
+            Finally
+                strmreadconfig.Close()
+            End Try
         End If
         Dim cmddet As New OleDbCommand("select * from devicenames", con)
         gdr = cmddet.ExecuteReader
@@ -85,6 +88,7 @@ Partial Public Class frmroutsim
         If File.Exists(fname) = True Then
             Dim fsconfig As New FileStream(fname, FileMode.Open, FileAccess.Read)
             Dim strmreadconfig As New StreamReader(fsconfig)
+            Try
             Do While strmreadconfig.Peek <> -1
                 cfgscript_temp = strmreadconfig.ReadLine
                 cfgscript_temp = Trim(cfgscript_temp)
@@ -131,7 +135,9 @@ Partial Public Class frmroutsim
                     field_index = field_index + 1
                 End If
             Loop
-            strmreadconfig.Close()
+            Finally
+                strmreadconfig.Close()
+            End Try
         End If
     End Sub
     Private Sub deviceconntype_fromfile(ByVal fname As String)
@@ -146,6 +152,7 @@ Partial Public Class frmroutsim
         If File.Exists(fname) = True Then
             Dim fsconfig As New FileStream(fname, FileMode.Open, FileAccess.Read)
             Dim strmreadconfig As New StreamReader(fsconfig)
+            Try
             Do While strmreadconfig.Peek <> -1
                 cfgscript_temp = strmreadconfig.ReadLine
                 cfgscript_temp = Trim(cfgscript_temp)
@@ -192,7 +199,9 @@ Partial Public Class frmroutsim
                     field_index = field_index + 1
                 End If
             Loop
-            strmreadconfig.Close()
+            Finally
+                strmreadconfig.Close()
+            End Try
         End If
     End Sub
     Public Sub exppathfromfile(ByVal fname As String)
@@ -248,6 +257,7 @@ Partial Public Class frmroutsim
         If File.Exists(fname) = True Then
             Dim fsconfig As New FileStream(fname, FileMode.Open, FileAccess.Read)
             Dim strmreadconfig As New StreamReader(fsconfig)
+            Try
 
             'code to move to the lines in config file
             Do While strmreadconfig.Peek <> -1
@@ -295,7 +305,9 @@ Partial Public Class frmroutsim
                     field_index = field_index + 1
                 End If
             Loop
-            strmreadconfig.Close()
+            Finally
+                strmreadconfig.Close()
+            End Try
         End If
     End Sub
     Private Sub cryptopolicydetfromfile(ByVal fname As String)
@@ -559,6 +571,7 @@ Partial Public Class frmroutsim
 
             Dim cmdalterpool As New OleDbCommand("ALTER TABLE nat_pool ADD COLUMN rec_index NUMBER ", con)
             cmdalterpool.ExecuteNonQuery()
+            Try
 
             record_index = record_index + 1
 
@@ -602,9 +615,18 @@ Partial Public Class frmroutsim
             'Delete null record which is unwanted
             Dim delrec As New OleDbCommand("DELETE * from nat_pool where rec_index = " & record_index, con)
             delrec.ExecuteNonQuery()
+            Catch
+                If gdr IsNot Nothing AndAlso Not gdr.IsClosed Then gdr.Close()
+                Dim delall As New OleDbCommand("DELETE * from nat_pool where rec_index IS NOT NULL", con)
+                delall.ExecuteNonQuery()
+                Throw
+            Finally
+                If gdr IsNot Nothing AndAlso Not gdr.IsClosed Then gdr.Close()
+                strmreadconfig.Close()
 
             Dim cmdalterpool_end As New OleDbCommand("ALTER TABLE nat_pool DROP COLUMN rec_index ", con)
             cmdalterpool_end.ExecuteNonQuery()
+            End Try
 
         End If
     End Sub
