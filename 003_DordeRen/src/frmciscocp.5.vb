@@ -566,6 +566,7 @@ Partial Public Class frmciscocp
         If System.IO.File.Exists(fname) Then
             Dim fsopen As New FileStream(fname, FileMode.Open, FileAccess.Read)
             Dim st As New StreamReader(fsopen)
+            Try
             Do While st.Peek <> -1
                 str = st.ReadLine
                 str = Trim(str)
@@ -607,7 +608,9 @@ Partial Public Class frmciscocp
                 End If
 
             Loop
-            st.Close()
+            Finally
+                st.Close()
+            End Try
         End If
 
 
@@ -633,6 +636,7 @@ Partial Public Class frmciscocp
         If System.IO.File.Exists(fname) Then
             Dim fsopen As New FileStream(fname, FileMode.Open, FileAccess.Read)
             Dim st As New StreamReader(fsopen)
+            Try
             Do While st.Peek <> -1
                 str = st.ReadLine
                 str = Trim(str)
@@ -674,7 +678,9 @@ Partial Public Class frmciscocp
                 End If
 
             Loop
-            st.Close()
+            Finally
+                st.Close()
+            End Try
         End If
 
     End Sub
@@ -700,6 +706,7 @@ Partial Public Class frmciscocp
         If System.IO.File.Exists(fname) Then
             Dim fsopen As New FileStream(fname, FileMode.Open, FileAccess.Read)
             Dim st As New StreamReader(fsopen)
+            Try
             Do While st.Peek <> -1
                 str = st.ReadLine
                 str = Trim(str)
@@ -741,7 +748,9 @@ Partial Public Class frmciscocp
                 End If
 
             Loop
-            st.Close()
+            Finally
+                st.Close()
+            End Try
         End If
     End Sub
 
