@@ -411,6 +411,7 @@ Partial Module modcon
         If File.Exists(fname) = True Then
             Dim fobjread1 As FileStream = New FileStream(fname, FileMode.Open, FileAccess.Read)
             Dim objread1 As StreamReader = New StreamReader(fobjread1)
+            Try
             While objread1.Peek <> -1
                 str = objread1.ReadLine
                 str = Trim(str)
@@ -458,7 +459,9 @@ Partial Module modcon
                     lineno = lineno + 1
                 End If
             End While
-            objread1.Close()
+            Finally
+                objread1.Close()
+            End Try
         End If
 
     End Sub
@@ -468,6 +471,7 @@ Partial Module modcon
         If File.Exists(fname) = True Then
             Dim fobjread1 As FileStream = New FileStream(fname, FileMode.Open, FileAccess.Read)
             Dim objread1 As StreamReader = New StreamReader(fobjread1)
+            Try
             While objread1.Peek <> -1
                 str = objread1.ReadLine
                 str = Trim(str)
@@ -515,7 +519,9 @@ Partial Module modcon
                     lineno = lineno + 1
                 End If
             End While
-            objread1.Close()
+            Finally
+                objread1.Close()
+            End Try
         End If
     End Sub
     Public Sub fetch_netdgmpathfromlabpath(ByVal lbpath As String)
