@@ -71,6 +71,15 @@ Public Class ConsoleTests
     End Sub
 
     <Fact>
+    Public Sub DownAfterACommandRecallsTheFirstCommand()
+        Dim frm = Cli.Open()
+        Cli.Line(frm, "")
+        Cli.Line(frm, "enable")
+        Assert.Equal("R1#enable", Cli.Press(frm, Keys.Down))
+        frm.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub ExportedFileGivesAddressesThatPingAndSaveConfigLoadsBack()
         Dim frm = Cli.Open()
         Ui.Closing(Sub() frm.cmdexpfile.PerformClick(), Ui.FileName(Ui.Folder & "/defaultr.exp"))

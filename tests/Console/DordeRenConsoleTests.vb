@@ -84,6 +84,15 @@ Public Class DordeRenConsoleTests
     End Sub
 
     <Fact>
+    Public Sub DownAfterACommandRecallsTheFirstCommand()
+        Dim c = OpenConsole()
+        Cli.Line(c, "")
+        Cli.Line(c, "enable")
+        Assert.Equal("R1#enable", Cli.Press(c, Keys.Down))
+        Ui.CloseAll()
+    End Sub
+
+    <Fact>
     Public Sub EnableSecretIsAskedForWhenTheConsoleStartsAgain()
         Dim c = OpenConsole()
         Cli.Line(c, "")

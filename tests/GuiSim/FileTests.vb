@@ -26,6 +26,21 @@ Public Class FileTests
     End Sub
 
     <Fact>
+    Public Sub ConfigurationEndingBeforeTheVirtualLinkSectionLoads()
+        Dim cp = Open()
+        FileAnswer = Temp(".con")
+        Try
+            Node(cp, "Save Configuration")
+            Dim lines = File.ReadAllLines(FileAnswer)
+            File.WriteAllLines(FileAnswer, lines.Take(Array.IndexOf(lines, "virtual link")))
+            Assert.Equal({"Load Config File", "Configuration loaded successfully"}, Node(cp, "Load Configuration"))
+        Finally
+            File.Delete(FileAnswer)
+            FileAnswer = Nothing
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ExportedFileReplacesTheNetwork()
         Dim cp = Open()
         FileAnswer = Temp(".exp")
