@@ -773,7 +773,7 @@ Partial Module modcon
             End If
 
         Next
-        completecommand = scmds(0) + " " + scmds(1) + " " + scmds(2) + " " + scmds(3) + " " + scmds(4) + " " + scmds(5) + " " + scmds(6) + " " + scmds(7) + " " + scmds(8)
+        completecommand = scmds(0) + " " + scmds(1) + " " + scmds(2) + " " + scmds(3) + " " + scmds(4) + " " + scmds(5) + " " + scmds(6) + " " + scmds(7) + " " + scmds(8) + " " + scmds(9)
 
         If (prompt = "(config-if)#" Or prompt = "(config-subif)#") And (dev_used_ind <> 2) Then
             add_int_details(rvbles, completecommand)
