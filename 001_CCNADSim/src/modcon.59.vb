@@ -1612,7 +1612,7 @@ Partial Module modcon
                         ind = ind + 1
                         rvind = rvind + 1
                     Next
-                    endcmd = scmds(0) & " " & scmds(1) & " " & scmds(2) & " " & scmds(3) & " " & scmds(4) & " " & scmds(5) & " " & scmds(6) & " " & scmds(7) & " " & scmds(8)
+                    endcmd = scmds(0) & " " & scmds(1) & " " & scmds(2) & " " & scmds(3) & " " & scmds(4) & " " & scmds(5) & " " & scmds(6) & " " & scmds(7) & " " & scmds(8) & " " & scmds(9)
                     ' This tests the prompt the command was typed at, so it has to run before
                     ' prompt is replaced with prompttemp below.
                     If (prompt = "(config-if)#" Or prompt = "(config-subif)#") And dev_used_ind <> 2 Then
@@ -1800,7 +1800,7 @@ Partial Module modcon
                     ind = ind + 1
                     rvind = rvind + 1
                 Next
-                endcmd = scmds(0) & " " & scmds(1) & " " & scmds(2) & " " & scmds(3) & " " & scmds(4) & " " & scmds(5) & " " & scmds(6) & " " & scmds(7) & " " & scmds(8)
+                endcmd = scmds(0) & " " & scmds(1) & " " & scmds(2) & " " & scmds(3) & " " & scmds(4) & " " & scmds(5) & " " & scmds(6) & " " & scmds(7)
                 If (prompt = "(config-if)#" Or prompt = "(config-subif)#") And dev_used_ind <> 2 Then
                     add_int_details(rvbles, endcmd)
                 Else
