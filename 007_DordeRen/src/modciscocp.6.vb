@@ -118,9 +118,6 @@ Partial Module modciscocp
                         cmdfnd = True
                         checkfor_incompcommand_insixthlevel(strsql, prompttemp)
                         Exit While
-                    ElseIf dreader.Item(7) = True Then
-                        tblind(5) = CInt(dreader.Item(0))
-                        checkthecommand_inseventhlevel(cmdtypedsplit(6), prompttemp)
                     End If
                 End If
             End If
