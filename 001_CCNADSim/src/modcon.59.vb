@@ -2011,8 +2011,6 @@ Partial Module modcon
                         checkfor_incompcommand_insixthlevel(strsql, prompttemp)
                         Exit While
                     ElseIf dreader.Item(7) = True Then
-                        tblind(5) = CInt(dreader.Item(0))
-                        checkthecommand_inseventhlevel(cmdtypedsplit(6), prompttemp)
                         Exit While
                     End If
                 End If
