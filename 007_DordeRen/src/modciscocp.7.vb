@@ -111,6 +111,7 @@ Partial Module modciscocp
                 Next
             End If
         End If
+        rdrpar.Close()
     End Sub
 
 End Module
