@@ -2346,5 +2346,6 @@ Partial Module modcon
                 Next
             End If
         End If
+        rdrpar.Close()
     End Sub
 End Module
