@@ -372,7 +372,7 @@ exitfromdeviceresolve:
             num_col = query_rs.FieldCount
             While query_rs.Read()
                 ' In this table only every second column from 2 is checked as a device column.
-                For i = 2 To num_col Step 2
+                For i = 2 To num_col - 1 Step 2
                     If query_rs.Item(i) = host_name Then
                         If Not query_rs.HasRows Then
                             query_rs.Close()
@@ -461,6 +461,7 @@ exitfromdeviceresolve1:
         query_rs = query_cl.ExecuteReader
         query_rs.Read()
         addr_limit = query_rs.Item(0)
+        query_rs.Close()
         If addr_limit <> 0 Then
             addr_limit = addr_limit + 1
         Else
