@@ -794,7 +794,7 @@ endofvty:
             While rs.Read
                 ' Switch tables keep values only in even columns from 2 on, matching
                 ' hostname_resolve.
-                For clm_no = 2 To clm_cnt Step 2
+                For clm_no = 2 To clm_cnt - 1 Step 2
 
                     If rs(clm_no) = host_name Then
 
