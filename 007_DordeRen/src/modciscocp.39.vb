@@ -91,6 +91,7 @@ Partial Module modciscocp
         dr = cmd_count.ExecuteReader()
         dr.Read()
         no_of_int = dr(0)
+        dr.Close()
         ' Both branches add one, so the first address handed out ends in 1.
         If no_of_int <> 0 Then
             no_of_int = no_of_int + 1
