@@ -236,7 +236,7 @@ jmp:
         Do While rs.Read() = True
             ' Outside routervariables, device names sit only in every second column, starting at
             ' column 2.
-            For n = 2 To posn Step 2
+            For n = 2 To posn - 1 Step 2
 
                 If rs(n) = host_name Then    'pick up only every other field name (devicename) from the fields
                     If rs.HasRows = False Then
@@ -336,6 +336,7 @@ jmp:
         ' The new address takes the count of assigned link-local addresses, those not equal to
         ' 'UA', plus one. For example, with 2 already assigned, n = 3 and the last group is 0003.
         n = rs.Item(0)
+        rs.Close()
         If n <> 0 Then
             n = n + 1
         Else
