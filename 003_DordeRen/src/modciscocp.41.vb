@@ -156,7 +156,7 @@ Partial Module modciscocp
             cmdfnd = False
         ElseIf scmds(0) = "no" And (scmds(1) = "frame-relay" Or scmds(1) = "frame") And scmds(2) = "map" And UCase(int_type) = "SERIAL" Then
             frame_map_remove(query_rec)
-        ElseIf scmds(0) = "no" And scmds(1) = "frame" And scmds(2) = "map" And UCase(int_type) <> "SERIAL" Then
+        ElseIf scmds(0) = "no" And (scmds(1) = "frame-relay" Or scmds(1) = "frame") And scmds(2) = "map" And UCase(int_type) <> "SERIAL" Then
             cmdfnd = False
         ElseIf scmds(0) = "no" And scmds(1) = "ip" And scmds(2) = "address" And prompt = "(config-subif)#" Then
             ' In subinterface mode every "no ip address" form, "dhcp" included, is caught here and
@@ -334,7 +334,7 @@ Partial Module modciscocp
             update_user_passwd_limit()
         ElseIf scmds(0) = "ipv6" And scmds(1) = "route" Then
             update_ipv6_staticroutetable()
-        ElseIf scmds(0) = "no" And scmds(1) = "" And scmds(2) = "route" Then
+        ElseIf scmds(0) = "no" And scmds(1) = "ipv6" And scmds(2) = "route" Then
             remove_ipv6_staticroutetable()
         ElseIf scmds(0) = "ntp" And (scmds(1) = "master" Or scmds(1) = "server") Then
             update_ntp_details()
