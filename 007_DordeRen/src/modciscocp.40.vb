@@ -134,7 +134,7 @@ Partial Module modciscocp
             cmdfnd = False
         ElseIf (scmds(0) = "no" And (scmds(1) = "frame-relay" Or scmds(1) = "frame") And scmds(2) = "map") And UCase(int_type) = "SERIAL" Then
             frame_map_remove(query_rec)
-        ElseIf (scmds(0) = "no" And scmds(1) = "frame" And scmds(2) = "map") And UCase(int_type) <> "SERIAL" Then
+        ElseIf (scmds(0) = "no" And (scmds(1) = "frame-relay" Or scmds(1) = "frame") And scmds(2) = "map") And UCase(int_type) <> "SERIAL" Then
             cmdfnd = False
         ElseIf (scmds(0) = "no" And scmds(1) = "ip" And scmds(2) = "address") And prompt = "(config-subif)#" Then
             Call frame_subint_remove()
