@@ -215,7 +215,7 @@ Partial Module modcon
             'Deleting frame-relay map from the table
             Call frame_map_remove(query_rec)
 
-        ElseIf scmds(0) = "no" And scmds(1) = "frame" And scmds(2) = "map" And int_type <> "serial" Then
+        ElseIf scmds(0) = "no" And (scmds(1) = "frame-relay" Or scmds(1) = "frame") And scmds(2) = "map" And int_type <> "serial" Then
             cmdfnd = False
 
         ElseIf scmds(0) = "no" And scmds(1) = "ip" And scmds(2) = "address" And prompt = "(config-subif)#" Then
@@ -495,7 +495,7 @@ Partial Module modcon
 
         ElseIf scmds(0) = "ipv6" And scmds(1) = "route" Then
             Call update_ipv6_staticroutetable()
-        ElseIf scmds(0) = "no" And scmds(1) = "" And scmds(2) = "route" Then
+        ElseIf scmds(0) = "no" And scmds(1) = "ipv6" And scmds(2) = "route" Then
             Call remove_ipv6_staticroutetable()
             'NTP Master Command
         ElseIf scmds(0) = "ntp" And (scmds(1) = "master" Or scmds(1) = "server") Then
