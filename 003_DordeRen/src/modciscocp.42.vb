@@ -316,7 +316,8 @@ Partial Module modciscocp
                 add_sqlparam(strcmd, tmpstrarr(2))
                 strret = strcmd.ExecuteReader
                 If strret.HasRows Then
-                    strcmd = New OleDbCommand("update tbl_ntp set ntp_server=? where ref=" & intdevnum, con)
+                    strcmd = New OleDbCommand("update tbl_ntp set ntp_server=? where ntp_server=? and ref=" & intdevnum, con)
+                    add_sqlparam(strcmd, tmpstrarr(2))
                     add_sqlparam(strcmd, tmpstrarr(2))
                     strcmd.ExecuteNonQuery()
                 Else
@@ -454,6 +455,7 @@ Partial Module modciscocp
                     strcmd = New OleDbCommand("update tbl_passwd_limit set secpass_encryption = false where ref=" & intdevnum, con)
                     strcmd.ExecuteNonQuery()
                 End If
+                strret.Close()
 
             ElseIf tmpstrarr(0) = "no" And tmpstrarr(1) = "security" Then
                 strcmd = New OleDbCommand("select * from tbl_passwd_limit where ref=" & intdevnum, con)
@@ -464,6 +466,7 @@ Partial Module modciscocp
                     strcmd.ExecuteNonQuery()
 
                 End If
+                strret.Close()
             End If
         End If
     End Sub
@@ -487,6 +490,7 @@ Partial Module modciscocp
             strret = strcmd.ExecuteReader
             If Not (strret.HasRows) Then
                 response = "Host device is not configured with this ip address"
+                strret.Close()
                 Return
             End If
             strret.Read()
@@ -498,6 +502,7 @@ Partial Module modciscocp
             'actually we need to invoke the below function when we add
             If Not check_hostname_matches(tmpstrarr(2), tmpstrname) Then
                 response = "Host name doesnot match, please check"
+                strret.Close()
                 Return
             End If
 
@@ -641,14 +646,14 @@ Partial Module modciscocp
                         response = "Mapname doesn't exist ,configure the map name first"
                         Return
                     ElseIf check_crypto_mapname_exists(devnum, tmpstrarr(2)) Then
-                        ' The row updated is the one named by the last crypto map command, while
-                        ' int_map_name records the name typed here. The interface address comes
+                        ' The row updated is the one named by the map name typed here, which
+                        ' int_map_name also records. The interface address comes
                         ' from fetch_deviceinterfaceip and is empty if the interface has no entry.
                         strcmd = New OleDbCommand("update tbl_vpncryptomap_info set int_name =?,int_ipadd=?,int_map_name=? where dev_ref=" & devnum & " and map_name=?", con)
                         add_sqlparam(strcmd, interface_type)
                         add_sqlparam(strcmd, devint_ip)
                         add_sqlparam(strcmd, tmpstrarr(2))
-                        add_sqlparam(strcmd, str_crypto_mapname)
+                        add_sqlparam(strcmd, tmpstrarr(2))
                         strcmd.ExecuteNonQuery()
                     End If
                 End If
