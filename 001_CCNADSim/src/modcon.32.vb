@@ -235,7 +235,8 @@ Partial Module modcon
             command.Parameters.AddWithValue("?", sr(2))
             reader = command.ExecuteReader
             If reader.HasRows Then
-                command = New OleDbCommand("update tbl_ntp set ntp_server=? where ref=" & intdevid, con)
+                command = New OleDbCommand("update tbl_ntp set ntp_server=? where ntp_server=? and ref=" & intdevid, con)
+                command.Parameters.AddWithValue("?", sr(2))
                 command.Parameters.AddWithValue("?", sr(2))
                 command.ExecuteNonQuery()
             Else
