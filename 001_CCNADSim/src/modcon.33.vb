@@ -247,13 +247,12 @@ Partial Module modcon
                         Exit Sub
                     Else
                         If check_crypto_mapname_exists(intdevnum, strcmds(2)) Then
-                            ' The WHERE clause uses the remembered map name, while int_map_name
-                            ' takes the name just typed, so the two can differ.
+                            ' The WHERE clause and int_map_name both take the name just typed.
                             cmd = New OleDbCommand("update tbl_vpncryptomap_info set int_name =?,int_ipadd=?,int_map_name=? where dev_ref=" & intdevnum & " and map_name=?", con)
                             cmd.Parameters.AddWithValue("?", If(interface_type, ""))
                             cmd.Parameters.AddWithValue("?", If(strinterfaceip, ""))
                             cmd.Parameters.AddWithValue("?", strcmds(2))
-                            cmd.Parameters.AddWithValue("?", If(str_crypto_mapname, ""))
+                            cmd.Parameters.AddWithValue("?", strcmds(2))
                             cmd.ExecuteNonQuery()
                         End If
                     End If
