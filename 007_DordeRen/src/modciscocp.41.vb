@@ -84,13 +84,12 @@ Partial Module modciscocp
                     ' Returns an empty string when the current interface has no address row, and
                     ' that empty value is stored.
                     deviceinterface_ip = fetch_deviceinterfaceip(intrefno)
-                    ' The name being applied is checked, but the row updated is the one for
-                    ' str_crypto_mapname. The two are the same only when the map line came first.
+                    ' The name being applied is checked, and the row updated is the one for it.
                     If check_crypto_mapname_exists(intrefno, split_comma(2)) = False Then
                         response = "Mapname doesn't exist ,configure the map name first"
                     Else
                         If check_crypto_mapname_exists(intrefno, split_comma(2)) = True Then
-                            Dim cmd31 As OleDb.OleDbCommand = create_paramcommand("update tbl_vpncryptomap_info set int_name =?,int_ipadd=?,int_map_name=? where dev_ref=" & intrefno & " and map_name=?", interface_type, deviceinterface_ip, split_comma(2), str_crypto_mapname)
+                            Dim cmd31 As OleDb.OleDbCommand = create_paramcommand("update tbl_vpncryptomap_info set int_name =?,int_ipadd=?,int_map_name=? where dev_ref=" & intrefno & " and map_name=?", interface_type, deviceinterface_ip, split_comma(2), split_comma(2))
 
                             cmd31.ExecuteNonQuery()
                         End If
