@@ -219,7 +219,7 @@ Partial Module modciscocp
 
     ''' <summary>
     ''' Reads a line as "crypto ipsec transform-set NAME ENC AUTH" and uses tokens 3, 4 and 5. The
-    ''' first three tokens are not checked. The guard only requires two tokens, but six are indexed.
+    ''' first three tokens are not checked. A line without AUTH stores it empty.
     ''' </summary>
     Private Sub update_vpn_transforminfo()
         Dim strobj As OleDb.OleDbCommand
@@ -242,13 +242,13 @@ Partial Module modciscocp
         Dim strdata() As String
 
         strdata = Split(query_rec, " ")
-        If UBound(strdata) > 0 Then
+        If UBound(strdata) > 3 Then
 
             If crypto_transformset_dataexists(intdev_num) = False Then
                 strobj = New OleDb.OleDbCommand("insert into tbl_vpntranformset_info(dev_ref,transformset_name,encry_method,authentication_method) values(" & intdev_num & ",?,?,?)", con)
                 strobj.Parameters.AddWithValue("?", strdata(3))
                 strobj.Parameters.AddWithValue("?", strdata(4))
-                strobj.Parameters.AddWithValue("?", strdata(5))
+                strobj.Parameters.AddWithValue("?", If(UBound(strdata) > 4, strdata(5), ""))
                 strobj.ExecuteNonQuery()
             Else
                 ' One transform-set row is kept per device. This update overwrites the name and
@@ -256,7 +256,7 @@ Partial Module modciscocp
                 strobj = New OleDb.OleDbCommand("update tbl_vpntranformset_info set transformset_name=?, encry_method=?, authentication_method=? where dev_ref=" & intdev_num, con)
                 strobj.Parameters.AddWithValue("?", strdata(3))
                 strobj.Parameters.AddWithValue("?", strdata(4))
-                strobj.Parameters.AddWithValue("?", strdata(5))
+                strobj.Parameters.AddWithValue("?", If(UBound(strdata) > 4, strdata(5), ""))
                 strobj.ExecuteNonQuery()
             End If
         End If
@@ -499,6 +499,7 @@ Partial Module modciscocp
         Else
             check_hsrpinfo_existsfordevice1 = False
         End If
+        struibptr.Close()
 
     End Function
 
