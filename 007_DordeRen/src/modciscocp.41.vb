@@ -215,15 +215,15 @@ Partial Module modciscocp
 
         Dim split_comma() As String
         split_comma = Split(query_rec, " ")
-        If UBound(split_comma) > 0 Then
+        If UBound(split_comma) > 3 Then
 
             ' One row per device, so defining a new transform set replaces the name and methods of
             ' the previous one.
             If crypto_transformset_dataexists(intrefno) = False Then
-                Dim cmd31 As OleDb.OleDbCommand = create_paramcommand("insert into tbl_vpntranformset_info(dev_ref,transformset_name,encry_method,authentication_method) values(" & intrefno & ",?,?,?)", split_comma(3), split_comma(4), split_comma(5))
+                Dim cmd31 As OleDb.OleDbCommand = create_paramcommand("insert into tbl_vpntranformset_info(dev_ref,transformset_name,encry_method,authentication_method) values(" & intrefno & ",?,?,?)", split_comma(3), split_comma(4), If(UBound(split_comma) > 4, split_comma(5), ""))
                 cmd31.ExecuteNonQuery()
             Else
-                Dim cmd31 As OleDb.OleDbCommand = create_paramcommand("update tbl_vpntranformset_info set transformset_name=?, encry_method=?, authentication_method=? where dev_ref=" & intrefno, split_comma(3), split_comma(4), split_comma(5))
+                Dim cmd31 As OleDb.OleDbCommand = create_paramcommand("update tbl_vpntranformset_info set transformset_name=?, encry_method=?, authentication_method=? where dev_ref=" & intrefno, split_comma(3), split_comma(4), If(UBound(split_comma) > 4, split_comma(5), ""))
                 cmd31.ExecuteNonQuery()
 
             End If
@@ -482,6 +482,7 @@ Partial Module modciscocp
         Else
             check_hsrpinfo_existsfordevice1 = False
         End If
+        rdr4.Close()
     End Function
 
     ''' <summary>
