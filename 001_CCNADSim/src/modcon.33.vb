@@ -467,7 +467,7 @@ Partial Module modcon
         End If
         reader.Close()
         strcmds = Split(query_rec, " ")
-        If UBound(strcmds) > 0 Then
+        If UBound(strcmds) > 3 Then
             If Not crypto_transformset_dataexists(intdevnum) Then
 
                 ' For example, "crypto ipsec transform-set TS esp-aes esp-sha-hmac" gives the name
@@ -477,7 +477,7 @@ Partial Module modcon
                                       "values(" & intdevnum & ",?,?,?)", con)
                 cmd.Parameters.AddWithValue("?", strcmds(3))
                 cmd.Parameters.AddWithValue("?", strcmds(4))
-                cmd.Parameters.AddWithValue("?", strcmds(5))
+                cmd.Parameters.AddWithValue("?", If(UBound(strcmds) > 4, strcmds(5), ""))
 
                 cmd.ExecuteNonQuery()
             Else
@@ -489,7 +489,7 @@ Partial Module modcon
                                   "where dev_ref=" & intdevnum, con)
                 cmd.Parameters.AddWithValue("?", strcmds(3))
                 cmd.Parameters.AddWithValue("?", strcmds(4))
-                cmd.Parameters.AddWithValue("?", strcmds(5))
+                cmd.Parameters.AddWithValue("?", If(UBound(strcmds) > 4, strcmds(5), ""))
 
                 cmd.ExecuteNonQuery()
             End If
