@@ -197,7 +197,9 @@ Partial Module modcon
         cmdcheck.Parameters.AddWithValue("?", strintname)
         Dim drchk As OleDbDataReader
         drchk = cmdcheck.ExecuteReader()
-        If drchk.HasRows = True Then
+        Dim blhasrows As Boolean = drchk.HasRows
+        drchk.Close()
+        If blhasrows = True Then
             Return True
         Else
             Return False
