@@ -49,13 +49,13 @@ Partial Module modciscocp
                     qstring = "update aaaservtbl set tacacshost=?,tacacskey=? where dev_no=" & fdevnum
                     cmd = New OleDbCommand(qstring, con)
                     cmd.Parameters.AddWithValue("@tacacshost", firstword(2))
-                    cmd.Parameters.AddWithValue("@tacacskey", firstword(4))
+                    cmd.Parameters.AddWithValue("@tacacskey", If(UBound(firstword) > 3, firstword(4), ""))
                     cmd.ExecuteNonQuery()
                 Else
                     qstring = "insert into aaaservtbl(dev_no,tacacshost,tacacskey) values(" & fdevnum & ",?,?)"
                     cmd = New OleDbCommand(qstring, con)
                     cmd.Parameters.AddWithValue("@tacacshost", firstword(2))
-                    cmd.Parameters.AddWithValue("@tacacskey", firstword(4))
+                    cmd.Parameters.AddWithValue("@tacacskey", If(UBound(firstword) > 3, firstword(4), ""))
                     cmd.ExecuteNonQuery()
                 End If
                 dr.Close()
@@ -267,7 +267,9 @@ Partial Module modciscocp
         cmd = New OleDbCommand("select * from MPLS_prot_det  where interface_name=? and dev_num=" & intdev_num, con)
         cmd.Parameters.AddWithValue("@interface_name", strintname)
         dr = cmd.ExecuteReader
-        If dr.HasRows Then
+        Dim blnexists As Boolean = dr.HasRows
+        dr.Close()
+        If blnexists Then
             Return True
         Else
             Return False
