@@ -264,15 +264,15 @@ Partial Module modcon
 
                 If drget.HasRows = True Then
                     ' For "tacacs-server host <host> key <key>", the host is rec(2) and the key is
-                    ' rec(4). A shorter line throws on rec(4).
+                    ' rec(4). A line without a key stores an empty key.
                     Dim cmdupdateaaamodel As New OleDbCommand("update aaaservtbl set tacacshost=?,tacacskey=? where dev_no=" & refdev, con)
                     cmdupdateaaamodel.Parameters.AddWithValue("?", rec(2))
-                    cmdupdateaaamodel.Parameters.AddWithValue("?", rec(4))
+                    cmdupdateaaamodel.Parameters.AddWithValue("?", If(UBound(rec) > 3, rec(4), ""))
                     cmdupdateaaamodel.ExecuteNonQuery()
                 Else
                     Dim cmdupdateaaamodel As New OleDbCommand("insert into aaaservtbl(dev_no,tacacshost,tacacskey) values(" & refdev & ",?,?)", con)
                     cmdupdateaaamodel.Parameters.AddWithValue("?", rec(2))
-                    cmdupdateaaamodel.Parameters.AddWithValue("?", rec(4))
+                    cmdupdateaaamodel.Parameters.AddWithValue("?", If(UBound(rec) > 3, rec(4), ""))
                     cmdupdateaaamodel.ExecuteNonQuery()
                 End If
 
