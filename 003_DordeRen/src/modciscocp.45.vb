@@ -27,6 +27,7 @@ Partial Module modciscocp
                 Exit Function
             End If
         Else
+            lread.Close()
             Exit Function
         End If
     End Function
@@ -133,7 +134,7 @@ Partial Module modciscocp
             ' served by this device.
             values = Microsoft.VisualBasic.Split(strquery, " ")
             If UBound(values) > 0 Then
-                If UBound(values) = 4 And values(4) <> "*" Then
+                If UBound(values) = 4 AndAlso values(4) <> "*" Then
                     dhcpclient = values(4)
                     lcmd = New OleDbCommand("select ip_add from dhcp_info_tbl where ip_add=? and next_hop_dev=?", con)
                     lcmd.Parameters.AddWithValue("@ip_add", dhcpclient)
@@ -157,7 +158,7 @@ Partial Module modciscocp
                         lcmd.ExecuteNonQuery()
                     End If
                     lread.Close()
-                ElseIf UBound(values) = 4 And values(4) = "*" Then
+                ElseIf UBound(values) = 4 AndAlso values(4) = "*" Then
                     ' With "*", every bound address of clients served by this device is released
                     ' one at a time, both in ipaddarr and in the table.
                     lcmd = New OleDbCommand("select ip_add from dhcp_info_tbl where ip_add<>'UA' and next_hop_dev=?", con)
@@ -177,6 +178,7 @@ Partial Module modciscocp
                             lcmd.ExecuteNonQuery()
                         Loop
                     End If
+                    lread.Close()
                 End If
             End If
         End If
@@ -239,8 +241,10 @@ Partial Module modciscocp
         lcmd.Parameters.AddWithValue("@int_name", If(interface_type, ""))
         lread = lcmd.ExecuteReader
         If lread.HasRows Then  'if ip-address already present on that interface generate the error
+            lread.Close()
             response = "Address is already assigned to this interface,remove that address using no ip address command"
         Else
+            lread.Close()
             ' Any interface name containing "ETHERNET" in any letter case passes, which already
             ' covers FastEthernet names.
             If InStr(UCase(interface_type), "ETHERNET") = 0 And InStr(UCase(interface_type), "FASTETHERNET") = 0 Then
@@ -263,6 +267,7 @@ Partial Module modciscocp
                     dnsserv = lread.Item(3)   'get the value for dns server
                     gw_addr = lread.Item(4)    'get the value for gw address
                     int_type = lread.Item(5)
+                    lread.Close()
                     ' These checks come before any write, so an incomplete pool leaves the tables
                     ' and ipaddarr unchanged.
                     If dnsserv = "UA" Then   'if dns server address is not given by the user
@@ -300,6 +305,10 @@ Partial Module modciscocp
                             Exit For
                         End If
                     Next
+                    If iter > dnsserv_end Then
+                        response = "All addresses in the pool are already assigned, no address is available for this client"
+                        Exit Sub
+                    End If
                     ' ipaddarr always keeps one empty spare slot at its end. The new address fills
                     ' that slot, then the array grows by one, so the next append lands in the
                     ' fresh spare slot.
@@ -315,6 +324,7 @@ Partial Module modciscocp
                     lcmd.ExecuteNonQuery()
                     updateroutetable_fordhcp(rnum, tempstr, assignedstr, dmask, interface_type)
                 Else
+                    lread.Close()
                     response = "There is no address in the pool,first configure dhcp pool or there is no proper connection between client and server to assign the address"
                 End If
             End If
@@ -371,8 +381,8 @@ Partial Module modciscocp
                 devidcompa = iparr(0)
                 tempdevidcomp = deviderarr(0)
                 For iter As Integer = 1 To 3
-                    devidcompa = devidcompa & iparr(iter)
-                    tempdevidcomp = tempdevidcomp & deviderarr(iter)
+                    devidcompa = devidcompa & CInt(iparr(iter)).ToString("000")
+                    tempdevidcomp = tempdevidcomp & CInt(deviderarr(iter)).ToString("000")
                 Next
                 If devidcompa < tempdevidcomp Then
                     deviceid = lread.Item(0)
@@ -432,8 +442,10 @@ Partial Module modciscocp
             lread.Close()
         End If
         Dim i As Integer = UBound(ipaddarr)
-        ipaddarr(i) = clientipadd
-        ReDim Preserve ipaddarr(UBound(ipaddarr) + 1)
+        If checkiprepeatfun_fordhcp1(clientipadd) = False Then
+            ipaddarr(i) = clientipadd
+            ReDim Preserve ipaddarr(UBound(ipaddarr) + 1)
+        End If
     End Sub
     '*****************Function to Execute and update dhcp_info_tbl*************************************************************************************
     Private Sub update_dhcp_tbl(ByVal queryrec As String)
@@ -462,7 +474,7 @@ Partial Module modciscocp
                 lcmd.Parameters.AddWithValue("@lease", valuee(1))
                 lcmd.ExecuteNonQuery()
             ElseIf UBound(valuee) > 1 Then
-                If valuee(0) = "ip" And valuee(1) = "dhcp" And valuee(2) = "pool" Then  'condition to satisfy ip dhcp pool <name>
+                If valuee(0) = "ip" And valuee(1) = "dhcp" And valuee(2) = "pool" AndAlso UBound(valuee) > 2 Then  'condition to satisfy ip dhcp pool <name>
                     lcmd = New OleDbCommand("update dhcp_info_tbl set pool_name=? where ref=" & rino & " and next_hop_dev<>'UA'", con)
                     lcmd.Parameters.AddWithValue("@pool_name", valuee(3))
                     lcmd.ExecuteNonQuery()
