@@ -227,6 +227,7 @@ Partial Module modciscocp
                         End While
 
                     End If
+                    dr.Close()
                 End If
 
             End If
@@ -468,8 +469,8 @@ Partial Module modciscocp
                 netadd2 = netaddress1(0)
 
                 For flag = 1 To 3
-                    netadd1 = netadd1 & netaddress(flag)
-                    netadd2 = netadd2 & netaddress1(flag)
+                    netadd1 = netadd1 & CInt(netaddress(flag)).ToString("000")
+                    netadd2 = netadd2 & CInt(netaddress1(flag)).ToString("000")
 
                 Next
                 If netadd1 < netadd2 Then
@@ -529,9 +530,11 @@ Partial Module modciscocp
             End If
             dr.Close()
         End If
-        flag = UBound(ipaddarr)
-        ipaddarr(flag) = clientipadd
-        ReDim Preserve ipaddarr(UBound(ipaddarr) + 1)
+        If checkiprepeatfun_fordhcp1(clientipadd) = False Then
+            flag = UBound(ipaddarr)
+            ipaddarr(flag) = clientipadd
+            ReDim Preserve ipaddarr(UBound(ipaddarr) + 1)
+        End If
 
     End Sub
 
@@ -565,7 +568,7 @@ Partial Module modciscocp
                 addtextparam(com, queryfields(1))
                 com.ExecuteNonQuery()
             ElseIf UBound(queryfields) > 1 Then
-                If queryfields(0) = "ip" And queryfields(1) = "dhcp" And queryfields(2) = "pool" Then
+                If queryfields(0) = "ip" And queryfields(1) = "dhcp" And queryfields(2) = "pool" AndAlso UBound(queryfields) > 2 Then
 
                     com = New OleDbCommand("update dhcp_info_tbl set pool_name=? where ref=" & dev_num & " and next_hop_dev<>'UA'", con)
                     addtextparam(com, queryfields(3))
