@@ -41,7 +41,7 @@ Partial Module modcon
 
             If UBound(tmpscmds) > 1 Then
                 'ip dhcp pool
-                If tmpscmds(0) = "ip" And tmpscmds(1) = "dhcp" And tmpscmds(2) = "pool" Then
+                If tmpscmds(0) = "ip" And tmpscmds(1) = "dhcp" And tmpscmds(2) = "pool" AndAlso UBound(tmpscmds) > 2 Then
                     cmd = New OleDbCommand("update dhcp_info_tbl set pool_name=? where ref=" & ref & " and next_hop_dev<>'UA'", con)
                     cmd.Parameters.AddWithValue("?", tmpscmds(3))
                     cmd.ExecuteNonQuery()
