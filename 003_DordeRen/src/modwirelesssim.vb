@@ -522,7 +522,7 @@ Module modwirelesssim
             Dim m As Integer
             Dim ret As Integer
 
-            Dim objfstream As New IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
+            Using objfstream As New IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
             Dim sr As New System.IO.StreamReader(objfstream)
             While sr.Peek <> -1
                 line = sr.ReadLine
@@ -567,6 +567,7 @@ Module modwirelesssim
                 End If
             End While
             sr.Close()
+            End Using
         End If
     End Sub
     Private Sub radiusaccounting_detailsfromfile(ByVal fname As String)
@@ -590,7 +591,7 @@ Module modwirelesssim
             Dim m As Integer
             Dim ret As Integer
 
-            Dim objfstream As New IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
+            Using objfstream As New IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
             Dim sr As New System.IO.StreamReader(objfstream)
             While sr.Peek <> -1
                 line = sr.ReadLine
@@ -635,6 +636,7 @@ Module modwirelesssim
                 End If
             End While
             sr.Close()
+            End Using
         End If
 
 
@@ -659,7 +661,7 @@ Module modwirelesssim
             Dim m As Integer
             Dim ret As Integer
 
-            Dim objfstream As New IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
+            Using objfstream As New IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
             Dim sr As New System.IO.StreamReader(objfstream)
             While sr.Peek <> -1
                 line = sr.ReadLine
@@ -704,6 +706,7 @@ Module modwirelesssim
                 End If
             End While
             sr.Close()
+            End Using
         End If
 
 
@@ -730,7 +733,7 @@ Module modwirelesssim
             Dim m As Integer
             Dim ret As Integer
 
-            Dim objfstream As New IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
+            Using objfstream As New IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
             Dim sr As New System.IO.StreamReader(objfstream)
             While sr.Peek <> -1
                 line = sr.ReadLine
@@ -775,6 +778,7 @@ Module modwirelesssim
                 End If
             End While
             sr.Close()
+            End Using
         End If
 
 
@@ -807,7 +811,7 @@ Module modwirelesssim
             Dim strcolnames() As String
             Dim qosrecordsno As Integer
 
-            Dim objfstream As New IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
+            Using objfstream As New IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
             Dim sr As New System.IO.StreamReader(objfstream)
             While sr.Peek <> -1
                 line = sr.ReadLine
@@ -863,6 +867,7 @@ Module modwirelesssim
                 End If
             End While
             sr.Close()
+            End Using
         End If
 
 
@@ -903,7 +908,7 @@ Module modwirelesssim
             Dim boolallownewsshsessions As Boolean
             Dim strtmp As String
 
-            Dim objfstream As New IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
+            Using objfstream As New IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
             Dim sr As New System.IO.StreamReader(objfstream)
             While sr.Peek <> -1
                 line = sr.ReadLine
@@ -960,6 +965,7 @@ Module modwirelesssim
             End While
 
             sr.Close()
+            End Using
         End If
 
     End Sub
@@ -983,7 +989,7 @@ Module modwirelesssim
             Dim m As Integer
             Dim ret As Integer
 
-            Dim objfstream As New IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
+            Using objfstream As New IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
             Dim sr As New System.IO.StreamReader(objfstream)
             While sr.Peek <> -1
                 line = sr.ReadLine
@@ -1028,6 +1034,7 @@ Module modwirelesssim
             End While
 
             sr.Close()
+            End Using
         End If
     End Sub
     Private Function fieldvalue_fromline(ByVal line As String, ByVal fldtype As String) As Object
