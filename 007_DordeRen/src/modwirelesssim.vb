@@ -406,7 +406,7 @@ Module modwirelesssim
         If Not (File.Exists(fname) = True) Then
         Else
             Dim strval As String
-            Dim fsr As New System.IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
+            Using fsr As New System.IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
             Dim sr As New System.IO.StreamReader(fsr)
             'find  /<devname>  in the file
             While sr.Peek <> -1
@@ -468,6 +468,7 @@ Module modwirelesssim
 
             End While
             sr.Close()
+            End Using
         End If
     End Sub
     Private Sub radiusauthentication_detailsfromfile(ByVal fname As String)
@@ -482,7 +483,7 @@ Module modwirelesssim
         If Not (File.Exists(fname) = True) Then
         Else
             Dim strval As String
-            Dim fsr As New System.IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
+            Using fsr As New System.IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
             Dim sr As New System.IO.StreamReader(fsr)
             'find  /<devname>  in the file
             While sr.Peek <> -1
@@ -530,6 +531,7 @@ Module modwirelesssim
 
             End While
             sr.Close()
+            End Using
         End If
     End Sub
     Private Sub radiusaccounting_detailsfromfile(ByVal fname As String)
@@ -544,7 +546,7 @@ Module modwirelesssim
         If Not (File.Exists(fname) = True) Then
         Else
             Dim strval As String
-            Dim fsr As New System.IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
+            Using fsr As New System.IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
             Dim sr As New System.IO.StreamReader(fsr)
             'find  /<devname>  in the file
             While sr.Peek <> -1
@@ -592,6 +594,7 @@ Module modwirelesssim
 
             End While
             sr.Close()
+            End Using
         End If
     End Sub
     Private Sub ldap_detailsfromfile(ByVal fname As String)
@@ -606,7 +609,7 @@ Module modwirelesssim
         If Not (File.Exists(fname) = True) Then
         Else
             Dim strval As String
-            Dim fsr As New System.IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
+            Using fsr As New System.IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
             Dim sr As New System.IO.StreamReader(fsr)
             'find  /<devname>  in the file
             While sr.Peek <> -1
@@ -654,6 +657,7 @@ Module modwirelesssim
 
             End While
             sr.Close()
+            End Using
         End If
     End Sub
     Private Sub controller_interfacedetailsfromfile(ByVal fname As String)
@@ -668,7 +672,7 @@ Module modwirelesssim
         If Not (File.Exists(fname) = True) Then
         Else
             Dim strval As String
-            Dim fsr As New System.IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
+            Using fsr As New System.IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
             Dim sr As New System.IO.StreamReader(fsr)
             'find  /<devname>  in the file
             While sr.Peek <> -1
@@ -716,6 +720,7 @@ Module modwirelesssim
 
             End While
             sr.Close()
+            End Using
         End If
     End Sub
     ''' <summary>
@@ -734,7 +739,7 @@ Module modwirelesssim
         If Not (File.Exists(fname) = True) Then
         Else
             Dim strval As String
-            Dim fsr As New System.IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
+            Using fsr As New System.IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
             Dim sr As New System.IO.StreamReader(fsr)
             'find  /<devname>  in the file
             While sr.Peek <> -1
@@ -773,11 +778,11 @@ Module modwirelesssim
 
                 'start reading from the file
                 If InStr(strval, "EOR") = 1 Then
-                    ' Values are joined with commas and split again. A value that itself contains
-                    ' a comma shifts every later index.
+                    ' Values are joined with line feeds, which a line read from the file never
+                    ' holds, and split again, so a comma inside a value shifts nothing.
                     strfldvaluelist = Left(strfldvaluelist, Len(strfldvaluelist) - 1)
                     Dim strvectorau() As String
-                    strvectorau = Split(strfldvaluelist, ",")
+                    strvectorau = Split(strfldvaluelist, vbLf)
                     ' Positions follow the column order of tbl_qosprofile: 0 is qos_sno, 1 is the
                     ' profile name, 2 is the description and 3 is the protocol type.
                     intsno = CInt(strvectorau(0))
@@ -800,12 +805,13 @@ Module modwirelesssim
                     inttbl = 0
                 Else
                     strline = configstr(strval, strfldttype(inttbl))
-                    strfldvaluelist = strfldvaluelist + strline + ","
+                    strfldvaluelist = strfldvaluelist + strline + vbLf
                     inttbl = inttbl + 1
                 End If
 
             End While
             sr.Close()
+            End Using
         End If
     End Sub
     ''' <summary>
@@ -867,7 +873,7 @@ Module modwirelesssim
         If Not (File.Exists(fname) = True) Then
         Else
             Dim strval As String
-            Dim fsr As New System.IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
+            Using fsr As New System.IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
             Dim sr As New System.IO.StreamReader(fsr)
             'find  /<devname>  in the file
             While sr.Peek <> -1
@@ -936,6 +942,7 @@ Module modwirelesssim
 
             End While
             sr.Close()
+            End Using
         End If
     End Sub
     ''' <summary>
@@ -953,7 +960,7 @@ Module modwirelesssim
         If Not (File.Exists(fname) = True) Then
         Else
             Dim strval As String
-            Dim fsr As New System.IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
+            Using fsr As New System.IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
             Dim sr As New System.IO.StreamReader(fsr)
             'find  /<devname>  in the file
             While sr.Peek <> -1
@@ -1001,6 +1008,7 @@ Module modwirelesssim
 
             End While
             sr.Close()
+            End Using
         End If
     End Sub
 
