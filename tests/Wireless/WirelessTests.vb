@@ -102,6 +102,17 @@ Partial Public Class WirelessTests
         Assert.False(f.butqosapply.Visible)
     End Sub
 
+    ' A lab file's QoS row whose description holds a comma loads into the right columns.
+    <Fact>
+    Public Sub QosLoadKeepsCommaInDescription()
+        OpenWlc()
+        Dim lab = IO.Path.GetTempFileName()
+        IO.File.WriteAllLines(lab, {"<tbl_qosprofile>", "2", "gold", "Video, Voice", "802.1p", "EOR", "<tbl_telnetssh>"})
+        proctoload_wlcexpfile(lab)
+        Assert.Equal("Video, Voice#802.1p", Db.Sql("select qos_description || '#' || qos_prottype from tbl_qosprofile where qos_sno=2"))
+        IO.File.Delete(lab)
+    End Sub
+
     ' Controller interfaces: list, edit, Apply (tbl_controller_interfacedetails), Back.
     <Fact>
     Public Sub ControllerInterfaceEditApplyBack()
