@@ -27,22 +27,27 @@ Partial Module modciscocp
             src_cpno = CInt(coreader(1))
             src_pskey = CStr(coreader(2))
             If (src_pskey = "" Or src_pskey = "UA") Then
+                coreader.Close()
                 Return False
             End If
             src_du_ip = CStr(coreader(3))
             If (src_du_ip = "" Or src_du_ip = "UA") Then
+                coreader.Close()
                 Return False
             End If
             src_ex_ip = CStr(coreader(4))
             src_imifngr = CStr(coreader(5))
             If (src_imifngr = "" Or src_imifngr = "UA") Then
+                coreader.Close()
                 Return False
             End If
             srckmppolicy = CStr(coreader(7))
             If (srckmppolicy = "" Or srckmppolicy = "UA") Then
+                coreader.Close()
                 Return False
             End If
         Else
+            coreader.Close()
             Return False
         End If
         coreader.Close()
@@ -53,15 +58,18 @@ Partial Module modciscocp
             des_cpno = CInt(coreader(1))
             des_pskey = CStr(coreader(2))
             If (des_pskey = "" Or des_pskey = "UA") Then
+                coreader.Close()
                 Return False
             End If
             des_du_ip = CStr(coreader(3))
             If (des_du_ip = "" Or des_du_ip = "UA") Then
+                coreader.Close()
                 Return False
             End If
             des_ex_ip = CStr(coreader(4))
             des_imifngr = CStr(coreader(5))
             If (des_imifngr = "" Or des_imifngr = "UA") Then
+                coreader.Close()
                 Return False
             End If
             deskmppolicy = CStr(coreader(7))
@@ -69,6 +77,7 @@ Partial Module modciscocp
                 check_isakmppolicy = False
             End If
         Else
+            coreader.Close()
             Return False
         End If
         coreader.Close()
@@ -149,6 +158,7 @@ Partial Module modciscocp
             drreader.Read()
             strcvrsubip = CStr(drreader(0))
         End If
+        drreader.Close()
         Return strcvrsubip
     End Function
     ''' <summary>
@@ -169,6 +179,7 @@ Partial Module modciscocp
                 strcvrfulladd = CStr(ipv6_reader(1))
                 If strcvrfulladd = des_ip Then
                     ping_success = True
+                    ipv6_reader.Close()
                     calculatepath()
                     Exit Sub
                 End If
