@@ -80,6 +80,7 @@ out:
             cmd = New OleDbCommand("select * from device where Device_Name = ?", con)
             cmd.Parameters.AddWithValue("?", dev_name)
             rs2 = cmd.ExecuteReader
+            deviceid = 0
             If rs2.HasRows Then
                 rs2.Read()
                 deviceid = rs2(0)
