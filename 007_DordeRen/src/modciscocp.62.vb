@@ -541,11 +541,12 @@ Partial Module modciscocp
          ' run.
          cmd = New OleDbCommand("ALTER TABLE " & frmaptble & " ADD COLUMN rec_index NUMBER ", con)
          cmd.ExecuteNonQuery()
+         Try
          cmd = New OleDbCommand("select * from " & frmaptble & " ", con)
          dr = cmd.ExecuteReader
          dr.Read()
          ' The field count includes rec_index. Columns from index 1 onward are filled in table
-         ' order from the value lines, and lines past the field count are ignored.
+         ' order from the value lines; lines past the column before rec_index are ignored.
          notr = dr.FieldCount
          Do While objread.Peek <> -1
             readstring = objread.ReadLine()
@@ -578,7 +579,7 @@ Partial Module modciscocp
                recordindex += 1
                cmd1 = New OleDbCommand("INSERT INTO " & frmaptble & " (rec_index) VALUES (" & recordindex & ")", con)
                cmd1.ExecuteNonQuery()
-            ElseIf colcnt < notr Then
+            ElseIf colcnt < notr - 1 Then
                colname = dr.GetName(colcnt)
                ' Boolean text is written as an unquoted SQL literal, and everything else goes
                ' through a parameter.
@@ -597,8 +598,12 @@ Partial Module modciscocp
          dr.Close()
          ' Closing the StreamReader also closes fs.
          objread.Close()
+         Finally
+         If dr IsNot Nothing Then dr.Close()
+         If dr1 IsNot Nothing Then dr1.Close()
          cmd1 = New OleDbCommand("ALTER TABLE " & frmaptble & " DROP COLUMN rec_index ", con)
          cmd1.ExecuteNonQuery()
+         End Try
          Finally
             objread.Close()
          End Try
