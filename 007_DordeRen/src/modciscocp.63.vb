@@ -49,6 +49,7 @@ Partial Module modciscocp
       If File.Exists(fname) Then
          Dim fs2 As New FileStream(fname, FileMode.Open, FileAccess.Read)
          Dim sr2 As New StreamReader(fs2)
+         Try
 
          ' If the tag is never found, this loop reaches end of file, so the table below is still
          ' emptied and nothing is inserted.
@@ -115,7 +116,9 @@ Partial Module modciscocp
 
          End While
 
+         Finally
          sr2.Close()
+         End Try
       End If
 
    End Sub
