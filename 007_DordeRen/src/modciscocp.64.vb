@@ -316,6 +316,10 @@ Partial Module modciscocp
             l2_route = l2_routechecking1(curr_ip)
             While k >= 0
                 curr_ip = ipaddress(k)
+                out_check = in_out_bound_check(curr_ip, "outbound_check")
+                out_check1 = in_out_bound_check1(curr_ip, des_ip, "outbound_check")
+                outcheckforname = inoutboundcheckfornamedaclist(curr_ip, des_ip, "outbound_check")
+                l2_route = l2_routechecking1(curr_ip)
                 For c = 0 To UBound(used_ip)
                     If curr_ip = used_ip(c) Then
                         ip_found = True
@@ -327,7 +331,11 @@ Partial Module modciscocp
                     ' Backtracking: path is cut so it ends just before the revisited ip.
                     For c = 0 To UBound(path)
                         If path(c) = curr_ip Then
-                            ReDim Preserve path(c - 1)
+                            If c > 0 Then
+                                ReDim Preserve path(c - 1)
+                            Else
+                                ReDim path(0)
+                            End If
                             Exit For
                         End If
                     Next
@@ -393,18 +401,19 @@ Partial Module modciscocp
         rdr.Close()
         For i = k To UBound(ipaddress)
             Dim c_b1 As New OleDb.OleDbCommand("SELECT [" & rdevtble & "].[dev_name], [" & riptbl & "].[ip] FROM " & rdevtble & " INNER JOIN " & riptbl & " ON [" & rdevtble & "].[dev_no]=[" & riptbl & "].[ref] where [" & riptbl & "].[ip] = ?", con)
-            c_b1.Parameters.AddWithValue("@ip", If(nxt_ip, ""))
+            c_b1.Parameters.AddWithValue("@ip", If(ipaddress(i), ""))
             rdr = c_b1.ExecuteReader()
             If rdr.HasRows Then
                 rdr.Read()
+                last_dev = rdr(0)
                 If src_dev <> rdr(0) Then
                     nxt_dev = rdr(0)
+                    rdr.Close()
                     Exit For
                 End If
             End If
             rdr.Close()
         Next
-        last_dev = rdr(0)
         If condtocheck_defaultgateway1(used_ip, src_dev, last_dev, nxt_dev, nexthop_dev) Then
             ping_success = False
             def_called_from = "nextto_src_change"
