@@ -299,6 +299,7 @@ Partial Module modciscocp
             End If
             'This condition block is placed to stop infinite looping(i.e., ping from g-1 loopback to l-0 & back)
             If nextcondir(1) = des_ip AndAlso InStr(UCase(functoret_destipintname(des_ip)), "LOOPBACK") > 0 Then
+                nextcondir.Close()
                 calculatepath()
                 Exit Function
             End If
@@ -308,6 +309,7 @@ Partial Module modciscocp
             ' checks. The inbound checks are waived when the entering ip is itself the
             ' destination, and temp1 = temp4 always holds unless src_prot is "e".
             If ((nextcondir(1) = des_ip And dest_nat = False And src_nat = False) Or (dest_nat = True And access_temp = True) Or (nextcondir(1) = des_ip And out_glob_des = True)) And link_down_check = True And condition_checkforlink = True And l2_route = True And ((nexthop_ip1 <> nextcondir(1) And condition_check = True) Or (nexthop_ip1 = nextcondir(1) And nxt_int_area_num = int_area_num)) And (in_check = True Or nexthop_ip1 = des_ip) And (in_check1 = True Or nexthop_ip1 = des_ip) And (incheckforname = True Or nexthop_ip1 = des_ip) And temp1 = temp4 Then
+                nextcondir.Close()
                 calculatepath()
                 Exit Function
             End If
