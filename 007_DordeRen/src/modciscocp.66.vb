@@ -8,7 +8,7 @@ Partial Module modciscocp
 
         Dim rcd As OleDbDataReader
         Dim str As String
-        Dim i, j As Integer
+        Dim i As String, j As Integer
         Dim nxt_hopdev As String = ""
         Dim nxt_hopdev1 As String = ""
         Dim pre_hopdev As String = ""
@@ -28,7 +28,7 @@ Partial Module modciscocp
             str = ipaddress(j)
             cmd = New OleDbCommand("SELECT [" & rdevtble & "].[dev_name], [" & riptbl & "].[ip] FROM " & rdevtble & " INNER JOIN " & riptbl & " ON [" & rdevtble & "].[dev_no]=[" & _
                                                                                              riptbl & "].[ref] where [" & riptbl & "].[ip] = ?", con)
-            cmd.Parameters.AddWithValue("?", CStr(i))
+            cmd.Parameters.AddWithValue("?", str)
             rcd = cmd.ExecuteReader()
             If rcd.HasRows Then
                 rcd.Read()
@@ -36,6 +36,7 @@ Partial Module modciscocp
 
                 Else
                     nxt_hopdev = rcd.Item(0)
+                    rcd.Close()
                     Exit For
                 End If
 
@@ -255,6 +256,7 @@ Partial Module modciscocp
 
                 End If
             End If
+            rcd.Close()
 
         ElseIf InStr(intnam1, "IsdnBri") <> 0 Then
             condforl_nxtencapcheck = False
@@ -380,6 +382,7 @@ Partial Module modciscocp
             End If
 
         End While
+        rc.Close()
         condfor_l_check1 = count
         Exit Function
     End Function
@@ -428,6 +431,7 @@ Partial Module modciscocp
 
                 End If
             End If
+            rcd.Close()
 
 
         ElseIf InStr(intnam1, "IsdnBri") <> 0 Then
@@ -548,6 +552,7 @@ Partial Module modciscocp
 
                 End If
             End If
+            rcd.Close()
 
 
         ElseIf InStr(intnam1, "IsdnBri") <> 0 Then
@@ -655,10 +660,10 @@ Partial Module modciscocp
 
             rcd.Close()
 
-            ' def_dev here is the value left by condtocheck_defaultgateway1, not one set in this
-            ' function. Without a route row, or if any test fails, the result stays False, the
-            ' default for an unassigned Boolean.
-            If StrComp(stnxthopip, "UA", CompareMethod.Text) <> 0 And sta_route_nhop_sub = False And def_dev <> current_dev And nshop_sr_defipsco = False And _
+            ' sta_dev is the device that owns the route's next hop, read above. Without a route
+            ' row, or if any test fails, the result stays False, the default for an unassigned
+            ' Boolean.
+            If StrComp(stnxthopip, "UA", CompareMethod.Text) <> 0 And sta_route_nhop_sub = False And sta_dev <> current_dev And nshop_sr_defipsco = False And _
                  nshop_sr_defipsintssr = False And stanxthopdev_ip_upchk = True And stmaxhopdvdfcall = True And stanxhopdev_nxt_sub_chk = True Then
                 condtocheck_staticrouting = True
             End If
