@@ -119,6 +119,7 @@ Partial Module modcon
             End If
             'This condition block is placed to stop infinite looping(i.e., ping from g-1 loopback to l-0 & back)
             If nextcondir(1) = des_ip AndAlso InStr(UCase(functoret_destipintname(des_ip)), "LOOPBACK") > 0 Then
+                nextcondir.Close()
                 calculatepath()
                 Exit Function
             End If
@@ -128,6 +129,7 @@ Partial Module modcon
             ' checks. The inbound checks are waived when the entering ip is itself the
             ' destination, and temp1 = temp4 always holds unless src_prot is "e".
             If ((nextcondir(1) = des_ip And dest_nat = False And src_nat = False) Or (dest_nat = True And access_temp = True) Or (nextcondir(1) = des_ip And out_glob_des = True)) And link_down_check = True And condition_checkforlink = True And l2_route = True And ((nexthop_ip1 <> nextcondir(1) And condition_check = True) Or (nexthop_ip1 = nextcondir(1) And nxt_int_area_num = int_area_num)) And (in_check = True Or nexthop_ip1 = des_ip) And (in_check1 = True Or nexthop_ip1 = des_ip) And (incheckforname = True Or nexthop_ip1 = des_ip) And temp1 = temp4 Then
+                nextcondir.Close()
                 calculatepath()
                 Exit Function
             End If
@@ -262,7 +264,7 @@ Partial Module modcon
 
         Dim rcd As OleDbDataReader
         Dim str As String
-        Dim i, j As Integer
+        Dim i As String, j As Integer
         Dim nxt_hopdev As String = ""
         Dim nxt_hopdev1 As String = ""
         Dim pre_hopdev As String = ""
@@ -282,7 +284,7 @@ Partial Module modcon
             str = ipaddress(j)
             cmd = New OleDbCommand("SELECT [" & rdevtble & "].[dev_name], [" & riptbl & "].[ip] FROM " & rdevtble & " INNER JOIN " & riptbl & " ON [" & rdevtble & "].[dev_no]=[" & _
                                                                                              riptbl & "].[ref] where [" & riptbl & "].[ip] = ?", con)
-            cmd.Parameters.AddWithValue("?", CStr(i))
+            cmd.Parameters.AddWithValue("?", str)
             rcd = cmd.ExecuteReader()
             If rcd.HasRows Then
                 rcd.Read()
@@ -290,6 +292,7 @@ Partial Module modcon
 
                 Else
                     nxt_hopdev = rcd.Item(0)
+                    rcd.Close()
                     Exit For
                 End If
 
@@ -505,6 +508,7 @@ Partial Module modcon
 
                 End If
             End If
+            rcd.Close()
 
         ElseIf InStr(intnam1, "IsdnBri") <> 0 Then
             condforl_nxtencapcheck = False
@@ -629,6 +633,7 @@ Partial Module modcon
             End If
 
         End While
+        rc.Close()
         condfor_l_check1 = count
         Exit Function
     End Function
@@ -677,6 +682,7 @@ Partial Module modcon
 
                 End If
             End If
+            rcd.Close()
 
 
         ElseIf InStr(intnam1, "IsdnBri") <> 0 Then
@@ -797,6 +803,7 @@ Partial Module modcon
 
                 End If
             End If
+            rcd.Close()
 
 
         ElseIf InStr(intnam1, "IsdnBri") <> 0 Then
@@ -904,10 +911,10 @@ Partial Module modcon
 
             rcd.Close()
 
-            ' def_dev here is the value left by condtocheck_defaultgateway1, not one set in this
-            ' function. Without a route row, or if any test fails, the result stays False, the
-            ' default for an unassigned Boolean.
-            If StrComp(stnxthopip, "UA", CompareMethod.Text) <> 0 And sta_route_nhop_sub = False And def_dev <> current_dev And nshop_sr_defipsco = False And _
+            ' sta_dev is the device that owns the route's next hop, read above. Without a route
+            ' row, or if any test fails, the result stays False, the default for an unassigned
+            ' Boolean.
+            If StrComp(stnxthopip, "UA", CompareMethod.Text) <> 0 And sta_route_nhop_sub = False And sta_dev <> current_dev And nshop_sr_defipsco = False And _
                  nshop_sr_defipsintssr = False And stanxthopdev_ip_upchk = True And stmaxhopdvdfcall = True And stanxhopdev_nxt_sub_chk = True Then
                 condtocheck_staticrouting = True
             End If
