@@ -61,6 +61,7 @@ Partial Module modciscocp
                         ' one.
                         Exit While
                     End If
+                    commandreaderdeschk.Close()
                 End While
                 ipaddress_reader.Close()
                 If result Then
