@@ -7,7 +7,7 @@ Partial Module modciscocp
     ''' calculatepath. Otherwise it gathers qualifying next-hop addresses, or falls back to the
     ''' device's default gateway.
     ''' </summary>
-    Private Function default_gateway(ByVal ipaddress1() As String, ByVal current_dev_int1() As String, ByVal ip_add1 As String, ByVal uip_index As Integer, ByVal uip_index1 As Integer, ByVal used_ip() As String, ByVal path() As String, ByVal def_dev1 As String, ByVal current_dev As String, ByVal k As Integer)
+    Private Function default_gateway(ByRef ipaddress1() As String, ByVal current_dev_int1() As String, ByVal ip_add1 As String, ByVal uip_index As Integer, ByRef uip_index1 As Integer, ByVal used_ip() As String, ByRef path() As String, ByVal def_dev1 As String, ByVal current_dev As String, ByRef k As Integer)
         Dim cmd As OleDbCommand
         Dim dr, dr1 As OleDbDataReader
         Dim added, added1, added2, rip_condch As Boolean
@@ -105,6 +105,7 @@ Partial Module modciscocp
 
                 End If
                 If dr(1) = des_ip And added1 = True And added2 = True Then
+                    dr.Close()
                     ping_success = True
                     calculatepath()
                     Exit Function
@@ -154,6 +155,7 @@ Partial Module modciscocp
                     r = r + 1
                 End If
             End While
+            dr.Close()
             ' Evaluated before the count is tested. It also sets the module-level defgateip_add.
             rip_condch = condfor_defgatewayaddress(def_dev1, used_ip, current_dev_int1, current_dev, cdev)
             If r > 0 Then
