@@ -213,6 +213,7 @@ nextdevloop:
 
 
         If ro(1) = des_ip And routing_status = True And interfaceup = True And boolcheckerpermit = True Then
+            ro.Close()
             ping_success = True
             Call calculatepath()
 
@@ -310,6 +311,16 @@ nextdev1:
 
             tmp_def_dev = current_dev
 
+            ' Steps to def_dev1's default gateway and to the device that owns it.
+            Dim gwcmd As New OleDbCommand("SELECT [" & def_dev1 & "] from " & rvblestble & " where Config_Variable = 'default_gateway' ", con)
+            ro = gwcmd.ExecuteReader
+            If ro.Read() Then ip_prev_local = ro(0)
+            ro.Close()
+            gwcmd = New OleDbCommand("SELECT [" & rdevtble & "].[dev_name] FROM " & rdevtble & " INNER JOIN " & riptbl & " ON [" & rdevtble & "].[dev_no]=[" & riptbl & "].[ref] where [" & riptbl & "].[ip] = ? ", con)
+            gwcmd.Parameters.AddWithValue("?", If(ip_prev_local, ""))
+            ro = gwcmd.ExecuteReader
+            If ro.Read() Then def_dev1 = ro(0)
+            ro.Close()
             ip_add1 = ip_prev_local
             GoTo nextgateway
         End If
