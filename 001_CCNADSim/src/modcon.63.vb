@@ -6,7 +6,7 @@ Partial Module modcon
     ''' calculatepath. Otherwise it gathers qualifying next-hop addresses, or falls back to the
     ''' device's default gateway.
     ''' </summary>
-    Private Function default_gateway(ByVal ipaddress1() As String, ByVal current_dev_int1() As String, ByVal ip_add1 As String, ByVal uip_index As Integer, ByVal uip_index1 As Integer, ByVal used_ip() As String, ByVal path() As String, ByVal def_dev1 As String, ByVal current_dev As String, ByVal k As Integer)
+    Private Function default_gateway(ByRef ipaddress1() As String, ByVal current_dev_int1() As String, ByVal ip_add1 As String, ByVal uip_index As Integer, ByRef uip_index1 As Integer, ByVal used_ip() As String, ByRef path() As String, ByVal def_dev1 As String, ByVal current_dev As String, ByRef k As Integer)
         Dim cmd As OleDbCommand
         Dim dr, dr1 As OleDbDataReader
         Dim added, added1, added2, rip_condch As Boolean
@@ -104,6 +104,7 @@ Partial Module modcon
 
                 End If
                 If dr(1) = des_ip And added1 = True And added2 = True Then
+                    dr.Close()
                     ping_success = True
                     calculatepath()
                     Exit Function
@@ -153,6 +154,7 @@ Partial Module modcon
                     r = r + 1
                 End If
             End While
+            dr.Close()
             ' Evaluated before the count is tested. It also sets the module-level defgateip_add.
             rip_condch = condfor_defgatewayaddress(def_dev1, used_ip, current_dev_int1, current_dev, cdev)
             If r > 0 Then
@@ -498,6 +500,7 @@ nextdevloop:
 
 
         If ro(1) = des_ip And routing_status = True And interfaceup = True And boolcheckerpermit = True Then
+            ro.Close()
             ping_success = True
             Call calculatepath()
 
@@ -595,6 +598,16 @@ nextdev1:
 
             tmp_def_dev = current_dev
 
+            ' Steps to def_dev1's default gateway and to the device that owns it.
+            Dim gwcmd As New OleDbCommand("SELECT [" & def_dev1 & "] from " & rvblestble & " where Config_Variable = 'default_gateway' ", con)
+            ro = gwcmd.ExecuteReader
+            If ro.Read() Then ip_prev_local = ro(0)
+            ro.Close()
+            gwcmd = New OleDbCommand("SELECT [" & rdevtble & "].[dev_name] FROM " & rdevtble & " INNER JOIN " & riptbl & " ON [" & rdevtble & "].[dev_no]=[" & riptbl & "].[ref] where [" & riptbl & "].[ip] = ? ", con)
+            gwcmd.Parameters.AddWithValue("?", If(ip_prev_local, ""))
+            ro = gwcmd.ExecuteReader
+            If ro.Read() Then def_dev1 = ro(0)
+            ro.Close()
             ip_add1 = ip_prev_local
             GoTo nextgateway
         End If
