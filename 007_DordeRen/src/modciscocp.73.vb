@@ -247,6 +247,7 @@ jumphere:
                 dr.Close()
             Else
                 ' With no pcipv4prop row, the figures come from the interface table instead.
+                dr.Close()
                 finalstr = dispdefipv4prop(pcName, pcDes)
             End If
             proctodisp_ipconfigall = finalstr
@@ -338,6 +339,7 @@ jumphere:
             ' Returns 0 when no row has this dev_name, since the Integer result is never assigned.
             fetchdeviceid = dr(0)
         End If
+        dr.Close()
     End Function
 
     Private Function functoretdefgateadd() As String
