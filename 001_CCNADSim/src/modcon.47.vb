@@ -285,6 +285,7 @@ Partial Module modcon
             For ind = routlen To 0 Step -1
                 Dim da1 As New OleDbDataAdapter("SELECT * from " & rvblestble & " where Config_Variable = ? ", con)
                 da1.SelectCommand.Parameters.AddWithValue("?", If(routvbles(ind), ""))
+                dt.Clear()
                 da1.Fill(dt)
                 For Each t As DataRow In dt.Rows
                     For Each c As DataColumn In dt.Columns
@@ -330,10 +331,10 @@ Partial Module modcon
             Dim cmdeachdev = New OleDbCommand("select * from device where Device_Name = ?", con)
             cmdeachdev.Parameters.AddWithValue("?", devname_riptabl)
             drrouterdevlist = cmdeachdev.ExecuteReader()
+            devid = 0
             If drrouterdevlist.HasRows = True Then
                 drrouterdevlist.Read()
-                ' devid is the first column of the device row. If no row matches, devid keeps the
-                ' value from the previous record, or 0 before the first.
+                ' devid is the first column of the device row. If no row matches, devid stays 0.
                 devid = drrouterdevlist(0)
             End If
             drrouterdevlist.Close()
