@@ -286,6 +286,7 @@ Partial Module modcon
             Dim rec_idx_num As Integer = 0
             myconc = New OleDbCommand("ALTER TABLE " & frmaptble & " ADD COLUMN rec_index NUMBER ", con)
             myconc.ExecuteNonQuery()
+            Try
             myconc = New OleDbCommand("select * from " & frmaptble & " ", con)
             myconr = myconc.ExecuteReader()
             myconr.Read()
@@ -323,7 +324,7 @@ Partial Module modcon
                     myconc.ExecuteNonQuery()
 
                 Else
-                    If i < fieldcount Then
+                    If i < fieldcount - 1 Then
                         Dim fldname As String = myconr.GetName(i)
                         If str = "True" Or str = "False" Then
                             myconc = New OleDbCommand("UPDATE " & frmaptble & " SET " & fldname & "  = " & str & ",ref = " & frdev_int & " WHERE rec_index = " & rec_idx_num, con)
@@ -339,8 +340,12 @@ Partial Module modcon
             End While
             myconr.Close()
             objread1.Close()
+            Finally
+            If myconr IsNot Nothing Then myconr.Close()
+            If myconr1 IsNot Nothing Then myconr1.Close()
             myconc = New OleDbCommand("ALTER TABLE " & frmaptble & " DROP COLUMN rec_index ", con)
             myconc.ExecuteNonQuery()
+            End Try
             Finally
                 objread1.Close()
             End Try
@@ -354,6 +359,7 @@ Partial Module modcon
         If File.Exists(fname) = True Then
             Dim fobjread1 As FileStream = New FileStream(fname, FileMode.Open, FileAccess.Read)
             Dim objread1 As StreamReader = New StreamReader(fobjread1)
+            Try
             While objread1.Peek <> -1
                 str = objread1.ReadLine
                 str = Trim(str)
@@ -402,7 +408,9 @@ Partial Module modcon
                     lineno = lineno + 1
                 End If
             End While
+            Finally
             objread1.Close()
+            End Try
         End If
     End Sub
     Public Sub devcoordinates_fromfile(ByVal fname As String)
