@@ -348,6 +348,7 @@ Partial Module modcon
             dr.Read()
             sub_ip = dr(0)
         End If
+        dr.Close()
         ' Returns the first sub_ip for the master address, or "" if there is none.
         Return sub_ip
     End Function
@@ -385,6 +386,7 @@ Partial Module modcon
             ' unchanged.
             If v6_add = des_ip Then
                 ping_success = True
+                row_running_config.Close()
                 calculatepath()
                 Exit Sub
             End If
