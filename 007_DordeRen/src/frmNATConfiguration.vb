@@ -143,11 +143,13 @@ Public Class frmNATConfiguration
     Private Sub fetch_natinterface_details()
         Dim x As Integer = functoret_devindex()
         ' Each label ends up holding the last matching interface only. A row marked inside is
-        ' never checked for outside. The labels are cleared only on Load, so a later empty result
-        ' keeps the old text.
+        ' never checked for outside. The labels are cleared before each reload.
+        lblinsideinterface.Text = ""
+        lbloutsideinterface.Text = ""
         Dim cmd As New OleDb.OleDbCommand("select int_name,nat_inside_int,nat_outside_int from " + riptbl + " where ref=" + CStr(x), con)
         Dim dtr As OleDb.OleDbDataReader
         dtr = cmd.ExecuteReader
+        Try
         Dim in_int_name As String
         Dim inside As Boolean
         Dim outside As Boolean
@@ -164,7 +166,9 @@ Public Class frmNATConfiguration
                 End If
             End While
         End If
+        Finally
         dtr.Close()
+        End Try
     End Sub
 
     Private Sub fetch_natconfdetails()
@@ -175,6 +179,7 @@ Public Class frmNATConfiguration
         Dim cmd As New OleDb.OleDbCommand("select * from " + tbl_nat_inout + " where ref=" + CStr(x), con)
         Dim dtr As OleDb.OleDbDataReader
         dtr = cmd.ExecuteReader
+        Try
         Dim c As Integer
         Dim orgaddin As String
         Dim transaddin As String
@@ -193,7 +198,9 @@ Public Class frmNATConfiguration
             dgnatdet.Rows(c).Cells(3).Value = transaddout
             c = c + 1
         End While
+        Finally
         dtr.Close()
+        End Try
     End Sub
 
     Private Function functoret_devindex() As Integer
@@ -203,13 +210,16 @@ Public Class frmNATConfiguration
         Dim command As New OleDb.OleDbCommand(DevEqon0, con)
         command.Parameters.AddWithValue("?", If(deviceused, ""))
         dtr = command.ExecuteReader
+        Try
         If dtr.HasRows = True Then
             dtr.Read()
             ' The device index is the first column of the first matching row. If no device
             ' matches, the function returns 0.
             functoret_devindex = dtr(0)
         End If
+        Finally
         dtr.Close()
+        End Try
     End Function
 
 End Class
