@@ -159,12 +159,15 @@ Public Class frmNATConfiguration
     End Sub
 
     ''' <summary>
-    ''' Labels are blanked only in Load. If no rows match, earlier text stays.
+    ''' Labels are blanked before each reload.
     ''' </summary>
     Private Sub fetch_natinterface_details()
         Dim idx = functoret_devindex()
+        lblinsideinterface.Text = ""
+        lbloutsideinterface.Text = ""
         Dim cmd As OleDbCommand = New OleDbCommand("select int_name,nat_inside_int,nat_outside_int from " & riptbl & " where ref=" & idx, con)
         Dim rd As OleDbDataReader = cmd.ExecuteReader()
+        Try
         If rd.HasRows Then
 
             Do While (rd.Read())
@@ -184,7 +187,9 @@ Public Class frmNATConfiguration
 
             Loop
         End If
+        Finally
         rd.Close()
+        End Try
 
     End Sub
 
@@ -195,6 +200,7 @@ Public Class frmNATConfiguration
         Dim idx = functoret_devindex()
         Dim cmd As OleDbCommand = New OleDbCommand("select * from " & tbl_nat_inout & " where ref=" & idx, con)
         Dim rd As OleDbDataReader = cmd.ExecuteReader()
+        Try
         Dim indexval As Integer
         Dim col0val As String
         Dim col1val As String
@@ -214,7 +220,9 @@ Public Class frmNATConfiguration
             dgnatdet.Rows(indexval).Cells(3).Value = col3val
             indexval = indexval + 1
         End While
+        Finally
         rd.Close()
+        End Try
     End Sub
 
     ''' <summary>
@@ -226,11 +234,14 @@ Public Class frmNATConfiguration
         Dim cm As OleDbCommand = New OleDbCommand("SELECT * from " & rdevtble & " where dev_name = ? ", con)
         cm.Parameters.AddWithValue("?", deviceused)
         Dim rdr As OleDbDataReader = cm.ExecuteReader()
+        Try
         If rdr.HasRows Then
             rdr.Read()
             idx = rdr(0)
         End If
+        Finally
         rdr.Close()
+        End Try
         Return idx
     End Function
 
