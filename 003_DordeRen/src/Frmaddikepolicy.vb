@@ -162,10 +162,14 @@ Public Class Frmaddikepolicy
             cmd = New OleDbCommand("insert into tbl_vpninfo(dev_ref,crypto_policyno) values(" & devindex & "," & txtpriority.Text & ")", con)
             cmd.ExecuteNonQuery()
         Else
-            ' Add mode with an existing row renumbers every row of this device, since there is no
-            ' policy-number filter. For example, a row numbered 10 becomes 20 when 20 is entered.
-            cmd = New OleDbCommand("update tbl_vpninfo set crypto_policyno=" & txtpriority.Text & " where dev_ref=" & devindex, con)
-            cmd.ExecuteNonQuery()
+            ' Only the row that holds just the pre-shared key (policy number 0) takes the number;
+            ' without one, a further row is added for the new policy number.
+            cmd = New OleDbCommand("update tbl_vpninfo set crypto_policyno=" & txtpriority.Text & " where dev_ref=" & devindex & " and crypto_policyno=0", con)
+            If cmd.ExecuteNonQuery() = 0 Then
+                cmd = New OleDbCommand("insert into tbl_vpninfo(dev_ref,crypto_policyno) values(" & devindex & ",?)", con)
+                cmd.Parameters.AddWithValue("?", CInt(txtpriority.Text))
+                cmd.ExecuteNonQuery()
+            End If
         End If
         Dim tmp As String
         tmp = txtpriority.Text
