@@ -138,4 +138,25 @@ Public Class ConfigTests
         Assert.Equal({Demo}, Click(add, "butok"))
         Assert.Empty(Db.Rows("select * from dhcp_info_tbl where pool_name <> 'UA'"))
     End Sub
+
+    <Fact>
+    Public Sub DhcpPoolSuggestsNoMaskForPastedLetters()
+        Dim cp = Open()
+        Dim add As New frmadddhcppool("a")
+        add.Show()
+        add.txtnet2.Text = "1" : add.txtnet3.Text = "1" : add.txtnet4.Text = "1"
+        Modal(Sub()
+                  add.txtnet1.Text = "abc"
+                  Ui.Run(add, "txtsubmask1_GotFocus", add.txtsubmask1, EventArgs.Empty)
+              End Sub)
+        Assert.Equal("", add.txtsubmask1.Text)
+    End Sub
+
+    <Fact>
+    Public Sub RouterOptionsListADeviceWithoutBanner()
+        Dim cp = Open()
+        Db.Sql("update routervariables set R1 = null where Config_Variable = 'banner'")
+        Node(cp, "Router Options")
+        Assert.Equal("", Form(Of frmadditionaltask)().dgdeviceprop.Rows(1).Cells(2).Value)
+    End Sub
 End Class
