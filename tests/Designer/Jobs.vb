@@ -196,4 +196,42 @@ Partial Public Class DesignerJobs
         Assert.True(frm.IsDisposed)
         Assert.Empty(Db.Rows("select * from devicenames"))
     End Sub
+
+    <Fact>
+    Public Sub AssignsTheIpOfA2970GSwitchToItsFixedInterface()
+        Drop(frm, "2970G-24T", 200, 300, Type("SW1"))
+        Mouse(frm, MouseButtons.Right, 210, 310)
+        frm.popupmenu.Close()
+        Answering(Sub() frm.mnuconfdev.PerformClick(), Sub(f)
+                                                          Dim ipf = CType(f, frmIPassign)
+                                                          ipf.txtipaddress.Text = "10.0.0.9"
+                                                          ipf.txtmaskaddress.Text = "255.255.255.0"
+                                                          ipf.cmdipassign.PerformClick()
+                                                          ipf.cmdclose.PerformClick()
+                                                      End Sub)
+        Assert.Equal({"FastEthernet1|10.0.0.9|255.255.255.0"}, Db.Rows("select interfacetype, ipadd, maskadd from ip where hostname = 'SW1' and ipadd = '10.0.0.9'"))
+    End Sub
+
+    <Fact>
+    Public Sub OpensAMapThatEndsAfterItsDescription()
+        Dim dgm = IO.Path.Combine(IO.Path.GetTempPath(), "net" & Guid.NewGuid().ToString("N") & ".dgm")
+        PlaceDevices(frm)
+        Answering(Sub() frm.cmdsaveconf.PerformClick(), Ui.FileName(dgm), Ui.Press(DialogResult.OK))
+        Dim lines = IO.File.ReadAllLines(dgm)
+        IO.File.WriteAllLines(dgm, lines.Take(Array.IndexOf(lines, "<connectors>")))
+        frm.mnunew.PerformClick()
+        Answering(Sub() frm.cmdopenconffile.PerformClick(), Ui.FileName(dgm))
+        Assert.Equal({"R1", "R2", "SW1"}, Db.Rows("select hostname from devicenames order by hostname"))
+    End Sub
+
+    <Fact>
+    Public Sub ExportsAnUntouchedDescriptionAsAnEmptyLine()
+        Dim name = "lab" & Guid.NewGuid().ToString("N")
+        Dim conf = IO.Directory.CreateDirectory(IO.Path.Combine(Ui.Folder, "user_conf")).FullName
+        PlaceDevices(frm)
+        frm.txtnetlabel.Text = "Two routers"
+        Answering(Sub() frm.cmdexpconf.PerformClick(), Ui.Press(DialogResult.No), Ui.FileName(name))
+        Dim lines = IO.File.ReadAllLines(IO.Path.Combine(conf, name & ".exp"))
+        Assert.Equal(" #Two routers", lines(Array.IndexOf(lines, "<description>") + 1))
+    End Sub
 End Class
