@@ -234,4 +234,15 @@ Partial Public Class DesignerJobs
         Dim lines = IO.File.ReadAllLines(IO.Path.Combine(conf, name & ".exp"))
         Assert.Equal(" #Two routers", lines(Array.IndexOf(lines, "<description>") + 1))
     End Sub
+
+    <Fact>
+    Public Sub LinksFrameRelayToAnInterfaceThatHasSubinterfacesAndNumbersThemOnward()
+        PlaceDevices(frm)
+        Drop(frm, "2620XM", 400, 300, Type("R3"), Slot("0 Serial"))
+        Drop(frm, "2620XM", 500, 100, Type("R4"), Slot("0 Serial"))
+        For Each x In {100, 400, 500}
+            Connect(frm, "Frame Relay", x, If(x = 400, 300, 100), "Serial0/0", 300, 100, "Serial0/0")
+        Next
+        Assert.Equal({"1", "2", "3"}, Db.Rows("select sun_int_num from sub_int_det inner join ip on ip.ip_index = sub_int_det.ref where ip.hostname = 'R2' order by sun_int_num"))
+    End Sub
 End Class
