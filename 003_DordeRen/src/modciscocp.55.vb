@@ -9,7 +9,7 @@ Partial Module modciscocp
     ''' Nothing when calculatepath runs, otherwise the index of the last usable entry in IpAddress.
     ''' </summary>
     Private Function fetch_otheripsfor_nexthopdev1_formpls(nexthop_dev1 As String,
-                        nexthop_ip1 As String, used_ip As String(), IpAddress As String(), k As Integer) As Object
+                        nexthop_ip1 As String, used_ip As String(), ByRef IpAddress As String(), k As Integer) As Object
         Dim commandtxt, commandref_interface As OleDbCommand
         Dim readerno As OleDbDataReader
         Dim str_int_name, str_other_ints, str_other_int_name As String
@@ -39,6 +39,7 @@ Partial Module modciscocp
             ' The destination sits on this device and MPLS is on, so the path is complete and no
             ' candidates are collected.
             If readerno(1) = des_ip And mpls_stat Then
+                readerno.Close()
                 calculatepath()
                 Exit Function
             End If
@@ -192,15 +193,16 @@ Partial Module modciscocp
             ' The destination is one of the source device's own addresses. With ip cef enabled,
             ' only the header is shown and no path search is made.
             If reader(1) = des_ip And reader(0) = start_dev And reader(1) <> "UA" And ipcef Then
-                response = vbCrLf & "Tracing MPLS Label Switched Path to " & des_ip & ", timeout is 2 seconds" + vbCrLf +
+                response = vbCrLf & "Tracing MPLS Label Switched Path to " & des_ip & ", timeout is 2 seconds" + vbCrLf + vbCrLf +
                     "Codes: '!' - success, 'Q' - request not sent, '.' - timeout," + vbCrLf +
-                    "- labeled output interface, 'B' - unlabeled output interface," + vbCrLf +
+                    "'L' - labeled output interface, 'B' - unlabeled output interface," + vbCrLf +
                     "'D' - DS Map mismatch, 'F' - no FEC mapping, 'f' - FEC mismatch," + vbCrLf +
                     "'M' - malformed request, 'm' - unsupported tlvs, 'N' - no label entry," + vbCrLf +
                     "'P' - no rx intf label prot, 'p' - premature termination of LSP," + vbCrLf +
                     "'R' - transit router, 'I' - unknown upstream index," + vbCrLf +
                     "'X' - unknown return code, 'x' - return code 0"
                 routetrace_formpls = True
+                reader.Close()
                 Return True
             End If
         End While
