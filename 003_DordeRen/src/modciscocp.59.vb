@@ -283,6 +283,7 @@ Partial Module modciscocp
                 'If has the duplicate ip address there should not be insert action...so loop is implemented, if there is duplicate then ip won't be inserted
                 cmd2 = New OleDbCommand("SELECT * FROM  eth_iplist  ", con)
                 rdr2 = cmd2.ExecuteReader
+                ip_duplicate = False
                 Do While rdr2.Read
                     master_ip_p = CType(rdr2(0), String)
                     sub_ip_p = CType(rdr2(1), String)
