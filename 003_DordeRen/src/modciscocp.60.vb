@@ -96,7 +96,7 @@ Partial Module modciscocp
         For Each row As DataRow In ipadddtble.Rows
 
             For Each col As DataColumn In ipadddtble.Columns
-                IPNameString = row(col)
+                IPNameString = row(col).ToString()
                 If IPNameString = ip_address And StrComp(col.ColumnName, deviceused, CompareMethod.Text) <> 0 Then
                     ip_ind_val_found = True
                     Exit For
