@@ -462,6 +462,7 @@ Partial Module modciscocp
                 cmd.ExecuteNonQuery()
 
             End If
+            rdr.Close()
         End If
 
         ' nat_status is set to 1 even when neither pool form matched.
@@ -683,16 +684,18 @@ Partial Module modciscocp
             'insert ino In_acl_name
 
             If strsplit(3) = "in" Then
-                ' The name and interface are written to every Namd_Aclist row of this device, not
-                ' to one list.
-                cmd = New OleDbCommand("update " & "Namd_Aclist" & " set in_acl_name = ?,intname = ? where ref_dev = " & rdevno, con)
+                ' The name and interface are written only to the Namd_Aclist row of this device
+                ' that holds the named list.
+                cmd = New OleDbCommand("update " & "Namd_Aclist" & " set in_acl_name = ?,intname = ? where acl_name = ? and ref_dev = " & rdevno, con)
                 cmd.Parameters.AddWithValue("?", acc_name)
                 cmd.Parameters.AddWithValue("?", If(interface_type, ""))
+                cmd.Parameters.AddWithValue("?", acc_name)
                 cmd.ExecuteNonQuery()
             ElseIf strsplit(3) = "out" Then
-                cmd = New OleDbCommand("update " & "Namd_Aclist" & " set out_acl_name = ?,intname = ? where ref_dev = " & rdevno, con)
+                cmd = New OleDbCommand("update " & "Namd_Aclist" & " set out_acl_name = ?,intname = ? where acl_name = ? and ref_dev = " & rdevno, con)
                 cmd.Parameters.AddWithValue("?", acc_name)
                 cmd.Parameters.AddWithValue("?", If(interface_type, ""))
+                cmd.Parameters.AddWithValue("?", acc_name)
                 cmd.ExecuteNonQuery()
             End If
         End If
