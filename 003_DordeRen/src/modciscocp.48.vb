@@ -398,7 +398,7 @@ Partial Module modciscocp
                 cmdval.Parameters.AddWithValue("?", frame_query_val(4))
                 cmdval.ExecuteNonQuery()
             ElseIf maxval = 6 Then
-                If scmds(5) = "broadcast" Then
+                If scmds(6) = "broadcast" Then
                     cmdval = New OleDbCommand("delete * from " & frmaptble & " where subint_num = 'NA'and subint_ip = 'NA' and subint_mask = 'NA' and protocol_name = ? and dest_ipadd = ? and dlci_num = " & dlciNo & " and broadcast = 1 and frame_type = 'NA' and ref = " & device_interfacendxval, con)
                     cmdval.Parameters.AddWithValue("?", frame_query_val(3))
                     cmdval.Parameters.AddWithValue("?", frame_query_val(4))
@@ -488,9 +488,11 @@ Partial Module modciscocp
             cmd = New OleDbCommand("SELECT * from " & rdevtble & " where dev_name = ? ", con)
             cmd.Parameters.AddWithValue("?", next_hopdevice)
             reader = cmd.ExecuteReader()
-            reader.Read()
-            nxt_hopdev_ndxval = reader.Item(0)
-            If next_hopinterface <> "" And next_hopinterface <> "UA" Then
+            Dim nxt_hopdev_found As Boolean = reader.Read()
+            If nxt_hopdev_found Then
+                nxt_hopdev_ndxval = reader.Item(0)
+            End If
+            If nxt_hopdev_found And next_hopinterface <> "" And next_hopinterface <> "UA" Then
                 cmd = New OleDbCommand("UPDATE " & riptbl & " SET  next_hop_devname = 'UA',next_hop_intname = 'UA', next_hopip  = 'UA' ,next_hopmask  = 'UA' where int_name = ? and ref = " & nxt_hopdev_ndxval, con)
                 cmd.Parameters.AddWithValue("?", next_hopinterface)
                 cmd.ExecuteNonQuery()
