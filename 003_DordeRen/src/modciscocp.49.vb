@@ -175,11 +175,11 @@ Partial Module modciscocp
             ' Only addresses with exactly four dot-separated parts are compared; if either has
             ' another shape, or no row was found, device_id is set to the new address.
             If UBound(param_ip1) = 3 And UBound(param_ip2) = 3 Then
-                param_ip3 = param_ip1(0)
-                param_ip4 = param_ip2(0)
+                param_ip3 = param_ip1(0).PadLeft(3, "0"c)
+                param_ip4 = param_ip2(0).PadLeft(3, "0"c)
                 For i = 1 To 3
-                    param_ip3 = param_ip3 & param_ip1(i)
-                    param_ip4 = param_ip4 & param_ip2(i)
+                    param_ip3 = param_ip3 & param_ip1(i).PadLeft(3, "0"c)
+                    param_ip4 = param_ip4 & param_ip2(i).PadLeft(3, "0"c)
                 Next i
                 If param_ip3 < param_ip4 Then
                     str_otherdev_ipadd = Rrs(0)
@@ -271,12 +271,12 @@ Partial Module modciscocp
     End Sub
     Function AtoF() As String
         'Function generating and returning random characters from A to F 
-        AtoF = Chr(97 + Rnd() * 862150000 Mod 6)
+        AtoF = Chr(97 + Int(Rnd() * 862150000) Mod 6)
     End Function
 
     Function zerotoNine() As String
         'Function generating and returning random characters from 0 to 9 
-        zerotoNine = Chr(48 + Rnd() * 862150000 Mod 10)
+        zerotoNine = Chr(48 + Int(Rnd() * 862150000) Mod 10)
     End Function
 
     Function CreateMacAddr() As String
@@ -404,7 +404,7 @@ Partial Module modciscocp
                     cmd1.ExecuteNonQuery()
                 End If
             ElseIf numoc = 6 Then
-                cmd1 = New OleDbCommand("INSERT INTO " & frmaptble & " (subint_num,subint_ip,subint_mask,protocol_name,dest_ipadd,dlci_num,broadcast,frame_type,ref) VALUES ('NA','NA','NA', ?, ?,?,1,?,'" & sqlnum & "')", con)
+                cmd1 = New OleDbCommand("INSERT INTO " & frmaptble & " (subint_num,subint_ip,subint_mask,protocol_name,dest_ipadd,dlci_num,broadcast,frame_type,ref) VALUES (-1,'NA','NA', ?, ?,?,1,?,'" & sqlnum & "')", con)
                 add_param(cmd1, cmds(2))
                 add_param(cmd1, cmds(3))
                 add_param(cmd1, CStr(s1))
