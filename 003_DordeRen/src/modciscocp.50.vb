@@ -177,7 +177,7 @@ Partial Module modciscocp
                             If device_no <> 0 And device_no <> -1 Then
                                 scmd = New OleDbCommand("UPDATE " & osiptbl & " SET  con_to_backbone  = true where int_area_num = " & device_no, con)
                                 scmd.ExecuteNonQuery()
-                                scmd = New OleDbCommand("UPDATE " & osiptbl & " SET  nxt_con_to_backbone  = true where nxt_int_area_type = " & device_no & "", con)
+                                scmd = New OleDbCommand("UPDATE " & osiptbl & " SET  nxt_con_to_backbone  = true where nxt_int_area_num = " & device_no & "", con)
                                 scmd.ExecuteNonQuery()
                             End If
                         End If
@@ -286,6 +286,7 @@ Partial Module modciscocp
             srec.Read()
             device_no = srec(0)
         End If
+        srec.Close()
 
         For i = 0 To UBound(redist_prot, 1)
             If redist_prot(i) = "static" Then
