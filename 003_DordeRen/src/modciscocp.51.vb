@@ -181,6 +181,7 @@ Partial Module modciscocp
                 Exit For
             End If
         Next
+        If StrComp(colname, deviceused, 1) <> 0 Then Exit Sub
         Dim dbcmd As OleDbCommand
         dbcmd = New OleDbCommand("UPDATE " & rvblestble & " SET " & colname & " = ? where Config_Variable = 'vtp_mode' ", con)
         dbcmd.Parameters.AddWithValue("@mode", If(mode, ""))
@@ -263,9 +264,9 @@ Partial Module modciscocp
                     strt_port = subvlancmd(0)
                     end_port = subvlancmd(1)
                     For i = strt_port To end_port
-                        ' check_vlan_numberexists looks at every device's VLANs, so a range skips
-                        ' numbers used on any device.
-                        If check_vlan_numberexists(i) = False Then
+                        ' A range skips the default VLAN 1 and numbers already used on this
+                        ' device.
+                        If i <> 1 And check_vlan_numberexists(i, ref_add1) = False Then
                             dbcmd = New OleDbCommand("INSERT INTO vlan_info (vlan_num,ref_dev) VALUES ( " & i & "," & ref_add1 & ")", con)
                             dbcmd.ExecuteNonQuery()
                         End If
@@ -330,9 +331,9 @@ Partial Module modciscocp
         End If
     End Sub
     ''' <summary>
-    ''' Checks every device's VLANs, with no ref_dev filter.
+    ''' Checks the VLANs of device ref_dev only.
     ''' </summary>
-    Private Function check_vlan_numberexists(ByVal intvalnum As Integer) As Boolean
+    Private Function check_vlan_numberexists(ByVal intvalnum As Integer, ByVal ref_dev As Integer) As Boolean
         Dim dbcmd As OleDbCommand
         Dim rec_vlan As OleDbDataReader
         Dim tb_int_vlan As Boolean
@@ -340,7 +341,7 @@ Partial Module modciscocp
         rec_vlan = dbcmd.ExecuteReader()
         tb_int_vlan = False
         While rec_vlan.Read
-            If intvalnum = rec_vlan.Item(0) Then
+            If intvalnum = rec_vlan.Item(0) And ref_dev = rec_vlan.Item(2) Then
                 tb_int_vlan = True
                 Exit While
             End If
