@@ -172,6 +172,7 @@ Partial Module modcon
                                  " to abort." & vbCrLf & "!!!!!!" & vbCrLf & "Success rate is 100 percent (5/5)"
 
                 Valid_IP_Addr = True
+                d.Close()
                 Return Valid_IP_Addr
             End If
 
@@ -278,6 +279,7 @@ Partial Module modcon
                     mplsenabled = True
                 Else
                     mplsenabled = False
+                    d.Close()
                     Exit For
                 End If
             End If
@@ -366,6 +368,7 @@ Partial Module modcon
 
                 ReDim path(nextdev_index)
 
+                it = False
                 For l As Integer = 0 To UBound(uip)
                     If nexthop_dev = uip(l) Then
                         it = True
@@ -422,7 +425,7 @@ Partial Module modcon
             End If
             dr.Close()
         ElseIf dev_used_ind <> 1 Then
-            strsql = "SELECT [" & rdevtble & "].[dev_name], [" & riptbl & "].[mask] FROM " & rdevtble & " INNER JOIN " & riptbl & " ON [" & rdevtble & "].[dev_no]=[" & riptbl & "].[ref] where [" & riptbl & "].[ip] = ? "
+            strsql = "SELECT [" & rdevtble & "].[dev_name], [" & riptbl & "].[mask], [" & riptbl & "].[int_name] FROM " & rdevtble & " INNER JOIN " & riptbl & " ON [" & rdevtble & "].[dev_no]=[" & riptbl & "].[ref] where [" & riptbl & "].[ip] = ? "
             cmd1 = New OleDbCommand(strsql, con)
             cmd1.Parameters.AddWithValue("@ip", If(srcint_ip, ""))
             dr = cmd1.ExecuteReader
@@ -432,7 +435,7 @@ Partial Module modcon
                 nexthop_ip = srcint_ip      'nexthop ip of that routing table device
                 nexthop_mask = dr(1)
                 current_dev = dr(0)
-                next_hopintname = dr(4)
+                next_hopintname = dr(2)
 
             End If
             dr.Close()
@@ -531,14 +534,14 @@ Partial Module modcon
                 If (rdr(1) <> "") And (rdr(1) <> "UA") Then
                     Dim nexthop_ip1 As String = rdr(1)
                     nexthop_dev1 = rdr(2)
-                    devnum = functoret_devnumfrom_routdevtable(rdr(2))
-                    mplson = checkmplsenabled(nexthop_dev1, devnum, rdr(2))
+                    devnum = functoret_devnumfrom_routdevtable(rdr(0))
+                    mplson = checkmplsenabled(nexthop_dev1, devnum, rdr(0))
                     int_status = interfaceup_check(nexthop_ip1)
                 End If
 
                 ' nexthop_dev1 holds int_name here. Loopback interfaces are left out, and
                 ' "Unassigned" is matched regardless of case.
-                If ((rdr(1) <> nexthop_ip) And ((rdr(1) <> "UA") And (rdr(1) <> "")) And (StrComp(rdr(1), "Unassigned", CompareMethod.Text) <> 0) And (rdr(1) <> ip_current) And rdr(1) <> ip_prev) AndAlso InStr(UCase(nexthop_dev1), "LOOPBACK") = 0 Then
+                If ((rdr(1) <> nexthop_ip) And ((rdr(1) <> "UA") And (rdr(1) <> "")) And (StrComp(rdr(1), "Unassigned", CompareMethod.Text) <> 0) And (rdr(1) <> ip_current) And rdr(1) <> ip_prev And mplson = True And int_status = True) AndAlso InStr(UCase(nexthop_dev1), "LOOPBACK") = 0 Then
                     newsrcip(k) = rdr(1)
                     k = k + 1
                 End If
@@ -747,10 +750,12 @@ Partial Module modcon
             ' the path is complete and the function returns Nothing, which the caller's <> "" test
             ' treats as empty.
             If rdr(1) = des_ip And mplson = True Then
+                rdr.Close()
                 calculatepath()
                 Exit Function
             End If
         End While
+        rdr.Close()
 
         fetch_therecords_for_otherip_formpls = condfor_l_check2_formpls(condfor_l_check1_formpls(strsql, nexthop_ip1, used_ip, mplson), strsql, ipaddress, nexthop_ip1, used_ip, k, nexthop_dev1, nexthop_mask1, def_gate, uip_index, mplson)
 
@@ -832,7 +837,7 @@ Partial Module modcon
         Dim ressrciptbl As OleDbDataReader
         For j As Integer = k To UBound(ipaddress)
             cmdsrciptbl = New OleDbCommand("SELECT [" & rdevtble & "].[dev_name], [" & riptbl & "].[ip] FROM " & rdevtble & " INNER JOIN " & riptbl & " ON [" & rdevtble & "].[dev_no]=[" & riptbl & "].[ref] where [" & riptbl & "].[ip] = ?", con)
-            cmdsrciptbl.Parameters.AddWithValue("?", If(i, ""))
+            cmdsrciptbl.Parameters.AddWithValue("?", If(ipaddress(j), ""))
             ressrciptbl = cmdsrciptbl.ExecuteReader()
             If ressrciptbl.HasRows Then
                 ressrciptbl.Read()
@@ -894,6 +899,7 @@ Partial Module modcon
                 End If
             End If
         End While
+        resl.Close()
         Return l
     End Function
     Private Function function_toreturn_levels_formpls(ByVal nexthop_dev As String) As Integer
@@ -955,6 +961,7 @@ Partial Module modcon
             ' Returns True only when the destination address is an interface of nexthop_dev with
             ' label switching enabled. Otherwise the function falls through and returns False.
             If ressrciptbl.Item(1) = des_ip And blnmplsen = True Then
+                ressrciptbl.Close()
                 calculatepath()
                 fetch_otheripsformpls = True
                 Exit Function
@@ -1012,8 +1019,9 @@ OUTOFLOOP:
             ' Destination is one of the device's own addresses and ip cef is on: only the legend
             ' is returned.
             If (myReader.Item(1) = des_ip) And (myReader.Item(0) = start_dev) And (myReader.Item(1) <> "UA") And (ipcef_enabled = True) Then
-                response = vbNewLine & "Tracing MPLS Label Switched Path to " & des_ip & ", timeout is 2 seconds" & vbNewLine & "Codes: '!' - success, 'Q' - request not sent, '.' - timeout," & vbNewLine & "'L' - labeled output interface, 'B' - unlabeled output interface," & vbNewLine & "'D' - DS Map mismatch, 'F' - no FEC mapping, 'f' - FEC mismatch," & vbNewLine & "'M' - malformed request, 'm' - unsupported tlvs, 'N' - no label entry," & vbNewLine & "'P' - no rx intf label prot, 'p' - premature termination of LSP," & vbNewLine & "'R' - transit router, 'I' - unknown upstream index," & vbNewLine & "'X' - unknown return code, 'x' - return code 0"
+                response = vbNewLine & "Tracing MPLS Label Switched Path to " & des_ip & ", timeout is 2 seconds" & vbNewLine & vbNewLine & "Codes: '!' - success, 'Q' - request not sent, '.' - timeout," & vbNewLine & "'L' - labeled output interface, 'B' - unlabeled output interface," & vbNewLine & "'D' - DS Map mismatch, 'F' - no FEC mapping, 'f' - FEC mismatch," & vbNewLine & "'M' - malformed request, 'm' - unsupported tlvs, 'N' - no label entry," & vbNewLine & "'P' - no rx intf label prot, 'p' - premature termination of LSP," & vbNewLine & "'R' - transit router, 'I' - unknown upstream index," & vbNewLine & "'X' - unknown return code, 'x' - return code 0"
                 routetrace_formpls = True
+                myReader.Close()
                 Exit Function
             End If
         End While
