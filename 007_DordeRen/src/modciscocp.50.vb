@@ -537,6 +537,7 @@ Partial Module modciscocp
                                  " to abort." & vbCrLf & "!!!!!!" & vbCrLf & "Success rate is 100 percent (5/5)"
 
                 Valid_IP_Addr = True
+                d.Close()
                 Return Valid_IP_Addr
             End If
 
@@ -644,6 +645,7 @@ Partial Module modciscocp
                     mplsenabled = True
                 Else
                     mplsenabled = False
+                    d.Close()
                     Exit For
                 End If
             End If
