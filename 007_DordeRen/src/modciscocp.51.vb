@@ -63,6 +63,7 @@ Partial Module modciscocp
 
                 ReDim path(nextdev_index)
 
+                it = False
                 For l As Integer = 0 To UBound(uip)
                     If nexthop_dev = uip(l) Then
                         it = True
@@ -128,7 +129,7 @@ Partial Module modciscocp
             End If
             dr.Close()
         ElseIf dev_used_ind <> 1 Then
-            strsql = "SELECT [" & rdevtble & "].[dev_name], [" & riptbl & "].[mask] FROM " & rdevtble & " INNER JOIN " & riptbl & " ON [" & rdevtble & "].[dev_no]=[" & riptbl & "].[ref] where [" & riptbl & "].[ip] = ? "
+            strsql = "SELECT [" & rdevtble & "].[dev_name], [" & riptbl & "].[mask], [" & riptbl & "].[int_name] FROM " & rdevtble & " INNER JOIN " & riptbl & " ON [" & rdevtble & "].[dev_no]=[" & riptbl & "].[ref] where [" & riptbl & "].[ip] = ? "
             cmd1 = New OleDbCommand(strsql, con)
             cmd1.Parameters.AddWithValue("@ip", If(srcint_ip, ""))
             dr = cmd1.ExecuteReader
@@ -138,7 +139,7 @@ Partial Module modciscocp
                 nexthop_ip = srcint_ip      'nexthop ip of that routing table device
                 nexthop_mask = dr(1)
                 current_dev = dr(0)
-                next_hopintname = dr(4)
+                next_hopintname = dr(2)
 
             End If
             dr.Close()
@@ -245,14 +246,14 @@ Partial Module modciscocp
                 If (rdr(1) <> "") And (rdr(1) <> "UA") Then
                     Dim nexthop_ip1 As String = rdr(1)
                     nexthop_dev1 = rdr(2)
-                    devnum = functoret_devnumfrom_routdevtable(rdr(2))
-                    mplson = checkmplsenabled(nexthop_dev1, devnum, rdr(2))
+                    devnum = functoret_devnumfrom_routdevtable(rdr(0))
+                    mplson = checkmplsenabled(nexthop_dev1, devnum, rdr(0))
                     int_status = interfaceup_check(nexthop_ip1)
                 End If
 
                 ' nexthop_dev1 holds int_name here. Loopback interfaces are left out, and
                 ' "Unassigned" is matched regardless of case.
-                If ((rdr(1) <> nexthop_ip) And ((rdr(1) <> "UA") And (rdr(1) <> "")) And (StrComp(rdr(1), "Unassigned", CompareMethod.Text) <> 0) And (rdr(1) <> ip_current) And rdr(1) <> ip_prev) AndAlso InStr(UCase(nexthop_dev1), "LOOPBACK") = 0 Then
+                If ((rdr(1) <> nexthop_ip) And ((rdr(1) <> "UA") And (rdr(1) <> "")) And (StrComp(rdr(1), "Unassigned", CompareMethod.Text) <> 0) And (rdr(1) <> ip_current) And rdr(1) <> ip_prev And mplson = True And int_status = True) AndAlso InStr(UCase(nexthop_dev1), "LOOPBACK") = 0 Then
                     newsrcip(k) = rdr(1)
                     k = k + 1
                 End If
@@ -374,14 +375,13 @@ Partial Module modciscocp
                 rdr.Read()
                 If destnexthop_dev <> rdr(0) Then
                     j1 = rdr(0)
+                    rdr.Close()
                     Exit For
                 End If
 
             End If
             rdr.Close()
         Next
-        Dim j As String
-        j = rdr(0)
 
     End Sub
 
@@ -525,10 +525,12 @@ Partial Module modciscocp
             ' the path is complete and the function returns Nothing, which the caller's <> "" test
             ' treats as empty.
             If rdr(1) = des_ip And mplson = True Then
+                rdr.Close()
                 calculatepath()
                 Exit Function
             End If
         End While
+        rdr.Close()
 
         fetch_therecords_for_otherip_formpls = condfor_l_check2_formpls(condfor_l_check1_formpls(strsql, nexthop_ip1, used_ip, mplson), strsql, ipaddress, nexthop_ip1, used_ip, k, nexthop_dev1, nexthop_mask1, def_gate, uip_index, mplson)
 
