@@ -24,7 +24,7 @@ Partial Module modciscocp
         Dim ressrciptbl As OleDbDataReader
         For j As Integer = k To UBound(ipaddress)
             cmdsrciptbl = New OleDbCommand("SELECT [" & rdevtble & "].[dev_name], [" & riptbl & "].[ip] FROM " & rdevtble & " INNER JOIN " & riptbl & " ON [" & rdevtble & "].[dev_no]=[" & riptbl & "].[ref] where [" & riptbl & "].[ip] = ?", con)
-            cmdsrciptbl.Parameters.AddWithValue("?", If(i, ""))
+            cmdsrciptbl.Parameters.AddWithValue("?", If(ipaddress(j), ""))
             ressrciptbl = cmdsrciptbl.ExecuteReader()
             If ressrciptbl.HasRows Then
                 ressrciptbl.Read()
@@ -86,6 +86,7 @@ Partial Module modciscocp
                 End If
             End If
         End While
+        resl.Close()
         Return l
     End Function
     Private Function function_toreturn_levels_formpls(ByVal nexthop_dev As String) As Integer
@@ -147,6 +148,7 @@ Partial Module modciscocp
             ' Returns True only when the destination address is an interface of nexthop_dev with
             ' label switching enabled. Otherwise the function falls through and returns False.
             If ressrciptbl.Item(1) = des_ip And blnmplsen = True Then
+                ressrciptbl.Close()
                 calculatepath()
                 fetch_otheripsformpls = True
                 Exit Function
@@ -158,6 +160,7 @@ Partial Module modciscocp
         Dim devname As String = "", dev_rowno As Integer, resl As OleDbDataReader
         Dim cmdl As OleDbCommand = New OleDbCommand(strsql, con)  '////********
         resl = cmdl.ExecuteReader()
+        resl.Close()
         Dim IpAddress() As String
         ' Sized from the candidate count l. When l is 0 the Else branch below runs and no row is
         ' read into the array.
@@ -192,6 +195,7 @@ Partial Module modciscocp
             k = -1
             ReDim path(0 To 0)
             uip_index1 = 0
+            resl.Close()
         End If
         condfor_pathfindformpls_when_kgreaterthanzero(k, IpAddress, uip_index, uip_index1, used_ip, src_ipaddress)
     End Sub
@@ -251,11 +255,11 @@ Partial Module modciscocp
             End If
 
             k = condforpathfind_for_nexthopip_formpls(pathl, src_ipaddress, uip_index, uip_index1, used_ip, k, IpAddress)
-            ReDim IpAddress(0 To 0)
+            If k < 0 Then ReDim IpAddress(0 To 0)
             uip_index = uip_index + 1
         End While
     End Sub
-    Private Function condforpathfind_for_nexthopip_formpls(ByVal src1_ip As String, ByVal src_ipaddress() As String, ByVal uip_index As Integer, ByVal uip_index1 As Integer, ByVal used_ip() As String, ByVal k As Integer, ByVal IpAddress() As String) As Integer
+    Private Function condforpathfind_for_nexthopip_formpls(ByVal src1_ip As String, ByVal src_ipaddress() As String, ByVal uip_index As Integer, ByVal uip_index1 As Integer, ByVal used_ip() As String, ByVal k As Integer, ByRef IpAddress() As String) As Integer
         Dim nexthop_devname As String = "", ressrciptbl1 As OleDbDataReader
         Dim src_int_ip As String = "", nexthop_intname As String = "", cmdsrciptbl1 As OleDbCommand
         cmdsrciptbl1 = New OleDbCommand("SELECT [" & rdevtble & "].[dev_name], [" & riptbl & "].[ip],[" & riptbl & "].[next_hopip],[" & riptbl & "].[next_hop_devname],[" & riptbl & "].[next_hop_intname],[" & riptbl & "].[next_hopmask],[" & riptbl & "].[int_name] FROM " & rdevtble & " INNER JOIN " & riptbl & " ON [" & rdevtble & "].[dev_no]=[" & riptbl & "].[ref] where [" & riptbl & "].[ip]  = ? ", con)   '////*************
@@ -295,10 +299,11 @@ Partial Module modciscocp
             ReDim Preserve path(0 To index)
             used_ip(uip_index) = src_int_ip
             path(index) = src_int_ip
-            ' Reaching the destination records the path and stops. Exit Function skips the
-            ' assignment at the end, so the caller receives 0.
+            ' Reaching the destination records the path and stops; -1 tells the caller the walk
+            ' is complete.
             If src_int_ip = des_ip And blnmplsen = True Then
                 calculatepath()
+                condforpathfind_for_nexthopip_formpls = -1
                 Exit Function
             End If
             k = fetch_otheripsfor_nexthopdev1_formpls(nexthop_devname, src_int_ip, used_ip, IpAddress, k)
@@ -307,8 +312,12 @@ Partial Module modciscocp
             ' candidate and drops the last path entry.
             If src_int_ip <> "UA" And src_int_ip <> "" And src_int_ip <> "NA" Then
                 k = k - 1
-                index = UBound(path) - 1
-                ReDim Preserve path(0 To index)
+                If UBound(path) > 0 Then
+                    index = UBound(path) - 1
+                    ReDim Preserve path(0 To index)
+                Else
+                    ReDim path(0 To 0)
+                End If
             End If
         End If
         condforpathfind_for_nexthopip_formpls = k
