@@ -13,7 +13,7 @@ Partial Module modciscocp
     ''' for the destination, once to count new candidate addresses, and once to append them to
     ''' IpAddress. The value returned is k, the index of the last candidate.
     ''' </summary>
-    Private Function fetch_otheripsfor_nexthopdev1_formpls(ByVal nexthop_dev1 As String, ByVal nexthop_ip1 As String, ByVal used_ip() As String, ByVal IpAddress() As String, ByVal k As Integer)
+    Private Function fetch_otheripsfor_nexthopdev1_formpls(ByVal nexthop_dev1 As String, ByVal nexthop_ip1 As String, ByVal used_ip() As String, ByRef IpAddress() As String, ByVal k As Integer)
         Dim other_ip, temp_ip, int1 As String
         Dim temp_int, len, len_sub As Integer
         Dim flag_check, flag_mpls As Boolean
@@ -33,6 +33,7 @@ Partial Module modciscocp
             ' Reaching the destination over an MPLS interface ends the search here, without
             ' assigning a return value.
             If myReader.Item(1) = des_ip And flag_mpls = True Then
+                myReader.Close()
                 Call calculatepath()
                 Exit Function
             End If
@@ -167,8 +168,9 @@ OUTOFLOOP:
             ' Destination is one of the device's own addresses and ip cef is on: only the legend
             ' is returned.
             If (myReader.Item(1) = des_ip) And (myReader.Item(0) = start_dev) And (myReader.Item(1) <> "UA") And (ipcef_enabled = True) Then
-                response = vbNewLine & "Tracing MPLS Label Switched Path to " & des_ip & ", timeout is 2 seconds" & vbNewLine & "Codes: '!' - success, 'Q' - request not sent, '.' - timeout," & vbNewLine & "'L' - labeled output interface, 'B' - unlabeled output interface," & vbNewLine & "'D' - DS Map mismatch, 'F' - no FEC mapping, 'f' - FEC mismatch," & vbNewLine & "'M' - malformed request, 'm' - unsupported tlvs, 'N' - no label entry," & vbNewLine & "'P' - no rx intf label prot, 'p' - premature termination of LSP," & vbNewLine & "'R' - transit router, 'I' - unknown upstream index," & vbNewLine & "'X' - unknown return code, 'x' - return code 0"
+                response = vbNewLine & "Tracing MPLS Label Switched Path to " & des_ip & ", timeout is 2 seconds" & vbNewLine & vbNewLine & "Codes: '!' - success, 'Q' - request not sent, '.' - timeout," & vbNewLine & "'L' - labeled output interface, 'B' - unlabeled output interface," & vbNewLine & "'D' - DS Map mismatch, 'F' - no FEC mapping, 'f' - FEC mismatch," & vbNewLine & "'M' - malformed request, 'm' - unsupported tlvs, 'N' - no label entry," & vbNewLine & "'P' - no rx intf label prot, 'p' - premature termination of LSP," & vbNewLine & "'R' - transit router, 'I' - unknown upstream index," & vbNewLine & "'X' - unknown return code, 'x' - return code 0"
                 routetrace_formpls = True
+                myReader.Close()
                 Exit Function
             End If
         End While
