@@ -263,6 +263,7 @@ Module modcon
                 master_mask = rec5(2)
                 Dim com8 As New OleDbCommand("SELECT * FROM  eth_iplist  ", con)
                 Dim rec8 As OleDbDataReader = com8.ExecuteReader()
+                ip_already_so = False
                 While rec8.Read() = True
                     ' Columns 0 and 1 of SELECT * are read as master_ip and sub_ip, so the table's
                     ' column order matters.
