@@ -275,6 +275,7 @@ Partial Module modciscocp
                 ' below depends on that column order.
                 command6 = New OleDbCommand("SELECT * FROM  eth_iplist  ", con)
                 reader6 = command6.ExecuteReader()
+                flag = False
                 While (reader6.Read())
                     Dim mast_ip As String = reader6(0)
                     Dim sub_ip1 As String = reader6(1)
