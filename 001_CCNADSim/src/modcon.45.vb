@@ -121,7 +121,7 @@ Partial Module modcon
         ' the column name compared case-insensitively.
         For Each row5 As DataRow In dl.Rows
             For Each column5 As DataColumn In dl.Columns
-                If (CStr(row5(column5)) = ip_address And StrComp(column5.ColumnName, deviceused, CompareMethod.Text) <> 0) Then
+                If (row5(column5).ToString() = ip_address And StrComp(column5.ColumnName, deviceused, CompareMethod.Text) <> 0) Then
                     confequ = True
                     Exit For
                 End If
