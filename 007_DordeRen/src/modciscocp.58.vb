@@ -63,7 +63,7 @@ label2:
         Dim boobar1 As Boolean = False
         For Each myRow As DataRow In rtips_addresses.Rows
             For Each myCol As DataColumn In rtips_addresses.Columns
-                If CType(myRow(myCol), String) = ip_address And StrComp(CType(myCol.ColumnName, String), deviceused, CompareMethod.Text) <> 0 Then
+                If myRow(myCol).ToString() = ip_address And StrComp(CType(myCol.ColumnName, String), deviceused, CompareMethod.Text) <> 0 Then
                     boobar1 = 1
                     GoTo label11
                 End If
