@@ -54,18 +54,20 @@ Partial Module modcon
             ' Only "in" and "out" update a row. Any other word still produces the console echo
             ' below.
             If acc_list(3) = "in" Then
-                ' The WHERE clause matches on ref_dev alone, so every named-list row of this
-                ' device gets the same binding, interface name and address.
-                Dim updcmd As New OleDbCommand("update Namd_Aclist set in_acl_name =?,intname = ?,int_ipadd=? where ref_dev = " & refval, con)
+                ' Only the row of this device that holds the named list gets the binding,
+                ' interface name and address.
+                Dim updcmd As New OleDbCommand("update Namd_Aclist set in_acl_name =?,intname = ?,int_ipadd=? where acl_name = ? and ref_dev = " & refval, con)
                 updcmd.Parameters.AddWithValue("?", aclname)
                 updcmd.Parameters.AddWithValue("?", If(interface_type, ""))
                 updcmd.Parameters.AddWithValue("?", dev_ipadd)
+                updcmd.Parameters.AddWithValue("?", aclname)
                 updcmd.ExecuteNonQuery()
             ElseIf acc_list(3) = "out" Then
-                Dim updcmd As New OleDbCommand("update Namd_Aclist set out_acl_name =?,intname = ?,int_ipadd=? where ref_dev = " & refval, con)
+                Dim updcmd As New OleDbCommand("update Namd_Aclist set out_acl_name =?,intname = ?,int_ipadd=? where acl_name = ? and ref_dev = " & refval, con)
                 updcmd.Parameters.AddWithValue("?", aclname)
                 updcmd.Parameters.AddWithValue("?", If(interface_type, ""))
                 updcmd.Parameters.AddWithValue("?", dev_ipadd)
+                updcmd.Parameters.AddWithValue("?", aclname)
                 updcmd.ExecuteNonQuery()
             End If
             ' Only access-group commands are echoed to the console here. Defining a named list
