@@ -278,6 +278,7 @@ Partial Module modciscocp
                 nat_updt.Parameters.AddWithValue("@pool_name", pool_name)
                 nat_updt.ExecuteNonQuery()
             End If
+            readerref2.Close()
         End If
         ' This runs even when neither shape matched, so the NAT flag can be set without any pool
         ' row changing.
@@ -456,14 +457,16 @@ Partial Module modciscocp
         ElseIf acc_query_array(0) = "ip" And acc_query_array(1) = "access-group" Then
             acl_name = acc_query_array(2)
             If acc_query_array(3) = "in" Then
-                Dim cmdexe As New OleDb.OleDbCommand("update Namd_Aclist set in_acl_name = ?,intname = ? where ref_dev = " & dev_ref, con)
+                Dim cmdexe As New OleDb.OleDbCommand("update Namd_Aclist set in_acl_name = ?,intname = ? where acl_name = ? and ref_dev = " & dev_ref, con)
                 cmdexe.Parameters.AddWithValue("@in_acl_name", acl_name)
                 cmdexe.Parameters.AddWithValue("@intname", If(interface_type, ""))
+                cmdexe.Parameters.AddWithValue("@acl_name", acl_name)
                 cmdexe.ExecuteNonQuery()
             ElseIf acc_query_array(3) = "out" Then
-                Dim cmdexe As New OleDb.OleDbCommand("update Namd_Aclist set out_acl_name = ?,intname = ? where ref_dev = " & dev_ref, con)
+                Dim cmdexe As New OleDb.OleDbCommand("update Namd_Aclist set out_acl_name = ?,intname = ? where acl_name = ? and ref_dev = " & dev_ref, con)
                 cmdexe.Parameters.AddWithValue("@out_acl_name", acl_name)
                 cmdexe.Parameters.AddWithValue("@intname", If(interface_type, ""))
+                cmdexe.Parameters.AddWithValue("@acl_name", acl_name)
                 cmdexe.ExecuteNonQuery()
             End If
         End If
