@@ -72,7 +72,7 @@ Partial Module modcon
                 add_sqlparam(frdel_cmd, frcmd(4))
                 frdel_cmd.ExecuteNonQuery()
             ElseIf (last_val = 6) Then
-                If (scmds(5) = "broadcast") Then
+                If (scmds(6) = "broadcast") Then
                     Dim frdel_cmd As OleDbCommand = New OleDbCommand("delete * from " & frmaptble & " where subint_num = 'NA'and subint_ip = 'NA' and subint_mask = 'NA' and protocol_name = ? and dest_ipadd = ? and dlci_num = " & inst_of_verb & " and broadcast = 1 and frame_type = 'NA' and ref = " & outten, con)
                     add_sqlparam(frdel_cmd, frcmd(3))
                     add_sqlparam(frdel_cmd, frcmd(4))
@@ -160,12 +160,11 @@ Partial Module modcon
             Dim nextdevice_cmd As OleDbCommand = New OleDbCommand("SELECT * from " & rdevtble & " where dev_name = ? ", con)
             add_sqlparam(nextdevice_cmd, next_hop_intfaceramname)
             rdevrdr = nextdevice_cmd.ExecuteReader
-            ' The peer named in the interface row must exist in rdevtble. Item(0) is read without
-            ' checking the result of Read.
-            rdevrdr.Read()
+            ' A peer named in the interface row but missing from rdevtble skips the cleanup.
+            Dim peer_found As Boolean = rdevrdr.Read()
             ' From here h_ten is the peer's device number, not the current device's.
-            h_ten = rdevrdr.Item(0)
-            If next_hop_intfacename <> "" And next_hop_intfacename <> "UA" Then
+            If peer_found Then h_ten = rdevrdr.Item(0)
+            If peer_found And next_hop_intfacename <> "" And next_hop_intfacename <> "UA" Then
                 ' The peer's link back to the removed subinterface is reset to "UA" in all three
                 ' interface tables.
                 Dim strtrmupd_cmd As OleDbCommand = New OleDbCommand("UPDATE " & riptbl & " SET  next_hop_devname = 'UA',next_hop_intname = 'UA', next_hopip  = 'UA' ,next_hopmask  = 'UA' where int_name = ? and ref = " & h_ten, con)
