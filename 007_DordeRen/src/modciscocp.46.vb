@@ -440,7 +440,7 @@ Partial Module modciscocp
                 frame_remove5.Parameters.AddWithValue("?", dispno)
                 frame_remove5.ExecuteNonQuery()
             ElseIf nosp = 6 Then
-                If scmds(5) = "broadcast" Then
+                If scmds(6) = "broadcast" Then
                     Dim frame_remove6 As New OleDb.OleDbCommand("delete * from " & frmaptble & " where subint_num = 'NA'and subint_ip = 'NA' and subint_mask = 'NA' and protocol_name = ? and dest_ipadd = ? and dlci_num = ? and broadcast = 1 and frame_type = 'NA' and ref = ?", con)
                     frame_remove6.Parameters.AddWithValue("?", cmdparse(3))
                     frame_remove6.Parameters.AddWithValue("?", cmdparse(4))
@@ -538,11 +538,11 @@ Partial Module modciscocp
             Dim find_nexthop_dev As New OleDb.OleDbCommand("SELECT * from " & rdevtble & " where dev_name = ? ", con)
             find_nexthop_dev.Parameters.AddWithValue("?", next_hop_device)
             reader = find_nexthop_dev.ExecuteReader()
-            ' temp is reused for the peer's device number. The row is read without a HasRows
-            ' check, so a peer name missing from rdevtble throws here.
-            reader.Read()
-            temp = reader(0)
-            If next_hop_int <> "" And next_hop_int <> "UA" Then
+            ' temp is reused for the peer's device number. A peer name missing from rdevtble
+            ' skips the peer cleanup.
+            Dim peer_found As Boolean = reader.Read()
+            If peer_found Then temp = reader(0)
+            If peer_found And next_hop_int <> "" And next_hop_int <> "UA" Then
                 ' The peer interface is cleared in all three IP tables, matching the three deletes
                 ' of the subinterface above.
                 Dim nexthop_int_remove1 As New OleDb.OleDbCommand("UPDATE " & riptbl & " SET  next_hop_devname = 'UA',next_hop_intname = 'UA', next_hopip  = 'UA' ,next_hopmask  = 'UA' where int_name = ? and ref = ?", con)
