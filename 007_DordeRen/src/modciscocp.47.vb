@@ -92,8 +92,8 @@ Partial Module modciscocp
                 ipchangeval = CDbl(routeripid(0))
                 ipchangeval2 = routeripid2(0)
                 For j As Integer = 1 To 3
-                    ipchangeval = CDbl(CStr(ipchangeval) + routeripid(j))
-                    ipchangeval2 = ipchangeval2 + routeripid2(j)
+                    ipchangeval = CDbl(CStr(ipchangeval) + routeripid(j).PadLeft(3, "0"c))
+                    ipchangeval2 = ipchangeval2 + routeripid2(j).PadLeft(3, "0"c)
                 Next j
                 ' The stored id stays only when the new address's joined number is smaller. The
                 ' right side is a String, so VB converts it to a number before comparing.
