@@ -362,6 +362,7 @@ Partial Module modcon
                 Exit For
             End If
         Next
+        If StrComp(colnam, deviceused, CompareMethod.Text) <> 0 Then Exit Sub
         Dim cmd = New OleDb.OleDbCommand("UPDATE " & rvblestble & " SET " & colnam & " = ? where " _
                        & "Config_Variable = 'vtp_mode' ", con)
         cmd.Parameters.AddWithValue("@mode", If(mode, ""))
@@ -494,14 +495,15 @@ Partial Module modcon
 
                 ElseIf ch_num > 0 Then
 
-                    ' "vlan 10-20" creates every number from 10 to 20 inclusive that no device has
-                    ' yet; a start above the end creates none, and intvlan_num is left unchanged.
+                    ' "vlan 10-20" creates every number from 10 to 20 inclusive, except the default
+                    ' VLAN 1, that this device has not yet; a start above the end creates none, and
+                    ' intvlan_num is left unchanged.
                     Dim vlannumarr() As String = Split(tkns(1), "-")
                     Dim st_num, nd_num As Integer
                     st_num = vlannumarr(0)
                     nd_num = vlannumarr(1)
                     For vl_num As Integer = st_num To nd_num
-                        If Not check_vlan_numberexists(vl_num) Then
+                        If vl_num <> 1 And Not check_vlan_numberexists(vl_num, devno) Then
                             Dim cmdstrvlinfor = New OleDb.OleDbCommand("INSERT INTO vlan_info (vlan_num,ref_dev) VALUES ( " _
                                                                        & vl_num & "," & devno & ")", con)
                             cmdstrvlinfor.ExecuteNonQuery()
@@ -584,15 +586,16 @@ Partial Module modcon
     End Sub
 
     ''' <summary>
-    ''' Returns True if any device already has this VLAN number.
+    ''' Returns True if any device, or device ref_dev when it is given, already has this VLAN
+    ''' number.
     ''' </summary>
-    Private Function check_vlan_numberexists(ByVal intvalnum As Integer) As Boolean
+    Private Function check_vlan_numberexists(ByVal intvalnum As Integer, Optional ByVal ref_dev As Integer = -1) As Boolean
         Dim cmdstrr = New OleDb.OleDbCommand("SELECT * from vlan_info  ", con)
         Dim excheck As Boolean
         Dim datavr As OleDbDataReader = cmdstrr.ExecuteReader()
         excheck = False
         While datavr.Read
-            If intvalnum = datavr(0) Then
+            If intvalnum = datavr(0) And (ref_dev = -1 Or ref_dev = datavr(2)) Then
                 excheck = True
                 Exit While
             End If
