@@ -202,6 +202,7 @@ Partial Module modciscocp
                 Exit For
             End If
         Next
+        If StrComp(devcolm, deviceused, vbTextCompare) <> 0 Then Exit Sub
 
         cmdvlan = New OleDbCommand("UPDATE " & rvblestble & " SET " & devcolm & " = ? where Config_Variable = 'vtp_mode' ", con)
         cmdvlan.Parameters.AddWithValue("@mode", If(mode, ""))
@@ -285,10 +286,10 @@ Partial Module modciscocp
                     vlanstr = Split(term(1), "-")
                     l_b = CInt(vlanstr(0))
                     u_b = CInt(vlanstr(1))
-                    ' The bounds are inclusive, so "10-12" adds 10, 11 and 12. A number that
-                    ' already exists on any device is skipped, not just one on this device.
+                    ' The bounds are inclusive, so "10-12" adds 10, 11 and 12. The default VLAN 1
+                    ' and numbers that already exist on this device are skipped.
                     For i = l_b To u_b
-                        If check_vlan_numberexists(i) = False Then
+                        If i <> 1 And check_vlan_numberexists(i, vlan_refdevice) = False Then
                             cmdvlan = New OleDbCommand("INSERT INTO vlan_info (vlan_num,ref_dev) VALUES ( " & i & "," & vlan_refdevice & ")", con)
                             cmdvlan.ExecuteNonQuery()
 
@@ -359,7 +360,7 @@ outoftheloop:
         End If
     End Sub
 
-    Private Function check_vlan_numberexists(ByVal intvalnum As Integer) As Boolean
+    Private Function check_vlan_numberexists(ByVal intvalnum As Integer, ByVal ref_dev As Integer) As Boolean
         Dim cmdvlan1 As OleDbCommand
         Dim rec1 As OleDbDataReader
         Dim fond As Boolean
@@ -367,7 +368,7 @@ outoftheloop:
         rec1 = cmdvlan1.ExecuteReader()
         fond = False
         While rec1.Read()
-            If intvalnum = rec1.Item(0) Then
+            If intvalnum = rec1.Item(0) And ref_dev = rec1.Item(2) Then
                 fond = True
                 Exit While
             End If
