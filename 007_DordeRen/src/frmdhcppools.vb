@@ -134,15 +134,8 @@ Public Class frmdhcppools
 
         Dim ocmd As OleDbCommand
 
-        Dim intrefid As Integer
-        ocmd = New OleDbCommand("SELECT * from " & rdevtble & " where dev_name = ? ", con)
-        ocmd.Parameters.AddWithValue("@dev_name", deviceused & "")
-        Dim drOledb As OleDbDataReader = ocmd.ExecuteReader
-        If drOledb.Read() Then intrefid = drOledb(0)
-        drOledb.Close()
-
         ocmd = New OleDbCommand("update dhcp_info_tbl set pool_name='UA',ip_add_range='UA',mask_add='UA',dns_serv_addr='UA',default_gate_addr='UA',domain_name='UA',lease='UA',dhcp_type='UA' where ref=? and next_hop_dev<>'UA'", con)
-        ocmd.Parameters.AddWithValue("@ref", intrefid)
+        ocmd.Parameters.AddWithValue("@ref", fetchdeviceid())
 
         ocmd.ExecuteNonQuery()
         fetch_dhcp_details()

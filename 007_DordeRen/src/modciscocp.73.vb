@@ -329,7 +329,7 @@ jumphere:
         Exit Function
     End Function
 
-    Private Function fetchdeviceid() As Integer
+    Public Function fetchdeviceid() As Integer
         Dim cmd = New OleDb.OleDbCommand("SELECT * from " + rdevtble + " where dev_name = ? ", con)
         cmd.Parameters.AddWithValue("@devname", If(deviceused, ""))
         Dim dr As OleDb.OleDbDataReader
