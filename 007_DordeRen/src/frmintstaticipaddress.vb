@@ -324,9 +324,9 @@ Public Class frmintstaticipaddress
             Exit Sub
         End If
 
-        ' This default runs every time the first mask box gets focus and replaces any mask typed
-        ' earlier or loaded from the table.
-        If txtipadd4.Text <> "" Then
+        ' This default is proposed only while all four mask boxes are empty, so a mask typed
+        ' earlier or loaded from the table is kept.
+        If txtipadd4.Text <> "" AndAlso txtsubnetmask1.Text = "" AndAlso txtsubnetmask2.Text = "" AndAlso txtsubnetmask3.Text = "" AndAlso txtsubnetmask4.Text = "" Then
             Dim myArray() As String
             myArray = Split(txtipadd1.Text, ".")
 
