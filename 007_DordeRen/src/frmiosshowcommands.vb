@@ -260,7 +260,7 @@ Public Class frmiosshowcommands
 
         If cboshowcmd.SelectedIndex > -1 And cboshowcmd.SelectedItem <> String.Empty Then
 
-            If (cboshowcmd.SelectedItem = "show interfaces serial" Or cboshowcmd.SelectedItem = "show interfaces ethernet" Or cboshowcmd.SelectedItem = "show frame-relay pvc" Or cboshowcmd.SelectedItem = "show ipv6 interface serial" Or cboshowcmd.SelectedItem = "show interfaces fastethernet" Or cboshowcmd.SelectedItem = "show ipv6 interface ethernet" Or cboshowcmd.SelectedItem = "show ipv6 interface fastethernet") Then
+            If (cboshowcmd.SelectedItem = "show interfaces serial" Or cboshowcmd.SelectedItem = "show interfaces ethernet" Or cboshowcmd.SelectedItem = "show frame-relay pvc" Or cboshowcmd.SelectedItem = "show ipv6 interface serial" Or cboshowcmd.SelectedItem = "show interfaces fastethernet" Or cboshowcmd.SelectedItem = "show ipv6 interface ethernet" Or cboshowcmd.SelectedItem = "show ipv6 interface fastethernet") And dev_used_ind = 1 Then
 
                 If dev_used_ind = 1 Then
 
