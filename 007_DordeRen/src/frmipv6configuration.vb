@@ -307,6 +307,8 @@ Public Class frmipv6configuration
 
                                 Next
 
+                            Else
+                                blnflgshipv6 = False
                             End If
 
                         ElseIf UBound(arrstrs) = 0 Then
