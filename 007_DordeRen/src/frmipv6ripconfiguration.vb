@@ -52,6 +52,7 @@ Public Class frmipv6ripconfiguration
         objcmd.Parameters.AddWithValue("?", deviceused)
         Dim objreader As OleDbDataReader
         objreader = objcmd.ExecuteReader
+        Try
 
         While objreader.Read
 
@@ -83,7 +84,9 @@ Public Class frmipv6ripconfiguration
                 End If
             End If
         End While
-        objreader.Close()
+        Finally
+            objreader.Close()
+        End Try
     End Sub
 
     Private Function checkfor_corans() As Boolean
