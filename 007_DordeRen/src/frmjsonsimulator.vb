@@ -32,21 +32,23 @@ Public Class frmjsonsimulator
     Private Sub check_jsonscript()
         Try
             Dim objschema As JSchema
-            ' Any failure to read or parse the schema file lands in the Catch, so a missing schema
-            ' is shown to the learner as invalid JSON.
+            ' A failure to read the schema file lands in the general Catch and its cause is shown.
             objschema = JSchema.Parse(System.IO.File.ReadAllText(My.Application.Info.DirectoryPath & "\" & expfilepath))
             ' JObject.Parse accepts only a top-level object; an array or plain value throws and
             ' gets the same message.
             If JObject.Parse(txtconsole.Text).IsValid(objschema) Then
-                MsgBox("Lab has been completed")
-                ' This runs inside the Try, so a database or file error here shows the
-                ' invalid-JSON message after the completion message.
+                ' This runs inside the Try, so a database or file error here is reported with its
+                ' cause and the completion message is not shown.
                 update_userans()
+                MsgBox("Lab has been completed")
             Else
                 MsgBox("Invalid JSON commands,please check")
             End If
-        Catch ex As Exception
+        Catch ex As JsonReaderException
             MsgBox("Invalid JSON commands,please check")
+            Exit Sub
+        Catch ex As Exception
+            MsgBox(ex.Message)
             Exit Sub
         End Try
 
