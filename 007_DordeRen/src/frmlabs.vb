@@ -988,17 +988,17 @@ Public Class frmlabs
                             command.ExecuteNonQuery()
                             intinpcnt = 0
                             strvlaue = ""
-                            ' Only the one character after "<" is kept as the reference number, so
-                            ' "<3>" gives "3" and "<12>" gives "1". str is reused by the next
-                            ' device header line as its dev_no.
-                            strvlaue = Mid(strline, 2, 1) & ","
+                            ' The text after "<" without the closing ">" is kept as the reference
+                            ' number, so "<3>" gives "3" and "<12>" gives "12". str is reused by
+                            ' the next device header line as its dev_no.
+                            strvlaue = Mid(strline, 2).TrimEnd(">"c) & ","
                             str = strvlaue
                             str = Strings.Left(str, Len(str) - 1)
 
                             strtmp = ""
                         Else
                             strvlaue = ""
-                            strvlaue = Mid(strline, 2, 1) & ","
+                            strvlaue = Mid(strline, 2).TrimEnd(">"c) & ","
                             str = strvlaue
                             str = Strings.Left(str, Len(str) - 1)
                         End If
@@ -1317,7 +1317,7 @@ Public Class frmlabs
         Dim reader As OleDbDataReader = command.ExecuteReader()
         If reader.HasRows Then
             reader.Read()
-            strconfig_filename = reader.Item(7)
+            strconfig_filename = IIf(IsDBNull(reader.Item(7)), "NA", reader.Item(7))
         End If
         reader.Close()
         strfullpath = gstrpath & "\user_guiconf\" & strconfig_filename
