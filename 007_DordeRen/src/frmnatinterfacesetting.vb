@@ -26,6 +26,7 @@ Public Class frmnatinterfacesetting
         cmdfind.Parameters.AddWithValue("?", gintlabind)
         cmdfind.Parameters.AddWithValue("?", deviceused)
         drfindlabid = cmdfind.ExecuteReader
+        Try
         Do While drfindlabid.Read()
 
             ' Columns are read by ordinal from select *, so reordering the table's columns changes
@@ -56,7 +57,9 @@ Public Class frmnatinterfacesetting
             End If
 
         Loop
-        drfindlabid.Close()
+        Finally
+            drfindlabid.Close()
+        End Try
 
     End Sub
     Private Function checkfor_corans() As Boolean
