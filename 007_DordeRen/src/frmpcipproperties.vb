@@ -232,6 +232,12 @@ Public Class frmpcipproperties
         End If
     End Sub
 
+    Private Sub txtsubnetmask4_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtsubnetmask4.KeyPress
+        If Not (Char.IsDigit(e.KeyChar)) And Not (Char.IsControl(e.KeyChar)) Then
+            e.Handled = True
+        End If
+    End Sub
+
     Private Sub txtsubnetmask4_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtsubnetmask4.TextChanged
         If Len(txtsubnetmask4.Text) >= 3 Then
             If (Val(txtsubnetmask4.Text) >= 0 And Val(txtsubnetmask4.Text) <= 255) Then
@@ -564,6 +570,11 @@ Public Class frmpcipproperties
             Else
                 GoTo cont1
             End If
+        ElseIf optipaddautomatically.Checked = True Then
+            Dim autoquery As New OleDbCommand("update pcipv4prop set ipautomatic=? where hostname=?", con)
+            autoquery.Parameters.AddWithValue("?", True)
+            autoquery.Parameters.AddWithValue("?", deviceused)
+            autoquery.ExecuteNonQuery()
         End If
         ' Only the manual DNS choice writes here. With automatic DNS selected, no DNS column is
         ' touched.
@@ -628,7 +639,10 @@ cont1:
         ' host.
         strquery = New OleDbCommand("select * from pcipv4prop where hostname=?", con)
         strquery.Parameters.AddWithValue("?", deviceused)
-        If strquery.ExecuteReader.HasRows = True Then
+        Dim pcrdr As OleDbDataReader = strquery.ExecuteReader
+        Dim pcrowfound As Boolean = pcrdr.HasRows
+        pcrdr.Close()
+        If pcrowfound = True Then
             strquery = New OleDbCommand("update pcipv4prop set interfacetype=?,ipadd=?,maskadd=?,defgateway=?,macaddr=?,ipautomatic=? where hostname=?", con)
             strquery.Parameters.AddWithValue("?", pcname)
             strquery.Parameters.AddWithValue("?", pcipadd)
@@ -702,7 +716,10 @@ cont1:
 
         Dim strquery As New OleDbCommand("select * from pcipv4prop where hostname=?", con)
         strquery.Parameters.AddWithValue("?", deviceused)
-        If strquery.ExecuteReader.HasRows = True Then
+        Dim dnsrdr As OleDbDataReader = strquery.ExecuteReader
+        Dim dnsrowfound As Boolean = dnsrdr.HasRows
+        dnsrdr.Close()
+        If dnsrowfound = True Then
             strquery = New OleDbCommand("update pcipv4prop set interfacetype=?,pref_dns=?,alt_dns=?,dnsautomatic=? where hostname=?", con)
             strquery.Parameters.AddWithValue("?", pcname)
             strquery.Parameters.AddWithValue("?", pref_dns)
@@ -938,6 +955,7 @@ cont1:
     ''' Switching DNS to automatic clears the DNS boxes so stale addresses are not shown.
     ''' </summary>
     Private Sub optdnsserveraddauto_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optdnsserveraddauto.Click
+        txtprefdns1.Enabled = False
         txtprefdns1.Text = ""
         txtprefdns2.Enabled = False
         txtprefdns2.Text = ""
@@ -1115,8 +1133,8 @@ cont1:
     ''' and the two tables must be kept in step.
     ''' </summary>
     Private Sub txtstartipadd4_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtstartipadd4.TextChanged
-        If txtstartipadd4.Text = "" Or txtstartipadd4.Text = "" _
-        Or txtstartipadd4.Text = "" Or txtstartipadd4.Text = "" Then
+        If (txtstartipadd1.Text = "" Or txtstartipadd2.Text = "" _
+        Or txtstartipadd3.Text = "") And Not txtstartipadd4.Text = "" Then
             MsgBox("invalid ip address,please check")
             txtstartipadd4.Focus()
         Else
