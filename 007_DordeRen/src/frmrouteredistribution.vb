@@ -299,7 +299,7 @@ Public Class frmrouteredistribution
     ''' tmp1 carries it as an integer.
     ''' </summary>
     Private Function condfor_ospf_protocol() As Boolean
-        Dim tmp1 As Integer
+        Dim tmp1 As Long
         condfor_ospf_protocol = True
         If txtasnumber.Text = "" Then
             MsgBox("Enter OSPF Process id", , "CYDEVEX")
@@ -330,9 +330,9 @@ Public Class frmrouteredistribution
                         txtmetric.Focus()
                         Exit Function
                     Else
-                        ' CInt normalises the text, so "007" is sent and compared as 7 in both the
+                        ' CLng normalises the text, so "007" is sent and compared as 7 in both the
                         ' command and the answer key.
-                        tmp1 = CInt(txtmetric.Text)
+                        tmp1 = CLng(txtmetric.Text)
                     End If
                 Else
                     MsgBox("Enter metric value", , "CYDEVEX")
@@ -539,7 +539,8 @@ Public Class frmrouteredistribution
     Private Function checkfor_processid1(ByVal cmndvalue As String) As Boolean
         checkfor_processid1 = False
         ' Same 0 to 65535 range as checkfor_ASnumber1.
-        If CDbl(cmndvalue) >= 0 And CDbl(cmndvalue) <= 65535 Then
+        Dim tmpval As Integer
+        If Integer.TryParse(cmndvalue, tmpval) AndAlso tmpval >= 0 And tmpval <= 65535 Then
             checkfor_processid1 = True
         End If
     End Function
@@ -553,7 +554,8 @@ Public Class frmrouteredistribution
 
     Private Function checkfor_ASnumber1(ByVal cmndvalue As String) As Boolean
         checkfor_ASnumber1 = False
-        If CDbl(cmndvalue) >= 0 And CDbl(cmndvalue) <= 65535 Then
+        Dim tmpval As Integer
+        If Integer.TryParse(cmndvalue, tmpval) AndAlso tmpval >= 0 And tmpval <= 65535 Then
             checkfor_ASnumber1 = True
         End If
     End Function
