@@ -869,6 +869,10 @@ Public Class frmswitchfundamentals
             Exit For
         Next
         tmpdt.Rows.Clear()
+
+        display_switchipaddress(tmpipaddstr)
+        dispipmask(tmpipmask)
+        dispdefgateadd(tmpdefgate)
     End Sub
 
     Private Sub dispipmask(ByVal ipmaskadd As String)
