@@ -99,8 +99,8 @@ Public Class frmvpnwizard4
             Do While (dre.Read())
                 dgtransformset.Rows.Add()
                 ' Columns 2 and 3 are read as encryption and authentication by position.
-                esp_enc = dre(2)
-                esp_auth = dre(3)
+                esp_enc = dre(2).ToString()
+                esp_auth = dre(3).ToString()
                 dgtransformset.Rows(z).Cells(0).Value = esp_enc
                 dgtransformset.Rows(z).Cells(1).Value = esp_auth
                 z = z + 1
