@@ -39,12 +39,12 @@ Public Class frmvpnwizard5
         If rdrtoretdevtype.HasRows Then
             rdrtoretdevtype.Read()
             ' Columns are read by position, so this depends on the table's column order. A DBNull
-            ' in any of them fails the conversion to String.
-            hash = rdrtoretdevtype(4)
-            dh = rdrtoretdevtype(2)
-            auth = rdrtoretdevtype(3)
-            encr = rdrtoretdevtype(5)
-            preshkey = rdrtoretdevtype(7)
+            ' in any of them is read as an empty string.
+            hash = rdrtoretdevtype(4).ToString()
+            dh = rdrtoretdevtype(5).ToString()
+            auth = rdrtoretdevtype(2).ToString()
+            encr = rdrtoretdevtype(3).ToString()
+            preshkey = rdrtoretdevtype(7).ToString()
         End If
         ' Each reader is closed before the next ExecuteReader on the same connection, because
         ' OleDb allows only one open reader per connection.
@@ -74,7 +74,7 @@ Public Class frmvpnwizard5
                               Space(5) & "-----------------------------------------------------" & vbCrLf &
                               Space(5) & "Hash   DH Group  Authentication      Encryption     " & vbCrLf &
                               Space(5) & "-----------------------------------------------------" & vbCrLf &
-                              Space(5) & hash & Space(7 - Len(hash)) & encr & Space(10 - Len(encr)) & dh & Space(20 - Len(dh)) & esp_encr & vbCrLf & vbCrLf &
+                              Space(5) & hash & Space(7 - Len(hash)) & dh & Space(10 - Len(dh)) & auth & Space(20 - Len(auth)) & encr & vbCrLf & vbCrLf &
                               "Transform Sets     " & vbCrLf &
                               "Name                : " & vpnrulsetname & vbCrLf &
                               "ESP Encryption      : " & esp_encr & vbCrLf &
