@@ -376,6 +376,9 @@ Partial Public Class frmwirelesssimulator
         panellocaleap.Visible = True
         lbleapprofname.Visible = False
         txteapprofname.Visible = False
+        dglocaleap.Visible = True
+        butlocaleapnew.Text = "New"
+        lbllocaleap.Text = "Local EAP Profiles"
         panellocaleap.Dock = DockStyle.Fill
         panellocaleap.Location = New Point(3, 3)
         fetch_localeapdetails1()
