@@ -214,7 +214,7 @@ Partial Public Class frmwirelesssimulator
         '
         Me.cbocommhour.Font = New System.Drawing.Font("Times New Roman", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.cbocommhour.FormattingEnabled = True
-        Me.cbocommhour.Items.AddRange(New Object() {"1", "2", "3", "4", "5", "6", "7", "8", "9", "10", "11", "12", "13", "14", "15", "16", "17", "18", "19", "20", "21", "22", "23"})
+        Me.cbocommhour.Items.AddRange(New Object() {"0", "1", "2", "3", "4", "5", "6", "7", "8", "9", "10", "11", "12", "13", "14", "15", "16", "17", "18", "19", "20", "21", "22", "23"})
         Me.cbocommhour.Location = New System.Drawing.Point(179, 232)
         Me.cbocommhour.Name = "cbocommhour"
         Me.cbocommhour.Size = New System.Drawing.Size(55, 23)
