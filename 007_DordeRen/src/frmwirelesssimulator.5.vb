@@ -209,7 +209,7 @@ Partial Public Class frmwirelesssimulator
             lblserverind.Visible = False
             cboserverindex.Visible = True
         End If
-        txtserveripadd.ReadOnly = False
+        txtserveripadd.ReadOnly = (lblradiusdescription.Text = "RADIUS Authentication Servers > Edit")
         lbluserobjecttype.Visible = False
         txtuserobjecttype.Visible = False
         lblsupportedrfc.Visible = True
@@ -324,6 +324,8 @@ Partial Public Class frmwirelesssimulator
         chkkeywrap1.Visible = False
         lbluserobjecttype.Visible = False
         txtuserobjecttype.Visible = False
+        lblipsec.Visible = True
+        chkipsec.Visible = True
         lblnetworkuser.Visible = True
         chknetworkuser.Visible = True
         lblsharedsecretformat.Text = "Shared Secret Format"
