@@ -368,7 +368,7 @@ Partial Module modciscocp
      
     ''' <summary>
     ''' Looks for an end_cmd row under the fourth-level row tblind(3). If found, it applies that
-    ''' row's values using five command words and restores the prompt.
+    ''' row's values using four command words and restores the prompt.
     ''' </summary>
     Private Sub checkfor_endcmd_infifthlevel(ByVal prompttemp As String)
         Dim cmdtemp As String
@@ -409,7 +409,7 @@ Partial Module modciscocp
 
                 Next
 
-                cmdtemp = scmds(0) & " " & scmds(1) & " " & scmds(2) & " " & scmds(3) & " " & scmds(4)
+                cmdtemp = scmds(0) & " " & scmds(1) & " " & scmds(2) & " " & scmds(3)
 
 
                 If (prompt = "(config-if)#" Or prompt = "(config-subif)#") And dev_used_ind <> 2 Then
