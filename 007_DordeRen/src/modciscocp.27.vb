@@ -77,7 +77,7 @@ Partial Module modciscocp
                 addr = Split(ipv6state, ":")
                 ' link_localaddr must have all eight groups. Groups 1 to 3 are dropped and shown
                 ' as "::", e.g. fe80:0:0:0:a:b:c:d prints as fe80::a:b:c:d.
-                ipv6state = addr(0) & "::" & addr(4) & ":" & addr(5) & ":" & addr(6) & ":" & addr(7)
+                If ipv6state <> "UA" Then ipv6state = addr(0) & "::" & addr(4) & ":" & addr(5) & ":" & addr(6) & ":" & addr(7)
                 intid = "up"
                 routeripvnetip6det = intname & " is " & intid & ", line protocol is " & intid & vbNewLine & ipv6stat & ", link local address is " & ipv6state & vbNewLine & "Global unicast address(es): " & rec.Item(0) & "," & vbNewLine & "Subnet is " & pattern & vbNewLine & ipinfo & vbNewLine & "! Lines omitted for brevity"
             Else
@@ -151,7 +151,7 @@ Partial Module modciscocp
                 End If
                 ipv6state = rec.Item(3)
                 addr = Split(ipv6state, ":")
-                ipv6state = addr(0) & "::" & addr(4) & ":" & addr(5) & ":" & addr(6) & ":" & addr(7)
+                If ipv6state <> "UA" Then ipv6state = addr(0) & "::" & addr(4) & ":" & addr(5) & ":" & addr(6) & ":" & addr(7)
                 intid = "up"
                 routeripvnetip6det = routeripvnetip6det & vbNewLine & intname & " is " & intid & ", line protocol is " & intid & vbNewLine & ipv6stat & ", link local address is " & ipv6state & vbNewLine & "Global unicast address(es): " & rec.Item(0) & "," & vbNewLine & "Subnet is " & pattern & vbNewLine & ipinfo & vbNewLine & "! Lines omitted for brevity" & vbNewLine
             Else
@@ -257,9 +257,10 @@ Partial Module modciscocp
             devid1.Parameters.AddWithValue("@dev_name", If(deviceused, ""))
             devid1.Parameters.AddWithValue("@int_name", If(interface_type, ""))
             rec1 = devid1.ExecuteReader
+            ipadd = ""
             If rec1.HasRows Then
                 rec1.Read()
-                ' If no line row is found, ipadd keeps the previous row's value.
+                ' If no line row is found, ipadd stays empty.
                 ipadd = rec1.Item(0)
             End If
             rec1.Close()
