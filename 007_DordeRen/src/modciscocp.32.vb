@@ -45,6 +45,7 @@ Partial Module modciscocp
 
 
         Dim oleadp2 As New OleDbDataAdapter("select * from " & rvblestble & " where Config_Variable = 'FastEthernet1_prot' ", con)
+        oleadp2.Fill(dtset1)
         For Each dtrw In dtset1.Rows
             For Each dc In dtset1.Columns
                 If StrComp(dc.ColumnName, deviceused, CompareMethod.Text) = 0 Then
@@ -407,7 +408,7 @@ Repeat_here:
 
         tintlineprotdet = ""
 
-        strtmpintname = strtmpintname + "prot"
+        strtmpintname = strtmpintname + "_prot"
 
         Dim oleadp As New OleDbDataAdapter("select * from " & rvblestble & " where Config_Variable = ?", con)
         oleadp.SelectCommand.Parameters.AddWithValue("@Config_Variable", strtmpintname)
