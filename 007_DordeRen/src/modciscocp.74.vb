@@ -363,8 +363,8 @@ Partial Module modciscocp
 
 
         If File.Exists(fname) Then
-            Dim fs As New FileStream(fname, FileMode.Open, FileAccess.Read)
-            Dim sr As New StreamReader(fs)
+            Using fs As New FileStream(fname, FileMode.Open, FileAccess.Read)
+            Using sr As New StreamReader(fs)
             While sr.Peek <> -1
                 lstrline = sr.ReadLine()
                 lstrline = Trim(lstrline)
@@ -452,6 +452,8 @@ Partial Module modciscocp
                 End If
             End While
             sr.Close()
+            End Using
+            End Using
         End If
 
         procto_addnexthopdet()
