@@ -350,6 +350,8 @@ Public Class frmipv6configuration
                                         Exit For
                                     End If
                                 Next
+                            Else
+                                condresult = False
                             End If
                         ElseIf UBound(strarray) = 0 Then
                             k = Len(tmpip)
