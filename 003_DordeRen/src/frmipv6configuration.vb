@@ -321,7 +321,7 @@ Public Class frmipv6configuration
                                     If c > 0 And c <= 4 Then
                                         For charstartposi = 1 To c
                                             charstartchar = Strings.Left(charslot, 1)
-                                            condresult = charstartchar Like "[a-f 0-9 A-F]"
+                                            condresult = charstartchar Like "[a-f0-9A-F]"
                                             If condresult = True Then
                                                 charslot = Strings.Right(charslot, Len(charslot) - 1)
                                             Else
@@ -363,7 +363,7 @@ Public Class frmipv6configuration
                                 If c > 0 And c <= 4 Then
                                     For charstartposi = 1 To c
                                         charstartchar = Strings.Left(charslot, 1)
-                                        condresult = charstartchar Like "[a-f 0-9 A-F]"
+                                        condresult = charstartchar Like "[a-f0-9A-F]"
                                         If condresult = True Then
                                             charslot = Strings.Right(charslot, Len(charslot) - 1)
                                         Else
@@ -542,7 +542,7 @@ sk:
                                 If fpointer > 0 And fpointer <= 4 Then
                                     For c = 1 To fpointer
                                         charstartchar = Strings.Left(charslot, 1)
-                                        condresult = charstartchar Like "[a-f 0-9 A-F]"
+                                        condresult = charstartchar Like "[a-f0-9A-F]"
                                         If condresult = True Then
                                             charslot = Strings.Right(charslot, Len(charslot) - 1)
                                         Else
@@ -614,7 +614,7 @@ sk:
                     If c > 0 And c <= 4 Then
                         For iterno = 1 To c
                             tmpchr = Strings.Left(strslot, 1)
-                            condresult = (tmpchr Like "[0-9 a-f A-F]")
+                            condresult = (tmpchr Like "[0-9a-fA-F]")
                             If condresult = True Then
                                 strslot = Strings.Right(strslot, Len(strslot) - 1)
                             Else
