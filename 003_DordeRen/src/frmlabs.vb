@@ -810,12 +810,12 @@ Public Class frmlabs
                             objcmd_tbl = New OleDbCommand("insert into " & bgpiptbl & "(" & strfieldvalues & ") values(" & strtmp & ")", con)
                             objcmd_tbl.ExecuteNonQuery()
                             intcolcnt = 0
-                            strnewinsertval = Mid(strline, 2, 1) & ","
+                            strnewinsertval = Mid(strline, 2).TrimEnd(">"c) & ","
                             strinsertval = strnewinsertval
                             strinsertval = Strings.Left(strinsertval, Len(strinsertval) - 1)
                             strtmp = ""
                         Else
-                            strnewinsertval = Mid(strline, 2, 1) & ","
+                            strnewinsertval = Mid(strline, 2).TrimEnd(">"c) & ","
                             strinsertval = strnewinsertval
                             strinsertval = Strings.Left(strinsertval, Len(strinsertval) - 1)
                         End If
@@ -1087,7 +1087,7 @@ Public Class frmlabs
         objdr_labs = objcmd_labs.ExecuteReader
         If objdr_labs.HasRows = True Then
             objdr_labs.Read()
-            strconffile = objdr_labs.Item(7)
+            strconffile = IIf(IsDBNull(objdr_labs.Item(7)), "NA", objdr_labs.Item(7))
         End If
         objdr_labs.Close()
         strpath = gstrpath & "\user_guiconf\" & strconffile
