@@ -472,6 +472,7 @@ Public Class frmtestconnectivity
                                         End If
                                         blk = Microsoft.VisualBasic.Right(blk, Len(blk) - 1)
                                     Next jh
+                                    If blnv = False Then Exit For
                                 Else
                                     blnv = False
                                     Exit For
