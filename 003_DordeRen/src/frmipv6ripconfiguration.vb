@@ -129,6 +129,7 @@ Public Class frmipv6ripconfiguration
         cmd.Parameters.AddWithValue("?", gintlabind)
         cmd.Parameters.AddWithValue("?", deviceused)
         Dim rdr As System.Data.OleDb.OleDbDataReader = cmd.ExecuteReader
+        Try
         While rdr.Read
             ' Columns are read by position: 1 device, 3 correct answer.
             Dim tmpcrtdevice As String = rdr.Item(1)
@@ -153,7 +154,9 @@ Public Class frmipv6ripconfiguration
                 End If
             End If
         End While
-        rdr.Close()
+        Finally
+            rdr.Close()
+        End Try
     End Sub
     Private Function checkfor_corans() As Boolean
         Dim corcount As Integer
