@@ -51,6 +51,7 @@ Public Class frmnatinterfacesetting
         cmd.Parameters.AddWithValue("?", gintlabind)
         cmd.Parameters.AddWithValue("?", If(deviceused, ""))
         Dim dr As OleDbDataReader = cmd.ExecuteReader
+        Try
         While dr.Read
             Dim devn As String = dr.Item(1)
             Dim qans As String = dr.Item(2)
@@ -73,7 +74,9 @@ Public Class frmnatinterfacesetting
                 End If
             End If
         End While
-        dr.Close()
+        Finally
+            dr.Close()
+        End Try
     End Sub
     Private Function checkfor_corans() As Boolean
         Dim cmd As OleDbCommand
