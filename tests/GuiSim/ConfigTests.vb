@@ -130,6 +130,36 @@ Public Class ConfigTests
     End Sub
 
     <Fact>
+    Public Sub PcAddressSwitchedToAutomaticStaysAutomatic()
+        Dim cp = Open()
+        Pick(cp, 3)
+        Dim pc As New frmpcipproperties
+        pc.Show()
+        pc.optusefolloipadd.PerformClick()
+        pc.txtstartipadd1.Text = "192" : pc.txtstartipadd2.Text = "168" : pc.txtstartipadd3.Text = "1" : pc.txtstartipadd4.Text = "20"
+        Assert.Empty(Click(pc, "butok"))
+        pc = New frmpcipproperties
+        pc.Show()
+        Assert.Equal("20", pc.txtstartipadd4.Text)
+        Assert.Empty(Modal(Sub() pc.optipaddautomatically.PerformClick()))
+        Assert.Empty(Click(pc, "butok"))
+        pc = New frmpcipproperties
+        pc.Show()
+        Assert.True(pc.optipaddautomatically.Checked)
+        Assert.Equal("", pc.txtstartipadd4.Text)
+    End Sub
+
+    <Fact>
+    Public Sub PcFourthOctetTypedFirstIsRefused()
+        Dim cp = Open()
+        Pick(cp, 3)
+        Dim pc As New frmpcipproperties
+        pc.Show()
+        pc.optusefolloipadd.PerformClick()
+        Assert.Equal({"invalid ip address,please check"}, Modal(Sub() pc.txtstartipadd4.Text = "20"))
+    End Sub
+
+    <Fact>
     Public Sub DhcpPoolKeepsItsDemoNotice()
         Dim cp = Open()
         Assert.Equal({Demo}, Node(cp, "DHCP Pools"))
