@@ -16,6 +16,20 @@ Public Class SwitchTests
     End Sub
 
     <Fact>
+    Public Sub FundamentalsShowTheGatewaySetBefore()
+        Dim cp = Open(2)
+        Node(cp, "Switch Fundamentals")
+        Dim f = Form(Of frmswitchfundamentals)()
+        f.txtdefgate1.Text = "192" : f.txtdefgate2.Text = "168" : f.txtdefgate3.Text = "1" : f.txtdefgate4.Text = "1"
+        Click(f, "butok")
+        Done(cp, f)
+        Node(cp, "Switch Fundamentals")
+        f = Form(Of frmswitchfundamentals)()
+        Assert.Equal({"192", "168", "1", "1"}, {f.txtdefgate1.Text, f.txtdefgate2.Text, f.txtdefgate3.Text, f.txtdefgate4.Text})
+        Assert.Equal({"Demo version do not support all the features"}, Click(f, "butok"))
+    End Sub
+
+    <Fact>
     Public Sub StpRootLandsAndTimersShowTheDemoNotice()
         Dim cp = Open(2)
         Node(cp, "STP")
