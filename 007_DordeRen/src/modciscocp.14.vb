@@ -387,17 +387,15 @@ Partial Module modciscocp
 
         intnextrecipdf = functoret_devnumfrom_routdevtable(deviceused)
 
-        Dim cmdcommand As New OleDbCommand("select max(ip) from " & riptbl & " where ip<>'UA' and ref=" & intnextrecipdf & " and int_name not like 'loopback%'", con)
+        Dim cmdcommand As New OleDbCommand("select ip from " & riptbl & " where ip<>'UA' and ref=" & intnextrecipdf & " and int_name not like 'loopback%'", con)
 
         readerdata1 = cmdcommand.ExecuteReader
 
-        If readerdata1.HasRows Then
+        While (readerdata1.Read = True)
 
-            readerdata1.Read()
+            If Not IsDBNull(readerdata1(0)) AndAlso (firstlclldp = "" OrElse functoipnum(readerdata1(0)) > functoipnum(firstlclldp)) Then firstlclldp = readerdata1(0)
 
-            firstlclldp = IIf(IsDBNull(readerdata1(0)), "", readerdata1(0))
-
-        End If
+        End While
 
         readerdata1.Close()
 
