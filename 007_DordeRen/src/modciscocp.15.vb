@@ -59,6 +59,8 @@ Partial Module modciscocp
                     ' Reads the far device's links to find which of its neighbours also hang off
                     ' the bridge and carry this VLAN in pvst_info.
                     det_nofpvc_ind = functofnddevid(dsb(1))
+                    ReDim brdgge_pathcosttbl(0)
+                    ReDim macaddr(0)
                     cmd = New OleDb.OleDbCommand("select int_name,next_hop_devname,next_hop_intname from temptbl where ref=" & det_nofpvc_ind & " and next_hop_devname<>'UA' order by next_hop_devname", con)
                     dss_altbrdg = cmd.ExecuteReader()
                     While dss_altbrdg.Read
@@ -156,6 +158,7 @@ Partial Module modciscocp
                     End If
                 End If
             End While
+            dsb.Close()
         Next
     End Sub
     ''' <summary>
@@ -207,6 +210,7 @@ Partial Module modciscocp
                 gpgrtdisp = gpgrtdisp & vbCrLf & "------------------------------------------------------------------"
                 gpgrtdisp = gpgrtdisp & vbCrLf & "1 VLAN    " & blkd & Space(11 - Len(CStr(blkd))) & "0           0         " & frwd & Space(13) & 16
             End If
+            dsb.Close()
         End If
         buffer1 = gpgrtdisp & vbCrLf
     End Sub
@@ -240,22 +244,23 @@ Partial Module modciscocp
         Else
             strtemp = "none"
         End If
-        Dim vlan_name As String
+        Dim vlan_name, vlanroot As String
         cmd = New OleDb.OleDbCommand("select vlan_num,vlan_name from pvst_info where devname=?", con)
         cmd.Parameters.AddWithValue("?", deviceused & "")
         dsb = cmd.ExecuteReader
         While dsb.Read
             spvlannum = dsb(0)
             vlan_name = dsb(1)
-            ' rootswname is only overwritten when the VLAN has a root row in temppvst.
             cmd = New OleDb.OleDbCommand("select devname from temppvst where vlannum=" & spvlannum & " and rootswitch=Yes", con)
             dss = cmd.ExecuteReader()
+            vlanroot = ""
             If dss.HasRows Then
                 dss.Read()
                 rootswname = dss(0)
+                vlanroot = rootswname
             End If
             dss.Close()
-            If rootswname = deviceused Then
+            If vlanroot = deviceused Then
                 ' Builds a comma list, for example "VLAN0001,VLAN10". If the list is still "none",
                 ' the first name replaces it.
                 If strtemp <> "none" Then
