@@ -239,12 +239,11 @@ Partial Module modcon
 
         Dim command1, command2 As OleDbCommand
 
-        command1 = New OleDbCommand("select max(ip) from " & riptbl & " where ip<>'UA' and ref=" & devid & " and int_name not like 'loopback%'", con)
+        command1 = New OleDbCommand("select ip from " & riptbl & " where ip<>'UA' and ref=" & devid & " and int_name not like 'loopback%'", con)
         dr1 = command1.ExecuteReader
-        If dr1.HasRows Then
-            dr1.Read()
-            ldprouterident = IIf(IsDBNull(dr1(0)), "", dr1(0))
-        End If
+        While dr1.Read
+            If Not IsDBNull(dr1(0)) AndAlso (ldprouterident = "" OrElse functoipnum(dr1(0)) > functoipnum(ldprouterident)) Then ldprouterident = dr1(0)
+        End While
         dr1.Close()
         command2 = New OleDbCommand("select int_name,next_hop_devname,next_hop_intname from " & riptbl & " where ref=" & devid & " and next_hop_devname<>'UA'", con)
         dr1 = command2.ExecuteReader
