@@ -497,12 +497,11 @@ Partial Module modciscocp
         strldpident = ""
         finaldet = ""
         devno = functoret_devnumfrom_routdevtable(deviceused)
-        dbcom = New OleDbCommand("select max(ip) from " & riptbl & " where ip<>'UA' and ref=" & devno & " and int_name not like 'loopback%'", con)
+        dbcom = New OleDbCommand("select ip from " & riptbl & " where ip<>'UA' and ref=" & devno & " and int_name not like 'loopback%'", con)
         dbread = dbcom.ExecuteReader
-        If dbread.HasRows = True Then
-            dbread.Read()
-            strldpident = IIf(IsDBNull(dbread(0)), "", dbread(0))
-        End If
+        While dbread.Read
+            If Not IsDBNull(dbread(0)) AndAlso (strldpident = "" OrElse compare_ipaddr(dbread(0), strldpident) > 0) Then strldpident = dbread(0)
+        End While
         dbread.Close()
         ' next_hop_intname lets the neighbour's own interface be checked as well. A link appears
         ' only when both ends pass checkmplsenabled.
