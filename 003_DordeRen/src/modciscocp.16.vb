@@ -387,6 +387,8 @@ Partial Module modciscocp
 
 
                     brddev_indx = functofnddevid(dr(1))
+                    ReDim value_cmptor1(0)
+                    ReDim addresses_cmp(0)
                     cm = New OleDbCommand("select int_name,next_hop_devname,next_hop_intname from temptbl where ref=" & brddev_indx & " and next_hop_devname<>'UA' order by next_hop_devname", con)
 
                     dr1 = cm.ExecuteReader()
@@ -430,10 +432,7 @@ Partial Module modciscocp
                     priority = value_cmptor1(0)
 
 
-                    ' value_cmptor1 and addresses_cmp are declared once for the whole method, so
-                    ' this minimum covers every entry collected so far in the method, not only
-                    ' this neighbour's. The last slot is always the empty placeholder and is
-                    ' excluded.
+                    ' The last slot is always the empty placeholder and is excluded.
                     For counter As Integer = 0 To UBound(value_cmptor1) - 1
 
                         If value_cmptor1(counter) < priority Then
@@ -504,6 +503,7 @@ Partial Module modciscocp
 
                 End If
             End While
+            dr.Close()
         Next
 
     End Sub
@@ -571,6 +571,7 @@ Partial Module modciscocp
                 output = output + vbCrLf + "1 VLAN    " & air_index & Space(11 - Len(CStr(air_index))) & "0           0         " & stp_block_det & Space(13) & 16
 
             End If
+            dr.Close()
         End If
 
         buffer1 = output + vbCrLf
@@ -592,6 +593,7 @@ Partial Module modciscocp
         Dim debug_stp_entry As String
         Dim vlan_no As Integer
         Dim vlan_name As String = ""
+        Dim vlanroot As String
         temp_str = ""
         rootswitch = ""
 
@@ -620,14 +622,14 @@ Partial Module modciscocp
             vlan_name = dr3(1)
             cm3 = New OleDbCommand("select devname from temppvst where vlannum=" & vlan_no & " and rootswitch=Yes", con)
             dr2 = cm3.ExecuteReader()
-            ' When a VLAN has no root row, rootswitch keeps the previous VLAN's value, so that
-            ' VLAN is judged by the earlier root.
+            vlanroot = ""
             If dr2.HasRows Then
                 dr2.Read()
                 rootswitch = dr2(0)
+                vlanroot = rootswitch
             End If
             dr2.Close()
-            If rootswitch = deviceused Then
+            If vlanroot = deviceused Then
                 If temp_str <> "none" Then
                     temp_str = temp_str + "," + vlan_name
                 Else
