@@ -392,7 +392,7 @@ Partial Module modciscocp
         fwdval = rtvals(2)
         maxagevalue = rtvals(3)
         swprival = rtvals(4)
-        messagebuf = "VLAN000" & vlannum & vbCrLf & "Spanning tree enabled protocol ieee" & vbCrLf & "Root ID Priority " & swprival & vbCrLf & "Address " & rtmacaddr & vbCrLf & "Cost 19" & vbCrLf & "Hello Time " & helloval & " sec Max Age " & maxagevalue & " sec Forward Delay " & fwdval & " sec"
+        messagebuf = "VLAN" & Format(vlannum, "0000") & vbCrLf & "Spanning tree enabled protocol ieee" & vbCrLf & "Root ID Priority " & swprival & vbCrLf & "Address " & rtmacaddr & vbCrLf & "Cost 19" & vbCrLf & "Hello Time " & helloval & " sec Max Age " & maxagevalue & " sec Forward Delay " & fwdval & " sec"
         buffer1 = buffer1 & vbCrLf & messagebuf
         Dim devmac As String
         devmac = functofndmacadd(deviceused)
@@ -420,11 +420,12 @@ Partial Module modciscocp
 
         Dim str2 As String
         str2 = display_desportdet(tmpdevind, vlannum)
+        buffer1 = buffer1 & vbCrLf & str2
 
     End Sub
     ''' <summary>
     ''' Port role rule: a neighbour with a pvst_info row for the VLAN makes the port Desg FWD,
-    ''' otherwise Altn BLK. Ports with no temptbl row are skipped. Each port overwrites strt1.
+    ''' otherwise Altn BLK. Ports with no temptbl row are skipped.
     ''' </summary>
     Private Function display_desportdet(ByVal tmpdevind As Integer, ByVal vlannum As Integer) As String
         Dim cmd, cmd1, cmd2 As OleDbCommand
@@ -465,9 +466,9 @@ Partial Module modciscocp
                 dr2 = cmd2.ExecuteReader
                 If dr2.HasRows Then
                     dr2.Read()
-                    strt1 = rtportname & Space(2) & "Desg    FWD   19    " & portprival & Space(10 - len1) & "P2p"
+                    strt1 = strt1 & If(strt1 = "", "", vbCrLf) & rtportname & Space(2) & "Desg    FWD   19    " & portprival & Space(10 - len1) & "P2p"
                 Else
-                    strt1 = rtportname & Space(2) & "Altn    BLK   19    " & portprival & Space(10 - len1) & "P2p"
+                    strt1 = strt1 & If(strt1 = "", "", vbCrLf) & rtportname & Space(2) & "Altn    BLK   19    " & portprival & Space(10 - len1) & "P2p"
                 End If
                 dr2.Close()
             End If
@@ -619,7 +620,7 @@ Partial Module modciscocp
         maxage = rtstr(3)
         swprivl = rtstr(4)
         Dim tmpdevind As Integer = functofnddevid(swname)
-        tmpint2 = "VLAN000" & vlannum & vbCrLf & "Spanning tree enabled protocol ieee" & vbCrLf & "Root ID Priority " & swprivl & vbCrLf & "Address " & rtmacaddr & vbCrLf & "Cost 19" & vbCrLf & "Hello Time " & hellotim & " sec Max Age " & maxage & " sec Forward Delay " & fdel & " sec"
+        tmpint2 = "VLAN" & Format(vlannum, "0000") & vbCrLf & "Spanning tree enabled protocol ieee" & vbCrLf & "Root ID Priority " & swprivl & vbCrLf & "Address " & rtmacaddr & vbCrLf & "Cost 19" & vbCrLf & "Hello Time " & hellotim & " sec Max Age " & maxage & " sec Forward Delay " & fdel & " sec"
         ' Assignment, not append: anything already in buffer1 is discarded here.
         buffer1 = tmpint2
         tmpint2 = "Interface        Role    Sts   Cost  Prio.Nbr  Type"
