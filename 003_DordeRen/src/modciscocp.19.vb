@@ -627,11 +627,11 @@ Partial Module modciscocp
             End If
         Next
         If fnd = True Then
-            tmpint = functoret_switchinterface(devname, devname1, tmpdevind)
+            tmpint = functoret_switchinterface(devname1, devname, tmpdevind)
         Else
-            tmpint = functoret_switchinterface1(devname, devname1, tmpdevind, smallpriority)
+            tmpint = functoret_switchinterface1(devname1, devname, tmpdevind, smallpriority)
         End If
-        Return tmpint
+        Return Split(tmpint, "#")(1) & "#" & Split(tmpint, "#")(0)
     End Function
     ''' <summary>
     ''' Returns "localport#neighbourport", for example "Gi0/1#Gi0/2". A part is empty when its
