@@ -50,6 +50,7 @@ Partial Module modcon
                 gpgrtdisp = gpgrtdisp & vbCrLf & "------------------------------------------------------------------"
                 gpgrtdisp = gpgrtdisp & vbCrLf & "1 VLAN    " & blkd & Space(11 - Len(CStr(blkd))) & "0           0         " & frwd & Space(13) & 16
             End If
+            dsb.Close()
         End If
         buffer1 = gpgrtdisp & vbCrLf
     End Sub
@@ -701,8 +702,10 @@ Partial Module modcon
                         ReDim Preserve cmp_prior(UBound(cmp_prior) + 1)
                         tmpmacadd(UBound(tmpmacadd)) = functofndmacadd(rtdr(1))
                         ReDim Preserve tmpmacadd(UBound(tmpmacadd) + 1)
+                        rtdr1.Close()
                         Exit For
                     End If
+                    rtdr1.Close()
 
                 End If
             Next tmpidx
