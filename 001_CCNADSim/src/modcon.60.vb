@@ -141,7 +141,7 @@ Partial Module modcon
         rootMagage = CInt(rtvals(3))
         rootswp = CLng(rtvals(4))
         Dim buf As String
-        buf = "VLAN000" & vlannum & vbNewLine & "Spanning tree enabled protocol ieee" & vbNewLine & "Root ID " & _
+        buf = "VLAN" & Format(vlannum, "0000") & vbNewLine & "Spanning tree enabled protocol ieee" & vbNewLine & "Root ID " & _
                 "Priority " & rootswp & vbNewLine & "Address " & rtmacaddr & vbNewLine & _
               "Cost 19" & vbNewLine & "Hello Time " & RootHell & " sec Max Age " & rootMagage & " sec" & _
                " Forward Delay " & RootFdelay & " sec"
@@ -170,7 +170,8 @@ Partial Module modcon
         
         Dim st_rp As String = display_rootportdet(tmpdevind, vlannum)
         buffer1 = buffer1 + vbNewLine & st_rp
-        display_desportdet(tmpdevind, vlannum)
+        Dim st_dp As String = display_desportdet(tmpdevind, vlannum)
+        buffer1 = buffer1 + vbNewLine & st_dp
 
 
     End Sub
@@ -222,9 +223,9 @@ Partial Module modcon
                 ' blocking.
                 If rtdr2.HasRows Then
                     rtdr2.Read()
-                    st_dp = tmpintname & Space(2) & "Desg    FWD   19    " & rtswprior & Space(10 - rtspace) & "P2p"
+                    st_dp = st_dp & If(st_dp = "", "", vbNewLine) & tmpintname & Space(2) & "Desg    FWD   19    " & rtswprior & Space(10 - rtspace) & "P2p"
                 Else
-                    st_dp = tmpintname & Space(2) & "Altn    BLK   19    " & rtswprior & Space(10 - rtspace) & "P2p"
+                    st_dp = st_dp & If(st_dp = "", "", vbNewLine) & tmpintname & Space(2) & "Altn    BLK   19    " & rtswprior & Space(10 - rtspace) & "P2p"
                 End If
                 rtdr2.Close()
             End If
@@ -386,8 +387,8 @@ Partial Module modcon
         ' The root's device id is the ref key used to look up its links in temptbl.
         tmpdevind = functofnddevid(rootsw)
         Dim buf As String
-        ' The prefix is fixed text, so VLAN 1 prints as VLAN0001.
-        buf = "VLAN000" & vlannum & vbNewLine & "Spanning tree enabled protocol ieee" & vbNewLine & "Root ID " & _
+        ' The number is zero padded to four digits, so VLAN 1 prints as VLAN0001.
+        buf = "VLAN" & Format(vlannum, "0000") & vbNewLine & "Spanning tree enabled protocol ieee" & vbNewLine & "Root ID " & _
                 "Priority " & rootswp & vbNewLine & "Address " & rtmacaddr & vbNewLine & _
               "Cost 19" & vbNewLine & "Hello Time " & RootHell & " sec Max Age " & rootMagage & " sec" & _
                " Forward Delay " & RootFdelay & " sec"
