@@ -1748,11 +1748,13 @@ Partial Module modcon
                 prioritymatch = False
             End If
         Next
+        Dim tmpports() As String
         If prioritymatch = True Then
-            checkfor_switchpriority1 = functoret_switchinterface(devname, devname1, tmpdevind)
+            tmpports = Split(functoret_switchinterface(devname1, devname, tmpdevind), "#")
         Else
-            checkfor_switchpriority1 = functoret_switchinterface1(devname, devname1, tmpdevind, smallpriority)
+            tmpports = Split(functoret_switchinterface1(devname1, devname, tmpdevind, smallpriority), "#")
         End If
+        checkfor_switchpriority1 = tmpports(1) & "#" & tmpports(0)
     End Function
     ''' <summary>
     ''' Returns localport#remoteport. If several ports share the priority, only the first row is
