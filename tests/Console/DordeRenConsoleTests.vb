@@ -64,6 +64,33 @@ Public Class DordeRenConsoleTests
     End Sub
 
     <Fact>
+    Public Sub LdpIdentIsTheHighestAddressByNumber()
+        Dim c = OpenConsole()
+        Db.Con = Function() modciscocp.con
+        Try
+            Cli.Line(c, "")
+            Cli.Line(c, "enable")
+            ' The seeded tree lacks "show mpls ldp neighbor". R1 and R2 run CEF and LDP on their link; R1's other
+            ' addresses are 192.168.1.1 and 9.1.1.1, which sorts last as text.
+            Db.Sql("insert into tblsublabcmds1 values (991,'mpls',0,0,NULL,NULL,NULL,-1,NULL,'MPLS information',9,NULL)")
+            Db.Sql("insert into tblsublabcmds2 values (992,'ldp',0,0,NULL,NULL,NULL,-1,NULL,'LDP information',991,NULL)")
+            Db.Sql("insert into tblsublabcmds3 values (993,'neighbor',0,0,NULL,NULL,NULL,0,NULL,'LDP neighbors',992,NULL)")
+            Db.Sql("update " & modciscocp.rvblestble & " set R1='enable', R2='enable' where Config_Variable='ip_cef'")
+            Db.Sql("insert into mpls_prot_det values (1,'Serial0/0',-1,'ldp'), (2,'Serial0/0',-1,'ldp')")
+            Db.Sql("update " & modciscocp.riptbl & " set ip='9.1.1.1' where ref=1 and int_name='Serial0/1'")
+            Assert.Contains("Local LDP Ident 192.168.1.1:0", Cli.Line(c, "show mpls ldp neighbor"))
+        Finally
+            For n = 1 To 3
+                Db.Sql("delete from tblsublabcmds" & n & " where tbl_index = ?", 990 + n)
+            Next
+            Db.Sql("update " & modciscocp.rvblestble & " set R1='no', R2='no' where Config_Variable='ip_cef'")
+            Db.Sql("delete from mpls_prot_det")
+            Db.Sql("update " & modciscocp.riptbl & " set ip='UA' where ref=1 and int_name='Serial0/1'")
+            Ui.CloseAll()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub HelpAfterANinthWordThatEndsTheCommandOffersCarriageReturn()
         Dim c = OpenConsole()
         Db.Con = Function() modciscocp.con
