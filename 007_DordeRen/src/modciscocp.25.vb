@@ -380,7 +380,7 @@ Partial Module modciscocp
             End If
             bgpipreader.Close()
             If ifmaxaddexist And Not shutstatus Then
-                towrite = "BGP neighbor " & bgpneiip & " " & "using remote AS " & ashere & vbCrLf &
+                towrite = towrite & If(towrite = "", "", vbCrLf) & "BGP neighbor " & bgpneiip & " " & "using remote AS " & ashere & vbCrLf &
                     "router ID: " & bgpneiip & " version: 4" & vbCrLf &
                     "state: Active " & "time: 23:37:29" & vbCrLf &
                     "Update src: loopback 0" & vbCrLf &
