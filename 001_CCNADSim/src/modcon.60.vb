@@ -2011,6 +2011,7 @@ Partial Module modcon
             If maxage = 0 Then maxage = 20
             If fwdtime = 0 Then fwdtime = 15
         End If
+        rootswdetdr.Close()
         ' The fields are joined as priority, hello, forward delay, max age, so 4096, 2, 15 and 20
         ' give "4096#2#15#20". The defaults are applied only when a row is read, so with no row
         ' for the device and VLAN the result is "0#0#0#0".
@@ -2250,6 +2251,7 @@ Partial Module modcon
                 If rootsw_maxage = 0 Then rootsw_maxage = 20
                 If rootsw_fwdtime = 0 Then rootsw_fwdtime = 15
             End If
+            rootswdr.Close()
         End If
         ' The root's MAC comes first here, unlike the name-first strings of the root finders. With
         ' no root flagged in tempstp the result is "#0#0#0#0", so the output shows an empty
