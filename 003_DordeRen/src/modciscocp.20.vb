@@ -278,6 +278,7 @@ Partial Module modciscocp
                 fwddelay = 15
             End If
         End If
+        rsstproot.Close()
         Dim strstpdet As String
         ' Field order is priority, hello, forward delay, max age, e.g. "32768#2#15#20", and
         ' display_pvstinfo reads it by position. With no matching row every field stays 0, because
@@ -509,6 +510,7 @@ Partial Module modciscocp
                     fwddelay = 15
                 End If
             End If
+            rsstproot.Close()
         End If
         Dim strstpdet As String
         ' The result is mac#priority#hello#forward#maxage. With no root row in tempstp it is
