@@ -253,7 +253,7 @@ Partial Module modcon
                 ' Shortens the link-local address by keeping group 0 and groups 4 to 7 around
                 ' "::", e.g. "FE80:0:0:0:A:B:C:D" becomes "FE80::A:B:C:D". The stored value must
                 ' have at least eight colon-separated groups or the indexing throws.
-                link_loc = localadd(0) & "::" & localadd(4) & ":" & localadd(5) & ":" & localadd(6) & ":" & localadd(7)
+                If link_loc <> "UA" Then link_loc = localadd(0) & "::" & localadd(4) & ":" & localadd(5) & ":" & localadd(6) & ":" & localadd(7)
                 iplinkstate = "up"
                 newlocal = intactstate & " is " & iplinkstate & ", line protocol is " & iplinkstate & vbCrLf & _
                 rvbb & ", link local address is " & link_loc & vbCrLf & _
@@ -339,7 +339,7 @@ Partial Module modcon
                 localadd = Split(link_loc, ":")
                 ' Drops groups 1 to 3 of the stored link-local address, so it needs at least eight
                 ' groups.
-                link_loc = localadd(0) & "::" & localadd(4) & ":" & localadd(5) & ":" & localadd(6) & ":" & localadd(7)
+                If link_loc <> "UA" Then link_loc = localadd(0) & "::" & localadd(4) & ":" & localadd(5) & ":" & localadd(6) & ":" & localadd(7)
                 iplinkstate = "up"
                 ' Each interface block is appended after a leading line break, so the output
                 ' starts with an empty line.
