@@ -155,7 +155,7 @@ Partial Module modciscocp
                 ' The link-local address must be written out as eight colon-separated groups.
                 ' Group 0 and groups 4 to 7 are kept, so fe80:0:0:0:a:b:c:d prints as
                 ' fe80::a:b:c:d. A value with fewer groups fails on the index.
-                linklocadd = linkadd(0) & "::" & linkadd(4) & ":" & linkadd(5) & ":" & linkadd(6) & ":" & linkadd(7)
+                If linklocadd <> "UA" Then linklocadd = linkadd(0) & "::" & linkadd(4) & ":" & linkadd(5) & ":" & linkadd(6) & ":" & linkadd(7)
                 upval = "up"
                 outbuffer = intadd1 & " is " & upval & ", line protocol is " & upval & vbNewLine & buffer & ", link local address is " & linklocadd & vbNewLine & "Global unicast address(es): " & getdata(0) & "," & vbNewLine & "Subnet is " & subnetaddres & vbNewLine & miclen & vbNewLine & "! Lines omitted for brevity"
             Else
@@ -224,7 +224,7 @@ Partial Module modciscocp
                 End If
                 linklocadd = getdata(3)
                 linkadd = Split(linklocadd, ":")
-                linklocadd = linkadd(0) & "::" & linkadd(4) & ":" & linkadd(5) & ":" & linkadd(6) & ":" & linkadd(7)
+                If linklocadd <> "UA" Then linklocadd = linkadd(0) & "::" & linkadd(4) & ":" & linkadd(5) & ":" & linkadd(6) & ":" & linkadd(7)
 
                 upval = "up"
                 ' Each interface block is appended, with a blank line before it.
