@@ -96,10 +96,10 @@ Partial Module modcon
             cmd6.Parameters.AddWithValue("?", If(deviceused, ""))
             cmd6.Parameters.AddWithValue("?", If(interface_type, ""))
             rreader5 = cmd6.ExecuteReader
+            interface_number = ""
             If rreader5.HasRows Then
                 rreader5.Read()
-                ' interface_number is declared outside the loop, so a row with no line entry
-                ' reuses the previous row's number.
+                ' If no line row is found, interface_number stays empty.
                 interface_number = CStr(rreader5(0))
             End If
             rreader5.Close()
