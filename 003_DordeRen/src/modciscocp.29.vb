@@ -82,8 +82,8 @@ Partial Module modciscocp
             selectcmd.Parameters.AddWithValue("@int_name", interface_type)
 
             oledbreader2 = selectcmd.ExecuteReader()
-            ' subintnum is declared outside the loop, so a row with no int_det line keeps the
-            ' previous row's value. For the first row that value is "".
+            ' A row with no int_det line shows an empty value.
+            subintnum = ""
             If oledbreader2.HasRows Then
                 oledbreader2.Read()
                 subintnum = oledbreader2(0)
