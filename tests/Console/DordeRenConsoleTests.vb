@@ -134,4 +134,31 @@ Public Class DordeRenConsoleTests
         Assert.Equal("R1#", Cli.Line(c, "cisco").Trim())
         Ui.CloseAll()
     End Sub
+
+    <Fact>
+    Public Sub Ipv6BriefListsAnInterfaceWhoseLinkLocalAddressIsUnset()
+        Dim c = OpenConsole()
+        Db.Con = Function() modciscocp.con
+        Try
+            Cli.Line(c, "")
+            Cli.Line(c, "enable")
+            ' The seeded tree lacks "show ipv6 interface brief".
+            Db.Sql("insert into tblsublabcmds1 values (981,'ipv6',0,0,NULL,NULL,NULL,-1,NULL,'IPv6 information',9,NULL)")
+            Db.Sql("insert into tblsublabcmds2 values (981,'interface',0,0,NULL,NULL,NULL,-1,NULL,'IPv6 interface status',981,NULL)")
+            Db.Sql("insert into tblsublabcmds3 values (981,'brief',0,0,NULL,NULL,NULL,0,NULL,'Brief summary',981,NULL)")
+            ' R1's interfaces (loaded with no addresses) left unset ("UA"), FastEthernet0/0 with a global address only.
+            Db.Sql("update ipv_info set ip_fulladd = 'UA', subnet_mask = '64', interface_id = 'UA', link_localaddr = 'UA' where ref = 1")
+            Db.Sql("update ipv_info set ip_fulladd = '2001:DB8:ACAD:1:0:0:0:1' where ref = 1 and int_name = 'FastEthernet0/0'")
+            Dim shown = Cli.Line(c, "show ipv6 interface brief")
+            Assert.Contains("link local address is UA", shown)
+            Assert.Contains("Subnet is 2001:DB8:ACAD:1/64", shown)
+        Finally
+            Db.Sql("delete from tblsublabcmds1 where tbl_index = 981")
+            Db.Sql("delete from tblsublabcmds2 where tbl_index = 981")
+            Db.Sql("delete from tblsublabcmds3 where tbl_index = 981")
+            Db.Sql("update ipv_info set ip_fulladd = NULL, subnet_mask = NULL, interface_id = NULL, link_localaddr = NULL where ref = 1")
+            Ui.CloseAll()
+        End Try
+    End Sub
+
 End Class
