@@ -161,4 +161,27 @@ Public Class DordeRenConsoleTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub BgpNeighborsListsEveryLiveNeighbour()
+        Dim c = OpenConsole()
+        Db.Con = Function() modciscocp.con
+        Try
+            Cli.Line(c, "")
+            Cli.Line(c, "enable")
+            ' The seeded tree lacks "show ip bgp neighbors"; R1 (BGP device 1) gets two connected BGP neighbours.
+            Db.Sql("insert into tblsublabcmds2 values (982,'bgp',0,0,NULL,NULL,NULL,-1,NULL,'BGP information',7,NULL)")
+            Db.Sql("insert into tblsublabcmds3 values (982,'neighbors',0,0,NULL,NULL,NULL,0,NULL,'Detailed information on TCP and BGP neighbor connections',982,NULL)")
+            Db.Sql("insert into bgp_ip (bgpip_index, int_name, ip_add, mask_add, next_hop_devname, next_hop_intname, next_hopip, next_hopmask, nw_protocol, int_status, ref) values (981, 'Serial0/0', '10.1.1.1', '255.255.255.252', 'R2', 'Serial0/0', '10.1.1.2', '255.255.255.252', 'b', -1, 1), (982, 'FastEthernet0/0', '192.168.1.1', '255.255.255.0', 'R3', 'FastEthernet0/0', '192.168.1.3', '255.255.255.0', 'b', -1, 1)")
+            Db.Sql("insert into bgp_negtbl (neg_ip, neg_asnum, ref, neg_conn, shutdown) values ('10.1.1.2', 200, 1, -1, 0), ('192.168.1.3', 300, 1, -1, 0)")
+            Dim shown = Cli.Line(c, "show ip bgp neighbors")
+            Assert.Contains("BGP neighbor 10.1.1.2 using remote AS 200", shown)
+            Assert.Contains("BGP neighbor 192.168.1.3 using remote AS 300", shown)
+        Finally
+            Db.Sql("delete from tblsublabcmds2 where tbl_index = 982")
+            Db.Sql("delete from tblsublabcmds3 where tbl_index = 982")
+            Db.Sql("delete from bgp_ip where bgpip_index in (981, 982)")
+            Db.Sql("delete from bgp_negtbl where ref = 1 and neg_ip in ('10.1.1.2', '192.168.1.3')")
+            Ui.CloseAll()
+        End Try
+    End Sub
 End Class
