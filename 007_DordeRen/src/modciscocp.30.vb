@@ -46,7 +46,7 @@ Partial Module modciscocp
                     aaa_model = aaa_model & vbCrLf & "aaa authentication login " & aaa_auth_login
                 End If
                 If aaa_author <> "" Then
-                    aaa_model = aaa_model & vbCrLf & "authorization exec " & aaa_author
+                    aaa_model = aaa_model & vbCrLf & "aaa authorization exec " & aaa_author
                 End If
                 If tacacs_server <> "" Then
                     aaa_model = aaa_model & vbCrLf & "tacacs server " & tacacs_server & " primary"
