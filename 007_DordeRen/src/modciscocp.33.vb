@@ -496,7 +496,7 @@ Partial Module modciscocp
 last_part:
         Else
             While rdr_resume.Read()
-                For j = 2 To varfldcount Step 2
+                For j = 2 To varfldcount - 1 Step 2
                     If rdr_resume(j) = ch_arrav(1) Then
 
                         Dim var_cmd1 As New OleDbCommand("select * from " + rvblestble + " where Config_Variable = 'telnetsession_id' or Config_Variable = 'hostname' ", con)
