@@ -54,6 +54,7 @@ Partial Module modciscocp
                 counter = counter + 1
             End If
         End While
+        rds2.Close()
         ' strDevName holds the same query text, so the callee reads the same rows. find_otherips
         ' returns False on this route.
         condfor_pathfindforipv6_when_liszero(strDevName, counter, nexthop_ip, routemode, uip_index, uip_index1, used_ip, src_ipaddress, strSrcIFaceProt)
@@ -365,7 +366,11 @@ Partial Module modciscocp
             k = k - 1
             For p = 0 To UBound(path)
                 If path(p) = otheripaddress Then
-                    ReDim Preserve path(p - 1)
+                    If p > 0 Then
+                        ReDim Preserve path(p - 1)
+                    Else
+                        ReDim path(0)
+                    End If
                     Exit Sub
                 End If
             Next p
