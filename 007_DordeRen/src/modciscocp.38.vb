@@ -326,7 +326,7 @@ Partial Module modciscocp
                 End If
             Next
         Else
-            For clm_no = 2 To clm_cnt Step 2
+            For clm_no = 2 To clm_cnt - 1 Step 2
 
                 If rs(clm_no) = host_name1 Then
 
