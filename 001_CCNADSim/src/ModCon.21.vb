@@ -410,7 +410,7 @@ ext:
                     retstring = retstring & vbCrLf & "aaa authentication login " & authlist
                 End If
                 If authexeclist <> "" Then
-                    retstring = retstring & vbCrLf & "authorization exec " & authexeclist
+                    retstring = retstring & vbCrLf & "aaa authorization exec " & authexeclist
                 End If
                 If authTACACSlist <> "" Then
                     retstring = retstring & vbCrLf & "tacacs server " & authTACACSlist & " primary"
