@@ -438,7 +438,7 @@ Partial Module modciscocp
                     strarr = strarr & vbCrLf & "aaa authentication login " & serv_name
                 End If
                 If serv_remote_user <> "" Then
-                    strarr = strarr & vbCrLf & "authorization exec " & serv_remote_user
+                    strarr = strarr & vbCrLf & "aaa authorization exec " & serv_remote_user
                 End If
 
                 If serv_tacacs_ip <> "" Then
