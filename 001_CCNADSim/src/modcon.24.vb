@@ -208,9 +208,8 @@ Partial Module modcon
         Dim strrowele As String
         strrowele = ""
         Dim dt8 As New DataTable
-        ' No underscore is added here, unlike "_line" above: "FastEthernet0/1_" becomes
-        ' "FastEthernet0/1_prot".
-        strtmpintname = strtmpintname & "prot"
+        ' For example, "Serial0" looks up "Serial0_prot".
+        strtmpintname = strtmpintname & "_prot"
         dsaa = New OleDbDataAdapter("select * from " & rvblestble & " where Config_Variable = ?", con)
         dsaa.SelectCommand.Parameters.AddWithValue("@configvar", strtmpintname)
         dsaa.Fill(dt8)
