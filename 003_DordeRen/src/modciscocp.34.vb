@@ -1,8 +1,8 @@
 Partial Module modciscocp
 
     ''' <summary>
-    ''' Reads the "&lt;interface&gt;prot" setting for deviceused, e.g. "Serial0" looks up
-    ''' "Serial0prot". Returns "" when no row exists or no column matches deviceused.
+    ''' Reads the "&lt;interface&gt;_prot" setting for deviceused, e.g. "Serial0" looks up
+    ''' "Serial0_prot". Returns "" when no row exists or no column matches deviceused.
     ''' </summary>
     Private Function fetch_interfaceprotdet(strtmpintname As String) As String
 
@@ -11,7 +11,7 @@ Partial Module modciscocp
         Dim da1 As OleDb.OleDbDataAdapter
         Dim dtc1 As New DataTable
 
-        strtmpintname = strtmpintname & "prot"
+        strtmpintname = strtmpintname & "_prot"
 
         da1 = New OleDb.OleDbDataAdapter("select * from " & rvblestble & " where Config_Variable = ?", con)
         da1.SelectCommand.Parameters.AddWithValue("?", strtmpintname)
