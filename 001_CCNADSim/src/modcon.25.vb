@@ -206,7 +206,7 @@ Partial Module modcon
         Else
             While rs.Read
                 ' In the other variable tables only columns 2, 4, 6 and so on are compared.
-                For i = 2 To fields Step 2
+                For i = 2 To fields - 1 Step 2
                     If rs.Item(i) = strquerysplit(1) Then
                         cmd = New OleDbCommand("select * from " & rvblestble & " where Config_Variable = 'telnetsession_id' or Config_Variable = 'hostname' ", con)
                         rs2 = cmd.ExecuteReader
