@@ -103,7 +103,7 @@ Partial Module modciscocp
         Else
             'Fetching the device used for the login and assigning the value to deviceused and response variables
             Do While obdrcmd.Read()
-                For indx = 2 To totalfields Step 2
+                For indx = 2 To totalfields - 1 Step 2
 
                     If (obdrcmd(indx) = querystr_split(1)) Then
 
