@@ -566,8 +566,12 @@ Partial Module modcon
                 'remove the current ip and remove all the ips after it
                 If path(i) = pathtemp Then
                     ' Truncating at i drops pathtemp and everything after it; a match at index 0
-                    ' leaves path empty.
-                    ReDim Preserve path(i - 1)
+                    ' leaves one empty slot.
+                    If i > 0 Then
+                        ReDim Preserve path(i - 1)
+                    Else
+                        ReDim path(0)
+                    End If
                     Exit For
                 End If
             Next
