@@ -194,7 +194,11 @@ Module modciscocp
                 'cut the path off before the used address=======================================
                 For i As Integer = 0 To UBound(path)
                     If path(i) = new_ip Then
-                        ReDim Preserve path(i - 1)
+                        If i > 0 Then
+                            ReDim Preserve path(i - 1)
+                        Else
+                            ReDim path(0)
+                        End If
                         Exit For
                     End If
                 Next
@@ -232,7 +236,7 @@ Module modciscocp
             If (curr_ip = all_paths(i)) Then
                 i = i + 1
                 For j As Integer = 1 To UBound(temp_path)
-                    If temp_path(j) = all_paths(i) Then
+                    If i <= UBound(all_paths) AndAlso temp_path(j) = all_paths(i) Then
                         path_exists = True
                         i = i + 1
                     Else
