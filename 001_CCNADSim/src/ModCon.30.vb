@@ -696,7 +696,7 @@ Partial Module modcon
                 End If
             Next
         Else
-            For i = 2 To tot_field Step 2
+            For i = 2 To tot_field - 1 Step 2
                 If ipdatareader(i) = host_name1 Then
                     hostname_resolve = ipdatareader.GetName(i)
                     Exit For
