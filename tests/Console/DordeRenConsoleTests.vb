@@ -136,6 +136,22 @@ Public Class DordeRenConsoleTests
     End Sub
 
     <Fact>
+    Public Sub RunningConfigShowsTheStoredExecAuthorizationAsAnAaaCommand()
+        Dim c = OpenConsole()
+        Db.Con = Function() modciscocp.con
+        Try
+            Cli.Line(c, "")
+            Cli.Line(c, "enable")
+            ' As "aaa new-model" and "aaa authorization exec default" store them for R1 (dev_no 1).
+            Db.Sql("insert into aaaservtbl (dev_no, aaanewmodel, aaaauthor) values (1, -1, 'default')")
+            Assert.Contains(vbCrLf & "aaa authorization exec default", Cli.Line(c, "show running-config"))
+        Finally
+            Db.Sql("delete from aaaservtbl")
+            Ui.CloseAll()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Ipv6BriefListsAnInterfaceWhoseLinkLocalAddressIsUnset()
         Dim c = OpenConsole()
         Db.Con = Function() modciscocp.con
