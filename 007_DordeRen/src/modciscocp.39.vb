@@ -40,7 +40,7 @@ Partial Module modciscocp
 
                 For Each c As DataColumn In df.Columns
 
-                    If r(c) = stripadd Then
+                    If Not IsDBNull(r(c)) AndAlso r(c) = stripadd Then
                         hdev = c.ColumnName
                         ' This leaves only the column loop, so a match in a later row overrides.
                         Exit For
