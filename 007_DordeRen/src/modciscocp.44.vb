@@ -49,9 +49,9 @@ Partial Module modciscocp
                 cmd.Parameters.AddWithValue("?", str_as_num(1))
                 cmd.ExecuteNonQuery()
 
-                ' Only the first returned row is used. The query is not limited to this device, so
-                ' its int_name and ref choose the single OSPF row that gets the router ID.
-                cmd = New OleDbCommand("select int_name,ref from IPV6_OSPF_Info where int_name<>'UA'", con)
+                ' Only the first returned row of this device is used. Its int_name and ref choose
+                ' the single OSPF row that gets the router ID.
+                cmd = New OleDbCommand("select int_name,ref from IPV6_OSPF_Info where int_name<>'UA' and ref=" & dev_ref, con)
                 dtr = cmd.ExecuteReader()
                 If dtr.HasRows Then
                     dtr.Read()
@@ -156,9 +156,17 @@ Partial Module modciscocp
                 cmd = New OleDbCommand("update IPV_info set nw_protocol ='o' where ref=" & dev_ref & " and int_name=?", con)
                 cmd.Parameters.AddWithValue("?", If(interface_type, ""))
                 cmd.ExecuteNonQuery()
-                ' This always inserts, so repeating the command for the same interface adds
-                ' another row.
-                cmd = New OleDbCommand("insert into IPV6_OSPF_Info(int_name,int_area_num,proc_id,ref) values(?," & area_num & "," & process_id & "," & dev_ref & ")", con)
+                ' The interface's OSPF row is updated if it exists, otherwise inserted, so each
+                ' interface keeps one row.
+                cmd = New OleDbCommand("select int_name from IPV6_OSPF_Info where int_name=? and ref=" & dev_ref, con)
+                cmd.Parameters.AddWithValue("?", If(interface_type, ""))
+                dtr = cmd.ExecuteReader()
+                If dtr.HasRows Then
+                    cmd = New OleDbCommand("update IPV6_OSPF_Info set int_area_num=" & area_num & ", proc_id=" & process_id & " where int_name=? and ref=" & dev_ref, con)
+                Else
+                    cmd = New OleDbCommand("insert into IPV6_OSPF_Info(int_name,int_area_num,proc_id,ref) values(?," & area_num & "," & process_id & "," & dev_ref & ")", con)
+                End If
+                dtr.Close()
                 cmd.Parameters.AddWithValue("?", If(interface_type, ""))
                 cmd.ExecuteNonQuery()
             ElseIf str_as_num(1) = "router" And str_as_num(2) = "ospf" Then
