@@ -433,8 +433,8 @@ Partial Module modciscocp
         End If
     End Sub
     ''' <summary>
-    ''' "ip access-list extended NAME" adds a list row. "ip access-group NAME in|out" updates every
-    ''' Namd_Aclist row of the device, not only the row for NAME.
+    ''' "ip access-list extended NAME" adds a list row. "ip access-group NAME in|out" updates the
+    ''' Namd_Aclist row of the device for NAME.
     ''' </summary>
     Private Sub Namedaclist_populate(ByVal acc_query As String)
         Dim cmd2 As New System.Data.OleDb.OleDbCommand("SELECT [" & rdevtble & "].[dev_no]  FROM " & rdevtble & " where [" & rdevtble & "].[dev_name] = ? ", con)
