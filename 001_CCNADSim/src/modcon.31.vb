@@ -285,7 +285,7 @@ jmp2:
             da.Fill(datatab)
             For Each r As DataRow In datatab.Rows
                 For Each c As DataColumn In datatab.Columns
-                    If r(c) = stripadd Then
+                    If Not IsDBNull(r(c)) AndAlso r(c) = stripadd Then
                         strcurdevice = c.ColumnName
                         GoTo jmp1
                     End If
