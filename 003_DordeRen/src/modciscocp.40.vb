@@ -419,7 +419,7 @@ exitfromdeviceresolve1:
             myadapter.Fill(dataTbl)
             For Each dataRW As DataRow In dataTbl.Rows
                 For Each dataCOL As DataColumn In dataTbl.Columns
-                    If dataRW.Item(dataCOL) = stripadd Then
+                    If Not IsDBNull(dataRW.Item(dataCOL)) AndAlso dataRW.Item(dataCOL) = stripadd Then
                         desrcolname = dataCOL.ColumnName
                         Exit For
                     End If
