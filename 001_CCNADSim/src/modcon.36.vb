@@ -182,7 +182,7 @@ Partial Module modcon
                 cmd.Parameters.AddWithValue("?", tmpscmds(1))
                 cmd.ExecuteNonQuery()
 
-                cmd2 = New OleDbCommand("select int_name,ref from IPV6_OSPF_Info where int_name<>'UA'", con)
+                cmd2 = New OleDbCommand("select int_name,ref from IPV6_OSPF_Info where int_name<>'UA' and ref=" & ref, con)
                 dr = cmd2.ExecuteReader
                 If dr.HasRows Then
                     dr.Read()
@@ -296,9 +296,17 @@ Partial Module modcon
                 cmd = New OleDbCommand("update IPV_info set nw_protocol ='o' where ref=" & ref & " and int_name=?", con)
                 cmd.Parameters.AddWithValue("?", If(interface_type, ""))
                 cmd.ExecuteNonQuery()
-                ' A new row is inserted on every call. The EIGRP and RIP interface handlers
-                ' instead update an existing row.
-                cmd2 = New OleDbCommand("insert into IPV6_OSPF_Info(int_name,int_area_num,proc_id,ref) values(?," & int_area_num & "," & procid & "," & ref & ")", con)
+                ' The interface's OSPF row is updated if it exists, otherwise inserted, as the
+                ' EIGRP and RIP interface handlers do.
+                cmd = New OleDbCommand("select int_name from IPV6_OSPF_Info where int_name=? and ref=" & ref, con)
+                cmd.Parameters.AddWithValue("?", If(interface_type, ""))
+                dr = cmd.ExecuteReader()
+                If dr.HasRows Then
+                    cmd2 = New OleDbCommand("update IPV6_OSPF_Info set int_area_num=" & int_area_num & ", proc_id=" & procid & " where int_name=? and ref=" & ref, con)
+                Else
+                    cmd2 = New OleDbCommand("insert into IPV6_OSPF_Info(int_name,int_area_num,proc_id,ref) values(?," & int_area_num & "," & procid & "," & ref & ")", con)
+                End If
+                dr.Close()
                 cmd2.Parameters.AddWithValue("?", If(interface_type, ""))
                 cmd2.ExecuteNonQuery()
                 Exit Sub
