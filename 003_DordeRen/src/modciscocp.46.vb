@@ -75,7 +75,7 @@ Module modciscocp
                 cmd = New OleDbCommand("update IPV6_eigrp_info set router_id =? where ref=" & devnum, con)
                 cmd.Parameters.AddWithValue("?", strarr(1))
                 cmd.ExecuteNonQuery()
-                cmd = New OleDbCommand("select int_name,ref from IPV6_OSPF_Info where int_name<>'UA'", con)
+                cmd = New OleDbCommand("select int_name,ref from IPV6_OSPF_Info where int_name<>'UA' and ref=" & devnum, con)
                 rdr = cmd.ExecuteReader
                 If rdr.HasRows Then
                     rdr.Read()
@@ -175,9 +175,17 @@ Module modciscocp
                 cmd = New OleDbCommand("update IPV_info set nw_protocol ='o' where ref=" & devnum & " and int_name=?", con)
                 cmd.Parameters.AddWithValue("?", interface_type & "")
                 cmd.ExecuteNonQuery()
-                ' Inserts without checking for an existing row, so repeating the command adds
-                ' another row.
-                cmd = New OleDbCommand("insert into IPV6_OSPF_Info(int_name,int_area_num,proc_id,ref) values(?," & int_area_num & "," & proc_id & "," & devnum & ")", con)
+                ' The interface's OSPF row is updated if it exists, otherwise inserted, so each
+                ' interface keeps one row.
+                cmd = New OleDbCommand("select int_name from IPV6_OSPF_Info where int_name=? and ref=" & devnum, con)
+                cmd.Parameters.AddWithValue("?", interface_type & "")
+                rdr = cmd.ExecuteReader
+                If rdr.HasRows Then
+                    cmd = New OleDbCommand("update IPV6_OSPF_Info set int_area_num=" & int_area_num & ", proc_id=" & proc_id & " where int_name=? and ref=" & devnum, con)
+                Else
+                    cmd = New OleDbCommand("insert into IPV6_OSPF_Info(int_name,int_area_num,proc_id,ref) values(?," & int_area_num & "," & proc_id & "," & devnum & ")", con)
+                End If
+                rdr.Close()
                 cmd.Parameters.AddWithValue("?", interface_type & "")
                 cmd.ExecuteNonQuery()
             ElseIf strarr(1) = "router" And strarr(2) = "ospf" Then
