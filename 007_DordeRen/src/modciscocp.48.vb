@@ -17,7 +17,7 @@ Partial Module modciscocp
         Dim peer_dev As String = ""
         Dim id_octets(), ip_octets() As String
         Dim id_num As Long
-        Dim ip_num As String
+        Dim ip_num As Long
         Dim abr_dev As String = ""
         found = False
         ' Types "T" and "S" are both treated as stub areas. Setting the message ends the check.
@@ -70,13 +70,13 @@ Partial Module modciscocp
                 id_octets = Split(device_id, ".")
                 ip_octets = Split(CStr(rdr(1)), ".")
                 If UBound(id_octets) = 3 And UBound(ip_octets) = 3 Then
-                    id_num = CInt(id_octets(0))
-                    ip_num = ip_octets(0)
+                    id_num = CLng(id_octets(0))
+                    ip_num = CLng(ip_octets(0))
                     For n As Integer = 1 To 3
-                        id_num = CLng(id_num & id_octets(n))
-                        ip_num &= ip_octets(n)
+                        id_num = id_num * 256 + CLng(id_octets(n))
+                        ip_num = ip_num * 256 + CLng(ip_octets(n))
                     Next
-                    If id_num < CDbl(ip_num) Then
+                    If id_num < ip_num Then
                         found = False
                         Exit While
                     End If
@@ -418,16 +418,22 @@ Partial Module modciscocp
                 protocol_enable(network_num, CStr(0), 0)
             End If
         ElseIf prot_used = "o" Then
-            ' OSPF expects "network <address> <wildcard> area <id>". The id must be a decimal
-            ' number for CInt; a line of three or four words clears cmdfnd.
+            ' OSPF expects "network <address> <wildcard> area <id>". The id may be a decimal
+            ' number or dotted-decimal; a line of three or four words clears cmdfnd.
             If UBound(parts) >= 4 Then
                 wild_mask = parts(2)
-                area_id = CInt(parts(4))
+                area_id = area_to_int(parts(4))
                 protocol_enable(network_num, wild_mask, area_id)
             Else
                 cmdfnd = False
             End If
         End If
     End Sub
+
+    Private Function area_to_int(ByVal area As String) As Integer
+        Dim octs() As String = Split(area, ".")
+        If UBound(octs) <> 3 Then Return CInt(area)
+        Return CInt(((CLng(octs(0)) * 256 + CLng(octs(1))) * 256 + CLng(octs(2))) * 256 + CLng(octs(3)))
+    End Function
 
 End Module
