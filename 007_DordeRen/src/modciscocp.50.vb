@@ -304,6 +304,7 @@ Partial Module modciscocp
             ' A subinterface number already mapped to this interface ends the routine, so
             ' repeating the command adds no rows.
             If drcmd(3) = subint_num Then
+                drcmd.Close()
                 Exit Sub
             End If
         End While
