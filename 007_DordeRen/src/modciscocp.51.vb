@@ -286,7 +286,11 @@ Partial Module modciscocp
                     totest = False
                     For pos As Integer = 0 To UBound(path)
                         If path(pos) = src1_ip Then
-                            ReDim Preserve path(pos - 1)
+                            If pos > 0 Then
+                                ReDim Preserve path(pos - 1)
+                            Else
+                                ReDim path(0)
+                            End If
                             Exit For
                         End If
                     Next
@@ -368,7 +372,7 @@ Partial Module modciscocp
         For its1 = k To UBound(ipaddress)
             Dim its As String = ipaddress(its1)
             Dim cmd2 As New OleDbCommand("SELECT [" & rdevtble & "].[dev_name], [" & riptbl & "].[ip] FROM " & rdevtble & " INNER JOIN " & riptbl & " ON [" & rdevtble & "].[dev_no]=[" & riptbl & "].[ref] where [" & riptbl & "].[ip] = ?", con)
-            cmd2.Parameters.AddWithValue("@ip", If(destnexthop_ip, ""))
+            cmd2.Parameters.AddWithValue("@ip", If(its, ""))
             rdr = cmd2.ExecuteReader
             If (rdr.HasRows) Then
                 Dim j1 As String
