@@ -30,6 +30,7 @@ Partial Module modciscocp
                 ressrciptbl.Read()
                 If ressrcdevname <> ressrciptbl.Item(0) Then
                     nexthop_dev1 = CStr(ressrciptbl.Item(0))
+                    ressrciptbl.Close()
                     Exit For
                 End If
             End If
