@@ -471,7 +471,7 @@ OUTOFLOOP:
         For Each row As DataRow In mytable.Rows
             For Each col As DataColumn In mytable.Columns
                 If StrComp(col.ColumnName, deviceused, CompareMethod.Text) = 0 Then
-                    If StrComp(row(col), "Not Set", CompareMethod.Text) <> 0 Then
+                    If Not IsDBNull(row(col)) AndAlso StrComp(row(col), "Not Set", CompareMethod.Text) <> 0 Then
                         check_flag = True
                         GoTo OUTOFLOOP
                     End If
