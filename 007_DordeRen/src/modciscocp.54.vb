@@ -92,11 +92,13 @@ Partial Module modciscocp
     'Updates L2Frame Settings in Protocol configurations
     Private Sub update_ripospfandeigrp_tableforl2frame(ByVal l2frame As Integer, dev_num As Integer)
         Dim rc As OleDbCommand
-        rc = New OleDbCommand("UPDATE " & riptbl & " SET  l2_frame  = " & l2frame & " where int_name = '" & Replace(interface_type, "'", "''") & "' and ref = " & dev_num, con)
+        Dim int_name As String = interface_type
+        If prompt = "(config-subif)#" Then int_name = interface_type & "." & subint_num
+        rc = New OleDbCommand("UPDATE " & riptbl & " SET  l2_frame  = " & l2frame & " where int_name = '" & Replace(int_name, "'", "''") & "' and ref = " & dev_num, con)
         rc.ExecuteNonQuery()
-        rc = New OleDbCommand("UPDATE " & osiptbl & " SET  l2_frame  = " & l2frame & " where int_name = '" & Replace(interface_type, "'", "''") & "' and ref = " & dev_num, con)
+        rc = New OleDbCommand("UPDATE " & osiptbl & " SET  l2_frame  = " & l2frame & " where int_name = '" & Replace(int_name, "'", "''") & "' and ref = " & dev_num, con)
         rc.ExecuteNonQuery()
-        rc = New OleDbCommand("UPDATE " & eiiptbl & " SET  l2_frame  = " & l2frame & " where int_name = '" & Replace(interface_type, "'", "''") & "' and ref = " & dev_num, con)
+        rc = New OleDbCommand("UPDATE " & eiiptbl & " SET  l2_frame  = " & l2frame & " where int_name = '" & Replace(int_name, "'", "''") & "' and ref = " & dev_num, con)
         rc.ExecuteNonQuery()
     End Sub
 #End Region
@@ -270,8 +272,7 @@ Partial Module modciscocp
         Dim rdr1, rdr2 As OleDbDataReader
         Dim num As Integer
         Dim tval As Object
-        cmdtyped = Replace(cmdtyped, "'", "''")
-        tval = cmdtyped
+        tval = Replace(cmdtyped, "''", "'")
         cmdtyped = cmdtyped & "%"
         rds = "<%"
         ' The subquery ties candidates to the parent row found at the first level and to the
@@ -336,8 +337,7 @@ Partial Module modciscocp
         Dim tval As Object
         Dim num As Integer
         rds = "<%"
-        cmdtyped = Replace(cmdtyped, "'", "''")
-        tval = cmdtyped
+        tval = Replace(cmdtyped, "''", "'")
         cmdtyped = cmdtyped & "%"
         ' Each level nests one more subquery, so a row only counts when its whole chain of
         ' parents, tblind(0) and tblind(1), belongs to the current device.
@@ -396,8 +396,7 @@ Partial Module modciscocp
         Dim rdr1, rdr2 As OleDbDataReader
         Dim num As Integer
         Dim tval As Object
-        cmdtyped = Replace(cmdtyped, "'", "''")
-        tval = cmdtyped
+        tval = Replace(cmdtyped, "''", "'")
         rds = "<%"
         cmdtyped = cmdtyped & "%"
         Dim ksr As String
