@@ -110,12 +110,12 @@ Partial Module modciscocp
 
         For l = 0 To routlen
 
-            If routvalues(qry_no) <> "" Then
+            If routvalues(l) <> "" Then
                 fdtb1 = routvbles(l)
                 qrystr = "UPDATE int_det SET " & fdtb1 & " = ? where int_name = ? and ref = ?"
 
                 querycommand = New OleDbCommand(qrystr, con)
-                querycommand.Parameters.AddWithValue("?", routvalues(qry_no))
+                querycommand.Parameters.AddWithValue("?", routvalues(l))
                 querycommand.Parameters.AddWithValue("?", If(interface_type, ""))
                 querycommand.Parameters.AddWithValue("?", dev_index)
                 querycommand.ExecuteNonQuery()
