@@ -109,9 +109,9 @@ Partial Module modciscocp
             k = k - 1
             For index2 = 0 To UBound(path)
                 If path(index2) = temp Then
-                    ' When the match is the first element, the bound becomes -1 and path is left
-                    ' empty, cutting the path back to just before the abandoned address.
-                    ReDim Preserve path(index2 - 1)
+                    ' Cuts the path back to just before the abandoned address; a match at the
+                    ' first element leaves one empty slot.
+                    If index2 = 0 Then ReDim path(0) Else ReDim Preserve path(index2 - 1)
                     Exit For
                 End If
             Next
