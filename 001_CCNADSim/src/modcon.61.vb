@@ -574,7 +574,11 @@ Partial Module modcon
                     totest = False
                     For pos As Integer = 0 To UBound(path)
                         If path(pos) = src1_ip Then
-                            ReDim Preserve path(pos - 1)
+                            If pos > 0 Then
+                                ReDim Preserve path(pos - 1)
+                            Else
+                                ReDim path(0)
+                            End If
                             Exit For
                         End If
                     Next
@@ -843,6 +847,7 @@ Partial Module modcon
                 ressrciptbl.Read()
                 If ressrcdevname <> ressrciptbl.Item(0) Then
                     nexthop_dev1 = CStr(ressrciptbl.Item(0))
+                    ressrciptbl.Close()
                     Exit For
                 End If
             End If
