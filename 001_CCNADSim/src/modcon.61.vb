@@ -860,7 +860,7 @@ Partial Module modcon
             If path(m) = i Then
                 ' Cuts the path just before the first entry equal to i, so the trace resumes from
                 ' the hop before it. For example, path {A,B,C} with i = B becomes {A}.
-                ReDim Preserve path(0 To m - 1)
+                If m = 0 Then ReDim path(0 To 0) Else ReDim Preserve path(0 To m - 1)
                 Exit Sub
             End If
         Next
