@@ -277,6 +277,7 @@ Partial Module modcon
                 dr_cat6500.Read()
                 If v_nexthop_devname3 <> dr_cat6500.Item(0) Then
                     v_nxtdev2 = dr_cat6500.Item(0)
+                    dr_cat6500.Close()
                     Exit For
                 End If
             End If
