@@ -206,7 +206,11 @@ Partial Module modciscocp
                     blnused_ipfnd = False
                     For uipcntr = 0 To UBound(path, 1)
                         If path(uipcntr) = int_ip Then
-                            ReDim Preserve path(uipcntr - 1)
+                            If uipcntr > 0 Then
+                                ReDim Preserve path(uipcntr - 1)
+                            Else
+                                ReDim path(0)
+                            End If
                             Exit For
                         End If
                     Next
