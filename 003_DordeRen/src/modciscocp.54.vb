@@ -40,6 +40,7 @@ Partial Module modciscocp
                 rsippath.Read()
                 If (nexthop_dev <> rsippath(0)) Then
                     nexthop_devname1 = rsippath(0)
+                    rsippath.Close()
                     Exit For
                 End If
             End If
