@@ -49,9 +49,8 @@ Partial Module modciscocp
         k = k - 1
         For j = 0 To UBound(path)
             If path(j) = k1 Then
-                ' When j is 0 this leaves an empty array. Otherwise path keeps only the hops
-                ' before k1.
-                ReDim Preserve path(j - 1)
+                ' path keeps only the hops before k1; when j is 0 it keeps one empty slot.
+                If j = 0 Then ReDim path(0) Else ReDim Preserve path(j - 1)
                 Exit For
             End If
         Next
