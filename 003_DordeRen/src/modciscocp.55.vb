@@ -118,13 +118,13 @@ Partial Module modciscocp
                 Exit Function
             Else
                 ' Backtrack by taking the last candidate off the stack and cutting path back to
-                ' just before that address. When the address is at index 0, ReDim to -1 leaves
-                ' path empty.
+                ' just before that address. When the address is at index 0, path keeps one
+                ' empty slot.
                 str_other_ints = IpAddress(k)
                 k = k - 1
                 For n As Integer = 0 To UBound(path)
                     If path(n) = str_other_ints Then
-                        ReDim Preserve path(n - 1)
+                        If n = 0 Then ReDim path(0) Else ReDim Preserve path(n - 1)
                         Exit For
                     End If
                 Next
