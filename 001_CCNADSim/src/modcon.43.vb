@@ -40,7 +40,7 @@ Partial Module modcon
                 If StrComp(dc.ColumnName, deviceused, CompareMethod.Text) = 0 Then
                     ' "Not Set" is the unset value. Any other value, including an empty one,
                     ' counts as configured.
-                    If Not StrComp(dr(dc), "Not Set", CompareMethod.Text) = 0 Then
+                    If Not IsDBNull(dr(dc)) AndAlso Not StrComp(dr(dc), "Not Set", CompareMethod.Text) = 0 Then
                         chkvaltble = True
                         Exit For
                     End If
