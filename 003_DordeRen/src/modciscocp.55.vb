@@ -519,7 +519,7 @@ Partial Module modciscocp
             For Each dc In dt.Columns
                 If StrComp(dc.ColumnName, deviceused, CompareMethod.Text) = 0 Then
                     ' Any value other than "Not Set" counts as a configured switch type.
-                    If StrComp(dr(dc), "Not Set", CompareMethod.Text) <> 0 Then
+                    If Not IsDBNull(dr(dc)) AndAlso StrComp(dr(dc), "Not Set", CompareMethod.Text) <> 0 Then
                         tmp_switch = True
                         Exit For 'terminates for each loop
                     End If
