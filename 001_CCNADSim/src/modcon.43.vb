@@ -206,9 +206,6 @@ Partial Module modcon
         End If
         ' At any prompt other than the two above, all three flags stay False, so 0 is written.
         If chkexists = True And chkexists1 = True And chkexists2 = True Then
-            ' The update is keyed on interface_type alone, not the dotted subinterface name. A
-            ' result found at "(config-subif)#" is therefore written to the parent interface's
-            ' rows.
             update_ripospfandeigrp_tableforl2frame(1, userdev_num)
         Else
             update_ripospfandeigrp_tableforl2frame(0, userdev_num)
@@ -219,14 +216,16 @@ Partial Module modcon
         ' The flag and device number are integers concatenated into the SQL. Only the interface
         ' name is passed as a parameter. The same value goes to all three tables so they stay in
         ' step.
+        Dim int_name As String = interface_type
+        If prompt = "(config-subif)#" Then int_name = interface_type & "." & subint_num
         com = New OleDbCommand("UPDATE " & riptbl & " SET  l2_frame  = " & l2frame & " where int_name = ? and ref = " & dev_num, con)
-        com.Parameters.AddWithValue("?", interface_type)
+        com.Parameters.AddWithValue("?", int_name)
         com.ExecuteNonQuery()
         com = New OleDbCommand("UPDATE " & osiptbl & " SET  l2_frame  = " & l2frame & " where int_name = ? and ref = " & dev_num, con)
-        com.Parameters.AddWithValue("?", interface_type)
+        com.Parameters.AddWithValue("?", int_name)
         com.ExecuteNonQuery()
         com = New OleDbCommand("UPDATE " & eiiptbl & " SET  l2_frame  = " & l2frame & " where int_name = ? and ref = " & dev_num, con)
-        com.Parameters.AddWithValue("?", interface_type)
+        com.Parameters.AddWithValue("?", int_name)
         com.ExecuteNonQuery()
     End Sub
 
