@@ -97,16 +97,18 @@ Partial Module modciscocp
         End If
     End Sub
     Private Sub update_ripospfandeigrp_tableforl2frame(l2frame As Integer, dev_num As Integer)
-        ' The same flag goes to all three routing tables. Rows are matched on interface_type
-        ' alone, so at a subinterface prompt the parent interface's rows are the ones updated.
+        ' The same flag goes to all three routing tables. At a subinterface prompt the
+        ' subinterface's rows are the ones updated.
+        Dim int_name As String = interface_type
+        If prompt = "(config-subif)#" Then int_name = interface_type & "." & subint_num
         Dim cmd As New System.Data.OleDb.OleDbCommand("UPDATE " & riptbl & " SET  l2_frame  = " & l2frame & " where int_name = ? and ref = " & dev_num, con)
-        cmd.Parameters.AddWithValue("@int_name", If(interface_type, ""))
+        cmd.Parameters.AddWithValue("@int_name", If(int_name, ""))
         cmd.ExecuteNonQuery()
         cmd = New System.Data.OleDb.OleDbCommand("UPDATE " & osiptbl & " SET  l2_frame  = " & l2frame & " where int_name = ? and ref = " & dev_num, con)
-        cmd.Parameters.AddWithValue("@int_name", If(interface_type, ""))
+        cmd.Parameters.AddWithValue("@int_name", If(int_name, ""))
         cmd.ExecuteNonQuery()
         cmd = New System.Data.OleDb.OleDbCommand("UPDATE " & eiiptbl & " SET  l2_frame  = " & l2frame & " where int_name = ? and ref = " & dev_num, con)
-        cmd.Parameters.AddWithValue("@int_name", If(interface_type, ""))
+        cmd.Parameters.AddWithValue("@int_name", If(int_name, ""))
         cmd.ExecuteNonQuery()
     End Sub
     Public Sub commandcomplete(ByVal qrec As String)
