@@ -400,8 +400,7 @@ Partial Module modcon
         Dim dumstr2 As Object
         Dim cmdtypedstr As String
         Dim extra_dumstr As String
-        cmdtyped = Replace(cmdtyped, "'", "''")
-        cmdtypedstr = cmdtyped
+        cmdtypedstr = Replace(cmdtyped, "''", "'")
         cmdtyped = cmdtyped + "%"
         extra_dumstr = "<%"
         ' LIKE without a wildcard on tbl_index acts as equality on its text form. It restricts the
@@ -486,9 +485,8 @@ Partial Module modcon
 
         Dim addltblind As String = "<%"
 
-        cmdtyped = Replace(cmdtyped, "'", "''")
         Dim cmd_typed As String
-        cmd_typed = cmdtyped
+        cmd_typed = Replace(cmdtyped, "''", "'")
 
         cmdtyped = cmdtyped + "%"
         Dim dumstr As String
