@@ -1285,8 +1285,7 @@ OUTOFLOOP:
         Dim rdr1, rdr2 As OleDbDataReader
         Dim num As Integer
         Dim tval As Object
-        cmdtyped = Replace(cmdtyped, "'", "''")
-        tval = cmdtyped
+        tval = Replace(cmdtyped, "''", "'")
         rds = "<%"
         cmdtyped = cmdtyped & "%"
         Dim ksr As String
