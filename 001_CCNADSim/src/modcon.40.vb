@@ -253,7 +253,7 @@ Partial Module modcon
         Dim token_ip() As String
         Dim token_desip() As String
         Dim smallip As Long
-        Dim bigip As String
+        Dim bigip As Long
         Dim dest_rep As String = ""
 
         flag1 = False
@@ -347,8 +347,8 @@ Partial Module modcon
                     bigip = token_desip(0)
 
                     For z = 1 To 3
-                        smallip = CStr(smallip) + token_ip(z)
-                        bigip = bigip + token_desip(z)
+                        smallip = smallip * 256 + CLng(token_ip(z))
+                        bigip = bigip * 256 + CLng(token_desip(z))
                     Next
 
                     If smallip < bigip Then
