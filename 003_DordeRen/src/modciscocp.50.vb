@@ -88,14 +88,13 @@ Partial Module modciscocp
                 v2 = Split(srec(1), ".")
                 If UBound(v1) = 3 And UBound(v2) = 3 Then
                     Dim n1 As Long = v1(0)
-                    Dim n2 As String = v2(0)
+                    Dim n2 As Long = v2(0)
                     For i As Integer = 1 To 3
-                        n1 = n1 & v1(i)
-                        n2 = n2 & v2(i)
+                        n1 = n1 * 256 + CLng(v1(i))
+                        n2 = n2 * 256 + CLng(v2(i))
                     Next
-                    ' The link is refused as soon as any interface address of the far device joins
-                    ' to a larger number than device_id. n2 is a String, so it is converted to a
-                    ' number for this comparison.
+                    ' The link is refused as soon as any interface address of the far device is
+                    ' a larger number than device_id.
                     If n1 < n2 Then
                         success = False
                         Exit Do
