@@ -564,7 +564,7 @@ outoftheloop:
                 cmdfnd = False
             Else
                 wild_mask = wnmom(3)
-                area_id = wnmom(5)
+                area_id = area_to_int(wnmom(5))
                 ' protocol_disable clears every interface of the device, not just this network.
                 protocol_disable()
 
