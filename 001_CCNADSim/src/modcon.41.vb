@@ -157,7 +157,7 @@ Partial Module modcon
             ' The OSPF form is "network <address> <wildcard> area <id>", so the wildcard is token
             ' 2 and the area token 4.
             wild_mask = tkns(2)
-            area_id = tkns(4)
+            area_id = area_to_int(tkns(4))
 
             protocol_enable(network_num, wild_mask, area_id)
         End If
@@ -605,5 +605,10 @@ Partial Module modcon
         check_vlan_numberexists = excheck
     End Function
 
+    Private Function area_to_int(ByVal area As String) As Integer
+        Dim octs() As String = Split(area, ".")
+        If UBound(octs) <> 3 Then Return CInt(area)
+        Return CInt(((CLng(octs(0)) * 256 + CLng(octs(1))) * 256 + CLng(octs(2))) * 256 + CLng(octs(3)))
+    End Function
 
 End Module
