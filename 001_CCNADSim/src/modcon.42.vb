@@ -161,8 +161,8 @@ outforvtp:
                 Exit Sub
             End If
             wild_mask = nwvspl(3) 'wildcard mask used for ospf protocol 
-            ' area_id is an Integer, so a non-numeric area makes this assignment throw.
-            area_id = nwvspl(5) 'area id used
+            ' area_id is an Integer; a dotted area is turned into its number.
+            area_id = area_to_int(nwvspl(5)) 'area id used
             Call protocol_disable() 'calling delete routing entry function
         End If
     End Sub
