@@ -489,7 +489,7 @@ Partial Module modciscocp
                 Exit Sub
             Else
                 wild_mask = exp(2)
-                area_id = exp(4)
+                area_id = area_to_int(exp(4))
                 protocol_enable(network_num, wild_mask, area_id)
             End If
         End If
@@ -497,5 +497,11 @@ Partial Module modciscocp
 
 
 #End Region
+
+    Private Function area_to_int(ByVal area As String) As Integer
+        Dim octs() As String = Split(area, ".")
+        If UBound(octs) <> 3 Then Return CInt(area)
+        Return CInt(((CLng(octs(0)) * 256 + CLng(octs(1))) * 256 + CLng(octs(2))) * 256 + CLng(octs(3)))
+    End Function
 
 End Module
