@@ -529,7 +529,7 @@ Partial Module modciscocp
         ElseIf prot_used = "o" Then
             If UBound(netcmd) >= 5 Then
                 wild_mask = netcmd(3)
-                area_id = netcmd(5)
+                area_id = area_to_int(netcmd(5))
                 Call protocol_disable()
             Else
                 cmdfnd = False
