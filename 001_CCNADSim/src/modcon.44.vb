@@ -132,13 +132,11 @@ Module modcon
             Dim com3 As OleDbCommand = paramcommand("UPDATE sw_riplist SET mast_ip = ? where mast_dev = ? and mast_int = ? ", ip_add, deviceused, interface_type)
             Dim rec3 As Integer = com3.ExecuteNonQuery()
         End If
-        ' valcount moves on only after a write, so values stay index-aligned with the columns
-        ' until the first empty entry. After that no further column is written.
         Dim count As Integer = 0
         For count = 0 To routlen
-            If (routvalues(valcount) <> "") Then
+            If (routvalues(count) <> "") Then
                 Dim changval As String = routvbles(count)
-                Dim com3 As OleDbCommand = paramcommand("UPDATE int_det SET " & changval & " = ? where int_name = ? and ref = ?", routvalues(valcount), interface_type, dev_index)
+                Dim com3 As OleDbCommand = paramcommand("UPDATE int_det SET " & changval & " = ? where int_name = ? and ref = ?", routvalues(count), interface_type, dev_index)
                 Dim rec3 As Integer = com3.ExecuteNonQuery()
                 valcount = valcount + 1
             End If
