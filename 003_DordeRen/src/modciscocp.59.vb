@@ -119,11 +119,11 @@ Partial Module modciscocp
         End If
 
         For l = 0 To routlen
-            If routvalues(routvalptr) <> "" Then
+            If routvalues(l) <> "" Then
                 col = routvbles(l)
 
                 adddcmd = New OleDbCommand("UPDATE int_det SET " & col & " = ? where int_name = ? and ref = ?", con)
-                adddcmd.Parameters.AddWithValue("?", routvalues(routvalptr))
+                adddcmd.Parameters.AddWithValue("?", routvalues(l))
                 adddcmd.Parameters.AddWithValue("?", If(interface_type, ""))
                 adddcmd.Parameters.AddWithValue("?", dev_index)
                 adddcmd.ExecuteNonQuery()
