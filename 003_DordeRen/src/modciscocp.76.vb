@@ -264,8 +264,8 @@ Partial Module modciscocp
         insertstr = ""
 
         If File.Exists(fname) Then
-            Dim f As New FileStream(fname, FileMode.Open, FileAccess.Read)
-            Dim sr As New StreamReader(f)
+            Using f As New FileStream(fname, FileMode.Open, FileAccess.Read)
+            Using sr As New StreamReader(f)
             Do While sr.Peek <> -1
                 str = sr.ReadLine
                 str = Trim(str)
@@ -302,6 +302,9 @@ Partial Module modciscocp
                     command.ExecuteNonQuery()
                     insertstr = ""
                     i1 = 0
+                    Exit Do
+                End If
+                If (str = "<switchmacaddress>") Then
                     Exit Do
                 End If
                 fname1 = InStr(str, "<R") Or InStr(str, "<PC") Or InStr(str, "<SW") Or InStr(str, "<WS") Or InStr(str, "<2950")
@@ -352,6 +355,8 @@ Partial Module modciscocp
                 End If
             Loop
             sr.Close()
+            End Using
+            End Using
         End If
 
         procto_addnexthopdet()
