@@ -177,9 +177,6 @@ out:
                         End If
                     Next
                 Next
-                ' Leaves the interface loop, so only the first non-empty interface in ts2..ts3 is
-                ' updated.
-                Exit For
             End If
         Next
     End Sub
