@@ -548,10 +548,6 @@ Partial Module modcon
                         End If
                     Next
                 Next
-                ' This leaves the index loop after the first non-empty ifacetype_range entry, so
-                ' only that interface's opmode becomes trunk. The admode update sets every entry
-                ' from ts2 to ts3.
-                Exit For
             End If
         Next
 
