@@ -136,6 +136,7 @@ Partial Module modciscocp
       If File.Exists(fname) Then
          Dim fs2 As New FileStream(fname, FileMode.Open, FileAccess.Read)
          Dim sr2 As New StreamReader(fs2)
+         Try
 
          While sr2.Peek <> -1
             line = sr2.ReadLine
@@ -191,7 +192,9 @@ Partial Module modciscocp
 
          End While
 
+         Finally
          sr2.Close()
+         End Try
       End If
 
    End Sub
@@ -208,6 +211,7 @@ Partial Module modciscocp
       If File.Exists(fname) Then
          Dim fs2 As New FileStream(fname, FileMode.Open, FileAccess.Read)
          Dim sr2 As New StreamReader(fs2)
+         Try
 
          While sr2.Peek <> -1
             line = sr2.ReadLine
@@ -263,7 +267,9 @@ Partial Module modciscocp
 
          End While
 
+         Finally
          sr2.Close()
+         End Try
       End If
 
    End Sub
