@@ -203,6 +203,7 @@ Partial Module modciscocp
         If IO.File.Exists(fname) Then
             Dim ft As New IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
             Dim sr As New IO.StreamReader(ft)
+            Try
             Dim k As Integer
             Do While sr.Peek() <> -1
                 s = sr.ReadLine()
@@ -256,7 +257,9 @@ Partial Module modciscocp
                     count = count + 1
                 End If
             Loop
+            Finally
             sr.Close()
+            End Try
         End If
     End Sub
     Public Sub devconntype_fromfile(ByVal fname As String)
@@ -271,6 +274,7 @@ Partial Module modciscocp
         If IO.File.Exists(fname) Then
             Dim ft As New IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
             Dim sr As New IO.StreamReader(ft)
+            Try
             Dim k As Integer
             Do While sr.Peek() <> -1
                 s = sr.ReadLine()
@@ -323,7 +327,9 @@ Partial Module modciscocp
                     count = count + 1
                 End If
             Loop
+            Finally
             sr.Close()
+            End Try
         End If
     End Sub
     ' convert a value read from the file to the field type of its column
