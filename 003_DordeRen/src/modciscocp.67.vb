@@ -164,7 +164,7 @@ Partial Module modciscocp
             osrd = oscmd.ExecuteReader()
             osrd.Read()
             scasnum = fetchasnum(nexthop_dev1)
-            dcasnum = fetchasnum(osrd.Item(0))
+            If osrd.HasRows Then dcasnum = fetchasnum(osrd.Item(0))
         ElseIf (src_prot = "r") Then
             str1 = "SELECT [" & rdevtble & "].[dev_name], [" & riptbl & "].[ip], [" & riptbl & "].[next_hopip],[" & riptbl & "].[next_hop_devname],[" & riptbl & "].[next_hop_intname],[" & riptbl & "].[int_status],[" & riptbl & "].[mask] FROM " & rdevtble & " INNER JOIN " & riptbl & " ON [" & rdevtble & "].[dev_no]=[" & riptbl & "].[ref] where [" & rdevtble & "].[dev_name] = '" & Replace(nexthop_dev1, "'", "''") & "' "
             oscmd = New OleDbCommand("SELECT [" & rdevtble & "].[dev_name], [" & riptbl & "].[ip], [" & riptbl & "].[next_hopip],[" & riptbl & "].[next_hop_devname],[" & riptbl & "].[next_hop_intname],[" & riptbl & "].[int_status],[" & riptbl & "].[mask] FROM " & rdevtble & " INNER JOIN " & riptbl & " ON [" & rdevtble & "].[dev_no]=[" & riptbl & "].[ref] where [" & rdevtble & "].[dev_name] = '" & Replace(nexthop_dev1, "'", "''") & "' ", con)
