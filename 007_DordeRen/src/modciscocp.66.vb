@@ -596,6 +596,7 @@ Partial Module modciscocp
             sta_adr = rcd.Item(0)
             sta_mk = rcd.Item(1)
             stnxthopip = rcd.Item(2)
+            rcd.Close()
             Dim i As Integer
             For i = 0 To UBound(used_ip)
                 If stnxthopip = used_ip(i) Then
@@ -668,6 +669,7 @@ Partial Module modciscocp
                 condtocheck_staticrouting = True
             End If
         End If
+        rcd.Close()
 
     End Function
 End Module
