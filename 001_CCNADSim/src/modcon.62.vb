@@ -847,6 +847,7 @@ Partial Module modcon
             sta_adr = rcd.Item(0)
             sta_mk = rcd.Item(1)
             stnxthopip = rcd.Item(2)
+            rcd.Close()
             Dim i As Integer
             For i = 0 To UBound(used_ip)
                 If stnxthopip = used_ip(i) Then
@@ -919,6 +920,7 @@ Partial Module modcon
                 condtocheck_staticrouting = True
             End If
         End If
+        rcd.Close()
 
     End Function
     Public Function same_subnet_check1(dip As String, stdip As String, stdmask As String) As Boolean 'Function that checks whether or not the given 2 IPs are in the same subnet
