@@ -16,7 +16,7 @@ Partial Module modciscocp
         Next
         Dim dest_ip_tokens() As String
         dest_ip_tokens = Split(dip, ".")
-        cur_mask_tokens = Split(nexthop_mask, ".")
+        cur_mask_tokens = Split(static_mask, ".")
         checkdestip = (CLng(dest_ip_tokens(0)) And CLng(cur_mask_tokens(0)))
         For i = 1 To 3
             checkdestip = checkdestip & "." & (CLng(dest_ip_tokens(i)) And CLng(cur_mask_tokens(i)))
