@@ -939,7 +939,7 @@ Partial Module modcon
         Next
         Dim dest_ip_tokens() As String
         dest_ip_tokens = Split(dip, ".")
-        cur_mask_tokens = Split(nexthop_mask, ".")
+        cur_mask_tokens = Split(static_mask, ".")
         checkdestip = (CLng(dest_ip_tokens(0)) And CLng(cur_mask_tokens(0)))
         For i = 1 To 3
             checkdestip = checkdestip & "." & (CLng(dest_ip_tokens(i)) And CLng(cur_mask_tokens(i)))
