@@ -18,7 +18,7 @@ Partial Module modciscocp
         Next
 
         tmpip = Split(dip, ".")
-        tmpmask = Split(nexthop_mask, ".")
+        tmpmask = Split(stdmask, ".")
         tmpsubnet2 = CLng(tmpip(0)) And CLng(tmpmask(0))
         For i = 1 To 3
             tmpsubnet2 = tmpsubnet2 & "." & (CLng(tmpip(i)) And CLng(tmpmask(i)))
