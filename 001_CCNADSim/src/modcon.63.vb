@@ -206,8 +206,16 @@ Partial Module modcon
                 Exit Function
             Else
                 If rip_condch = True Then
-                    cdev = current_dev
-                    ip_add1 = c_ip
+                    cdev = def_dev1
+                    ip_add1 = defgateip_add
+                    cmd = New OleDbCommand("SELECT [" & rdevtble & "].[dev_name], [" & riptbl & "].[ip] FROM " & rdevtble & " INNER JOIN " & riptbl & " ON [" & rdevtble & "].[dev_no]=[" & riptbl & "].[ref] where [" & riptbl & "].[ip] = ? ", con)
+                    cmd.Parameters.AddWithValue("?", If(defgateip_add, ""))
+                    dr = cmd.ExecuteReader
+                    If dr.HasRows = True Then
+                        dr.Read()
+                        def_dev1 = dr(0)
+                    End If
+                    dr.Close()
                 End If
             End If
             If rip_condch = False Then Exit While
