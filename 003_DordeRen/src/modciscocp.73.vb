@@ -227,10 +227,17 @@ Partial Module modciscocp
                 '4. check if interface is covered in ospf areas
                 'after doing these 4 checks , there is device available at default gateway in this case so exit do loop and do further assignment of interface
             ElseIf default_gw_adch = True Then
-                ' ip7 is empty, so on the next pass the destination and area lookups run with an
-                ' empty address.
-                current_dev7 = current_dev 'Revision - 1.5 - on 28th Jan 2016.
-                ip_add1 = ip7 'This line needs to be introduced if the condition when defaut address is present but has already been used and is in the present 
+                ' The next pass starts from the default gateway address and the device that owns it.
+                current_dev7 = def_dev1 'Revision - 1.5 - on 28th Jan 2016.
+                ip_add1 = defgateip_add 'This line needs to be introduced if the condition when defaut address is present but has already been used and is in the present 
+                cmd = New OleDbCommand("SELECT [" + rdevtble + "].[dev_name], [" + riptbl + "].[ip] FROM " + rdevtble + " INNER JOIN " + riptbl + " ON [" + rdevtble + "].[dev_no]=[" + riptbl + "].[ref] where [" + riptbl + "].[ip] = ? ", con)
+                cmd.Parameters.AddWithValue("@ip", If(defgateip_add, ""))
+                drd3 = cmd.ExecuteReader
+                If drd3.HasRows Then
+                    drd3.Read()
+                    def_dev1 = drd3(0)
+                End If
+                drd3.Close()
 
             Else
 
