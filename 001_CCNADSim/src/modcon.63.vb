@@ -338,16 +338,16 @@ Partial Module modcon
                         i = InStr(newstr, "/")
                         j = InStr(newstr, ".")
                         If i > 0 Then
-                            ' The cut starts one character before the first "/" (or "."), and the
-                            ' text before it becomes the name part.
-                            tstr = Mid(newstr, i - 1)
+                            ' The cut starts at the digits just before the first "/" (or "."), and
+                            ' the text before them becomes the name part.
+                            tstr = Mid(newstr, functo_numberstart(newstr, i - 1))
                             rstr = Left(newstr, Len(newstr) - Len(tstr))
                         ElseIf j > 0 Then
-                            tstr = Mid(newstr, j - 1)
+                            tstr = Mid(newstr, functo_numberstart(newstr, j - 1))
                             rstr = Left(newstr, Len(newstr) - Len(tstr))
                         Else
-                            rstr = Left(newstr, Len(newstr) - 1)
-                            tstr = Right(newstr, 1)
+                            tstr = Mid(newstr, functo_numberstart(newstr, Len(newstr)))
+                            rstr = Left(newstr, Len(newstr) - Len(tstr))
                         End If
                         ostr = rstr & " " & tstr
                     Else
@@ -363,10 +363,10 @@ Partial Module modcon
                         i = InStr(newstr, "/")
                         j = InStr(newstr, ".")
                         If i > 0 Then
-                            tstr = Mid(newstr, i - 1)
+                            tstr = Mid(newstr, functo_numberstart(newstr, i - 1))
                             rstr = Left(newstr, Len(newstr) - Len(tstr))
                         ElseIf j > 0 Then
-                            tstr = Mid(newstr, j - 1)
+                            tstr = Mid(newstr, functo_numberstart(newstr, j - 1))
                             rstr = Left(newstr, Len(newstr) - Len(tstr))
                         Else
                             rstr = Left(newstr, Len(newstr) - 1)
@@ -378,14 +378,14 @@ Partial Module modcon
                         i = InStr(newstr, "/")
                         j = InStr(newstr, ".")
                         If i > 0 Then
-                            tstr = Mid(newstr, i - 1)
+                            tstr = Mid(newstr, functo_numberstart(newstr, i - 1))
                             rstr = Left(newstr, Len(newstr) - Len(tstr))
                         ElseIf j > 0 Then
-                            tstr = Mid(newstr, j - 1)
+                            tstr = Mid(newstr, functo_numberstart(newstr, j - 1))
                             rstr = Left(newstr, Len(newstr) - Len(tstr))
                         Else
-                            rstr = Left(newstr, Len(newstr) - 1)
-                            tstr = Right(newstr, 1)
+                            tstr = Mid(newstr, functo_numberstart(newstr, Len(newstr)))
+                            rstr = Left(newstr, Len(newstr) - Len(tstr))
                         End If
                         ostr = rstr & " " & tstr
                     Else
@@ -399,6 +399,12 @@ Partial Module modcon
             ostr = qrec
         End If
         Return ostr
+    End Function
+    Private Function functo_numberstart(ByVal s As String, ByVal p As Integer) As Integer
+        Do While p > 1 AndAlso Char.IsDigit(s(p - 1)) AndAlso Char.IsDigit(s(p - 2))
+            p = p - 1
+        Loop
+        Return p
     End Function
     Private Function default_gateway1(ByVal ipaddress1() As String, ByVal current_dev_int1() As String, ByVal ip_add1 As String, ByVal uip_index As Integer, ByVal used_ip() As String, ByVal path() As String, ByVal def_dev1 As String, ByVal current_dev1 As String, ByVal k As Integer)
         Dim tmp_def_dev As String
