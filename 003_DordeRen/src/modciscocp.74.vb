@@ -364,17 +364,17 @@ Partial Module modciscocp
                     x1 = qrec
                     slash_pos = InStr(x1, "/")
                     dot_pos = InStr(x1, ".")
-                    ' A slash takes precedence over a dot. The split starts one character before
-                    ' the separator, so only that single character moves after the space.
+                    ' A slash takes precedence over a dot. The split starts at the digits just
+                    ' before the separator, which move after the space.
                     If slash_pos > 0 Then
-                        y1 = Mid(x1, slash_pos - 1)
+                        y1 = Mid(x1, functo_numberstart(x1, slash_pos - 1))
                         retrec = Left(x1, Len(x1) - Len(y1))
                     ElseIf dot_pos > 0 Then
-                        y1 = Mid(x1, dot_pos - 1)
+                        y1 = Mid(x1, functo_numberstart(x1, dot_pos - 1))
                         retrec = Left(x1, Len(x1) - Len(y1))
                     Else
-                        retrec = Left(x1, Len(x1) - 1)
-                        y1 = Right(x1, 1)
+                        y1 = Mid(x1, functo_numberstart(x1, Len(x1)))
+                        retrec = Left(x1, Len(x1) - Len(y1))
                     End If
                     retrec = retrec & " " & y1
                 Else
@@ -386,10 +386,10 @@ Partial Module modciscocp
                     slash_pos = InStr(x1, "/")
                     dot_pos = InStr(x1, ".")
                     If slash_pos > 0 Then
-                        y1 = Mid(x1, slash_pos - 1)
+                        y1 = Mid(x1, functo_numberstart(x1, slash_pos - 1))
                         retrec = Left(x1, Len(x1) - Len(y1))
                     ElseIf dot_pos > 0 Then
-                        y1 = Mid(x1, dot_pos - 1)
+                        y1 = Mid(x1, functo_numberstart(x1, dot_pos - 1))
                         retrec = Left(x1, Len(x1) - Len(y1))
                     Else
                         retrec = Left(x1, Len(x1) - 1)
@@ -401,14 +401,14 @@ Partial Module modciscocp
                     slash_pos = InStr(x1, "/")
                     dot_pos = InStr(x1, ".")
                     If slash_pos > 0 Then
-                        y1 = Mid(x1, slash_pos - 1)
+                        y1 = Mid(x1, functo_numberstart(x1, slash_pos - 1))
                         retrec = Left(x1, Len(x1) - Len(y1))
                     ElseIf dot_pos > 0 Then
-                        y1 = Mid(x1, dot_pos - 1)
+                        y1 = Mid(x1, functo_numberstart(x1, dot_pos - 1))
                         retrec = Left(x1, Len(x1) - Len(y1))
                     Else
-                        retrec = Left(x1, Len(x1) - 1)
-                        y1 = Right(x1, 1)
+                        y1 = Mid(x1, functo_numberstart(x1, Len(x1)))
+                        retrec = Left(x1, Len(x1) - Len(y1))
                     End If
                     retrec = retrec & " " & y1
                 Else
@@ -421,6 +421,12 @@ Partial Module modciscocp
             retrec = qrec
         End If
         Return retrec
+    End Function
+    Private Function functo_numberstart(ByVal s As String, ByVal p As Integer) As Integer
+        Do While p > 1 AndAlso Char.IsDigit(s(p - 1)) AndAlso Char.IsDigit(s(p - 2))
+            p = p - 1
+        Loop
+        Return p
     End Function
 
     Private Function functo_convert_hexadecimalto_binary(ByVal strtmpipadd As String) As String
