@@ -240,6 +240,7 @@ jumphere:
                 Dim dnsser2 As String = dr(6)
                 If dhcpEnBool = True Then
                     dhcpEnStatus = "Yes"
+                    dhcpservadd = functoretdhcpservadd(devcat)
                 Else
                     dhcpEnStatus = "No"
                 End If
