@@ -78,6 +78,7 @@ Partial Module modciscocp
             incompcmd = False
 
             If rdrpar(2) = True Then
+                uB_rv = rdrpar(3)
                 ReDim rvbles(uB_rv - 1)
                 i = 4
                 j = 0
