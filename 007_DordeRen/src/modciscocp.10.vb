@@ -499,7 +499,7 @@ Partial Module modciscocp
                 For i = 0 To UBound(data) - 1
                     If Len(data(i)) > 0 And Len(data(i)) <= 4 Then
                         ch = Left(data(0), 1)
-                        If data(i) = 0 And data(7) = 1 Then
+                        If IsNumeric(data(i)) AndAlso IsNumeric(data(7)) AndAlso data(i) = 0 AndAlso data(7) = 1 Then
                             checkforloopbackaddr = True
                         Else
                             ' The Like character class also matches a space.
