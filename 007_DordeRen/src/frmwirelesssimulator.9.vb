@@ -544,7 +544,6 @@ Partial Public Class frmwirelesssimulator
                 strguestuser = "No"
             End If
             'set the description field
-            strdes = datrdr.Item("localnetdescription")
             dglocalnetusers.Rows(introwpos).Cells(0).Value = strname
             dglocalnetusers.Rows(introwpos).Cells(1).Value = strwanprof
             dglocalnetusers.Rows(introwpos).Cells(2).Value = strguestuser
