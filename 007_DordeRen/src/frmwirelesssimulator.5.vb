@@ -311,7 +311,7 @@ Partial Public Class frmwirelesssimulator
             lblserverind.Visible = False
             cboserverindex.Visible = True
         End If
-        txtserveripadd.ReadOnly = False
+        txtserveripadd.ReadOnly = (lblradiusdescription.Text = "RADIUS Accounting Servers > Edit")
         fillradiusserverindex_combo()
         set_radiuscombodefvalues()
 
@@ -415,7 +415,7 @@ Partial Public Class frmwirelesssimulator
         panelradiusauthentication.AutoScroll = True
         lblserverind.Visible = False
         cboserverindex.Visible = True
-        txtserveripadd.ReadOnly = False
+        txtserveripadd.ReadOnly = (lblradiusdescription.Text = "LDAP Servers > Edit")
         fillradiusserverindex_combo()
         set_radiuscombodefvalues()
 
