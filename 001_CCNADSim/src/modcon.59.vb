@@ -360,7 +360,7 @@ Partial Module modcon
     End Sub
     ''' <summary>
     ''' Looks for an end_cmd row under the fourth-level row tblind(3). If found, it applies that
-    ''' row's values using five command words and restores the prompt.
+    ''' row's values using four command words and restores the prompt.
     ''' </summary>
     Private Sub checkfor_endcmd_infifthlevel(ByVal prompttemp As String)
         Dim cmdtemp As String
@@ -401,7 +401,7 @@ Partial Module modcon
 
                 Next
 
-                cmdtemp = scmds(0) & " " & scmds(1) & " " & scmds(2) & " " & scmds(3) & " " & scmds(4)
+                cmdtemp = scmds(0) & " " & scmds(1) & " " & scmds(2) & " " & scmds(3)
 
 
                 If (prompt = "(config-if)#" Or prompt = "(config-subif)#") And dev_used_ind <> 2 Then
@@ -2313,6 +2313,7 @@ Partial Module modcon
             incompcmd = False
 
             If rdrpar(2) = True Then
+                uB_rv = rdrpar(3)
                 ReDim rvbles(uB_rv - 1)
                 i = 4
                 j = 0
