@@ -107,6 +107,7 @@ Partial Module modciscocp
         If rst_objNext.HasRows Then          '****if conditions get satisfied***********
             incompcmd = False
             If rst_objNext(2) = True Then             ''incomp_cmd=true, then bind the command in bind_varable table
+                i = rst_objNext(3)
                 ReDim rvbles(i - 1)
                 len_varray = 4
                 j = 0
