@@ -116,8 +116,8 @@ Public Class frmvpnwizard4
                 Dim esp_auth As String
                 dgtransformset.Rows.Add()
                 ' Columns 2 and 3 hold the encryption and authentication values.
-                esp_enc = rdr(2)
-                esp_auth = rdr(3)
+                esp_enc = rdr(2).ToString()
+                esp_auth = rdr(3).ToString()
 
                 dgtransformset.Rows(i).Cells(0).Value = esp_enc
                 dgtransformset.Rows(i).Cells(1).Value = esp_auth
