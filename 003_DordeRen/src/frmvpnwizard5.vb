@@ -42,11 +42,11 @@ Public Class frmvpnwizard5
             rsrdr.Read()
             ' Columns are read by position from "select *", so the table's column order must not
             ' change.
-            vhash = rsrdr(4)
-            vauth = rsrdr(2)
-            venc = rsrdr(3)
-            vdh = rsrdr(5)
-            vkey = rsrdr(7)
+            vhash = rsrdr(4).ToString()
+            vauth = rsrdr(2).ToString()
+            venc = rsrdr(3).ToString()
+            vdh = rsrdr(5).ToString()
+            vkey = rsrdr(7).ToString()
         End If
         ' Each reader is closed before the next command runs on the same connection.
         rsrdr.Close()
