@@ -132,6 +132,9 @@ Partial Public Class frmwirelesssimulator
         panellocaleap.Visible = True
         lbleapprofname.Visible = False
         txteapprofname.Visible = False
+        dglocaleap.Visible = True
+        butlocaleapnew.Text = "New"
+        lbllocaleap.Text = "Local EAP Profiles"
         ' With Dock set to Fill the panel takes its parent's whole client area, so the Location
         ' below has no visible effect.
         panellocaleap.Dock = DockStyle.Fill
