@@ -620,7 +620,7 @@ Partial Public Class frmwirelesssimulator
         panelcommsettime.Location = New Point(3, 3)
         panelcommsettime.AutoScroll = True
         panelcommsettime.Dock = DockStyle.Fill
-        lblcommsettime.Text = "Port Statistics"
+        lblcommsettime.Text = "Controller Ports"
         lblcommcurtime.Visible = True
         lblcommcurtime.Text = "Port No     Admin Status     Physical Mode     Physical Status     Link Status     Link Trap     POE" & ControlChars.NewLine & _
         "-------------------------------------------------------------------------------------------------------------------------------"
