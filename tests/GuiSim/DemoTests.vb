@@ -57,4 +57,17 @@ Public Class DemoTests
         Assert.StartsWith("Pre-shared key : " & vbCrLf & "IKE Policies", Form(Of frmvpnwizard5)().txtsummary.Text)
         Assert.Empty(Db.Rows("select dev_ref from tbl_vpninfo union all select dev_ref from tbl_vpncryptomap_info union all select dev_ref from tbl_vpntranformset_info"))
     End Sub
+
+    ' A policy row as the console leaves it before its key is set (key column empty): the summary
+    ' shows each IKE value under its own heading.
+    <Fact>
+    Public Sub VpnSummaryShowsAPolicyWithoutKeyUnderItsHeadings()
+        Dim cp = Open()
+        Db.Sql("insert into tbl_vpninfo(dev_ref, crypto_policyno, crypto_authentication, crypto_encryption, crypto_hash, crypto_group) " &
+               "select dev_no, 10, 'pre-share', 'aes', 'sha', '2' from " & rdevtble & " where dev_name = ?", deviceused)
+        Dim w6 As New frmvpnwizard6
+        w6.Show()
+        Assert.Empty(Click(w6, "butnext"))
+        Assert.Contains(Space(5) & "sha".PadRight(7) & "2".PadRight(10) & "pre-share".PadRight(20) & "aes" & vbCrLf, Form(Of frmvpnwizard5)().txtsummary.Text)
+    End Sub
 End Class
