@@ -9,8 +9,7 @@ Partial Module modciscocp
     ''' </summary>
     Private Function default_gateway(ByRef ipaddress1() As String, ByVal current_dev_int1() As String, ByVal ip_add1 As String, ByVal uip_index As Integer, ByRef uip_index1 As Integer, ByVal used_ip() As String, ByRef path() As String, ByVal def_dev1 As String, ByVal current_dev As String, ByRef k As Integer)
         Dim interface_up_check As Boolean
-        Dim next_hopip_add, ip7, current_dev7 As String
-        ip7 = ""
+        Dim next_hopip_add, current_dev7 As String
         current_dev7 = current_dev
         Do
             ' The destination check comes before any query, so reaching the destination never

@@ -12,8 +12,6 @@ Partial Module modciscocp
         Dim dr, dr1 As OleDbDataReader
         Dim added, added1, added2, rip_condch As Boolean
         Dim nxt_hop_ip As String
-        Dim c_ip As String
-        c_ip = ""
         Dim cdev As String
         cdev = current_dev
         Dim route_query As String
