@@ -166,11 +166,12 @@ Partial Module modciscocp
 
     Sub procto_accdatabase()
         Try
-            ' An exception while opening is dropped and con is left unopened, yet every lookup
+            ' An exception while opening is passed on to the caller, since every lookup
             ' below uses con as open.
             con = New OleDbConnection("provider=microsoft.jet.oledb.4.0;Data Source=" & gstrpath & "\commandsbackup.mdb;Persist Security Info=True;Jet OLEDB:Database Password=YOUR_DATABASE_PASSWORD")
             con.Open()
         Catch ex As Exception
+            Throw
         End Try
     End Sub
     Function CheckValidate(ByVal strFindin As String) As Boolean
@@ -579,7 +580,7 @@ Partial Module modciscocp
         Next cntr
         ambcmd = False
         query_rec = Replace(query_rec, "'", "''")
-        query_rec = Replace(query_rec, "[", "''")
+        query_rec = Replace(query_rec, "[", "[[]")
 
 
         ' The prompt is saved so that a "do" command returns to the mode it was typed in.
