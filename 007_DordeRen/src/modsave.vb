@@ -2756,12 +2756,12 @@ Module modsave
                             cmd7.ExecuteNonQuery()
 
                             ind = 0
-                            strrtrname = Mid(tmpstr, 2, 1) & ","
+                            strrtrname = Mid(tmpstr, 2, Len(tmpstr) - 2) & ","
                             strdev = strrtrname
                             strdev = Left(strdev, Len(strdev) - 1)
                             strtblinfo = ""
                         Else
-                            strrtrname = Mid(tmpstr, 2, 1) & ","
+                            strrtrname = Mid(tmpstr, 2, Len(tmpstr) - 2) & ","
                             strdev = strrtrname
                             strdev = Left(strdev, Len(strdev) - 1)
 
@@ -2869,6 +2869,7 @@ Module modsave
                 If InStr(tmpstr, "EOR") = 1 Then
                     strtblinfo = Left(strtblinfo, Len(strtblinfo) - 1)
                     Dim cmd7 As New OleDbCommand("insert into bgp_negtbl(" & strtblcolms & ") values(" & strtblinfo & ")", con)
+                    cmd7.ExecuteNonQuery()
 
 
                     strtblinfo = ""
