@@ -1067,6 +1067,8 @@ Module modwirelesssim
                 strtext = functoret_telnetsshdetails()
             ElseIf strtbltype = "tbl_layer3sec" Then
                 strtext = functoret_layer3sec()
+            Else
+                Continue For
             End If
 
             ' The comparison ignores case. A match sets userans in both answer tables. There is no
@@ -1127,6 +1129,8 @@ Module modwirelesssim
                 strtext = functoret_ldapdetails()
             ElseIf strtbltype = "tbl_telnetssh" Then
                 strtext = functoret_telnetsshdetails()
+            ElseIf strtbltype = "tbl_layer3sec" Then
+                strtext = functoret_layer3sec()
             End If
 
             If (UCase(strtext) = UCase(strcorans)) Then
