@@ -1131,6 +1131,8 @@ Module modwirelesssim
                 strtext = functoret_telnetsshdetails()
             ElseIf strtbltype = "tbl_layer3sec" Then
                 strtext = functoret_layer3sec()
+            Else
+                Continue While
             End If
 
             If (UCase(strtext) = UCase(strcorans)) Then
