@@ -1107,6 +1107,8 @@ Module modwirelesssim
                 useranstext = functoret_telnetsshdetails()
             ElseIf tblname = "tbl_layer3sec" Then
                 useranstext = functoret_layer3sec()
+            Else
+                Continue For
             End If
 
             'now do the string comparison if true then update sucess in the table for that record
@@ -1178,6 +1180,8 @@ Module modwirelesssim
                 useranstext = functoret_telnetsshdetails()
             ElseIf tblname = "tbl_layer3sec" Then
                 useranstext = functoret_layer3sec()
+            Else
+                Continue Do
             End If
 
             'now do the string comparison if true then update sucess in the table for that record
