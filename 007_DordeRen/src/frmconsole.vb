@@ -296,12 +296,12 @@ Partial Public Class frmconsole
                             Dim commanduup1 As New OleDbCommand("insert into " & bgpiptbl & "(" & strings & ") values(" & strch & ")", con)
                             commanduup1.ExecuteNonQuery()
                             intcount = 0
-                            iplocstr = Mid(strline, 2, 1) + ","
+                            iplocstr = Mid(strline, 2, Len(strline) - 2) + ","
                             strlbl = iplocstr
                             strlbl = Microsoft.VisualBasic.Left(strlbl, Len(strlbl) - 1)
                             strch = ""
                         Else
-                            iplocstr = Mid(strline, 2, 1) + ","
+                            iplocstr = Mid(strline, 2, Len(strline) - 2) + ","
                             strlbl = iplocstr
                             strlbl = Microsoft.VisualBasic.Left(strlbl, Len(strlbl) - 1)
                         End If
