@@ -199,13 +199,13 @@ Partial Public Class frmciscocp
                             Dim cmd2 As OleDbCommand = New OleDbCommand("insert into " & bgpiptbl & "(" & tmpstr & ") values(" & BGPInfoStr & ")", con)
                             cmd2.ExecuteNonQuery()
                             intcnt = 0
-                            strDevno = Mid(strline, 2, 1) + ","
+                            strDevno = Mid(strline, 2, Len(strline) - 2) + ","
                             DevRec = strDevno
                             DevRec = Strings.Left(DevRec, Len(DevRec) - 1)
                             BGPInfoStr = ""
                         Else
 
-                            strDevno = Mid(strline, 2, 1) + ","
+                            strDevno = Mid(strline, 2, Len(strline) - 2) + ","
                             DevRec = strDevno
                             DevRec = Strings.Left(DevRec, Len(DevRec) - 1)
                         End If
