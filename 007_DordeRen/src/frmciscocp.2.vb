@@ -501,15 +501,15 @@ Partial Public Class frmciscocp
                             cmd1.ExecuteNonQuery()
                             rowvalues.Clear()
                             incr = 0
-                            ' Only the single character after "<" is kept as the device number, so
-                            ' "<3>" gives devno "3". CInt(devno) later depends on that character
-                            ' being a digit.
-                            tblrow = Mid(ltmp, 2, 1) & ","
+                            ' The text between "<" and ">" is kept as the device number, so "<3>"
+                            ' gives devno "3" and "<12>" gives "12". CInt(devno) later depends on it
+                            ' being a number.
+                            tblrow = Mid(ltmp, 2, Len(ltmp) - 2) & ","
                             devno = tblrow
                             devno = Strings.Left(devno, Len(devno) - 1)
                             ftext = ""
                         Else
-                            tblrow = Mid(ltmp, 2, 1) & ","
+                            tblrow = Mid(ltmp, 2, Len(ltmp) - 2) & ","
                             devno = tblrow
                             devno = Strings.Left(devno, Len(devno) - 1)
                         End If
