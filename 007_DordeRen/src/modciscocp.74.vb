@@ -413,7 +413,7 @@ Partial Module modciscocp
                             lcmd7.ExecuteNonQuery()
                             j = 0
 
-                            currentdev_device = Mid(lstrline, 2, 1) + ","
+                            currentdev_device = Mid(lstrline, 2, Len(lstrline) - 2) + ","
                             currentdev_ind = currentdev_device
                             currentdev_ind = Left(currentdev_ind, Len(currentdev_ind) - 1)
 
@@ -421,7 +421,7 @@ Partial Module modciscocp
                         Else
                             ''For the first time device change
 
-                            currentdev_device = Mid(lstrline, 2, 1) + ","
+                            currentdev_device = Mid(lstrline, 2, Len(lstrline) - 2) + ","
                             currentdev_ind = currentdev_device
                             currentdev_ind = Left(currentdev_ind, Len(currentdev_ind) - 1)
                         End If
