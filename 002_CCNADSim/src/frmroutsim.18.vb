@@ -403,13 +403,13 @@ L1:
                             Dim insdevstr As New OleDbCommand("insert into " & bgpiptbl & "(" & strline2 & ") values(" & fname1 & ")", con)
                             insdevstr.ExecuteNonQuery()
                             i = 0
-                            strfordevtable = (Mid(strline, 2, 1) & ",")
+                            strfordevtable = (Mid(strline, 2, Len(strline) - 2) & ",")
                             strcolu = strfordevtable
 
                             strcolu = Microsoft.VisualBasic.Left(strcolu, Len(strcolu) - 1)
                             fname1 = ""
                         Else
-                            strfordevtable = (Mid(strline, 2, 1) & ",")
+                            strfordevtable = (Mid(strline, 2, Len(strline) - 2) & ",")
                             strcolu = strfordevtable
                             strcolu = Microsoft.VisualBasic.Left(strcolu, Len(strcolu) - 1)
                         End If
