@@ -893,7 +893,7 @@ Partial Public Class frmroutsim
 
                                 i = 0
 
-                                devnam = Mid(strng, 2, 1) & ","
+                                devnam = Mid(strng, 2, Len(strng) - 2) & ","
 
                                 devno = devnam
 
@@ -903,7 +903,7 @@ Partial Public Class frmroutsim
 
                             Else
 
-                                devnam = Mid(strng, 2, 1) & ","
+                                devnam = Mid(strng, 2, Len(strng) - 2) & ","
 
                                 devno = devnam
 
