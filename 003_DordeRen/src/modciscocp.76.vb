@@ -318,13 +318,13 @@ Partial Module modciscocp
                             command = New OleDbCommand("insert into " & bgpiptbl & "(" & ADDstr & ") values(" & insertstr & ")", con)
                             command.ExecuteNonQuery()
                             i1 = 0
-                            insertname = Mid(str, 2, 1) & ","
+                            insertname = Mid(str, 2, Len(str) - 2) & ","
                             adds = insertname
 
                             adds = Left(adds, Len(adds) - 1)
                             insertstr = ""
                         Else
-                            insertname = Mid(str, 2, 1) & ","
+                            insertname = Mid(str, 2, Len(str) - 2) & ","
                             adds = insertname
                             adds = Left(adds, Len(adds) - 1)
                         End If
