@@ -505,12 +505,12 @@ Partial Public Class frmciscocp
                             cmd = New OleDbCommand("insert into " & bgpiptbl & "(" & devname & ") values(" & value & ")", con)
                             cmd.ExecuteNonQuery()
                             valueind = 0
-                            f_str = Mid(line, 2, 1) & ","
+                            f_str = Mid(line, 2, Len(line) - 2) & ","
                             devnamearr = f_str
                             devnamearr = Strings.Left(devnamearr, Len(devnamearr) - 1)
                             value = ""
                         Else
-                            f_str = Mid(line, 2, 1) & ","
+                            f_str = Mid(line, 2, Len(line) - 2) & ","
                             devnamearr = f_str
                             devnamearr = Strings.Left(devnamearr, Len(devnamearr) - 1)
                         End If
