@@ -327,13 +327,13 @@ Partial Public Class frmconsole
                             cmd = New OleDbCommand("insert into " & bgpiptbl & "(" & devnamel & ") values(" & conftmp & ")", con)
                             cmd.ExecuteNonQuery()
                             modno = 0
-                            brouterint1 = Mid(TextLine, 2, 1) & ","
+                            brouterint1 = Mid(TextLine, 2, Len(TextLine) - 2) & ","
                             intconfi1 = brouterint1
                             intconfi1 = Strings.Left(intconfi1, Len(intconfi1) - 1)
 
                             conftmp = ""
                         Else
-                            brouterint1 = Mid(TextLine, 2, 1) & ","
+                            brouterint1 = Mid(TextLine, 2, Len(TextLine) - 2) & ","
                             intconfi1 = brouterint1
                             intconfi1 = Strings.Left(intconfi1, Len(intconfi1) - 1)
                         End If
