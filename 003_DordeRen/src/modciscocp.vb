@@ -7,6 +7,7 @@ Partial Module modciscocp
             con = New OleDb.OleDbConnection("provider=microsoft.jet.oledb.4.0;Data Source=" & modsave.gstrpath & "\commandsbackup.mdb;Persist Security Info=True;Jet OLEDB:Database Password=DB_PASSWORD_PLACEHOLDER")
             con.Open()
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
