@@ -79,7 +79,7 @@ Module modsave
             For rc13 = 0 To intcols13 - 1
 
                 strtmp13 = ""
-                If (IIf(IsDBNull(dr13.Item(rc13)), "", dr13.Item(rc13))) <> "" Then strtmp13 = dr13.Item(rc13)
+                If CStr(IIf(IsDBNull(dr13.Item(rc13)), "", dr13.Item(rc13))) <> "" Then strtmp13 = dr13.Item(rc13)
                 sw.WriteLine(strtmp13)
             Next
             sw.WriteLine("EOR")
@@ -101,7 +101,7 @@ Module modsave
             For rc12 = 0 To intcols12 - 1
 
                 strtmp12 = ""
-                If (IIf(IsDBNull(dr12.Item(rc12)), "", dr12.Item(rc12))) <> "" Then strtmp12 = dr12.Item(rc12)
+                If CStr(IIf(IsDBNull(dr12.Item(rc12)), "", dr12.Item(rc12))) <> "" Then strtmp12 = dr12.Item(rc12)
                 sw.WriteLine(strtmp12)
             Next
             sw.WriteLine("EOR")
@@ -122,7 +122,7 @@ Module modsave
             For rc2 = 0 To intcols2 - 1
 
                 strtmp2 = ""
-                If (IIf(IsDBNull(dr12.Item(rc2)), "", dr12.Item(rc2))) <> "" Then strtmp2 = dr12.Item(rc2)
+                If CStr(IIf(IsDBNull(dr12.Item(rc2)), "", dr12.Item(rc2))) <> "" Then strtmp2 = dr12.Item(rc2)
                 sw.WriteLine(strtmp2)
             Next
             sw.WriteLine("EOR")
@@ -147,7 +147,7 @@ Module modsave
             For rc11 = 0 To intcols11 - 1
 
                 strtmp11 = ""
-                If (IIf(IsDBNull(dr11.Item(rc11)), "", dr11.Item(rc11))) <> "" Then strtmp11 = dr11.Item(rc11)
+                If CStr(IIf(IsDBNull(dr11.Item(rc11)), "", dr11.Item(rc11))) <> "" Then strtmp11 = dr11.Item(rc11)
                 sw.WriteLine(strtmp11)
             Next
             sw.WriteLine("EOR")
@@ -170,7 +170,7 @@ Module modsave
                 For rc10 = 0 To intcols10 - 1
 
                     strtmp10 = ""
-                    If (IIf(IsDBNull(dr10.Item(rc10)), "", dr10.Item(rc10))) <> "" Then strtmp10 = dr10.Item(rc10)
+                    If CStr(IIf(IsDBNull(dr10.Item(rc10)), "", dr10.Item(rc10))) <> "" Then strtmp10 = dr10.Item(rc10)
                     sw.WriteLine(strtmp10)
                 Next
                 sw.WriteLine("EOR")
@@ -192,7 +192,7 @@ Module modsave
             For rc10 = 0 To intcols10 - 1
 
                 strtmp10 = ""
-                If (IIf(IsDBNull(dr10.Item(rc10)), "", dr10.Item(rc10))) <> "" Then strtmp10 = dr10.Item(rc10)
+                If CStr(IIf(IsDBNull(dr10.Item(rc10)), "", dr10.Item(rc10))) <> "" Then strtmp10 = dr10.Item(rc10)
                 sw.WriteLine(strtmp10)
             Next
             sw.WriteLine("EOR")
@@ -213,7 +213,7 @@ Module modsave
             For rc9 = 0 To intcols9 - 1
 
                 strtmp9 = ""
-                If (IIf(IsDBNull(dr9.Item(rc9)), "", dr9.Item(rc9))) <> "" Then strtmp9 = dr9.Item(rc9)
+                If CStr(IIf(IsDBNull(dr9.Item(rc9)), "", dr9.Item(rc9))) <> "" Then strtmp9 = dr9.Item(rc9)
                 sw.WriteLine(strtmp9)
             Next
             sw.WriteLine("EOR")
@@ -244,7 +244,7 @@ Module modsave
             For rc8 = 2 To intcols8 - 1
                 strtmp8 = ""
 
-                If (IIf(IsDBNull(dr8.Item(rc8)), "", dr8.Item(rc8))) <> "" Then strtmp8 = dr8.Item(rc8)
+                If CStr(IIf(IsDBNull(dr8.Item(rc8)), "", dr8.Item(rc8))) <> "" Then strtmp8 = dr8.Item(rc8)
                 sw.WriteLine(strtmp8)
 
             Next
@@ -268,7 +268,7 @@ Module modsave
 
 
                 strtmp8 = ""
-                If (IIf(IsDBNull(dr8.Item(rc8)), "", dr8.Item(rc8))) <> "" Then strtmp8 = dr8.Item(rc8)
+                If CStr(IIf(IsDBNull(dr8.Item(rc8)), "", dr8.Item(rc8))) <> "" Then strtmp8 = dr8.Item(rc8)
                 sw.WriteLine(strtmp8)
 
             Next
@@ -291,7 +291,7 @@ Module modsave
             For rc7 = 0 To intcols7 - 1
 
                 strtmp7 = ""
-                If (IIf(IsDBNull(dr7.Item(rc7)), "", dr7.Item(rc7))) <> "" Then strtmp7 = dr7.Item(rc7)
+                If CStr(IIf(IsDBNull(dr7.Item(rc7)), "", dr7.Item(rc7))) <> "" Then strtmp7 = dr7.Item(rc7)
                 sw.WriteLine(strtmp7)
 
             Next
@@ -314,7 +314,7 @@ Module modsave
             For rc4 = 0 To intcols4 - 1
 
                 strtmp4 = ""
-                If (IIf(IsDBNull(dr4.Item(rc4)), "", dr4.Item(rc4))) <> "" Then strtmp4 = dr4.Item(rc4)
+                If CStr(IIf(IsDBNull(dr4.Item(rc4)), "", dr4.Item(rc4))) <> "" Then strtmp4 = dr4.Item(rc4)
                 sw.WriteLine(strtmp4)
 
             Next
@@ -339,7 +339,7 @@ Module modsave
 
 
                 strtmp2 = ""
-                If (IIf(IsDBNull(dr2.Item(rc2)), "", dr2.Item(rc2))) <> "" Then strtmp2 = dr2.Item(rc2)
+                If CStr(IIf(IsDBNull(dr2.Item(rc2)), "", dr2.Item(rc2))) <> "" Then strtmp2 = dr2.Item(rc2)
                 sw.WriteLine(strtmp2)
 
             Next
@@ -365,7 +365,7 @@ Module modsave
             For rc1 = 0 To intcols1 - 1
 
                 strtmp1 = ""
-                If (IIf(IsDBNull(dr1.Item(rc1)), "", dr1.Item(rc1))) <> "" Then strtmp1 = dr1.Item(rc1)
+                If CStr(IIf(IsDBNull(dr1.Item(rc1)), "", dr1.Item(rc1))) <> "" Then strtmp1 = dr1.Item(rc1)
                 sw.WriteLine(strtmp1)
             Next
             sw.WriteLine("EOR")
@@ -393,7 +393,7 @@ Module modsave
 
 
                 strtmp8 = ""
-                If (IIf(IsDBNull(dr8.Item(rc8)), "", dr8.Item(rc8))) <> "" Then strtmp8 = dr8.Item(rc8)
+                If CStr(IIf(IsDBNull(dr8.Item(rc8)), "", dr8.Item(rc8))) <> "" Then strtmp8 = dr8.Item(rc8)
                 sw.WriteLine(strtmp8)
 
             Next
@@ -419,7 +419,7 @@ Module modsave
 
 
                 strtmp7 = ""
-                If (IIf(IsDBNull(dr7.Item(rc7)), "", dr7.Item(rc7))) <> "" Then strtmp7 = dr7.Item(rc7)
+                If CStr(IIf(IsDBNull(dr7.Item(rc7)), "", dr7.Item(rc7))) <> "" Then strtmp7 = dr7.Item(rc7)
                 sw.WriteLine(strtmp7)
 
             Next
@@ -445,7 +445,7 @@ Module modsave
 
 
                 strtmp6 = ""
-                If (IIf(IsDBNull(dr6.Item(rc6)), "", dr6.Item(rc6))) <> "" Then strtmp6 = dr6.Item(rc6)
+                If CStr(IIf(IsDBNull(dr6.Item(rc6)), "", dr6.Item(rc6))) <> "" Then strtmp6 = dr6.Item(rc6)
                 sw.WriteLine(strtmp6)
 
             Next
@@ -471,7 +471,7 @@ Module modsave
 
 
                 strtmp5 = ""
-                If (IIf(IsDBNull(dr5.Item(rc5)), "", dr5.Item(rc5))) <> "" Then strtmp5 = dr5.Item(rc5)
+                If CStr(IIf(IsDBNull(dr5.Item(rc5)), "", dr5.Item(rc5))) <> "" Then strtmp5 = dr5.Item(rc5)
                 sw.WriteLine(strtmp5)
 
             Next
@@ -497,7 +497,7 @@ Module modsave
             For rc4 = 0 To intcols4 - 1
 
                 strtmp4 = ""
-                If (IIf(IsDBNull(dr4.Item(rc4)), "", dr4.Item(rc4))) <> "" Then strtmp4 = dr4.Item(rc4)
+                If CStr(IIf(IsDBNull(dr4.Item(rc4)), "", dr4.Item(rc4))) <> "" Then strtmp4 = dr4.Item(rc4)
                 sw.WriteLine(strtmp4)
 
             Next
@@ -521,7 +521,7 @@ Module modsave
             For rc3 = 0 To intcols3 - 1
 
                 strtmp3 = ""
-                If (IIf(IsDBNull(dr3.Item(rc3)), "", dr3.Item(rc3))) <> "" Then strtmp3 = dr3.Item(rc3)
+                If CStr(IIf(IsDBNull(dr3.Item(rc3)), "", dr3.Item(rc3))) <> "" Then strtmp3 = dr3.Item(rc3)
                 sw.WriteLine(strtmp3)
 
             Next
@@ -546,7 +546,7 @@ Module modsave
             For rc4 = 0 To intcols4 - 1
 
                 strtmp4 = ""
-                If (IIf(IsDBNull(dr4.Item(rc4)), "", dr4.Item(rc4))) <> "" Then strtmp4 = dr4.Item(rc4)
+                If CStr(IIf(IsDBNull(dr4.Item(rc4)), "", dr4.Item(rc4))) <> "" Then strtmp4 = dr4.Item(rc4)
                 sw.WriteLine(strtmp4)
 
             Next
@@ -571,7 +571,7 @@ Module modsave
             For rc5 = 0 To intcols5 - 1
 
                 strtmp5 = ""
-                If (IIf(IsDBNull(dr5.Item(rc5)), "", dr5.Item(rc5))) <> "" Then strtmp5 = dr5.Item(rc5)
+                If CStr(IIf(IsDBNull(dr5.Item(rc5)), "", dr5.Item(rc5))) <> "" Then strtmp5 = dr5.Item(rc5)
                 sw.WriteLine(strtmp5)
 
             Next
@@ -596,7 +596,7 @@ Module modsave
             For rc4 = 0 To intcols4 - 1
 
                 strtmp4 = ""
-                If (IIf(IsDBNull(dr4.Item(rc4)), "", dr4.Item(rc4))) <> "" Then strtmp4 = dr4.Item(rc4)
+                If CStr(IIf(IsDBNull(dr4.Item(rc4)), "", dr4.Item(rc4))) <> "" Then strtmp4 = dr4.Item(rc4)
 
                 sw.WriteLine(strtmp4)
 
@@ -621,7 +621,7 @@ Module modsave
             For rc3 = 0 To intcols3 - 1
 
                 strtmp3 = ""
-                If (IIf(IsDBNull(dr3.Item(rc3)), "", dr3.Item(rc3))) <> "" Then strtmp3 = dr3.Item(rc3)
+                If CStr(IIf(IsDBNull(dr3.Item(rc3)), "", dr3.Item(rc3))) <> "" Then strtmp3 = dr3.Item(rc3)
                 sw.WriteLine(strtmp3)
 
             Next
@@ -654,7 +654,7 @@ Module modsave
             For rc2 = 0 To intcols2 - 1
 
                 strtmp2 = ""
-                If (IIf(IsDBNull(dr2.Item(rc2)), "", dr2.Item(rc2))) <> "" Then strtmp2 = dr2.Item(rc2)
+                If CStr(IIf(IsDBNull(dr2.Item(rc2)), "", dr2.Item(rc2))) <> "" Then strtmp2 = dr2.Item(rc2)
                 sw.WriteLine(strtmp2)
 
             Next
@@ -794,7 +794,7 @@ Module modsave
             For rc4 = 2 To intcols4 - 1
 
                 strtmp4 = ""
-                If (IIf(IsDBNull(dr4.Item(rc4)), "", dr4.Item(rc4))) <> "" Then strtmp4 = dr4.Item(rc4)
+                If CStr(IIf(IsDBNull(dr4.Item(rc4)), "", dr4.Item(rc4))) <> "" Then strtmp4 = dr4.Item(rc4)
 
                 sw.WriteLine(strtmp4)
 
@@ -828,7 +828,7 @@ Module modsave
             For rc9 = 2 To intcols9 - 1
 
                 strtmp9 = ""
-                If (IIf(IsDBNull(dr9.Item(rc9)), "", dr9.Item(rc9))) <> "" Then strtmp9 = dr9.Item(rc9)
+                If CStr(IIf(IsDBNull(dr9.Item(rc9)), "", dr9.Item(rc9))) <> "" Then strtmp9 = dr9.Item(rc9)
 
                 sw.WriteLine(strtmp9)
 
@@ -866,7 +866,7 @@ Module modsave
             For rc10 = 2 To intcols10 - 1
 
                 strtmp10 = ""
-                If (IIf(IsDBNull(dr10.Item(rc10)), "", dr10.Item(rc10))) <> "" Then strtmp10 = dr10.Item(rc10)
+                If CStr(IIf(IsDBNull(dr10.Item(rc10)), "", dr10.Item(rc10))) <> "" Then strtmp10 = dr10.Item(rc10)
 
 
                 sw.WriteLine(strtmp10)
