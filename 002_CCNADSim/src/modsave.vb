@@ -221,7 +221,7 @@ Module modsave
                 strtmp = ""
                 ' A null or empty column is written as an empty line, so every record keeps the
                 ' same number of lines.
-                If IIf(IsDBNull(rstable(intvar)), "", rstable(intvar)) <> "" Then
+                If CStr(IIf(IsDBNull(rstable(intvar)), "", rstable(intvar))) <> "" Then
                     strtmp = CStr(rstable(intvar))
                 End If
                 sw.WriteLine(strtmp)
@@ -244,7 +244,7 @@ Module modsave
             Dim strtmp As String
             While intvar <= intrcount - 1
                 strtmp = ""
-                If IIf(IsDBNull(rstable(intvar)), "", rstable(intvar)) <> "" Then
+                If CStr(IIf(IsDBNull(rstable(intvar)), "", rstable(intvar))) <> "" Then
                     strtmp = CStr(rstable(intvar))
                 End If
                 sw.WriteLine(strtmp)
@@ -275,7 +275,7 @@ Module modsave
             While intvar <= intrcount - 1
 
                 strtmp = ""
-                If IIf(IsDBNull(rstable(intvar)), "", rstable(intvar)) <> "" Then
+                If CStr(IIf(IsDBNull(rstable(intvar)), "", rstable(intvar))) <> "" Then
                     strtmp = CStr(rstable(intvar))
 
                 End If
@@ -304,7 +304,7 @@ Module modsave
             While intvar <= intrcount - 1
 
                 strtmp = ""
-                If IIf(IsDBNull(rstable(intvar)), "", rstable(intvar)) <> "" Then
+                If CStr(IIf(IsDBNull(rstable(intvar)), "", rstable(intvar))) <> "" Then
                     strtmp = CStr(rstable(intvar))
 
                 End If
@@ -336,7 +336,7 @@ Module modsave
                 While intvar <= intrcount - 1
 
                     strtmp = ""
-                    If IIf(IsDBNull(rstable(intvar)), "", rstable(intvar)) <> "" Then
+                    If CStr(IIf(IsDBNull(rstable(intvar)), "", rstable(intvar))) <> "" Then
                         strtmp = CStr(rstable(intvar))
 
                     End If
@@ -366,7 +366,7 @@ Module modsave
             While intvar <= intrcount - 1
 
                 strtmp = ""
-                If IIf(IsDBNull(rstable(intvar)), "", rstable(intvar)) <> "" Then
+                If CStr(IIf(IsDBNull(rstable(intvar)), "", rstable(intvar))) <> "" Then
                     strtmp = CStr(rstable(intvar))
 
                 End If
@@ -393,7 +393,7 @@ Module modsave
             While intvar <= intrcount - 1
 
                 strtmp = ""
-                If IIf(IsDBNull(rstable(intvar)), "", rstable(intvar)) <> "" Then
+                If CStr(IIf(IsDBNull(rstable(intvar)), "", rstable(intvar))) <> "" Then
                     strtmp = CStr(rstable(intvar))
 
                 End If
@@ -430,7 +430,7 @@ Module modsave
             ' Records in this section have no EOR marker after them.
             While intvar <= intrcount - 1
                 strtmp = ""
-                If IIf(IsDBNull(rstable(intvar)), "", rstable(intvar)) <> "" Then
+                If CStr(IIf(IsDBNull(rstable(intvar)), "", rstable(intvar))) <> "" Then
                     strtmp = CStr(rstable(intvar))
 
                 End If
@@ -459,7 +459,7 @@ Module modsave
             While intvar <= intrcount - 1
 
                 strtmp = ""
-                If IIf(IsDBNull(rstable(intvar)), "", rstable(intvar)) <> "" Then
+                If CStr(IIf(IsDBNull(rstable(intvar)), "", rstable(intvar))) <> "" Then
                     strtmp = CStr(rstable(intvar))
 
                 End If
@@ -487,7 +487,7 @@ Module modsave
             While intvar <= intrcount - 1
 
                 strtmp = ""
-                If IIf(IsDBNull(rstable(intvar)), "", rstable(intvar)) <> "" Then
+                If CStr(IIf(IsDBNull(rstable(intvar)), "", rstable(intvar))) <> "" Then
                     strtmp = CStr(rstable(intvar))
 
                 End If
@@ -515,7 +515,7 @@ Module modsave
             While intvar <= intrcount - 1
 
                 strtmp = ""
-                If IIf(IsDBNull(rstable(intvar)), "", rstable(intvar)) <> "" Then
+                If CStr(IIf(IsDBNull(rstable(intvar)), "", rstable(intvar))) <> "" Then
                     strtmp = CStr(rstable(intvar))
 
                 End If
@@ -543,7 +543,7 @@ Module modsave
             While intvar <= intrcount - 1
 
                 strtmp = ""
-                If IIf(IsDBNull(rstable(intvar)), "", rstable(intvar)) <> "" Then
+                If CStr(IIf(IsDBNull(rstable(intvar)), "", rstable(intvar))) <> "" Then
                     strtmp = CStr(rstable(intvar))
 
                 End If
@@ -570,7 +570,7 @@ Module modsave
             While intvar <= intrcount - 1
 
                 strtmp = ""
-                If IIf(IsDBNull(rstable(intvar)), "", rstable(intvar)) <> "" Then
+                If CStr(IIf(IsDBNull(rstable(intvar)), "", rstable(intvar))) <> "" Then
                     strtmp = CStr(rstable(intvar))
 
                 End If
@@ -597,7 +597,7 @@ Module modsave
             While intvar <= intrcount - 1
 
                 strtmp = ""
-                If IIf(IsDBNull(rstable(intvar)), "", rstable(intvar)) <> "" Then
+                If CStr(IIf(IsDBNull(rstable(intvar)), "", rstable(intvar))) <> "" Then
                     strtmp = CStr(rstable(intvar))
 
                 End If
@@ -624,7 +624,7 @@ Module modsave
             While intvar <= intrcount - 1
 
                 strtmp = ""
-                If IIf(IsDBNull(rstable(intvar)), "", rstable(intvar)) <> "" Then
+                If CStr(IIf(IsDBNull(rstable(intvar)), "", rstable(intvar))) <> "" Then
                     strtmp = CStr(rstable(intvar))
 
                 End If
@@ -652,7 +652,7 @@ Module modsave
             While intvar <= intrcount - 1
 
                 strtmp = ""
-                If IIf(IsDBNull(rstable(intvar)), "", rstable(intvar)) <> "" Then
+                If CStr(IIf(IsDBNull(rstable(intvar)), "", rstable(intvar))) <> "" Then
                     strtmp = CStr(rstable(intvar))
 
                 End If
@@ -679,7 +679,7 @@ Module modsave
             While intvar <= intrcount - 1
 
                 strtmp = ""
-                If IIf(IsDBNull(rstable(intvar)), "", rstable(intvar)) <> "" Then
+                If CStr(IIf(IsDBNull(rstable(intvar)), "", rstable(intvar))) <> "" Then
                     strtmp = CStr(rstable(intvar))
 
                 End If
@@ -707,7 +707,7 @@ Module modsave
             While intvar <= intrcount - 1
 
                 strtmp = ""
-                If IIf(IsDBNull(rstable(intvar)), "", rstable(intvar)) <> "" Then
+                If CStr(IIf(IsDBNull(rstable(intvar)), "", rstable(intvar))) <> "" Then
                     strtmp = CStr(rstable(intvar))
 
                 End If
@@ -734,7 +734,7 @@ Module modsave
             While intvar <= intrcount - 1
 
                 strtmp = ""
-                If IIf(IsDBNull(rstable(intvar)), "", rstable(intvar)) <> "" Then
+                If CStr(IIf(IsDBNull(rstable(intvar)), "", rstable(intvar))) <> "" Then
                     strtmp = CStr(rstable(intvar))
 
                 End If
@@ -761,7 +761,7 @@ Module modsave
             While intvar <= intrcount - 1
 
                 strtmp = ""
-                If IIf(IsDBNull(rstable(intvar)), "", rstable(intvar)) <> "" Then
+                If CStr(IIf(IsDBNull(rstable(intvar)), "", rstable(intvar))) <> "" Then
                     strtmp = CStr(rstable(intvar))
 
                 End If
@@ -789,7 +789,7 @@ Module modsave
             While intvar <= intrcount - 1
 
                 strtmp = ""
-                If IIf(IsDBNull(rstable(intvar)), "", rstable(intvar)) <> "" Then
+                If CStr(IIf(IsDBNull(rstable(intvar)), "", rstable(intvar))) <> "" Then
                     strtmp = CStr(rstable(intvar))
 
                 End If
@@ -816,7 +816,7 @@ Module modsave
             While intvar <= intrcount - 1
 
                 strtmp = ""
-                If IIf(IsDBNull(rstable(intvar)), "", rstable(intvar)) <> "" Then
+                If CStr(IIf(IsDBNull(rstable(intvar)), "", rstable(intvar))) <> "" Then
                     strtmp = CStr(rstable(intvar))
 
                 End If
@@ -843,7 +843,7 @@ Module modsave
             While intvar <= intrcount - 1
 
                 strtmp = ""
-                If IIf(IsDBNull(rstable(intvar)), "", rstable(intvar)) <> "" Then
+                If CStr(IIf(IsDBNull(rstable(intvar)), "", rstable(intvar))) <> "" Then
                     strtmp = CStr(rstable(intvar))
 
                 End If
@@ -871,7 +871,7 @@ Module modsave
             While intvar <= intrcount - 1
 
                 strtmp = ""
-                If IIf(IsDBNull(rstable(intvar)), "", rstable(intvar)) <> "" Then
+                If CStr(IIf(IsDBNull(rstable(intvar)), "", rstable(intvar))) <> "" Then
                     strtmp = CStr(rstable(intvar))
 
                 End If
@@ -917,7 +917,7 @@ Module modsave
             intvar = 2
             While intvar <= intrcount - 1
                 strtmp = ""
-                If IIf(IsDBNull(rstable(intvar)), "", rstable(intvar)) <> "" Then
+                If CStr(IIf(IsDBNull(rstable(intvar)), "", rstable(intvar))) <> "" Then
                     strtmp = CStr(rstable(intvar))
 
                 End If
