@@ -66,10 +66,18 @@ Public Class GuiLabTests
         gui.cbocomumember.SelectedItem = "R1"
         Ui.Closing(Sub() Ui.Click(gui.trdevconf, Ui.Node(gui.trdevconf, "Save Running config to PC")))
         Assert.Equal(1, Db.Sql("select count(*) from Lab_DemoGUIAnswers where labind=1 and labsuccess<>0"))
+        ' A BGP neighbour, and a BGP network on the device numbered 12, are saved with the attempt.
+        Db.Sql("insert into bgp_negtbl(neg_ip,neg_asnum,ref) values('10.0.0.2',200,1)")
+        Db.Sql("insert into " & DordeRen.modciscocp.bgpdevtbl & "(dev_no,dev_name) values(12,'R12')")
+        Db.Sql("insert into " & DordeRen.modciscocp.bgpiptbl & "(ref,ip_add) values(12,'10.1.1.0')")
         ' Leaving the lab (View Lab) records it: completed, attempt saved under user_guiconf.
         f.mnuviewlab.PerformClick()
         Assert.Equal(1, Db.Sql("select count(*) from Lab_DemoGUIExercises where labind=1 and lab_completed<>0 and last_attempted<>0"))
         Assert.True(IO.File.Exists(IO.Path.Combine(Ui.Folder, "user_guiconf", CStr(Db.Sql("select lab_conf_filename from Lab_DemoGUIExercises where labind=1")))))
+        ' Loading the lab again loads that attempt, BGP rows included, under their own device number.
+        Ui.Closing(Sub() f.mnuloadlab.PerformClick())
+        Assert.Equal(1, Db.Sql("select count(*) from bgp_negtbl where neg_ip='10.0.0.2' and neg_asnum=200"))
+        Assert.Equal(12, Db.Sql("select dev_no from " & DordeRen.modciscocp.bgpdevtbl & " where dev_name='R12'"))
     End Sub
 
     ' A lab whose answers were all given in an earlier session, but whose completion was not yet recorded, is found
