@@ -37,7 +37,10 @@ Public Class ConsoleLabListTests
         Cli.Line(con, "")
         Cli.Line(con, "show clock")
         Assert.Equal(0, Db.Sql("select count(*) from Lab_DemoExercises where labind=1 and lab_completed<>0"))
+        ' A NAT pool, whose cells include numbers, is saved with the attempt.
+        Db.Sql("insert into nat_pool(pool_name,accesslist_num,dev_ref) values('lab',1,1)")
         Cli.Line(con, "enable")
+        Db.Sql("delete from nat_pool")
         Assert.Equal("R1>enable", IO.File.ReadAllLines(IO.Path.Combine(Ui.Folder, "user_conf", "console_lab1_demo_1.txt"))(0))
         Assert.True(IO.File.Exists(IO.Path.Combine(Ui.Folder, "user_conf", "console_lab1_demo_1.con")))
         Ui.Run(labs, "OnActivated", EventArgs.Empty)
