@@ -1,14 +1,9 @@
 Partial Module modciscocp
     Public Sub procto_accdatabase()
-        Try
-
-            ' All lookups in this module run on this one shared connection, so it must be opened
-            ' before any command is checked.
-            con = New OleDb.OleDbConnection("provider=microsoft.jet.oledb.4.0;Data Source=" & modsave.gstrpath & "\commandsbackup.mdb;Persist Security Info=True;Jet OLEDB:Database Password=DB_PASSWORD_PLACEHOLDER")
-            con.Open()
-        Catch ex As Exception
-            Throw
-        End Try
+        ' All lookups in this module run on this one shared connection, so it must be opened
+        ' before any command is checked.
+        con = New OleDb.OleDbConnection("provider=microsoft.jet.oledb.4.0;Data Source=" & modsave.gstrpath & "\commandsbackup.mdb;Persist Security Info=True;Jet OLEDB:Database Password=DB_PASSWORD_PLACEHOLDER")
+        con.Open()
     End Sub
 
     Public scmds(10) As String

@@ -165,14 +165,10 @@ Partial Module modciscocp
     Public intvlan_num As Integer
 
     Sub procto_accdatabase()
-        Try
-            ' An exception while opening is passed on to the caller, since every lookup
-            ' below uses con as open.
-            con = New OleDbConnection("provider=microsoft.jet.oledb.4.0;Data Source=" & gstrpath & "\commandsbackup.mdb;Persist Security Info=True;Jet OLEDB:Database Password=YOUR_DATABASE_PASSWORD")
-            con.Open()
-        Catch ex As Exception
-            Throw
-        End Try
+        ' An exception while opening is passed on to the caller, since every lookup
+        ' below uses con as open.
+        con = New OleDbConnection("provider=microsoft.jet.oledb.4.0;Data Source=" & gstrpath & "\commandsbackup.mdb;Persist Security Info=True;Jet OLEDB:Database Password=YOUR_DATABASE_PASSWORD")
+        con.Open()
     End Sub
     Function CheckValidate(ByVal strFindin As String) As Boolean
         Dim ip As Regex = New Regex("^(([01]?\d\d?|2[0-4]\d|25[0-5])\.){3}([01]?\d\d?|25[0-5]|2[0-4]\d)$")
