@@ -1,8 +1,8 @@
 Imports DordeRen
 Imports Xunit
 
-' The windows that no copy held: frmcomdel, frmaclrule, frmadduseraccount; and 003's IPv6 routing reached from the tree.
-Public Class GapFormTests
+' The delivery report, the ACL rule and user account editors of the task list, and the IPv6 static route list that the tree opens.
+Public Class TaskWindowTests
     Implements IDisposable
 
     Public Sub Dispose() Implements IDisposable.Dispose
