@@ -1,4 +1,4 @@
-' The two members that only 003_DordeRen/src/frmwirelesssimulator.3.vb holds, copied as they stand there.
+' The two members that only 003_DordeRen/src/frmwirelesssimulator.TreeNavigationAndSummaries.vb holds, copied as they stand there.
 Partial Public Class frmwirelesssimulator
     Inherits System.Windows.Forms.Form
 
