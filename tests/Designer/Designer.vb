@@ -4,7 +4,7 @@ Imports dllfornetdes
 
 ' Drives the network designer as a user does. Its handlers are Private, so they are called by name;
 ' each modal window they open (message box, input box, dialog) is answered in turn.
-Partial Public Class DesignerJobs
+Partial Public Class DesignerTests
     Implements IDisposable
 
     Private ReadOnly frm As frmdesmain = OpenDesigner()

@@ -1,8 +1,8 @@
 Imports Xunit
 Imports dllfornetdes
 
-' One test a job of the network designer, each started as a user starts it.
-Partial Public Class DesignerJobs
+' What the network designer does, each started as a user starts it.
+Partial Public Class DesignerTests
     <Fact>
     Public Sub OpensThroughClsnetdes()
         Assert.True(frm.Visible)
