@@ -1,9 +1,9 @@
 Imports System.Reflection
 Imports Xunit
 
-' The jobs of the main window, each started from its own button or menu item on frmnetsimmain as frmmain
+' What the main window starts, each from its own button or menu item, on frmnetsimmain as frmmain
 ' creates it once the licence check holds. Message boxes and dialogs are answered by Answering.
-Public Class MainWindowJobs
+Public Class MainWindowFeatureTests
 
     ' Runs act while a timer, which ticks inside each modal loop, answers every modal window of the given
     ' type (Mono's message box by default, whose text it keeps from msgbox_text); returns what it answered.

@@ -23,7 +23,7 @@ Public Class MainWindowTests
         For Each f In {"netsimconsolesim", "netsimguibased", "netsimnetwdes", "netsimnetessmanual", "certsim"}
             Assert.True(IO.File.Exists(IO.Path.Combine(CCNADSim.App_path(), f & ".jpg")), f)
         Next
-        Using frm = MainWindowJobs.MainWindow()
+        Using frm = MainWindowFeatureTests.MainWindow()
             Assert.NotNull(frm.PictureBox2.Image)
             ' Timer1 (the slideshow) starts once its four pictures have loaded.
             Assert.True(frm.Timer1.Enabled)
