@@ -13,8 +13,8 @@ Public Class MainWindowFeatureTests
             AddHandler t.Tick, Sub()
                                    For Each f In Application.OpenForms.Cast(Of Form)().ToList()
                                        If f.Modal AndAlso f.GetType().Name = kind AndAlso done.Add(f) Then
-                                           Dim text = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
-                                           seen.Add(If(text Is Nothing, f.Name, CStr(text.GetValue(f))))
+                                           Dim textField = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+                                           seen.Add(If(textField Is Nothing, f.Name, CStr(textField.GetValue(f))))
                                            f.DialogResult = answer
                                        End If
                                    Next
