@@ -1,7 +1,7 @@
 Imports System.IO
 Imports Xunit
 
-' The jobs of frmReg, frmEmail and frmPrint, run through their own buttons and options; their message boxes are
+' What frmReg, frmEmail and frmPrint do, run through their own buttons and options; their message boxes are
 ' answered by Ui.Closing.
 Public Class FormTests
     Implements IDisposable
