@@ -8,10 +8,10 @@ Friend Module Sim
 
     Function Open(Optional dev As Integer = 0) As frmciscocp
         blnbutendis = False
-        Dim f1 = CType(Ui.OpenCp(), frmciscocp)
+        Dim cp = CType(Ui.OpenCp(), frmciscocp)
         Db.Con = Function() con
-        Pick(f1, dev)
-        Return f1
+        Pick(cp, dev)
+        Return cp
     End Function
 
     ' Picks a device in the combo and configures it, as the user does.
