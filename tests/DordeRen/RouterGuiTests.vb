@@ -37,8 +37,7 @@ Public Class RouterGuiTests
     <Fact>
     Public Sub NetworkDiagramOpensAsDialogAndExitCloses()
         Dim cp As frmciscocp = Ui.OpenCp()
-        Dim texts = Ui.Closing(Sub() cp.cmdnetwdgm.PerformClick())
-        Assert.Equal({"frmnetworkdgm"}, texts)
+        Assert.Equal({"frmnetworkdgm"}, Ui.Closing(Sub() cp.cmdnetwdgm.PerformClick()))
         cp.butexit.PerformClick()
         Application.DoEvents()
         Assert.Null(Application.OpenForms("frmciscocp"))

@@ -56,8 +56,7 @@ Public Class FormTests
     <Fact>
     Public Sub PurchaseDeclinedGoesBackToDemo()
         Dim frm = ShowReg()
-        Dim texts = Ui.Closing(Sub() frm.optPurchase.Checked = True, Ui.Press(DialogResult.No))
-        Assert.StartsWith("You will be now directed to vendor.example", texts.Single())
+        Assert.StartsWith("You will be now directed to vendor.example", Ui.Closing(Sub() frm.optPurchase.Checked = True, Ui.Press(DialogResult.No)).Single())
         Assert.True(frm.optDemo.Checked)
     End Sub
 
@@ -96,8 +95,7 @@ Public Class FormTests
         Assert.False(IO.File.Exists(file))
         frm.TextBox2.Text = "user@mail.example"
         Assert.StartsWith("Details written to file", Ui.Closing(Sub() frm.cmdPrintFile.PerformClick(), Ui.Press(DialogResult.No)).Single())
-        Dim text = IO.File.ReadAllText(file)
-        Assert.Contains("E-mail ID:user@mail.example" & vbCrLf & "Order Reference Number:ORD-1" & vbCrLf & "Product ID:PID42", text)
+        Assert.Contains("E-mail ID:user@mail.example" & vbCrLf & "Order Reference Number:ORD-1" & vbCrLf & "Product ID:PID42", IO.File.ReadAllText(file))
     End Sub
 
     <Fact>
