@@ -36,8 +36,7 @@ Public Class TaskTests
         r.txtaclnum.Text = "10" : r.cboaction.Text = "deny" : r.txtsource.Text = "192.168.1.0" : r.txtsourcemask.Text = "0.0.0.255"
         Assert.Empty(Click(r, "butok"))
         Assert.Equal({"10|True|192.168.1.0|0.0.0.255|1"}, Db.Rows("select accesslist_num, deny, ip, wildcard_mask, ref_devce from access_list"))
-        Dim a = Form(Of frmadditionaltask)()
-        Assert.Equal("10", Convert.ToString(a.dgdeviceprop.Rows(0).Cells(0).Value))
+        Assert.Equal("10", Convert.ToString(Form(Of frmadditionaltask)().dgdeviceprop.Rows(0).Cells(0).Value))
     End Sub
 
     <Fact>
