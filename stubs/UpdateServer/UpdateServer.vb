@@ -29,7 +29,7 @@ Public Class UpdateServer
             ctx.Response.ContentLength64 = data.Length
             ctx.Response.OutputStream.Write(data, 0, data.Length)
         Else
-            ctx.Response.StatusCode = 404
+            ctx.Response.StatusCode = HttpStatusCode.NotFound
         End If
         ctx.Response.Close()
     End Sub
