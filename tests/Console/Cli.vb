@@ -33,7 +33,7 @@ Friend NotInheritable Class Cli
 
     ' Types a line at the prompt and presses a key (Enter unless given; a control character as Ctrl and its
     ' letter). Returns the text the key added.
-    Shared Function Line(frm As Form, text As String, Optional key As Char = ChrW(13)) As String
+    Shared Function Line(frm As Form, text As String, Optional key As Char = ControlChars.Cr) As String
         If text <> "" Then Send(frm, "type", text)
         Dim before = Box(frm).Text.Length
         If key >= " "c Then Send(frm, "type", key) Else Send(frm, "key", If(key = vbCr, "Return", "ctrl+" & ChrW(AscW(key) + 96)))
