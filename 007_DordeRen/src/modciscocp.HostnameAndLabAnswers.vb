@@ -18,12 +18,12 @@ Partial Module modciscocp
             For Each col As DataColumn In dt.Columns
                 If StrComp(col.ColumnName, strdevname, vbTextCompare) = 0 Then
                     strhostname = row(col)
-                    GoTo lab
+                    GoTo done
                 End If
             Next
             Exit For
         Next
-lab:    fetchhostname = strhostname
+done:   fetchhostname = strhostname
     End Function
     ''' <summary>
     ''' Column 1 of the device table is the name; an unknown number gives "".
