@@ -21,7 +21,7 @@ Partial Module modcon
             acllname = CStr(rd.Item(0))
             inaclname = CStr(rd.Item(1))
             outaclname = CStr(rd.Item(2))
-            If CStr(acllname) = CStr(inaclname) Then
+            If acllname = inaclname Then
                 nxt = False
             End If
         End If
@@ -56,7 +56,7 @@ Partial Module modcon
                     Dim frotrd As OleDbDataReader = frotcmd.ExecuteReader
                     ' An "ip" entry with no Protocol_match rows matches any command; other
                     ' protocols must list scmds(0) in column 2.
-                    If (frotrd.HasRows = False) And CStr(prt) = CStr("ip") Then
+                    If (frotrd.HasRows = False) And prt = "ip" Then
                         nt = True
                     End If
                     While frotrd.Read()
@@ -115,7 +115,7 @@ Partial Module modcon
     Private Function check_aclname_match(ByVal straclname As String, ByVal strsrcaclname As String, ByVal devid As Integer) As Boolean
         Dim nxt As Boolean = False
         Dim aclintvalue As Integer
-        If CStr(straclname) = CStr("n") Then
+        If straclname = "n" Then
             Dim aclnamecmd As New OleDbCommand("select * from Namd_Aclist where acl_name=? and ref_dev=" & devid, con)
             aclnamecmd.Parameters.AddWithValue("?", If(strsrcaclname, ""))
             Dim aclnamerd As OleDbDataReader = aclnamecmd.ExecuteReader
@@ -123,7 +123,7 @@ Partial Module modcon
                 nxt = True
             End If
             aclnamerd.Close()
-        ElseIf CStr(straclname) = CStr("e") Then
+        ElseIf straclname = "e" Then
             ' Extended lists are numbered, so a non-numeric name makes CInt throw here.
             aclintvalue = CInt(strsrcaclname)
             Dim aclnamecmd As New OleDbCommand("select * from Ext_Aclist where acl_num =" & aclintvalue & " and ref_device =" & devid, con)
@@ -214,7 +214,7 @@ Partial Module modcon
             rd.Read()
             Dim srcmapname As String = CStr(rd.Item(1))
             Dim vpnintkmobn As String = CStr(rd.Item(9))
-            If CStr(srcmapname) = CStr(vpnintkmobn) Then
+            If srcmapname = vpnintkmobn Then
                 Dim vpnintname As String = CStr(rd.Item(5))
                 counter = True
             Else
@@ -256,13 +256,13 @@ Partial Module modcon
             miscrd.Close()
             Dim boolaclnamematch As Boolean = check_aclname_match(straclname, strsrcaclname, srcdevid)
             Dim boolsrcmapnamematch As Boolean
-            If (strsrctrnssetname <> CStr("") And strsrctrnssetname <> CStr("UA")) Then
+            If (strsrctrnssetname <> "" And strsrctrnssetname <> "UA") Then
                 boolsrcmapnamematch = check_transformsetmatch(strsrctrnssetname, srcdevid)
             Else
                 boolsrcmapnamematch = False
             End If
             Dim boolstrpeeraddmatch As Boolean
-            If strsrcpeeradd <> CStr("") And strsrcpeeradd <> CStr("UA") Then
+            If strsrcpeeradd <> "" And strsrcpeeradd <> "UA" Then
                 boolstrpeeraddmatch = check_peeradd_match(strsrcpeeradd, srcdevid)
             Else
                 boolstrpeeraddmatch = False
@@ -332,9 +332,9 @@ Partial Module modcon
                 trnsrd.Close()
                 ' The destination map is used only when its map_name equals column 9. If they
                 ' differ, the tunnel is rejected.
-                If destvpnmapname = CStr(destkeepalivemapname) Then
+                If destvpnmapname = destkeepalivemapname Then
                     bool_aclnamematch = check_aclname_match(dstaclname, destvpnaclname, desdevid)
-                    If (destpeeraddress <> CStr("") And destpeeraddress <> CStr("UA")) Then
+                    If (destpeeraddress <> "" And destpeeraddress <> "UA") Then
                         bool_destmapnamematch = check_peeradd_match(destpeeraddress, desdevid)
                     Else
                         bool_destmapnamematch = False
@@ -351,13 +351,13 @@ Partial Module modcon
             End If
             Dim countr As Boolean = check_isakmppolicy(srcdevid, desdevid)
             Dim bool_checktransformset As Boolean
-            If (desttransformset <> CStr("") And desttransformset <> CStr("UA")) Then
+            If (desttransformset <> "" And desttransformset <> "UA") Then
                 bool_checktransformset = check_transformset(srcdevid, desdevid)
             Else
                 bool_checktransformset = False
             End If
             ' Both ends must also use the same crypto map name and the same ISAKMP policy fields.
-            If countr And bool_checktransformset And bool_aclnamematch And bool_destmapnamematch And bool_checktransformset And CStr(destvpnmapname) = CStr(strsrcmapname) And bool_peeraddresswithsrcvpn Then
+            If countr And bool_checktransformset And bool_aclnamematch And bool_destmapnamematch And bool_checktransformset And destvpnmapname = strsrcmapname And bool_peeraddresswithsrcvpn Then
                 nxt = True
             Else
                 nxt = False
@@ -391,7 +391,7 @@ Partial Module modcon
         While rd.Read()
             rdip = CStr(rd.Item(0))
             rdintcmd = CStr(rd.Item(1))
-            If strpeeradd = CStr(rdip) And UCase(rdintcmd) = UCase(vpnintname) Then
+            If strpeeradd = rdip And UCase(rdintcmd) = UCase(vpnintname) Then
                 counter = True
                 Exit While
             End If
@@ -421,7 +421,7 @@ Partial Module modcon
         While rd.Read()
             rdip = CStr(rd.Item(0))
             rdintcmd = CStr(rd.Item(1))
-            If strpeeradd = CStr(rdip) And UCase(rdintcmd) = UCase(vpnintname) Then
+            If strpeeradd = rdip And UCase(rdintcmd) = UCase(vpnintname) Then
                 counter = True
                 Exit While
             End If
