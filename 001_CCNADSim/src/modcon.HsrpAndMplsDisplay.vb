@@ -679,7 +679,7 @@ Partial Module modcon
                     ReDim Preserve stripaddarr(UBound(stripaddarr) + 1)
                     ' Widths 11, 14, 22 and 22 line up with the header. A longer field makes Space
                     ' throw.
-                    strline = strline & strneglabel & Space(11 - Len(CStr(strneglabel))) & strremotelabel & Space(14 - Len(CStr(strremotelabel))) & strmask & Space(22 - Len(strmask)) & strintname & Space(22 - Len(strintname)) & strnegip & vbCrLf
+                    strline = strline & strneglabel & Space(11 - Len(strneglabel)) & strremotelabel & Space(14 - Len(strremotelabel)) & strmask & Space(22 - Len(strmask)) & strintname & Space(22 - Len(strintname)) & strnegip & vbCrLf
                 End If
             End If
         End While
