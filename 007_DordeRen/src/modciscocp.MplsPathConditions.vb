@@ -180,7 +180,7 @@ Partial Module modciscocp
                     Dim nexthop_ipaddress As String = resl.Item(1)
                     devname = resl.Item(2)
                 End If
-                If resl.Item(1) <> nexthop_ip And resl.Item(1) <> CStr("UA") And resl.Item(1) <> "" And StrComp(resl.Item(1), "Unassigned", vbTextCompare) <> 0 And blnmplsen = True Then
+                If resl.Item(1) <> nexthop_ip And resl.Item(1) <> "UA" And resl.Item(1) <> "" And StrComp(resl.Item(1), "Unassigned", vbTextCompare) <> 0 And blnmplsen = True Then
                     If InStr(UCase(devname), "LOOPBACK") = 0 Then
                         IpAddress(m) = resl.Item(1)
                         m = m + 1

@@ -16,7 +16,7 @@ Partial Module modciscocp
         i = ipaddress(k)
         Dim cmd = New OleDbCommand("SELECT [" & rdevtble & "].[dev_name], [" & riptbl & "].[ip] FROM " & rdevtble & " INNER JOIN " & riptbl & " ON [" & rdevtble & "].[dev_no]=[" & _
                                                                                          riptbl & "].[ref] where [" & riptbl & "].[ip] = ?", con)
-        cmd.Parameters.AddWithValue("?", CStr(i))
+        cmd.Parameters.AddWithValue("?", i)
         rcd = cmd.ExecuteReader()
         If rcd.HasRows Then
             rcd.Read()
@@ -65,7 +65,7 @@ Partial Module modciscocp
 
         cmd = New OleDbCommand("SELECT [" & rdevtble & "].[dev_name], [" & riptbl & "].[ip] FROM " & rdevtble & " INNER JOIN " & riptbl & " ON [" & rdevtble & "].[dev_no]=[" & _
                                                                                              riptbl & "].[ref] where [" & riptbl & "].[ip] = ?", con)
-        cmd.Parameters.AddWithValue("?", CStr(i))
+        cmd.Parameters.AddWithValue("?", i)
         rcd = cmd.ExecuteReader()
         If rcd.HasRows Then
             rcd.Read()
