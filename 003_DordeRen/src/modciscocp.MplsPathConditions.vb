@@ -21,7 +21,7 @@ Partial Module modciscocp
         cmd = New OleDbCommand(strsql, con)
         ' OleDb binds ? placeholders by position and ignores the names, so AddWithValue calls must
         ' follow the order of ? in the SQL.
-        cmd.Parameters.AddWithValue("@ip", CStr(k1))
+        cmd.Parameters.AddWithValue("@ip", k1)
         rsippath = cmd.ExecuteReader
         If rsippath.HasRows Then
             rsippath.Read()

@@ -263,8 +263,8 @@ Partial Module modciscocp
                         ' Overwritten on every row, so after the loop sta_dev comes from the
                         ' matching row or, without a match, from the last row read.
                         sta_dev = CStr(ipv61_reader(2))
-                        If (CStr(c_intname) <> "UA" And CStr(c_nxthopip) <> "UA") Then
-                            If UCase(CStr(ipv61_reader(0))) = UCase(CStr(strintname)) Then
+                        If (c_intname <> "UA" And c_nxthopip <> "UA") Then
+                            If UCase(CStr(ipv61_reader(0))) = UCase(strintname) Then
                                 v_currentdevice_nxthop_bit = True
                                 stnxthopip = c_nxthopip
                                 Exit While
