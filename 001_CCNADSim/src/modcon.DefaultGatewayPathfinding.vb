@@ -810,7 +810,7 @@ nextdev1:
         Dim devnum = functoret_devnumfrom_routdevtable(deviceused)
         ' First pass: for each MPLS-enabled interface that has a neighbor, counts the prefixes
         ' reached through that neighbor.
-        cmd = New OleDb.OleDbCommand("select int_name,next_hop_devname,next_hopip from " + riptbl + " where ref=" + CInt(devnum).ToString + " and next_hop_devname<>'UA'", con)
+        cmd = New OleDb.OleDbCommand("select int_name,next_hop_devname,next_hopip from " + riptbl + " where ref=" + devnum.ToString + " and next_hop_devname<>'UA'", con)
         dr = cmd.ExecuteReader
         Dim tmpcntrforipce As Integer = 0
         While dr.Read
@@ -825,7 +825,7 @@ nextdev1:
         dr.Close()
 
         ' This router's own networks are stored in stripaddarr but never added to the count.
-        cmd = New OleDb.OleDbCommand("select ip,mask from " + riptbl + " where ref=" + CInt(devnum).ToString + " and ip<>'UA'", con)
+        cmd = New OleDb.OleDbCommand("select ip,mask from " + riptbl + " where ref=" + devnum.ToString + " and ip<>'UA'", con)
         dr = cmd.ExecuteReader
         Dim stmptblmask As String = ""
         While dr.Read

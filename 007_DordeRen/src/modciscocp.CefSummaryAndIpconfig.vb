@@ -19,7 +19,7 @@ Partial Module modciscocp
         Dim devnum = functoret_devnumfrom_routdevtable(deviceused)
         ' First pass: for each MPLS-enabled interface that has a neighbor, counts the prefixes
         ' reached through that neighbor.
-        cmd = New OleDb.OleDbCommand("select int_name,next_hop_devname,next_hopip from " + riptbl + " where ref=" + CInt(devnum).ToString + " and next_hop_devname<>'UA'", con)
+        cmd = New OleDb.OleDbCommand("select int_name,next_hop_devname,next_hopip from " + riptbl + " where ref=" + devnum.ToString + " and next_hop_devname<>'UA'", con)
         dr = cmd.ExecuteReader
         Dim tmpcntrforipce As Integer = 0
         While dr.Read
@@ -34,7 +34,7 @@ Partial Module modciscocp
         dr.Close()
 
         ' This router's own networks are stored in stripaddarr but never added to the count.
-        cmd = New OleDb.OleDbCommand("select ip,mask from " + riptbl + " where ref=" + CInt(devnum).ToString + " and ip<>'UA'", con)
+        cmd = New OleDb.OleDbCommand("select ip,mask from " + riptbl + " where ref=" + devnum.ToString + " and ip<>'UA'", con)
         dr = cmd.ExecuteReader
         Dim stmptblmask As String = ""
         While dr.Read
@@ -72,7 +72,7 @@ Partial Module modciscocp
 
         Dim dr As OleDb.OleDbDataReader
         Dim cmd As OleDb.OleDbCommand
-        cmd = New OleDb.OleDbCommand("select int_name,next_hop_devname,next_hopip from " + riptbl + " where ref=" + CInt(devnum).ToString + " and next_hop_devname<>'UA'", con)
+        cmd = New OleDb.OleDbCommand("select int_name,next_hop_devname,next_hopip from " + riptbl + " where ref=" + devnum.ToString + " and next_hop_devname<>'UA'", con)
         dr = cmd.ExecuteReader
         Dim ipintname As String
         While dr.Read
@@ -115,7 +115,7 @@ Partial Module modciscocp
         Dim dr As OleDb.OleDbDataReader
         Dim cmd As OleDb.OleDbCommand
         Dim strpcip, strpcmask As String
-        cmd = New OleDb.OleDbCommand("select int_name,ip,mask from " + riptbl + " where ref=" + CInt(devnum).ToString + " and ip<>'UA'", con)
+        cmd = New OleDb.OleDbCommand("select int_name,ip,mask from " + riptbl + " where ref=" + devnum.ToString + " and ip<>'UA'", con)
         dr = cmd.ExecuteReader
         Dim tmpcntr As Integer
         While dr.Read
@@ -168,7 +168,7 @@ Partial Module modciscocp
         ' Columns are read by position: 2 int_name, 3 ip, 4 mask, 5 next_hop_devname, so
         ' reordering the table's columns changes what is read. The neighbor's address on the link
         ' back to this router is excluded.
-        cmd = New OleDb.OleDbCommand("select * from " + riptbl + " where ref=" + CInt(devnum).ToString + " and ip<>?", con)
+        cmd = New OleDb.OleDbCommand("select * from " + riptbl + " where ref=" + devnum.ToString + " and ip<>?", con)
         cmd.Parameters.AddWithValue("@ip", If(strnegip, ""))
         dr = cmd.ExecuteReader
         While dr.Read
@@ -273,7 +273,7 @@ jumphere:
         Dim dr1 As OleDb.OleDbDataReader
         ' Without ORDER BY, the interface shown is whichever row with an address the database
         ' returns first.
-        cmd1 = New OleDb.OleDbCommand("select ip,mask,mac_addr from " + riptbl + " where ref=" + CInt(devNum).ToString + " and ip<>'UA'", con)
+        cmd1 = New OleDb.OleDbCommand("select ip,mask,mac_addr from " + riptbl + " where ref=" + devNum.ToString + " and ip<>'UA'", con)
         dr1 = cmd1.ExecuteReader
         If dr1.HasRows Then
             dr1.Read()
@@ -307,7 +307,7 @@ jumphere:
             Dim nxthopdevname As String = ""
             Dim dr1 As OleDb.OleDbDataReader
             Dim cmd2 As OleDb.OleDbCommand
-            cmd2 = New OleDb.OleDbCommand("select next_hop_devname from " + riptbl + " where ref=" + CInt(devnum).ToString + " and next_hop_devname<>'UA'", con)
+            cmd2 = New OleDb.OleDbCommand("select next_hop_devname from " + riptbl + " where ref=" + devnum.ToString + " and next_hop_devname<>'UA'", con)
             dr1 = cmd2.ExecuteReader
             If dr1.HasRows Then
                 dr1.Read()
@@ -407,14 +407,14 @@ jump1:
         Dim devnum = fetchdeviceid()
         If devcat = "Wireless PC" Then
             devInterface = "Wireless0"
-            Dim cmd = New OleDb.OleDbCommand("update " + riptbl + " set ip='UA' , mask='UA' where ref=" + CInt(devnum).ToString + " and int_name='" + devInterface + "'", con)
+            Dim cmd = New OleDb.OleDbCommand("update " + riptbl + " set ip='UA' , mask='UA' where ref=" + devnum.ToString + " and int_name='" + devInterface + "'", con)
             tmncntr = cmd.ExecuteNonQuery
             Dim cmd1 = New OleDb.OleDbCommand("delete * from pcipv4prop where hostname=? and interfacetype='" + devInterface + "'", con)
             cmd1.Parameters.AddWithValue("@hostname", If(deviceused, ""))
             tmncntr = cmd1.ExecuteNonQuery
         ElseIf devcat = "PC" Then
             devInterface = "Ethernet0"
-            Dim cmd = New OleDb.OleDbCommand("update " + riptbl + " set ip='UA' , mask='UA' where ref=" + CInt(devnum).ToString + " and int_name='" + devInterface + "'", con)
+            Dim cmd = New OleDb.OleDbCommand("update " + riptbl + " set ip='UA' , mask='UA' where ref=" + devnum.ToString + " and int_name='" + devInterface + "'", con)
             tmncntr = cmd.ExecuteNonQuery
             Dim cmd1 = New OleDb.OleDbCommand("delete * from pcipv4prop where hostname=? and interfacetype='" + devInterface + "'", con)
             cmd1.Parameters.AddWithValue("@hostname", If(deviceused, ""))
