@@ -279,7 +279,7 @@ Partial Public Class frmdesmain
             Y = useddev(1, rec)
             ' Draws the label at the dragged device's end. The second call below draws the peer's
             ' end with the two indices swapped.
-            drawlbl_move(line_no, CInt(rec), CInt(k), Strconnected_interface, x, Y, strconnected_ip, Strconnected_subnet)
+            drawlbl_move(line_no, rec, k, Strconnected_interface, x, Y, strconnected_ip, Strconnected_subnet)
 
 
             host_name = useddev(3, k)
@@ -318,7 +318,7 @@ Partial Public Class frmdesmain
         End If
         x = useddev(0, k)
         Y = useddev(1, k)
-        drawlbl_move(line_no, CInt(k), CInt(rec), Strconnected_interface, x, Y, strconnected_ip, Strconnected_subnet)
+        drawlbl_move(line_no, k, rec, Strconnected_interface, x, Y, strconnected_ip, Strconnected_subnet)
 
     End Sub
     Private Function fetch_linestartx_endx(ByVal line_no As Integer) As String
