@@ -5,11 +5,7 @@ Imports System.Reflection
 Friend NotInheritable Class LabManual
     ' The named destination the viewer of form f was sent to.
     Shared Function Dest(f As Form) As String
-        Dim pdf = All(f).OfType(Of AxAcroPDFLib.AxAcroPDF).First()
+        Dim pdf = Ui.Inner(f).OfType(Of AxAcroPDFLib.AxAcroPDF).First()
         Return CStr(GetType(AxAcroPDFLib.AxAcroPDF).GetField("strdest", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(pdf))
-    End Function
-
-    Private Shared Function All(c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(All(x)))
     End Function
 End Class
