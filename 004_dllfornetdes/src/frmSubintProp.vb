@@ -14,12 +14,12 @@ Public Class frmSubintProp
             rem_int_state.Parameters.AddWithValue("@interfacetype", rem_int_sel)
             Dim que_result As OleDbDataReader = rem_int_state.ExecuteReader
 
-            Dim frml As frmremcon = New frmremcon
+            Dim frml As frmremcon = Application.OpenForms("frmremcon")
             If (Not que_result.HasRows) Then
-                frml.lstRemInt.Items.Remove(frml.lstRemInt.SelectedIndex)
+                frml.lstRemInt.Items.RemoveAt(frml.lstRemInt.SelectedIndex)
 
             Else
-                frml.lstRemInt.SelectedItem(frml.lstRemInt.SelectedIndex) = False
+                frml.lstRemInt.SetSelected(frml.lstRemInt.SelectedIndex, False)
 
 
             End If
@@ -170,7 +170,7 @@ Public Class frmSubintProp
 
         'Remove the Connected interface from LIST
         Dim selectedindex As Integer = lstintname.SelectedIndex
-        lstintname.Items.Remove(selectedindex)
+        lstintname.Items.RemoveAt(selectedindex)
         lstcondevname.Items.Remove(selectedindex)
         lstintsubif.Items.Remove(selectedindex)
 

@@ -111,26 +111,48 @@ Partial Public Class DesignerTests
     Public Sub RemovesASubinterfaceConnectionThroughFrmSubintProp()
         PlaceDevices(frm)
         Connect(frm, "Frame Relay", 100, 100, "Serial0/0", 300, 100, "Serial0/0")
+        Dim listed As New List(Of String)
         Dim subint = Sub(f As Form)
                          Dim sp = CType(f, frmSubintProp)
                          sp.lstintname.SelectedItem = "Serial0/0.1"
                          sp.cmdremove.PerformClick()
+                         listed.AddRange(sp.lstintname.Items.Cast(Of String))
                          sp.cmdclose.PerformClick()
                      End Sub
         Dim remove = Sub(f As Form)
                          Dim rc = CType(f, frmremcon)
                          rc.lstRemInt.SelectedItem = "Serial0/0"
                          Ui.Run(rc, "lstRemInt_Click", rc.lstRemInt, EventArgs.Empty)
+                         listed.AddRange(rc.lstRemInt.Items.Cast(Of String))
                          rc.cmdclose.PerformClick()
                      End Sub
         Assert.Equal(2, Db.Rows("select * from sub_int_det").Count)
         Mouse(frm, MouseButtons.Right, 110, 110)
         frm.popupmenu.Close()
         Answering(Sub() frm.mnuremcon.PerformClick(), remove, subint, Ui.Press(DialogResult.OK))
+        Assert.Equal({"R2", "Serial0/0.1"}, listed)
         Assert.Empty(Db.Rows("select * from sub_int_det"))
         Assert.Empty(Db.Rows("select * from ip where connected = true"))
         Assert.Equal(0, ModNwDes.ln)
         Assert.Empty(frm.ShapeCon.Shapes)
+    End Sub
+
+    <Fact>
+    Public Sub ClosingTheSubinterfaceDialogKeepsTheStillConnectedInterfaceListed()
+        PlaceDevices(frm)
+        Connect(frm, "Frame Relay", 100, 100, "Serial0/0", 300, 100, "Serial0/0")
+        Dim listed As New List(Of String)
+        Dim remove = Sub(f As Form)
+                         Dim rc = CType(f, frmremcon)
+                         rc.lstRemInt.SelectedItem = "Serial0/0"
+                         Ui.Run(rc, "lstRemInt_Click", rc.lstRemInt, EventArgs.Empty)
+                         listed.AddRange(rc.lstRemInt.Items.Cast(Of String).Append(rc.lstRemInt.Text))
+                         rc.cmdclose.PerformClick()
+                     End Sub
+        Mouse(frm, MouseButtons.Right, 110, 110)
+        frm.popupmenu.Close()
+        Answering(Sub() frm.mnuremcon.PerformClick(), remove, Sub(f) CType(f, frmSubintProp).cmdclose.PerformClick())
+        Assert.Equal({"Serial0/0", ""}, listed)
     End Sub
 
     <Fact>
