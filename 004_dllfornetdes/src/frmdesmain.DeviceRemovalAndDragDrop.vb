@@ -210,7 +210,7 @@ Partial Public Class frmdesmain
                     move_drawint(lineno, devicenet)
 
                     'Align the lines with the dashed line remove
-                    For i As Integer = 0 To UBound(Line1) - 1
+                    For i As Integer = lineno - 1 To UBound(Line1) - 1
                         If Line1(i + 1) IsNot Nothing Then
                             Line1(i).X1 = Line1(i + 1).X1
                             Line1(i).X2 = Line1(i + 1).X2

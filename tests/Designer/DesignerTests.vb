@@ -156,6 +156,19 @@ Partial Public Class DesignerTests
     End Sub
 
     <Fact>
+    Public Sub RemovesADeviceWhoseSubinterfaceLineFollowsAnotherLine()
+        PlaceDevices(frm)
+        Connect(frm, "Ethernet", 100, 100, "FastEthernet0/0", 200, 300, "FastEthernet0/1")
+        Connect(frm, "Frame Relay", 100, 100, "Serial0/0", 300, 100, "Serial0/0")
+        Mouse(frm, MouseButtons.Right, 310, 110)
+        frm.popupmenu.Close()
+        Answering(Sub() frm.mnuremdev.PerformClick(), Ui.Press(DialogResult.Yes), Ui.Press(DialogResult.OK))
+        Assert.Equal(1, ModNwDes.ln)
+        Assert.Equal({110, 110, 210, 310}, {frm.Line1(0).X1, frm.Line1(0).Y1, frm.Line1(0).X2, frm.Line1(0).Y2})
+        Assert.Equal(Color.Black, frm.Line1(0).BorderColor)
+    End Sub
+
+    <Fact>
     Public Sub RemovesADevice()
         PlaceDevices(frm)
         Connect(frm, "Serial", 100, 100, "Serial0/0", 300, 100, "Serial0/0")
