@@ -570,7 +570,7 @@ Partial Public Class frmdesmain
                         If MsgBox("Please select the appropriate place to make the Connection." & vbCrLf & "Click on Cancel to cancel this connection", MsgBoxStyle.OkCancel, "Improper Selection") = MsgBoxResult.Cancel Then
                             conmove = False
                             picnetwork.Controls.Remove(ShapeCon)
-                            ShapeCon.Shapes.Remove(Line1(ln))
+                            ShapeCon.Shapes.Remove(Line1(ln - 1))
                             ln = ln - 1
                             ReDim Preserve Line1(ln)
 

@@ -169,6 +169,15 @@ Partial Public Class DesignerTests
     End Sub
 
     <Fact>
+    Public Sub CancelsAConnectionTakenToAnImproperPlace()
+        PlaceDevices(frm)
+        Drop(frm, "Serial", 110, 110, Pick("Serial0/0"))
+        Mouse(frm, MouseButtons.Left, 600, 400, Ui.Press(DialogResult.Cancel))
+        Assert.Equal(0, ModNwDes.ln)
+        Assert.Empty(frm.ShapeCon.Shapes)
+    End Sub
+
+    <Fact>
     Public Sub RemovesADevice()
         PlaceDevices(frm)
         Connect(frm, "Serial", 100, 100, "Serial0/0", 300, 100, "Serial0/0")
