@@ -323,16 +323,15 @@ Partial Module modciscocp
         Return v_samip
     End Function
     ''' <summary>
-    ''' The destination is always cut to 64 bits while the prefix is cut to stdesmask bits. With
-    ''' length 64 both sides give 64 characters. With any other length the cut strings differ in
-    ''' size and cannot compare equal, provided each binary form is at least that long. CInt throws
-    ''' when stdesmask is not numeric.
+    ''' Both the destination and the prefix are cut to stdesmask bits, so a /48 route matches a
+    ''' destination whose first 48 bits equal the prefix's. CInt throws when stdesmask is not
+    ''' numeric.
     ''' </summary>
     Private Function same_subnet_check_foripv6(ByVal des_ip As String, ByVal stdesip As String, ByVal stdesmask As String) As Boolean
         Dim swtcvar As Integer
         Dim strstddesmask As String = "64"
         Dim strbindesip As String = converttobinary(des_ip)
-        Dim strbinstdesmask As String = strstddesmask
+        Dim strbinstdesmask As String = stdesmask
         Dim strbinstdesip As String = stdesip
         Dim strcvrbinstdesip As String = converttobinary(strbinstdesip)
         strcvrbinstdesip = Microsoft.VisualBasic.Left(strcvrbinstdesip, CInt(stdesmask))
