@@ -8,7 +8,7 @@ Partial Module modciscocp
     ''' returns Nothing, so callers read the outcome from ping_success, which is set to True only
     ''' when des_ip is reached, right before calculatepath runs.
     ''' </summary>
-    Private Function default_gateway1(ByVal ipaddress1() As String, ByVal current_dev_int1() As String, ByVal ip_add1 As String, ByVal uip_index As Integer, ByVal used_ip() As String, ByVal path() As String, ByVal def_dev1 As String, ByVal current_dev1 As String, ByVal k As Integer)
+    Private Function default_gateway1(ByRef ipaddress1() As String, ByVal current_dev_int1() As String, ByVal ip_add1 As String, ByVal uip_index As Integer, ByVal used_ip() As String, ByRef path() As String, ByVal def_dev1 As String, ByVal current_dev1 As String, ByRef k As Integer)
         Dim retdgaddrdet As Integer
         Dim cmd9 As OleDb.OleDbCommand
         Dim cmd1 As OleDb.OleDbCommand

@@ -111,7 +111,7 @@ Partial Module modciscocp
         functo_convert_hexadecimalto_binary = strbinaryip
     End Function
 
-    Private Function default_gateway1(ByVal ipaddress1() As String, ByVal current_dev_int1() As String, ByVal ip_add1 As String, ByVal uip_index As Integer, ByVal used_ip() As String, ByVal path() As String, ByVal def_dev1 As String, ByVal current_dev1 As String, ByVal k As Integer)
+    Private Function default_gateway1(ByRef ipaddress1() As String, ByVal current_dev_int1() As String, ByVal ip_add1 As String, ByVal uip_index As Integer, ByVal used_ip() As String, ByRef path() As String, ByVal def_dev1 As String, ByVal current_dev1 As String, ByRef k As Integer)
         Dim tmp_def_dev As String
         Dim actv_ip As String
         Dim actv_somped_prot As String
