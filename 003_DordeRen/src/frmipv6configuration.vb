@@ -25,6 +25,8 @@ Public Class frmipv6configuration
         Dim tmpint As String
         Dim strconfig As String
         Dim tmpstring As String
+        ' Cleared once per OK, so a completion recorded by any block of this click stays reported.
+        gblnlabsuccess = False
         ' The blocks run in a fixed order: global unicast routing, then the address, then ipv6
         ' enable. Each one stages prompt and query_rec before calling multicmdlevelcheck2.
         If chkipv6unicastrouting.Checked Then
@@ -87,9 +89,6 @@ Public Class frmipv6configuration
     End Sub
 
     Private Sub checkfor_userans(ByVal tmpuservalue As String)
-        ' This flag is cleared on every call and set only by update_labanswerstable, so after OK
-        ' it reflects only the last call.
-        gblnlabsuccess = False
         ' labind is inserted as text, while devname goes through a parameter. OLE DB binds ?
         ' placeholders by position, not by the "@" names, so parameters must be added in the order
         ' the ? marks appear.
@@ -175,7 +174,7 @@ Public Class frmipv6configuration
 
     ''' <summary>
     ''' Sets gblnlabsuccess and labsuccess only on the first completion. Once labsuccess is stored
-    ''' as true, later completions leave gblnlabsuccess False. With no matching row boolsuccess
+    ''' as true, later completions leave gblnlabsuccess as it is. With no matching row boolsuccess
     ''' stays False, so the flag is set and the update matches no rows.
     ''' </summary>
     Private Sub update_labanswerstable()

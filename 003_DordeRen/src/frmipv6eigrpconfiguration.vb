@@ -18,6 +18,8 @@ Public Class frmipv6eigrpconfiguration
 
     Private Sub butok_Click(sender As Object, e As EventArgs) Handles butok.Click
         Dim tmpans As String
+        ' Cleared once per OK, so a completion recorded by any check of this click stays reported.
+        gblnlabsuccess = False
         If chkipv6unicastrouting.Checked = True Then
             prompt = "(config)#"
             query_rec = "ipv6 unicast-routing"
@@ -116,9 +118,6 @@ Public Class frmipv6eigrpconfiguration
         Dim dr As OleDbDataReader
         Dim device As String
         Dim userans As String
-        ' Reset on every call, so after OK this flag only reflects whether the last check flipped
-        ' the lab to passed.
-        gblnlabsuccess = False
         strquery = "select * from LabGUI_CorAnswers where labind=? and devname=?"
         cmd = New OleDbCommand(strquery, con)
         cmd.Parameters.AddWithValue("@labind", gintlabind)
@@ -198,7 +197,7 @@ Public Class frmipv6eigrpconfiguration
         End If
         dr.Close()
         ' With no Lab_GUIAnswers row, blnsuccess stays False, so the flag is still set and the
-        ' update changes nothing. A lab already passed leaves the flag False.
+        ' update changes nothing. A lab already passed leaves the flag as it is.
         If blnsuccess = False Then
             gblnlabsuccess = True
             query = "update Lab_GUIAnswers set labsuccess=yes where labind=? and devname=?"

@@ -6,6 +6,8 @@ Public Class frmnatinterfacesetting
         Dim selectedinterface As String = ""
         Dim optionselected As Integer = 0
         Dim query_tmp As String
+        ' Cleared once per OK, so a completion recorded by any box of this click stays reported.
+        gblnlabsuccess = False
 
         ' Each box is handled on its own, so a row with both boxes ticked issues and checks both
         ' the inside and the outside command.
@@ -43,8 +45,6 @@ Public Class frmnatinterfacesetting
         Me.Close()
     End Sub
     Private Sub checkfor_userans(tmpuservalue As String)
-        ' Reset on every call, so after OK this holds the outcome of the last command checked.
-        gblnlabsuccess = False
         ' OleDb binds "?" placeholders by position, so parameters must be added in placeholder
         ' order.
         Dim cmd As OleDbCommand = New OleDbCommand("select * from LabGUI_CorAnswers where labind=? and devname=?", con)
