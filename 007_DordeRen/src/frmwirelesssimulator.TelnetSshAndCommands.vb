@@ -3,7 +3,7 @@ Partial Public Class frmwirelesssimulator
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Returns True when the two counts read below are equal.
+    ''' Returns True when every answer row for the lab has userans set.
     ''' </summary>
     Private Function checkfor_corans() As Boolean
 
@@ -20,7 +20,7 @@ Partial Public Class frmwirelesssimulator
         ' reader at a time.
         drcount.Close()
         Dim cmdcorcount As OleDbCommand
-        cmdcorcount = New OleDbCommand("SELECT count(*) FROM LabDemoGUI_CorAnswers where labind=" & gintlabind, con)
+        cmdcorcount = New OleDbCommand("SELECT count(*) FROM LabDemoGUI_CorAnswers where labind=" & gintlabind & " and userans=yes", con)
         Dim drcorcount As OleDbDataReader
         drcorcount = cmdcorcount.ExecuteReader
         drcorcount.Read()
