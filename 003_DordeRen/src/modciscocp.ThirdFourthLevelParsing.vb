@@ -85,6 +85,7 @@ Partial Module modciscocp
                 If (dbReader1.Item(2) = True And UBound(cmdtypedsplit) = 2) Or (scmds(0) = "banner" And scmds(1) = "motd" Or scmds(1) = "login" Or scmds(1) = "exec") Then
                     incompcmd = False
                     cmdfnd = True
+                    tblind(2) = CInt(dbReader1.Item(0))
                     checkfor_incompcommand_inthirdlevel(strsql, prompttemp)
                     Exit Do
                 ElseIf dbReader1.Item(7) = True Then
@@ -151,7 +152,8 @@ Partial Module modciscocp
     End Sub
 
     ''' <summary>
-    ''' Same as checkfor_incompcommand_inseclevel, but the key is the first two keywords.
+    ''' Same as checkfor_incompcommand_inseclevel, but from the row whose index is in tblind(2), and
+    ''' the key is the first two keywords.
     ''' </summary>
     Private Sub checkfor_incompcommand_inthirdlevel(strsql As String, prompttemp As String)
 
@@ -166,7 +168,9 @@ Partial Module modciscocp
 
         command2 = New OleDbCommand(strsql, con)
         dbReader2 = command2.ExecuteReader()
-        dbReader2.Read()
+        ' Reads on to the row the caller matched, whose index is in tblind(2).
+        Do While dbReader2.Read() AndAlso CInt(dbReader2.Item(0)) <> tblind(2)
+        Loop
         colind = CInt(dbReader2.Item(3))
         ReDim rvbles(colind - 1)
         cmdcolumn = 4

@@ -101,6 +101,7 @@ Partial Module modciscocp
                 If dr2(2) = True And UBound(cmdtypedsplit) = 2 Or (scmds(0) = "banner" And scmds(1) = "motd" Or scmds(1) = "login" Or scmds(1) = "exec") Then
                     incompcmd = False
                     cmdfnd = True
+                    tblind(2) = dr2(0)
                     checkfor_incompcommand_inthirdlevel(strsql, prompttemp)
                     Exit While
                 ElseIf dr2(7) = True Then
@@ -182,7 +183,9 @@ Partial Module modciscocp
 
         Dim cmde As New OleDbCommand(strsql, con)
         dr6 = cmde.ExecuteReader
-        dr6.Read()
+        ' Reads on to the row the caller matched, whose index is in tblind(2).
+        Do While dr6.Read() AndAlso dr6(0) <> tblind(2)
+        Loop
         len = dr6(3)
         ReDim rvbles(len - 1)
         j = 4

@@ -182,4 +182,21 @@ Public Class ConsoleTests
             frm.Dispose()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub AValueTakesTheSettingsOfTheValueRowItMatches()
+        Dim frm = Cli.Open()
+        Try
+            Cli.Line(frm, "")
+            Cli.Line(frm, "enable")
+            Cli.Line(frm, "configure terminal")
+            ' A second value row under "enable secret", listed ahead of <WORD>, that "class" does not fit.
+            Db.Sql("insert into tblsublabcmds2 values (983,'<A.B.C.D>',-1,1,'enable_password',NULL,NULL,0,NULL,'Address',10,NULL)")
+            Cli.Line(frm, "enable secret class")
+            Assert.Equal("class", Db.Sql("select R1 from " & CCNADSim.modcon.rvblestble & " where Config_Variable = 'secret_password'"))
+        Finally
+            Db.Sql("delete from tblsublabcmds2 where tbl_index = 983")
+            frm.Dispose()
+        End Try
+    End Sub
 End Class

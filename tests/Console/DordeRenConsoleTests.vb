@@ -136,6 +136,24 @@ Public Class DordeRenConsoleTests
     End Sub
 
     <Fact>
+    Public Sub AValueTakesTheSettingsOfTheValueRowItMatches()
+        Dim c = OpenConsole()
+        Db.Con = Function() modciscocp.con
+        Try
+            Cli.Line(c, "")
+            Cli.Line(c, "enable")
+            Cli.Line(c, "configure terminal")
+            ' A second value row under "enable secret", listed ahead of <WORD>, that "class" does not fit.
+            Db.Sql("insert into tblsublabcmds2 values (983,'<A.B.C.D>',-1,1,'enable_password',NULL,NULL,0,NULL,'Address',10,NULL)")
+            Cli.Line(c, "enable secret class")
+            Assert.Equal("class", Db.Sql("select R1 from " & modciscocp.rvblestble & " where Config_Variable = 'secret_password'"))
+        Finally
+            Db.Sql("delete from tblsublabcmds2 where tbl_index = 983")
+            Ui.CloseAll()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub RunningConfigShowsTheStoredExecAuthorizationAsAnAaaCommand()
         Dim c = OpenConsole()
         Db.Con = Function() modciscocp.con
