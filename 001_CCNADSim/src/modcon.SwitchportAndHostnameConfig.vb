@@ -306,19 +306,13 @@ strl:
         If dr_pwd.HasRows Then
             dr_pwd.Read()
             pwdin = dr_pwd(1)
-            ' A negative limit turns the check off. Shorter and longer both fail, so the length
-            ' must equal the limit: with 8, "abcdefgh" passes but 7 or 9 characters fail. With no
-            ' row for the device the result stays True.
+            ' A negative limit turns the check off. Only a shorter password fails: with 8,
+            ' 7 characters fail and 8 or 9 pass. With no row for the device the result stays True.
             If pwdin >= 0 Then
                 pwdlen = Len(strtmptext)
                 If pwdlen < pwdin Then
                     condtocheck_password = False
                     strmes = "% Password too short – must be at least " & pwdin & " characters. Password configuration failed"
-                    response = strmes
-                    GoTo strl
-                ElseIf pwdlen > pwdin Then
-                    condtocheck_password = False
-                    strmes = "% Password too long – must be at least " & pwdin & " characters. Password configuration failed"
                     response = strmes
                     GoTo strl
                 End If

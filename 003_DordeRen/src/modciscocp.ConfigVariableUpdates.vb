@@ -17,18 +17,14 @@ Partial Module modciscocp
         If rdrpasslen.HasRows Then
             rdrpasslen.Read()
             conflevel = rdrpasslen(1)
-            ' A negative limit turns the length check off; otherwise the password must be exactly
-            ' this long. With a limit of 8, a 6-character and a 9-character password are both
-            ' rejected.
+            ' A negative limit turns the length check off; otherwise the password must be at
+            ' least this long. With a limit of 8, a 6-character password is rejected and a
+            ' 9-character one is taken.
             If conflevel >= 0 Then
                 passlen = Len(strtmptext)
                 If passlen < conflevel Then
                     condtocheck_password = False
                     response = "% Password too short – must be at least " & conflevel & " characters. Password configuration failed"
-                    GoTo pass
-                ElseIf passlen > conflevel Then
-                    condtocheck_password = False
-                    response = "% Password too long – must be at least " & conflevel & " characters. Password configuration failed"
                     GoTo pass
                 End If
             End If

@@ -199,4 +199,21 @@ Public Class ConsoleTests
             frm.Dispose()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub ASecretLongerThanTheMinimumLengthIsTaken()
+        Dim frm = Cli.Open()
+        Try
+            Cli.Line(frm, "")
+            Cli.Line(frm, "enable")
+            Cli.Line(frm, "configure terminal")
+            ' As "security passwords min-length 6" stores it for R1.
+            Db.Sql("insert into tbl_passwd_limit (secpass_minlength, ref) select 6, dev_no from " & CCNADSim.modcon.rdevtble & " where dev_name = 'R1'")
+            Cli.Line(frm, "enable secret cisco123")
+            Assert.Equal("cisco123", Db.Sql("select R1 from " & CCNADSim.modcon.rvblestble & " where Config_Variable = 'secret_password'"))
+        Finally
+            Db.Sql("delete from tbl_passwd_limit")
+            frm.Dispose()
+        End Try
+    End Sub
 End Class
