@@ -168,12 +168,12 @@ Partial Module modcon
         tmp1 = strout
         Return tmp1
     End Function
-    Private Function condfor_classBipadd(ByVal subnet() As String, ByVal used_subnet() As String, ByVal out_interface() As String, ByVal via_ip() As String, ByVal first_octate As Integer, ByVal strtmp As String) As String
+    Private Function condfor_classBipadd(ByVal subnet() As String, ByVal used_subnet() As String, ByVal out_interface() As String, ByVal via_ip() As String, ByVal first_octate As String, ByVal strtmp As String) As String
         Dim tmp1 As String
         Dim i As Integer
         Dim start_subnet As Boolean
         Dim strarraytmp() As String
-        Dim octate_f As Integer
+        Dim octate_f As String
         Dim count_subnet As Integer = 0
         Dim strout As String = ""
         Dim temp_out_interface As String = ""

@@ -189,7 +189,7 @@ Partial Module modcon
 
                 ElseIf (firstoc > 127 And firstoc < 192) Then
                     firstoc = strmer1(0) & "." & strmer1(1)
-                    tmpstr = tmpstr & vbNewLine & condfor_classBipadd(ipad, classfull, devip, mskip, CInt(firstoc), strtmp)
+                    tmpstr = tmpstr & vbNewLine & condfor_classBipadd(ipad, classfull, devip, mskip, firstoc, strtmp)
 
                 ElseIf (firstoc > 191 And firstoc < 224) Then
                     firstoc = strmer1(0) & "." & strmer1(1) & "." & strmer1(2)
@@ -423,7 +423,7 @@ Partial Module modcon
 
                 ElseIf (firstoc > 127 And firstoc < 192) Then
                     firstoc = strmer1(0) & "." & strmer1(1)
-                    tmpstr = tmpstr & vbNewLine & condfor_classBipadd(ipad, classfull, devip, mskip, CInt(firstoc), strtmp)
+                    tmpstr = tmpstr & vbNewLine & condfor_classBipadd(ipad, classfull, devip, mskip, firstoc, strtmp)
 
                 ElseIf (firstoc > 191 And firstoc < 224) Then
                     firstoc = strmer1(0) & "." & strmer1(1) & "." & strmer1(2)

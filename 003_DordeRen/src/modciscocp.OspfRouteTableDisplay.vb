@@ -392,7 +392,7 @@ Partial Module modciscocp
                     eigrpstr = eigrpstr + vbCrLf & condfor_classAipadd(nwDest, nwtyp, intact, nextHop, CInt(tmpnwid), strtmp)
                 ElseIf tmpnwid > 127 And tmpnwid < 192 Then
                     tmpnwid = classAnwstr(0) & "." & classAnwstr(1)
-                    eigrpstr = eigrpstr + vbCrLf & condfor_classBipadd(nwDest, nwtyp, intact, nextHop, CInt(tmpnwid), strtmp)
+                    eigrpstr = eigrpstr + vbCrLf & condfor_classBipadd(nwDest, nwtyp, intact, nextHop, tmpnwid, strtmp)
                 ElseIf (tmpnwid > 191 And tmpnwid < 224) Then
                     tmpnwid = classAnwstr(0) & "." & classAnwstr(1) & "." & classAnwstr(2)
                     eigrpstr = eigrpstr + vbCrLf & condfor_classCipadd(nwDest, nwtyp, intact, nextHop, tmpnwid, strtmp)

@@ -153,7 +153,7 @@ Partial Module modciscocp
         Dim i As Integer
         Dim subnetstring As String
         Dim sar() As String
-        Dim first_subnetterm As Integer
+        Dim first_subnetterm As String
         Dim temp_string As String = ""
         Dim via_ip_ripint, via_ip_ripdev As String
         Dim rar() As String
@@ -244,7 +244,7 @@ Partial Module modciscocp
 
                     'for class b
                 ElseIf first_subnetterm > 127 And first_subnetterm < 192 Then
-                    first_subnetterm = CInt(sar(0) & "." & sar(1))
+                    first_subnetterm = sar(0) & "." & sar(1)
                     temp_string = temp_string & vbCrLf & condfor_classBipadd(subnet, used_subnet, out_interface, via_ip, first_subnetterm, strtmp)
                     'for class c
                 ElseIf first_subnetterm > 191 And first_subnetterm < 224 Then
@@ -435,15 +435,15 @@ Partial Module modciscocp
         condfor_classCipadd = tempstring
     End Function
     ''' <summary>
-    ''' Class B counterpart of condfor_classCipadd, where the group key is an Integer built from the
-    ''' first two octets and compared with first_octate.
+    ''' Class B counterpart of condfor_classCipadd, where the group key is the text of the first two
+    ''' octets, compared with first_octate.
     ''' </summary>
-    Private Function condfor_classBipadd(ByVal subnet() As String, ByVal used_subnet() As String, ByVal out_interface() As String, ByVal via_ip() As String, ByVal first_octate As Integer, ByVal strtmp As String) As String
+    Private Function condfor_classBipadd(ByVal subnet() As String, ByVal used_subnet() As String, ByVal out_interface() As String, ByVal via_ip() As String, ByVal first_octate As String, ByVal strtmp As String) As String
         Dim i As Integer
         Dim alreadyused, similar As Boolean
         Dim tempstring As String = ""
         Dim temp() As String
-        Dim firsttmp As Integer
+        Dim firsttmp As String
         Dim cntsub As Integer = 0
         Dim ospess As String = ""
         cntsub = 0
@@ -452,7 +452,7 @@ Partial Module modciscocp
                 ospess = out_interface(i)
                 ospess = functocheck_waninterfaces(ospess)
                 temp = Split(subnet(i), ".")
-                firsttmp = CInt(temp(0) & "." & temp(1))
+                firsttmp = temp(0) & "." & temp(1)
                 If first_octate = firsttmp Then
                     alreadyused = False
                     For k = 0 To UBound(subnet)

@@ -121,16 +121,14 @@ Partial Module modciscocp
             If used(y) = "N" Then
                 prefix = subnet(y)
                 Dim str_siplitip As String() = Split(subnet(y), ".")
-                Dim first_octate As Integer = CInt(str_siplitip(0))
+                Dim first_octate As String = str_siplitip(0)
                 ' First-octet ranges are 1-127 class A, 128-191 class B and 192-223 class C.
                 ' Anything else is skipped and its entry stays "N".
                 If first_octate > 0 And first_octate < 128 Then                         '               condition for easy classfull addressing
                     Fspf = Fspf & vbCrLf & condfor_classAipadd(subnet, used, ospfout, vip, first_octate, strtmp)
                 ElseIf first_octate > 127 And first_octate < 192 Then
-                    ' The first two octets are joined and converted. condfor_classBipadd derives
-                    ' octate the same way, so both sides of its comparison come from one
-                    ' conversion.
-                    first_octate = CInt(str_siplitip(0) & "." & str_siplitip(1))
+                    ' The first two octets are joined as text, as condfor_classBipadd joins octate.
+                    first_octate = str_siplitip(0) & "." & str_siplitip(1)
                     Fspf = Fspf & vbCrLf & condfor_classBipadd(subnet, used, ospfout, vip, first_octate, strtmp)
                 ElseIf first_octate > 191 And first_octate < 224 Then
                     Fspf = Fspf & vbCrLf & condfor_classCipadd(subnet, used, ospfout, vip, str_siplitip(0) & "." & str_siplitip(1) & "." & str_siplitip(2), strtmp)
@@ -320,12 +318,12 @@ Partial Module modciscocp
     ''' Works the same as condfor_classCipadd, but keyed on the first two octets; the heading ends
     ''' in ".0.0".
     ''' </summary>
-    Private Function condfor_classBipadd(ByVal subnet() As String, ByVal used_subnet() As String, ByVal out_interface() As String, ByVal via_ip() As String, ByVal first_octate As Integer, ByVal strtmp As String) As String     'This Function filters out the subnets having first octate as first_octate
+    Private Function condfor_classBipadd(ByVal subnet() As String, ByVal used_subnet() As String, ByVal out_interface() As String, ByVal via_ip() As String, ByVal first_octate As String, ByVal strtmp As String) As String     'This Function filters out the subnets having first octate as first_octate
         'FOR CLASS B
         Dim i, matchcount As Integer
         Dim match As Boolean
         Dim uip() As String
-        Dim octate As Integer
+        Dim octate As String
         Dim counter As Integer = 0
         Dim iout As String = ""
         Dim str1 As String = ""

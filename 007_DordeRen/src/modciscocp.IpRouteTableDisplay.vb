@@ -310,7 +310,7 @@ Module modciscocp
                     tmpstr = tmpstr & vbNewLine & condfor_classAipadd(ip, subnet_eigrp, intername, mask, CInt(subnet), strtmp)
                 ElseIf (CDbl(subnet) > 127) And (CDbl(subnet) < 192) Then
                     subnet = netwo(0) & "." & netwo(1)
-                    tmpstr = tmpstr & vbNewLine & condfor_classBipadd(ip, subnet_eigrp, intername, mask, CInt(subnet), strtmp)
+                    tmpstr = tmpstr & vbNewLine & condfor_classBipadd(ip, subnet_eigrp, intername, mask, subnet, strtmp)
                 ElseIf (CDbl(subnet) > 191) And (CDbl(subnet) < 224) Then
                     subnet = netwo(0) & "." & netwo(1) & "." & netwo(2)
                     tmpstr = tmpstr & vbNewLine & condfor_classCipadd(ip, subnet_eigrp, intername, mask, subnet, strtmp)

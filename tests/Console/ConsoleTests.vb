@@ -216,4 +216,22 @@ Public Class ConsoleTests
             frm.Dispose()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub RoutesInTwoClassBNetworksGetAHeadingEach()
+        Dim frm = Cli.Open()
+        Try
+            Cli.Line(frm, "")
+            Cli.Line(frm, "enable")
+            ' R1 runs EIGRP on two links whose addresses lie in 172.16.0.0 and 172.17.0.0.
+            Dim up = "update eigrp_ip_def set ip = ?, mask = '255.255.255.0', nw_protocol = 'e', int_status = -1 where ref = 1 and int_name = ?"
+            Db.Sql(up, "172.16.1.1", "FastEthernet0/0")
+            Db.Sql(up, "172.17.1.1", "Serial0/0")
+            Dim shown = Cli.Line(frm, "show ip route")
+            Assert.Contains("172.16.0.0 is subnetted, 1 subnets", shown)
+            Assert.Contains("172.17.0.0 is subnetted, 1 subnets", shown)
+        Finally
+            frm.Dispose()
+        End Try
+    End Sub
 End Class

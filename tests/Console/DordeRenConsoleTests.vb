@@ -218,4 +218,22 @@ Public Class DordeRenConsoleTests
             Ui.CloseAll()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub RoutesInTwoClassBNetworksGetAHeadingEach()
+        Dim c = OpenConsole()
+        Db.Con = Function() modciscocp.con
+        Try
+            Cli.Line(c, "")
+            Cli.Line(c, "enable")
+            ' R1 gets two live EIGRP links whose addresses lie in 172.16.0.0 and 172.17.0.0.
+            Db.Sql("insert into " & modciscocp.eiiptbl & " (eiip_index, int_name, ip, mask, next_hop_devname, next_hop_intname, next_hopip, next_hopmask, nw_protocol, int_status, ref) values (981, 'Loopback0', '172.16.1.1', '255.255.255.0', 'NA', 'NA', 'NA', 'NA', 'e', -1, 1), (982, 'Loopback1', '172.17.1.1', '255.255.255.0', 'NA', 'NA', 'NA', 'NA', 'e', -1, 1)")
+            Dim shown = Cli.Line(c, "show ip route")
+            Assert.Contains("172.16.0.0 is subnetted, 1 subnets", shown)
+            Assert.Contains("172.17.0.0 is subnetted, 1 subnets", shown)
+        Finally
+            Db.Sql("delete from " & modciscocp.eiiptbl & " where eiip_index in (981, 982)")
+            Ui.CloseAll()
+        End Try
+    End Sub
 End Class
