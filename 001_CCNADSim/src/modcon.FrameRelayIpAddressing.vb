@@ -29,37 +29,37 @@ Partial Module modcon
         last_val = UBound(frcmd)
         inst_of_verb = frcmd(5)
         If (prompt = "(config-subif)#") Then
-            If (last_val = 4) Then
+            If (last_val = 5) Then
                 ' On a subinterface the map lives in that subinterface's row, so it is overwritten
                 ' in place, not deleted. If no row matches ref and subint_num, nothing changes.
                 Dim frupdat_cmd As OleDbCommand = New OleDbCommand("UPDATE " & frmaptble & " SET protocol_name = ?, dest_ipadd = ?,dlci_num = '" & inst_of_verb & "',broadcast = 0 ,frame_type = 'NA' where ref = " & outten & " and subint_num = ? ", con)
-                add_sqlparam(frupdat_cmd, frcmd(2))
                 add_sqlparam(frupdat_cmd, frcmd(3))
+                add_sqlparam(frupdat_cmd, frcmd(4))
                 add_sqlparam(frupdat_cmd, subint_num)
                 frupdat_cmd.ExecuteNonQuery()
-            ElseIf (last_val = 5) Then
+            ElseIf (last_val = 6) Then
                 ' The keyword is read from scmds rather than frcmd, so scmds must hold the tokens
                 ' of the same command. "broadcast" sets the flag; any other word is stored as the
                 ' frame type.
-                If (scmds(5) = "broadcast") Then
+                If (scmds(6) = "broadcast") Then
                     Dim frupdat_cmd As OleDbCommand = New OleDbCommand("UPDATE " & frmaptble & " SET protocol_name = ?, dest_ipadd = ?,dlci_num = '" & inst_of_verb & "',broadcast = 1 ,frame_type = 'NA' where ref = " & outten & " and subint_num = ? ", con)
-                    add_sqlparam(frupdat_cmd, frcmd(2))
                     add_sqlparam(frupdat_cmd, frcmd(3))
+                    add_sqlparam(frupdat_cmd, frcmd(4))
                     add_sqlparam(frupdat_cmd, subint_num)
                     frupdat_cmd.ExecuteNonQuery()
                 Else
                     Dim frupdat_cmd As OleDbCommand = New OleDbCommand("UPDATE " & frmaptble & " SET protocol_name = ?, dest_ipadd = ?,dlci_num = '" & inst_of_verb & "',broadcast = 0 ,frame_type = ? where ref = " & outten & " and subint_num = ? ", con)
-                    add_sqlparam(frupdat_cmd, frcmd(2))
                     add_sqlparam(frupdat_cmd, frcmd(3))
-                    add_sqlparam(frupdat_cmd, scmds(5))
+                    add_sqlparam(frupdat_cmd, frcmd(4))
+                    add_sqlparam(frupdat_cmd, scmds(6))
                     add_sqlparam(frupdat_cmd, subint_num)
                     frupdat_cmd.ExecuteNonQuery()
                 End If
-            ElseIf (last_val = 6) Then
+            ElseIf (last_val = 7) Then
                 Dim frupdat_cmd As OleDbCommand = New OleDbCommand("UPDATE " & frmaptble & " SET protocol_name = ?, dest_ipadd = ?,dlci_num = '" & inst_of_verb & "',broadcast = 1 ,frame_type = ? where ref = " & outten & " and subint_num = ? ", con)
-                add_sqlparam(frupdat_cmd, frcmd(2))
                 add_sqlparam(frupdat_cmd, frcmd(3))
-                add_sqlparam(frupdat_cmd, scmds(6))
+                add_sqlparam(frupdat_cmd, frcmd(4))
+                add_sqlparam(frupdat_cmd, scmds(7))
                 add_sqlparam(frupdat_cmd, subint_num)
                 frupdat_cmd.ExecuteNonQuery()
             End If

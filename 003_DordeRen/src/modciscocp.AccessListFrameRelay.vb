@@ -357,41 +357,41 @@ Partial Module modciscocp
         ' is made.
         dlciNo = frame_query_val(5)
         If prompt = "(config-subif)#" Then
-            If maxval = 4 Then
+            If maxval = 5 Then
                 cmdval = New OleDbCommand("UPDATE " & frmaptble & " SET protocol_name = ?, dest_ipadd = ?,dlci_num = '" & dlciNo & "',broadcast = 0 ,frame_type = 'NA' where ref = " & device_interfacendxval & " and subint_num = ? ", con)
-                cmdval.Parameters.AddWithValue("?", frame_query_val(2))
                 cmdval.Parameters.AddWithValue("?", frame_query_val(3))
+                cmdval.Parameters.AddWithValue("?", frame_query_val(4))
                 cmdval.Parameters.AddWithValue("?", If(subint_num, ""))
                 cmdval.ExecuteNonQuery()
-            ElseIf maxval = 5 Then
+            ElseIf maxval = 6 Then
                 ' Broadcast and frame type come from scmds, while protocol and destination come
                 ' from frame_query; both arrays are read at the same positions.
-                If scmds(5) = "broadcast" Then
+                If scmds(6) = "broadcast" Then
                     cmdval = New OleDbCommand("UPDATE " & frmaptble & " SET protocol_name = ?, dest_ipadd = ?,dlci_num = '" & dlciNo & "',broadcast = 1 ,frame_type = 'NA' where ref = " & device_interfacendxval & " and subint_num = ? ", con)
-                    cmdval.Parameters.AddWithValue("?", frame_query_val(2))
                     cmdval.Parameters.AddWithValue("?", frame_query_val(3))
+                    cmdval.Parameters.AddWithValue("?", frame_query_val(4))
                     cmdval.Parameters.AddWithValue("?", If(subint_num, ""))
                     cmdval.ExecuteNonQuery()
                 Else
                     cmdval = New OleDbCommand("UPDATE " & frmaptble & " SET protocol_name = ?, dest_ipadd = ?,dlci_num = '" & dlciNo & "',broadcast = 0 ,frame_type = ? where ref = " & device_interfacendxval & " and subint_num = ? ", con)
-                    cmdval.Parameters.AddWithValue("?", frame_query_val(2))
                     cmdval.Parameters.AddWithValue("?", frame_query_val(3))
-                    cmdval.Parameters.AddWithValue("?", If(scmds(5), ""))
+                    cmdval.Parameters.AddWithValue("?", frame_query_val(4))
+                    cmdval.Parameters.AddWithValue("?", If(scmds(6), ""))
                     cmdval.Parameters.AddWithValue("?", If(subint_num, ""))
                     cmdval.ExecuteNonQuery()
                 End If
-            ElseIf maxval = 6 Then
+            ElseIf maxval = 7 Then
                 cmdval = New OleDbCommand("UPDATE " & frmaptble & " SET protocol_name = ?, dest_ipadd = ?,dlci_num = '" & dlciNo & "',broadcast = 1 ,frame_type = ? where ref = " & device_interfacendxval & " and subint_num = ? ", con)
-                cmdval.Parameters.AddWithValue("?", frame_query_val(2))
                 cmdval.Parameters.AddWithValue("?", frame_query_val(3))
-                cmdval.Parameters.AddWithValue("?", If(scmds(6), ""))
+                cmdval.Parameters.AddWithValue("?", frame_query_val(4))
+                cmdval.Parameters.AddWithValue("?", If(scmds(7), ""))
                 cmdval.Parameters.AddWithValue("?", If(subint_num, ""))
                 cmdval.ExecuteNonQuery()
             End If
         ElseIf prompt = "(config-if)#" Then
-            ' Protocol and destination sit one token later here (3 and 4) than in the subinterface
-            ' branch. Every column must match exactly, so a map typed with a different broadcast
-            ' or frame type removes nothing.
+            ' Protocol and destination sit at tokens 3 and 4, as in the subinterface branch.
+            ' Every column must match exactly, so a map typed with a different broadcast or frame
+            ' type removes nothing.
             If maxval = 5 Then
                 cmdval = New OleDbCommand("delete * from " & frmaptble & " where subint_num = 'NA'and subint_ip = 'NA' and subint_mask = 'NA' and protocol_name = ? and dest_ipadd = ? and dlci_num = " & dlciNo & " and broadcast = 0 and frame_type = 'NA' and ref = " & device_interfacendxval, con)
                 cmdval.Parameters.AddWithValue("?", frame_query_val(3))

@@ -384,55 +384,54 @@ Partial Module modciscocp
         ' The prompt must match exactly, including the parentheses and "#". Any other prompt
         ' changes nothing.
         If prompt = "(config-subif)#" Then
-            If nosp = 4 Then
+            If nosp = 5 Then
                 ' nosp is the highest token index. With no trailing option, broadcast is 0 and
                 ' frame_type is 'NA'. One option is either "broadcast" or the frame type. Two
                 ' options are broadcast followed by the frame type.
                 Dim frame_remove4 As New OleDb.OleDbCommand("UPDATE " & frmaptble & " SET protocol_name = ?, dest_ipadd = ?,dlci_num = ?,broadcast = 0 ,frame_type = 'NA' where ref = ? and subint_num = ? ", con)
-                frame_remove4.Parameters.AddWithValue("?", cmdparse(2))
                 frame_remove4.Parameters.AddWithValue("?", cmdparse(3))
+                frame_remove4.Parameters.AddWithValue("?", cmdparse(4))
                 frame_remove4.Parameters.AddWithValue("?", portnum)
                 frame_remove4.Parameters.AddWithValue("?", dispno)
                 frame_remove4.Parameters.AddWithValue("?", If(subint_num, ""))
                 frame_remove4.ExecuteNonQuery()
-            ElseIf nosp = 5 Then
+            ElseIf nosp = 6 Then
                 ' The optional keywords are read from the module-level scmds, not from cmdparse.
                 ' scmds must hold this same command split the same way.
-                If scmds(5) = "broadcast" Then
+                If scmds(6) = "broadcast" Then
                     Dim frame_remove5 As New OleDb.OleDbCommand("UPDATE " & frmaptble & " SET protocol_name = ?, dest_ipadd = ?,dlci_num = ?,broadcast = 1 ,frame_type = 'NA' where ref = ? and subint_num = ? ", con)
-                    frame_remove5.Parameters.AddWithValue("?", cmdparse(2))
                     frame_remove5.Parameters.AddWithValue("?", cmdparse(3))
+                    frame_remove5.Parameters.AddWithValue("?", cmdparse(4))
                     frame_remove5.Parameters.AddWithValue("?", portnum)
                     frame_remove5.Parameters.AddWithValue("?", dispno)
                     frame_remove5.Parameters.AddWithValue("?", If(subint_num, ""))
                     frame_remove5.ExecuteNonQuery()
                 Else
                     Dim frame_remove6 As New OleDb.OleDbCommand("UPDATE " & frmaptble & " SET protocol_name = ?, dest_ipadd = ?,dlci_num = ?,broadcast = 0 ,frame_type = ? where ref = ? and subint_num = ? ", con)
-                    frame_remove6.Parameters.AddWithValue("?", cmdparse(2))
                     frame_remove6.Parameters.AddWithValue("?", cmdparse(3))
+                    frame_remove6.Parameters.AddWithValue("?", cmdparse(4))
                     frame_remove6.Parameters.AddWithValue("?", portnum)
-                    frame_remove6.Parameters.AddWithValue("?", scmds(5))
+                    frame_remove6.Parameters.AddWithValue("?", scmds(6))
                     frame_remove6.Parameters.AddWithValue("?", dispno)
                     frame_remove6.Parameters.AddWithValue("?", If(subint_num, ""))
                     frame_remove6.ExecuteNonQuery()
                 End If
-            ElseIf nosp = 6 Then
+            ElseIf nosp = 7 Then
                 Dim frame_remove6 As New OleDb.OleDbCommand("UPDATE " & frmaptble & " SET protocol_name = ?, dest_ipadd = ?,dlci_num = ?,broadcast = 1 ,frame_type = ? where ref = ? and subint_num = ? ", con)
-                frame_remove6.Parameters.AddWithValue("?", cmdparse(2))
                 frame_remove6.Parameters.AddWithValue("?", cmdparse(3))
+                frame_remove6.Parameters.AddWithValue("?", cmdparse(4))
                 frame_remove6.Parameters.AddWithValue("?", portnum)
-                frame_remove6.Parameters.AddWithValue("?", scmds(6))
+                frame_remove6.Parameters.AddWithValue("?", scmds(7))
                 frame_remove6.Parameters.AddWithValue("?", dispno)
                 frame_remove6.Parameters.AddWithValue("?", If(subint_num, ""))
                 frame_remove6.ExecuteNonQuery()
             End If
         ElseIf prompt = "(config-if)#" Then
             If nosp = 5 Then
-                ' In interface mode every token sits one position later than in subinterface mode:
-                ' the protocol is at 3 and the destination at 4. Only rows whose subinterface
-                ' fields are all 'NA' match, so maps on subinterfaces are never deleted here.
-                ' broadcast and frame_type must equal the stored values, so the command has to
-                ' repeat the same options.
+                ' As in subinterface mode, the protocol is at 3 and the destination at 4. Only rows
+                ' whose subinterface fields are all 'NA' match, so maps on subinterfaces are never
+                ' deleted here. broadcast and frame_type must equal the stored values, so the
+                ' command has to repeat the same options.
                 Dim frame_remove5 As New OleDb.OleDbCommand("delete * from " & frmaptble & " where subint_num = 'NA'and subint_ip = 'NA' and subint_mask = 'NA' and protocol_name = ? and dest_ipadd = ? and dlci_num = ? and broadcast = 0 and frame_type = 'NA' and ref = ?", con)
                 frame_remove5.Parameters.AddWithValue("?", cmdparse(3))
                 frame_remove5.Parameters.AddWithValue("?", cmdparse(4))
