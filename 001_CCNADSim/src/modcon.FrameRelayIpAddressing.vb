@@ -67,25 +67,25 @@ Partial Module modcon
             If (last_val = 5) Then
                 ' Every stored field must match, so a map entered with broadcast or a frame type
                 ' is removed only by a command that repeats them.
-                Dim frdel_cmd As OleDbCommand = New OleDbCommand("delete * from " & frmaptble & " where subint_num = 'NA'and subint_ip = 'NA' and subint_mask = 'NA' and protocol_name = ? and dest_ipadd = ? and dlci_num = " & inst_of_verb & " and broadcast = 0 and frame_type = 'NA' and ref = " & outten, con)
+                Dim frdel_cmd As OleDbCommand = New OleDbCommand("delete * from " & frmaptble & " where subint_num = -1 and subint_ip = 'NA' and subint_mask = 'NA' and protocol_name = ? and dest_ipadd = ? and dlci_num = " & inst_of_verb & " and broadcast = 0 and frame_type = 'NA' and ref = " & outten, con)
                 add_sqlparam(frdel_cmd, frcmd(3))
                 add_sqlparam(frdel_cmd, frcmd(4))
                 frdel_cmd.ExecuteNonQuery()
             ElseIf (last_val = 6) Then
                 If (scmds(6) = "broadcast") Then
-                    Dim frdel_cmd As OleDbCommand = New OleDbCommand("delete * from " & frmaptble & " where subint_num = 'NA'and subint_ip = 'NA' and subint_mask = 'NA' and protocol_name = ? and dest_ipadd = ? and dlci_num = " & inst_of_verb & " and broadcast = 1 and frame_type = 'NA' and ref = " & outten, con)
+                    Dim frdel_cmd As OleDbCommand = New OleDbCommand("delete * from " & frmaptble & " where subint_num = -1 and subint_ip = 'NA' and subint_mask = 'NA' and protocol_name = ? and dest_ipadd = ? and dlci_num = " & inst_of_verb & " and broadcast = 1 and frame_type = 'NA' and ref = " & outten, con)
                     add_sqlparam(frdel_cmd, frcmd(3))
                     add_sqlparam(frdel_cmd, frcmd(4))
                     frdel_cmd.ExecuteNonQuery()
                 Else
-                    Dim frdel_cmd As OleDbCommand = New OleDbCommand("delete * from " & frmaptble & " where subint_num = 'NA'and subint_ip = 'NA' and subint_mask = 'NA' and protocol_name = ? and dest_ipadd = ? and dlci_num = " & inst_of_verb & " and broadcast = 0 and frame_type = ? and ref = " & outten, con)
+                    Dim frdel_cmd As OleDbCommand = New OleDbCommand("delete * from " & frmaptble & " where subint_num = -1 and subint_ip = 'NA' and subint_mask = 'NA' and protocol_name = ? and dest_ipadd = ? and dlci_num = " & inst_of_verb & " and broadcast = 0 and frame_type = ? and ref = " & outten, con)
                     add_sqlparam(frdel_cmd, frcmd(3))
                     add_sqlparam(frdel_cmd, frcmd(4))
                     add_sqlparam(frdel_cmd, scmds(6))
                     frdel_cmd.ExecuteNonQuery()
                 End If
             ElseIf (last_val = 7) Then
-                Dim frdel_cmd As OleDbCommand = New OleDbCommand("delete * from " & frmaptble & " where subint_num = 'NA'and subint_ip = 'NA' and subint_mask = 'NA' and protocol_name = ? and dest_ipadd = ? and dlci_num = " & inst_of_verb & " and broadcast = 1 and frame_type = ? and ref = " & outten, con)
+                Dim frdel_cmd As OleDbCommand = New OleDbCommand("delete * from " & frmaptble & " where subint_num = -1 and subint_ip = 'NA' and subint_mask = 'NA' and protocol_name = ? and dest_ipadd = ? and dlci_num = " & inst_of_verb & " and broadcast = 1 and frame_type = ? and ref = " & outten, con)
                 add_sqlparam(frdel_cmd, frcmd(3))
                 add_sqlparam(frdel_cmd, frcmd(4))
                 add_sqlparam(frdel_cmd, scmds(7))

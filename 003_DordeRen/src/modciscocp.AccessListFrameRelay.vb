@@ -393,25 +393,25 @@ Partial Module modciscocp
             ' Every column must match exactly, so a map typed with a different broadcast or frame
             ' type removes nothing.
             If maxval = 5 Then
-                cmdval = New OleDbCommand("delete * from " & frmaptble & " where subint_num = 'NA'and subint_ip = 'NA' and subint_mask = 'NA' and protocol_name = ? and dest_ipadd = ? and dlci_num = " & dlciNo & " and broadcast = 0 and frame_type = 'NA' and ref = " & device_interfacendxval, con)
+                cmdval = New OleDbCommand("delete * from " & frmaptble & " where subint_num = -1 and subint_ip = 'NA' and subint_mask = 'NA' and protocol_name = ? and dest_ipadd = ? and dlci_num = " & dlciNo & " and broadcast = 0 and frame_type = 'NA' and ref = " & device_interfacendxval, con)
                 cmdval.Parameters.AddWithValue("?", frame_query_val(3))
                 cmdval.Parameters.AddWithValue("?", frame_query_val(4))
                 cmdval.ExecuteNonQuery()
             ElseIf maxval = 6 Then
                 If scmds(6) = "broadcast" Then
-                    cmdval = New OleDbCommand("delete * from " & frmaptble & " where subint_num = 'NA'and subint_ip = 'NA' and subint_mask = 'NA' and protocol_name = ? and dest_ipadd = ? and dlci_num = " & dlciNo & " and broadcast = 1 and frame_type = 'NA' and ref = " & device_interfacendxval, con)
+                    cmdval = New OleDbCommand("delete * from " & frmaptble & " where subint_num = -1 and subint_ip = 'NA' and subint_mask = 'NA' and protocol_name = ? and dest_ipadd = ? and dlci_num = " & dlciNo & " and broadcast = 1 and frame_type = 'NA' and ref = " & device_interfacendxval, con)
                     cmdval.Parameters.AddWithValue("?", frame_query_val(3))
                     cmdval.Parameters.AddWithValue("?", frame_query_val(4))
                     cmdval.ExecuteNonQuery()
                 Else
-                    cmdval = New OleDbCommand("delete * from " & frmaptble & " where subint_num = 'NA'and subint_ip = 'NA' and subint_mask = 'NA' and protocol_name = ? and dest_ipadd = ? and dlci_num = " & dlciNo & " and broadcast = 0 and frame_type = ? and ref = " & device_interfacendxval, con)
+                    cmdval = New OleDbCommand("delete * from " & frmaptble & " where subint_num = -1 and subint_ip = 'NA' and subint_mask = 'NA' and protocol_name = ? and dest_ipadd = ? and dlci_num = " & dlciNo & " and broadcast = 0 and frame_type = ? and ref = " & device_interfacendxval, con)
                     cmdval.Parameters.AddWithValue("?", frame_query_val(3))
                     cmdval.Parameters.AddWithValue("?", frame_query_val(4))
                     cmdval.Parameters.AddWithValue("?", If(scmds(6), ""))
                     cmdval.ExecuteNonQuery()
                 End If
             ElseIf maxval = 7 Then
-                cmdval = New OleDbCommand("delete * from " & frmaptble & " where subint_num = 'NA'and subint_ip = 'NA' and subint_mask = 'NA' and protocol_name = ? and dest_ipadd = ? and dlci_num = " & dlciNo & " and broadcast = 1 and frame_type = ? and ref = " & device_interfacendxval, con)
+                cmdval = New OleDbCommand("delete * from " & frmaptble & " where subint_num = -1 and subint_ip = 'NA' and subint_mask = 'NA' and protocol_name = ? and dest_ipadd = ? and dlci_num = " & dlciNo & " and broadcast = 1 and frame_type = ? and ref = " & device_interfacendxval, con)
                 cmdval.Parameters.AddWithValue("?", frame_query_val(3))
                 cmdval.Parameters.AddWithValue("?", frame_query_val(4))
                 cmdval.Parameters.AddWithValue("?", If(scmds(7), ""))

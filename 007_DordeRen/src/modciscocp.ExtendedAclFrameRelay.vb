@@ -429,10 +429,11 @@ Partial Module modciscocp
         ElseIf prompt = "(config-if)#" Then
             If nosp = 5 Then
                 ' As in subinterface mode, the protocol is at 3 and the destination at 4. Only rows
-                ' whose subinterface fields are all 'NA' match, so maps on subinterfaces are never
-                ' deleted here. broadcast and frame_type must equal the stored values, so the
-                ' command has to repeat the same options.
-                Dim frame_remove5 As New OleDb.OleDbCommand("delete * from " & frmaptble & " where subint_num = 'NA'and subint_ip = 'NA' and subint_mask = 'NA' and protocol_name = ? and dest_ipadd = ? and dlci_num = ? and broadcast = 0 and frame_type = 'NA' and ref = ?", con)
+                ' of the interface itself (subint_num -1, subint_ip and subint_mask 'NA', as
+                ' frame_map_insert stores them) match, so maps on subinterfaces are never deleted
+                ' here. broadcast and frame_type must equal the stored values, so the command has
+                ' to repeat the same options.
+                Dim frame_remove5 As New OleDb.OleDbCommand("delete * from " & frmaptble & " where subint_num = -1 and subint_ip = 'NA' and subint_mask = 'NA' and protocol_name = ? and dest_ipadd = ? and dlci_num = ? and broadcast = 0 and frame_type = 'NA' and ref = ?", con)
                 frame_remove5.Parameters.AddWithValue("?", cmdparse(3))
                 frame_remove5.Parameters.AddWithValue("?", cmdparse(4))
                 frame_remove5.Parameters.AddWithValue("?", portnum)
@@ -440,14 +441,14 @@ Partial Module modciscocp
                 frame_remove5.ExecuteNonQuery()
             ElseIf nosp = 6 Then
                 If scmds(6) = "broadcast" Then
-                    Dim frame_remove6 As New OleDb.OleDbCommand("delete * from " & frmaptble & " where subint_num = 'NA'and subint_ip = 'NA' and subint_mask = 'NA' and protocol_name = ? and dest_ipadd = ? and dlci_num = ? and broadcast = 1 and frame_type = 'NA' and ref = ?", con)
+                    Dim frame_remove6 As New OleDb.OleDbCommand("delete * from " & frmaptble & " where subint_num = -1 and subint_ip = 'NA' and subint_mask = 'NA' and protocol_name = ? and dest_ipadd = ? and dlci_num = ? and broadcast = 1 and frame_type = 'NA' and ref = ?", con)
                     frame_remove6.Parameters.AddWithValue("?", cmdparse(3))
                     frame_remove6.Parameters.AddWithValue("?", cmdparse(4))
                     frame_remove6.Parameters.AddWithValue("?", portnum)
                     frame_remove6.Parameters.AddWithValue("?", dispno)
                     frame_remove6.ExecuteNonQuery()
                 Else
-                    Dim frame_remove6 As New OleDb.OleDbCommand("delete * from " & frmaptble & " where subint_num = 'NA'and subint_ip = 'NA' and subint_mask = 'NA' and protocol_name = ? and dest_ipadd = ? and dlci_num = ? and broadcast = 0 and frame_type = ? and ref = ?", con)
+                    Dim frame_remove6 As New OleDb.OleDbCommand("delete * from " & frmaptble & " where subint_num = -1 and subint_ip = 'NA' and subint_mask = 'NA' and protocol_name = ? and dest_ipadd = ? and dlci_num = ? and broadcast = 0 and frame_type = ? and ref = ?", con)
                     frame_remove6.Parameters.AddWithValue("?", cmdparse(3))
                     frame_remove6.Parameters.AddWithValue("?", cmdparse(4))
                     frame_remove6.Parameters.AddWithValue("?", portnum)
@@ -456,7 +457,7 @@ Partial Module modciscocp
                     frame_remove6.ExecuteNonQuery()
                 End If
             ElseIf nosp = 7 Then
-                Dim frame_remove6 As New OleDb.OleDbCommand("delete * from " & frmaptble & " where subint_num = 'NA'and subint_ip = 'NA' and subint_mask = 'NA' and protocol_name = ? and dest_ipadd = ? and dlci_num = ? and broadcast = 1 and frame_type = ? and ref = ?", con)
+                Dim frame_remove6 As New OleDb.OleDbCommand("delete * from " & frmaptble & " where subint_num = -1 and subint_ip = 'NA' and subint_mask = 'NA' and protocol_name = ? and dest_ipadd = ? and dlci_num = ? and broadcast = 1 and frame_type = ? and ref = ?", con)
                 frame_remove6.Parameters.AddWithValue("?", cmdparse(3))
                 frame_remove6.Parameters.AddWithValue("?", cmdparse(4))
                 frame_remove6.Parameters.AddWithValue("?", portnum)
