@@ -231,6 +231,7 @@ Public Class ConsoleTests
             Assert.Contains("172.16.0.0 is subnetted, 1 subnets", shown)
             Assert.Contains("172.17.0.0 is subnetted, 1 subnets", shown)
         Finally
+            Db.Sql("update eigrp_ip_def set ip = 'UA', mask = 'UA', nw_protocol = 'd', int_status = 0 where ref = 1 and int_name in ('FastEthernet0/0', 'Serial0/0')")
             frm.Dispose()
         End Try
     End Sub
