@@ -1886,7 +1886,7 @@ Partial Module modcon
                     ' This is reached only when the row takes variables, has no sub-levels and
                     ' exactly five words were typed. A row with sub-levels at five words already
                     ' left the loop through the first branch.
-                    checkfor_incompcommand_infifthlevel(strsql, prompttemp)
+                    checkfor_incompcommand_infifthlevel(strsql & " and tblsublabcmds4.tbl_index = " & CStr(objread(0)), prompttemp)
                     Exit Do
                 ElseIf objread(7) = True Then
                     ' With sub-levels and more words, this row's index is recorded before
@@ -2080,7 +2080,7 @@ Partial Module modcon
                 If dreader.Item(2) = True And UBound(cmdtypedsplit) = 6 Then
                     incompcmd = False
                     cmdfnd = True
-                    checkfor_incompcommand_inseventhlevel(strsql, prompttemp)
+                    checkfor_incompcommand_inseventhlevel(strsql & " and tblsublabcmds6.tbl_index = " & CStr(dreader.Item(0)), prompttemp)
                     Exit While
                 Else
                     ' A further level is only reached here with at least eight words, so
@@ -2153,7 +2153,7 @@ Partial Module modcon
                 If dreader.Item(2) = True And UBound(cmdtypedsplit) = 7 Then
                     incompcmd = False
                     cmdfnd = True
-                    checkfor_incompcommand_ineigththlevel(strsql, prompttemp)
+                    checkfor_incompcommand_ineigththlevel(strsql & " and tblsublabcmds7.tbl_index = " & CStr(dreader.Item(0)), prompttemp)
                     Exit While
                 Else
                     ' A further level is only reached here with at least nine words, so
@@ -2226,7 +2226,7 @@ Partial Module modcon
                 If dreader.Item(2) = True And UBound(cmdtypedsplit) = 8 Then
                     incompcmd = False
                     cmdfnd = True
-                    checkfor_incompcommand_inninethlevel(strsql, prompttemp)
+                    checkfor_incompcommand_inninethlevel(strsql & " and tblsublabcmds8.tbl_index = " & CStr(dreader.Item(0)), prompttemp)
                     Exit While
                 Else
                     ' A further level is only reached here with at least ten words, so
@@ -2291,7 +2291,7 @@ Partial Module modcon
                 ElseIf rdrpar(2) = True And UBound(cmdtypedsplit) = 9 Then
                     incompcmd = False
                     cmdfnd = True
-                    checkfor_incompcommand_intenthlevel(strsql, prompttemp)
+                    checkfor_incompcommand_intenthlevel(strsql & " and tblsublabcmds9.tbl_index = " & CStr(rdrpar(0)), prompttemp)
 
                     Exit While
                 End If

@@ -442,7 +442,7 @@ Partial Module modcon
                         incompcmd = False
                         cmdfnd = True
 
-                        checkfor_incompcommand_inseclevel(strsql, prompttemp, strdocmd, docmdpmt)
+                        checkfor_incompcommand_inseclevel(strsql & " and tblsublabcmds1.tbl_index = " & CStr(cmdrec(0)), prompttemp, strdocmd, docmdpmt)
                         Exit While
                     ElseIf cmdrec(7) = True Then 'for command which has arguments
 

@@ -333,11 +333,11 @@ Partial Module modciscocp
                 End If
                 ' Reached only when rdr(7) is False, because the first branch already exits when
                 ' it is True with five words. Rows that carry arguments are handed to
-                ' checkfor_incompcommand_infifthlevel with the same placeholder query.
+                ' checkfor_incompcommand_infifthlevel with the placeholder query narrowed to this row.
                 If rdr(2) = True And UBound(cmdtypedsplit) = 4 Then
                     incompcmd = False
                     cmdfnd = True
-                    Call checkfor_incompcommand_infifthlevel(strsql, prompttemp)
+                    Call checkfor_incompcommand_infifthlevel(strsql & " and tblsublabcmds4.tbl_index = " & CStr(rdr(0)), prompttemp)
                     Exit While
                 End If
 

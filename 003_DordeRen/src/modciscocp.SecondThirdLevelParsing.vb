@@ -514,11 +514,11 @@ Partial Module modciscocp
                     cmdfnd = True
                 End If
                 ' With column 2 set and exactly two words, handling passes to the
-                ' incomplete-command check using the same placeholder query.
+                ' incomplete-command check using the placeholder query narrowed to this row.
                 If cmdrdsl(2) = True And UBound(cmdtypedsplit) = 1 Then
                     incompcmd = False
                     cmdfnd = True
-                    Call checkfor_incompcommand_inseclevel(strsql, prompttemp, strdocmd, docmdpmt)
+                    Call checkfor_incompcommand_inseclevel(strsql & " and tblsublabcmds1.tbl_index = " & CStr(cmdrdsl(0)), prompttemp, strdocmd, docmdpmt)
 
                     Exit While
                 End If

@@ -261,7 +261,7 @@ Partial Module modciscocp
 
                     incompcmd = False
                     cmdfnd = True
-                    checkfor_incompcommand_inseventhlevel(strsql, prompttemp)
+                    checkfor_incompcommand_inseventhlevel(strsql & " and tblsublabcmds6.tbl_index = " & CStr(cmdreader.Item(0)), prompttemp)
                     Exit While
 
                 ElseIf cmdreader.Item(7) = True Then
@@ -366,7 +366,7 @@ Partial Module modciscocp
 
                     incompcmd = False
                     cmdfnd = True
-                    checkfor_incompcommand_ineigththlevel(strsql, prompttemp)
+                    checkfor_incompcommand_ineigththlevel(strsql & " and tblsublabcmds7.tbl_index = " & CStr(cmdreader.Item(0)), prompttemp)
                     Exit While
 
                 ElseIf cmdreader.Item(7) = True Then
@@ -471,7 +471,7 @@ Partial Module modciscocp
 
                     incompcmd = False
                     cmdfnd = True
-                    checkfor_incompcommand_inninethlevel(strsql, prompttemp)
+                    checkfor_incompcommand_inninethlevel(strsql & " and tblsublabcmds8.tbl_index = " & CStr(cmdreader.Item(0)), prompttemp)
                     Exit While
 
                 ElseIf cmdreader.Item(7) = True Then

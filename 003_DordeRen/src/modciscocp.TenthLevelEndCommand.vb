@@ -74,7 +74,7 @@ Partial Module modciscocp
                 If (rst_objNext(2) = True And UBound(cmdtypedsplit) = 9) Then '' if e command is incomp_command, then cmdfnd will be true in checkfor_incompcommand_intenthlevel procedure
                     incompcmd = False
                     cmdfnd = True
-                    checkfor_incompcommand_intenthlevel(strsql, prompttemp) 'after separating incomplete command then another function will be called 
+                    checkfor_incompcommand_intenthlevel(strsql & " and tblsublabcmds9.tbl_index = " & CStr(rst_objNext(0)), prompttemp) 'after separating incomplete command then another function will be called 
 
                     Exit While
 

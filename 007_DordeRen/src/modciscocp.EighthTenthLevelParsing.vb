@@ -385,7 +385,7 @@ Partial Module modciscocp
                     ' This is reached only when the row takes variables, has no sub-levels and
                     ' exactly five words were typed. A row with sub-levels at five words already
                     ' left the loop through the first branch.
-                    checkfor_incompcommand_infifthlevel(strsql, prompttemp)
+                    checkfor_incompcommand_infifthlevel(strsql & " and tblsublabcmds4.tbl_index = " & CStr(objread(0)), prompttemp)
                     Exit Do
                 ElseIf objread(7) = True Then
                     ' With sub-levels and more words, this row's index is recorded before

@@ -183,7 +183,7 @@ Partial Module modciscocp
                 If dreader.Item(2) = True And UBound(cmdtypedsplit) = 6 Then
                     incompcmd = False
                     cmdfnd = True
-                    checkfor_incompcommand_inseventhlevel(strsql, prompttemp)
+                    checkfor_incompcommand_inseventhlevel(strsql & " and tblsublabcmds6.tbl_index = " & CStr(dreader.Item(0)), prompttemp)
                     Exit While
                 Else
                     ' A further level is only reached here with at least eight words, so
@@ -255,7 +255,7 @@ Partial Module modciscocp
                 If dreader.Item(2) = True And UBound(cmdtypedsplit) = 7 Then
                     incompcmd = False
                     cmdfnd = True
-                    checkfor_incompcommand_ineigththlevel(strsql, prompttemp)
+                    checkfor_incompcommand_ineigththlevel(strsql & " and tblsublabcmds7.tbl_index = " & CStr(dreader.Item(0)), prompttemp)
                     Exit While
                 Else
                     ' A further level is only reached here with at least nine words, so
@@ -327,7 +327,7 @@ Partial Module modciscocp
                 If dreader.Item(2) = True And UBound(cmdtypedsplit) = 8 Then
                     incompcmd = False
                     cmdfnd = True
-                    checkfor_incompcommand_inninethlevel(strsql, prompttemp)
+                    checkfor_incompcommand_inninethlevel(strsql & " and tblsublabcmds8.tbl_index = " & CStr(dreader.Item(0)), prompttemp)
                     Exit While
                 Else
                     ' A further level is only reached here with at least ten words, so

@@ -52,7 +52,7 @@ Partial Module modciscocp
                 ElseIf rdrpar(2) = True And UBound(cmdtypedsplit) = 9 Then
                     incompcmd = False
                     cmdfnd = True
-                    checkfor_incompcommand_intenthlevel(strsql, prompttemp)
+                    checkfor_incompcommand_intenthlevel(strsql & " and tblsublabcmds9.tbl_index = " & CStr(rdrpar(0)), prompttemp)
 
                     Exit While
                 End If

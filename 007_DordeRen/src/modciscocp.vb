@@ -389,13 +389,13 @@ Partial Module modciscocp
                     cmdfnd = True
                 End If
 
-                ' With variables and exactly two words, the same placeholder query is handed on
-                ' for the incompleteness check.
+                ' With variables and exactly two words, the placeholder query, narrowed to this
+                ' row, is handed on for the incompleteness check.
                 If rd(2) = True And UBound(cmdtypedsplit) = 1 Then
 
                     incompcmd = False
                     cmdfnd = True
-                    checkfor_incompcommand_inseclevel(strsql, prompttemp, strdocmd, docmdpmt)
+                    checkfor_incompcommand_inseclevel(strsql & " and tblsublabcmds1.tbl_index = " & CStr(rd(0)), prompttemp, strdocmd, docmdpmt)
                     Exit While
                 ElseIf rd(7) = True Then
                     tblind(1) = rd(0)

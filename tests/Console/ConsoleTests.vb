@@ -201,6 +201,23 @@ Public Class ConsoleTests
     End Sub
 
     <Fact>
+    Public Sub AFifthWordValueTakesTheSettingsOfTheValueRowItMatches()
+        Dim frm = Cli.Open()
+        Try
+            Cli.Line(frm, "")
+            Cli.Line(frm, "enable")
+            Cli.Line(frm, "configure terminal")
+            ' A second value row under "ip route 0.0.0.0 0.0.0.0", listed after <A.B.C.D>, that only "gw1" fits.
+            Db.Sql("insert into tblsublabcmds4 values (983,'<WORD>',-1,1,'vtp_domain',NULL,NULL,0,NULL,'Name',904,NULL)")
+            Cli.Line(frm, "ip route 0.0.0.0 0.0.0.0 gw1")
+            Assert.Equal("gw1", Db.Sql("select R1 from " & CCNADSim.modcon.rvblestble & " where Config_Variable = 'vtp_domain'"))
+        Finally
+            Db.Sql("delete from tblsublabcmds4 where tbl_index = 983")
+            frm.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ASecretLongerThanTheMinimumLengthIsTaken()
         Dim frm = Cli.Open()
         Try
