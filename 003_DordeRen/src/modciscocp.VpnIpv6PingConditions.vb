@@ -329,7 +329,6 @@ Partial Module modciscocp
     ''' </summary>
     Private Function same_subnet_check_foripv6(ByVal des_ip As String, ByVal stdesip As String, ByVal stdesmask As String) As Boolean
         Dim swtcvar As Integer
-        Dim strstddesmask As String = "64"
         Dim strbindesip As String = converttobinary(des_ip)
         Dim strbinstdesmask As String = stdesmask
         Dim strbinstdesip As String = stdesip
