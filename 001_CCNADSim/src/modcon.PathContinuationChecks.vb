@@ -301,7 +301,7 @@ Partial Module modcon
 
 
         Next
-        ' k is ByVal, so this only moves the index handed to default_gateway1 below back by one.
+        ' k is ByVal, so this only steps back the index read below and handed to default_gateway1.
         k = k - 1
         Dim k1 As Integer
         ' Cuts path back to just before the first entry equal to i. A match at index 0 leaves path
@@ -317,7 +317,7 @@ Partial Module modcon
 
         cmd = New OleDbCommand("SELECT [" & rdevtble & "].[dev_name], [" & riptbl & "].[ip] FROM " & rdevtble & " INNER JOIN " & riptbl & " ON [" & rdevtble & "].[dev_no]=[" & _
                                                                                              riptbl & "].[ref] where [" & riptbl & "].[ip] = ?", con)
-        cmd.Parameters.AddWithValue("?", i)
+        cmd.Parameters.AddWithValue("?", If(k >= 0, ipaddress(k), ""))
         rcd = cmd.ExecuteReader()
         If rcd.HasRows Then
             rcd.Read()

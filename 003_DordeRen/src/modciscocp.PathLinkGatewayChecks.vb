@@ -3,9 +3,9 @@ Partial Module modciscocp
 
 
     ''' <summary>
-    ''' Tries the default gateway when the device owning dest_ip differs from the device found at
-    ''' index k. Before that, path is cut back to the entries before dest_ip. Returns early once
-    ''' default_gateway1 sets ping_success.
+    ''' Tries the default gateway when the device owning dest_ip, at index k, differs from the
+    ''' device owning the address before it, at index k - 1. Before that, path is cut back to the
+    ''' entries before dest_ip. Returns early once default_gateway1 sets ping_success.
     ''' </summary>
     Private Sub procto_elsecheckfor_l(ByVal ipaddress() As String, ByVal k As Integer, ByVal used_ip() As String, ByVal nexthop_dev1 As String, ByVal uip_index As Integer)
         Dim select_data As String
@@ -44,7 +44,7 @@ Partial Module modciscocp
         Next ipct
 
 
-        ' k is ByVal, so this only changes the index handed to default_gateway1.
+        ' k is ByVal, so this only changes the index read below and handed to default_gateway1.
         k = k - 1
         ' Truncates path just before the first entry equal to dest_ip. When that is entry 0, ReDim
         ' Preserve path(-1) leaves an empty array. With no match, path is unchanged.
@@ -55,7 +55,7 @@ Partial Module modciscocp
             End If
         Next
 
-        Ipcommand = New OleDb.OleDbCommand("SELECT [" & rdevtble & "].[dev_name], [" & riptbl & "].[ip] FROM " & rdevtble & " INNER JOIN " & riptbl & " ON [" & rdevtble & "].[dev_no]=[" & riptbl & "].[ref] where [" & riptbl & "].[ip] = '" & dest_ip & "'", con)
+        Ipcommand = New OleDb.OleDbCommand("SELECT [" & rdevtble & "].[dev_name], [" & riptbl & "].[ip] FROM " & rdevtble & " INNER JOIN " & riptbl & " ON [" & rdevtble & "].[dev_no]=[" & riptbl & "].[ref] where [" & riptbl & "].[ip] = '" & If(k >= 0, ipaddress(k), "") & "'", con)
         ipDr = Ipcommand.ExecuteReader
         If ipDr.HasRows Then
             ipDr.Read()
