@@ -146,7 +146,7 @@ Partial Module modcon
         End If
     End Sub
 
-    Private Sub condforpathfind_for_nexthopip(ByVal src1_ip As String, ByVal routemode As String, ByVal src_ipaddress() As String, ByVal strSrcIFaceProt As String, ByVal uip_index As Integer, ByVal uip_index1 As Integer, ByVal used_ip() As String, ByVal k As Integer, ByVal ipaddress() As String)
+    Private Sub condforpathfind_for_nexthopip(ByVal src1_ip As String, ByVal routemode As String, ByVal src_ipaddress() As String, ByVal strSrcIFaceProt As String, ByVal uip_index As Integer, ByVal uip_index1 As Integer, ByVal used_ip() As String, ByRef k As Integer, ByRef ipaddress() As String)
         Dim intrw As OleDbDataReader
         Dim dev_next As String = ""
         Dim nexthop_ip As String = ""
@@ -229,7 +229,7 @@ Partial Module modcon
                 Call calculatepath()
                 Exit Sub
             Else
-                Call fetch_otheripsfor_nexthopdev1(dev_next, nexthop_ip, used_ip, ipaddress, routemode, src_ipaddress, src1_ip)
+                Call fetch_otheripsfor_nexthopdev1(dev_next, nexthop_ip, used_ip, ipaddress, routemode, src_ipaddress, src1_ip, k)
             End If
         Else
             ' A real next hop that failed a test: drop the last path entry, the one the caller
@@ -440,7 +440,7 @@ Partial Module modcon
     ''' device's unused addresses and appends them to ipaddress, or, when none remain, backs off the
     ''' path.
     ''' </summary>
-    Private Sub fetch_otheripsfor_nexthopdev1(ByVal nexthop_dev1 As String, ByVal nexthop_ip1 As String, ByVal used_ip() As String, ByVal ipaddress() As String, ByVal routemode As String, ByVal src_ipaddress() As String, ByVal src1_ip As String)
+    Private Sub fetch_otheripsfor_nexthopdev1(ByVal nexthop_dev1 As String, ByVal nexthop_ip1 As String, ByVal used_ip() As String, ByRef ipaddress() As String, ByVal routemode As String, ByVal src_ipaddress() As String, ByVal src1_ip As String, ByRef k_last As Integer)
         Dim intrw As OleDbDataReader
         Dim strCurrDevName As String
         Dim algo_already_used As Boolean
@@ -552,7 +552,7 @@ Partial Module modcon
                 End If
             Loop
             intrw.Close()
-            combinenext1 = b - 1
+            k_last = b - 1
         ElseIf k = 0 Then
             If nexthop_ip1 = des_ip And routemode = "enable" Then
                 Call calculatepath()

@@ -41,7 +41,7 @@ Module modciscocp
     '==================fetch other ipaddress for next hop device=============================
     '==========================================================================================
     Private Sub fetch_otheripsfor_nexthopdev1(ByVal nexthop_dev1 As String, ByVal nexthop_ip1 As String, ByVal used_ip() As String, _
-                                              ByVal ipaddress() As String, ByVal routemode As String, ByVal src_ipaddress() As String, ByVal src1_ip As String)
+                                              ByRef ipaddress() As String, ByVal routemode As String, ByVal src_ipaddress() As String, ByVal src1_ip As String, ByRef k_last As Integer)
         Dim cmdnew_old As OleDbCommand
         Dim rdrnew_old As OleDbDataReader
         Dim ipused As Boolean
@@ -180,7 +180,7 @@ Module modciscocp
                 End If
             End While
             rdrnew_old.Close()
-            last_ip_index = ip_count - 1
+            k_last = ip_count - 1
 
         ElseIf ips_count = 0 Then
             ipused = False

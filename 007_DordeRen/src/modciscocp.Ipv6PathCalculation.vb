@@ -159,7 +159,8 @@ Partial Module modciscocp
             End While
             If k >= 0 Then
                 condforpathfind_for_nexthopip(otheripaddress, routemode, src_ipaddress, strSrcIFaceProt, uip_index, uip_index1, used_ip, k, ipaddress)
-                ' ipaddress keeps the candidates up to k; the one just explored is now in used_ip.
+                ' ipaddress keeps the candidates up to k, which now points at the last address the
+                ' next-hop device added, if any; the one just explored is now in used_ip.
                 ReDim Preserve ipaddress(k)
                 uip_index = uip_index + 1
             Else
@@ -167,7 +168,7 @@ Partial Module modciscocp
             End If
         End While
     End Sub
-    Private Sub condforpathfind_for_nexthopip(ByVal src1_ip As String, ByVal routemode As String, ByVal src_ipaddress() As String, ByVal strSrcIFaceProt As String, ByVal uip_index As Integer, ByVal uip_index1 As Integer, ByVal used_ip() As String, ByVal k As Integer, ByVal ipaddress() As String)
+    Private Sub condforpathfind_for_nexthopip(ByVal src1_ip As String, ByVal routemode As String, ByVal src_ipaddress() As String, ByVal strSrcIFaceProt As String, ByVal uip_index As Integer, ByVal uip_index1 As Integer, ByVal used_ip() As String, ByRef k As Integer, ByRef ipaddress() As String)
         Dim rds2 As OleDbDataReader
         Dim cmds2 As OleDbCommand
         Dim nexthop_dev1, nexthop_ip1, nexthop_intname1 As String
@@ -241,7 +242,7 @@ Partial Module modciscocp
                 calculatepath()
                 Exit Sub
             Else
-                fetch_otheripsfor_nexthopdev1(nexthop_dev1, nexthop_ip1, used_ip, ipaddress, routemode)
+                fetch_otheripsfor_nexthopdev1(nexthop_dev1, nexthop_ip1, used_ip, ipaddress, routemode, k)
                 Exit Sub
             End If
         ElseIf (nexthop_ip1 <> "UA" And nexthop_ip1 <> "" And nexthop_ip1 <> ("NA")) Then
@@ -255,7 +256,7 @@ Partial Module modciscocp
             End If
         End If
     End Sub
-    Private Sub fetch_otheripsfor_nexthopdev1(ByVal nexthop_dev1 As String, ByVal nexthop_ip1 As String, ByVal used_ip() As String, ByVal ipaddress() As String, ByVal routemode As String)
+    Private Sub fetch_otheripsfor_nexthopdev1(ByVal nexthop_dev1 As String, ByVal nexthop_ip1 As String, ByVal used_ip() As String, ByRef ipaddress() As String, ByVal routemode As String, ByRef k_last As Integer)
         Dim rds2 As OleDbDataReader
         Dim cmds2 As OleDbCommand
         Dim nexthop_ip2, nexthop_intname2 As String
@@ -344,8 +345,7 @@ Partial Module modciscocp
                 End If
             End While
             rds2.Close()
-            Dim k As Integer
-            k = p2 - 1
+            k_last = p2 - 1
             Exit Sub
         ElseIf count = 0 Then
             Dim otheripaddress, nexthop_dev As String

@@ -236,4 +236,35 @@ Public Class DordeRenConsoleTests
             Ui.CloseAll()
         End Try
     End Sub
+    <Fact>
+    Public Sub Ipv6PingReachesAnAddressFourDevicesAway()
+        Dim c = OpenConsole()
+        Db.Con = Function() modciscocp.con
+        Try
+            Cli.Line(c, "")
+            Cli.Line(c, "enable")
+            ' The seeded tree lacks "ping ipv6". R1 S0/0 - R2 S0/0, R2 S0/1 - SW1 Fa0/1 (rewired from R1), SW1 Fa0/2 - PC1,
+            ' one /64 per link; the other interfaces stay unset.
+            Db.Sql("insert into tblsublabcmds1 values (981,'ipv6',0,0,NULL,NULL,NULL,-1,NULL,'IPv6 echo',10,NULL)")
+            Db.Sql("insert into tblsublabcmds2 values (981,'<ipv6-address>',0,0,NULL,NULL,NULL,0,NULL,'IPv6 address',981,NULL)")
+            Db.Sql("update " & modciscocp.rvblestble & " set R1 = 'enable' where Config_Variable = 'unicast_routing'")
+            Db.Sql("update ipv_info set ip_fulladd = 'UA', subnet_mask = 'UA', next_hopip = 'UA', next_hopmask = 'UA', nw_protocol = 'd'")
+            Db.Sql("update ipv_info set next_hop_dev = 'SW1', next_hop_intname = 'FastEthernet0/1' where ref = 2 and int_name = 'Serial0/1'")
+            Db.Sql("update ipv_info set next_hop_dev = 'R2', next_hop_intname = 'Serial0/1' where ref = 3 and int_name = 'FastEthernet0/1'")
+            Dim up = "update ipv_info set ip_fulladd = ?, subnet_mask = '64', next_hopip = ?, next_hopmask = '64' where ref = ? and int_name = ?"
+            For Each r In {"1|Serial0/0|1|1|2", "2|Serial0/0|1|2|1", "2|Serial0/1|2|1|2", "3|FastEthernet0/1|2|2|1", "3|FastEthernet0/2|3|1|2", "4|Ethernet0|3|2|1"}
+                Dim f = r.Split("|"c)
+                Db.Sql(up, "2001:0000:0000:000" & f(2) & ":0000:0000:0000:000" & f(3), "2001:0000:0000:000" & f(2) & ":0000:0000:0000:000" & f(4), CInt(f(0)), f(1))
+            Next
+            Assert.Contains("Success rate is 100 percent (5/5)", Cli.Line(c, "ping ipv6 2001:0:0:3:0:0:0:2/64"))
+        Finally
+            Db.Sql("delete from tblsublabcmds1 where tbl_index = 981")
+            Db.Sql("delete from tblsublabcmds2 where tbl_index = 981")
+            Db.Sql("update " & modciscocp.rvblestble & " set R1 = 'no' where Config_Variable = 'unicast_routing'")
+            Db.Sql("update ipv_info set ip_fulladd = NULL, subnet_mask = NULL, next_hopip = NULL, next_hopmask = NULL, nw_protocol = NULL")
+            Db.Sql("update ipv_info set next_hop_dev = 'R1', next_hop_intname = 'Serial0/1' where ref = 2 and int_name = 'Serial0/1'")
+            Db.Sql("update ipv_info set next_hop_dev = 'R1', next_hop_intname = 'FastEthernet0/0' where ref = 3 and int_name = 'FastEthernet0/1'")
+            Ui.CloseAll()
+        End Try
+    End Sub
 End Class
