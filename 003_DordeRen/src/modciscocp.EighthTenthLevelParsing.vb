@@ -341,11 +341,12 @@ Partial Module modciscocp
                     Exit While
                 End If
 
-                ' Descends with the sixth word. No Exit While follows, so later placeholder rows
-                ' are still tested after the deeper levels return.
+                ' Descends with the sixth word. A row whose deeper words are found ends the
+                ' search; otherwise the next placeholder row is tried.
                 If rdr(7) = True Then
                     tblind(4) = rdr(0)
                     Call checkthecommand_insixthlevel(cmdtypedsplit(5), prompttemp)
+                    If cmdfnd Then Exit While
                 End If
 
             End If

@@ -151,6 +151,7 @@ Partial Module modciscocp
                 ElseIf cmdreader.Item(7) = True Then
                     tblind(5) = cmdreader.Item(0)
                     checkthecommand_inseventhlevel(cmdtypedsplit(6), prompttemp)
+                    If cmdfnd Then Exit While
 
                 End If
 
@@ -267,6 +268,7 @@ Partial Module modciscocp
                 ElseIf cmdreader.Item(7) = True Then
                     tblind(6) = cmdreader.Item(0)
                     checkthecommand_ineighthlevel(cmdtypedsplit(7), prompttemp)
+                    If cmdfnd Then Exit While
 
                 End If
 
@@ -372,6 +374,7 @@ Partial Module modciscocp
                 ElseIf cmdreader.Item(7) = True Then
                     tblind(7) = cmdreader.Item(0)
                     checkthecommand_inninethlevel(cmdtypedsplit(8), prompttemp)
+                    If cmdfnd Then Exit While
                 End If
 
             End If
@@ -477,6 +480,7 @@ Partial Module modciscocp
                 ElseIf cmdreader.Item(7) = True Then
                     tblind(8) = cmdreader.Item(0)
                     checkthecommand_intenthlevel(cmdtypedsplit(9), prompttemp)
+                    If cmdfnd Then Exit While
                 End If
 
             End If

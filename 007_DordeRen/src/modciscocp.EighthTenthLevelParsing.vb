@@ -392,6 +392,7 @@ Partial Module modciscocp
                     ' descending so the sixth-level queries nest under it.
                     tblind(4) = CInt(objread(0))
                     checkthecommand_insixthlevel(cmdtypedsplit(5), prompttemp)
+                    If cmdfnd Then Exit Do
                 End If
             End If
         Loop

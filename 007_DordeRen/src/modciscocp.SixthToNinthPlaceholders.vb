@@ -112,6 +112,7 @@ Partial Module modciscocp
                     If dreader.Item(7) = True Then
                         tblind(5) = CInt(dreader.Item(0))
                         checkthecommand_inseventhlevel(cmdtypedsplit(6), prompttemp)
+                        If cmdfnd Then Exit While
                     End If
                     If dreader.Item(2) = True And UBound(cmdtypedsplit) = 5 Then
                         incompcmd = False
@@ -191,6 +192,7 @@ Partial Module modciscocp
                     If dreader.Item(7) = True Then
                         tblind(6) = CInt(dreader.Item(0))
                         checkthecommand_ineighthlevel(cmdtypedsplit(7), prompttemp)
+                        If cmdfnd Then Exit While
                     End If
                 End If
             End If
@@ -263,6 +265,7 @@ Partial Module modciscocp
                     If dreader.Item(7) = True Then
                         tblind(7) = CInt(dreader.Item(0))
                         checkthecommand_inninethlevel(cmdtypedsplit(8), prompttemp)
+                        If cmdfnd Then Exit While
                     End If
                 End If
             End If
@@ -335,6 +338,7 @@ Partial Module modciscocp
                     If dreader.Item(7) = True Then
                         tblind(8) = CInt(dreader.Item(0))
                         checkthecommand_intenthlevel(cmdtypedsplit(9), prompttemp)
+                        If cmdfnd Then Exit While
                     End If
                 End If
             End If

@@ -267,4 +267,26 @@ Public Class DordeRenConsoleTests
             Ui.CloseAll()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub ALaterValueRowDoesNotUndoACommandFoundUnderAnEarlierOne()
+        Dim c = OpenConsole()
+        Db.Con = Function() modciscocp.con
+        Try
+            Cli.Line(c, "")
+            Cli.Line(c, "enable")
+            ' Under "show word1 word2 word3" two value rows take "x"; only the first has "word6" under it.
+            For n = 1 To 3
+                Db.Sql("insert into tblsublabcmds" & n & " values (?,?,0,0,NULL,NULL,NULL,-1,NULL,'Word',?,NULL)", 990 + n, "word" & n, If(n = 1, 9, 989 + n))
+            Next
+            Db.Sql("insert into tblsublabcmds4 values (994,'<WORD>',0,0,NULL,NULL,NULL,-1,NULL,'Name',993,NULL), (995,'<LINE>',0,0,NULL,NULL,NULL,-1,NULL,'Text',993,NULL)")
+            Db.Sql("insert into tblsublabcmds5 values (996,'word6',0,0,NULL,NULL,NULL,0,'Done','Word',994,NULL)")
+            Assert.Equal("Done" & vbCrLf & "R1#", Cli.Line(c, "show word1 word2 word3 x word6").Trim())
+        Finally
+            For n = 1 To 5
+                Db.Sql("delete from tblsublabcmds" & n & " where tbl_index between 991 and 996")
+            Next
+            Ui.CloseAll()
+        End Try
+    End Sub
 End Class
