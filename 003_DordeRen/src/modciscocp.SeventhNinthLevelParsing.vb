@@ -100,12 +100,14 @@ Partial Module modciscocp
     ''' <summary>
     ''' Matches the seventh typed word against tblsublabcmds6 rows under tblind(0) to tblind(5). The
     ''' word is treated as a prefix: "sh" becomes "sh%" and matches every command starting with
-    ''' "sh". The outcome is no match, an ambiguous match (two or more rows), or one match that
-    ''' either descends, completes, or still needs more words.
+    ''' "sh". The outcome is no match, an ambiguous match (two or more rows, none of them the
+    ''' typed word in full), or one match that either descends, completes, or still needs more
+    ''' words.
     ''' </summary>
     Private Sub checkthecommand_inseventhlevel(ByVal cmdtyped As String, ByVal prompttemp As String)
 
         Dim cmdcount As Integer = 0
+        Dim exactcmd As String = ""
         Dim cmdstr, ecmdtext As String
         Dim i As Integer
         Dim j As Double
@@ -137,9 +139,12 @@ Partial Module modciscocp
         While rcmd.Read()
 
             cmdcount += 1
+            If StrComp(rcmd(1), y, CompareMethod.Text) = 0 Then exactcmd = rcmd(1)
         End While
 
         rcmd.Close()
+        ' A word typed in full is looked up alone, even where longer words begin with it.
+        If exactcmd <> "" Then cmdcount = 1 : cmdtyped = exactcmd
 
         If cmdcount = 0 Then
 

@@ -7,11 +7,13 @@ Partial Module modciscocp
     ''' <summary>
     ''' Looks up word index 6 of the typed command in tblsublabcmds6. The nested IN chain limits the
     ''' candidates to children of the entries already matched at levels 0 to 5 (tblind) for the
-    ''' current device. Zero matches go to the "&lt;" fallback, two or more are flagged ambiguous,
-    ''' and exactly one is read and then either descended, applied or checked for completeness.
+    ''' current device. Zero matches go to the "&lt;" fallback, two or more are flagged ambiguous
+    ''' unless one is the typed word in full, and exactly one is read and then either descended,
+    ''' applied or checked for completeness.
     ''' </summary>
     Private Sub checkthecommand_inseventhlevel(ByVal cmdtyped As String, ByVal prompttemp As String)
         Dim count As Integer = 0
+        Dim exactcmd As String = ""
         Dim s_cmd As String
         Dim dR As OleDbDataReader
         Dim ignorecmd_query As String
@@ -19,7 +21,8 @@ Partial Module modciscocp
         ' no-match query looks for under the same parent chain.
         ignorecmd_query = "<%"
         ' Appending % turns the LIKE into a prefix match, so an abbreviation such as "int" finds
-        ' "interface"; two or more prefix matches are treated as ambiguous below.
+        ' "interface"; two or more prefix matches are treated as ambiguous below, unless one of
+        ' them is the word as typed, which is then looked up alone.
         cmdtyped = cmdtyped + "%"
         cmdfnd = False
         Dim findcmd_query As String = ("SELECT * From tblsublabcmds6 WHERE tblsublabcmds6.command like ? and ref in (SELECT tblsublabcmds5.tbl_index From tblsublabcmds5 WHERE tblsublabcmds5.tbl_index like '" & tblind(5) & "' and ref in" &
@@ -38,10 +41,12 @@ Partial Module modciscocp
         ' the query is run again below to read the single match.
         While dR.Read()
             count = count + 1
+            If StrComp(dR.Item(1) & "%", cmdtyped, CompareMethod.Text) = 0 Then exactcmd = dR.Item(1)
         End While
         ' The reader is closed before the query runs again, since the same connection is used and
         ' OLE DB allows only one open reader per connection.
         dR.Close()
+        If exactcmd <> "" Then count = 1 : cmdtyped = exactcmd
         If count = 0 Then
             cmdfnd = False
             checkthecondwhen_iiszero_forseventhlevel("SELECT * From tblsublabcmds6 WHERE tblsublabcmds6.command like '" & ignorecmd_query & "' and ref in(SELECT tblsublabcmds5.tbl_index From tblsublabcmds5 WHERE tblsublabcmds5.tbl_index like '" & tblind(5) & "' and ref in(SELECT tblsublabcmds4.tbl_index From tblsublabcmds4 WHERE tblsublabcmds4.tbl_index like '" & tblind(4) & "'  and ref in(SELECT tblsublabcmds3.tbl_index From tblsublabcmds3 WHERE tblsublabcmds3.tbl_index like '" & tblind(3) & "' and ref in(SELECT tblsublabcmds2.tbl_index From tblsublabcmds2 WHERE tblsublabcmds2.tbl_index  like '" & tblind(2) & "' and ref in (SELECT tblsublabcmds1.tbl_index  From tblsublabcmds1 WHERE tblsublabcmds1.tbl_index like '" & tblind(1) & "' and ref in(select tblsublabcmds.tbl_index from tblsublabcmds where tblsublabcmds.tbl_index like '" & tblind(0) & "' and tblsublabcmds.ref = " & dev_used_ind & " )))))) ", prompttemp)

@@ -252,4 +252,24 @@ Public Class ConsoleTests
             frm.Dispose()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub ASeventhWordTypedInFullIsTakenBeforeALongerWordItBegins()
+        Dim frm = Cli.Open()
+        Try
+            Cli.Line(frm, "")
+            Cli.Line(frm, "enable")
+            ' The seeded tree is not that deep: under "show word1 ... word5" the seventh word is "word6" or "word6x".
+            For n = 1 To 6
+                Db.Sql("insert into tblsublabcmds" & n & " values (?,?,0,0,NULL,NULL,NULL,?,'Done','Word',?,NULL)", 990 + n, "word" & n, If(n < 6, -1, 0), If(n = 1, 9, 989 + n))
+            Next
+            Db.Sql("insert into tblsublabcmds6 values (997,'word6x',0,0,NULL,NULL,NULL,0,NULL,'Word',995,NULL)")
+            Assert.Equal("Done" & vbCrLf & "R1#", Cli.Line(frm, "show word1 word2 word3 word4 word5 word6").Trim())
+        Finally
+            For n = 1 To 6
+                Db.Sql("delete from tblsublabcmds" & n & " where tbl_index between 991 and 997")
+            Next
+            frm.Dispose()
+        End Try
+    End Sub
 End Class

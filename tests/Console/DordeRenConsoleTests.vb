@@ -289,4 +289,25 @@ Public Class DordeRenConsoleTests
             Ui.CloseAll()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub ASeventhWordTypedInFullIsTakenBeforeALongerWordItBegins()
+        Dim c = OpenConsole()
+        Db.Con = Function() modciscocp.con
+        Try
+            Cli.Line(c, "")
+            Cli.Line(c, "enable")
+            ' The seeded tree is not that deep: under "show word1 ... word5" the seventh word is "word6" or "word6x".
+            For n = 1 To 6
+                Db.Sql("insert into tblsublabcmds" & n & " values (?,?,0,0,NULL,NULL,NULL,?,'Done','Word',?,NULL)", 990 + n, "word" & n, If(n < 6, -1, 0), If(n = 1, 9, 989 + n))
+            Next
+            Db.Sql("insert into tblsublabcmds6 values (997,'word6x',0,0,NULL,NULL,NULL,0,NULL,'Word',995,NULL)")
+            Assert.Equal("Done" & vbCrLf & "R1#", Cli.Line(c, "show word1 word2 word3 word4 word5 word6").Trim())
+        Finally
+            For n = 1 To 6
+                Db.Sql("delete from tblsublabcmds" & n & " where tbl_index between 991 and 997")
+            Next
+            Ui.CloseAll()
+        End Try
+    End Sub
 End Class
