@@ -162,7 +162,11 @@ Partial Module modcon
             protocol_enable(network_num, wild_mask, area_id)
         End If
     End Sub
-    Private Sub protocol_enable(ByVal given_net_num As String, Optional ByVal wild_mask As String = "", Optional ByVal area_id As Integer = 0)
+    ''' <summary>
+    ''' Puts the device's interfaces in the given network under the protocol in use, or, with
+    ''' disable set ("no network"), takes them out of it ('d').
+    ''' </summary>
+    Private Sub protocol_enable(ByVal given_net_num As String, Optional ByVal wild_mask As String = "", Optional ByVal area_id As Integer = 0, Optional ByVal disable As Boolean = False)
         Dim ipaddrr, ipaddad As String
         Dim entryip() As String
         Dim strsent(3) As String
@@ -194,26 +198,30 @@ Partial Module modcon
 
                     ' The rebuilt network is compared as text with the typed network, so both must
                     ' be in the same dotted form, with no leading zeros.
-                    If given_net_num = ipaddrr Then
+                    If given_net_num = ipaddrr And disable Then
+                        Dim cmdstrr1 = New OleDb.OleDbCommand("UPDATE " & osiptbl & " SET  nw_protocol  = 'd' where ip = ? ", con)
+                        cmdstrr1.Parameters.AddWithValue("@ip", ipaddad)
+                        cmdstrr1.ExecuteNonQuery()
+                    ElseIf given_net_num = ipaddrr Then
                         update_ospfnetworknum(ipaddad, area_id)
                     End If
 
 
                 ElseIf prot_used = "r" Then
                     If given_net_num = ipaddrr Then
-                        Dim cmdstrr1 = New OleDb.OleDbCommand("UPDATE " & riptbl & " SET  nw_protocol  = 'r' where ip = ? ", con)
+                        Dim cmdstrr1 = New OleDb.OleDbCommand("UPDATE " & riptbl & " SET  nw_protocol  = '" & If(disable, "d", "r") & "' where ip = ? ", con)
                         cmdstrr1.Parameters.AddWithValue("@ip", ipaddad)
                         cmdstrr1.ExecuteNonQuery()
                     End If
                 ElseIf prot_used = "e" Then
                     If given_net_num = ipaddrr Then
-                        Dim cmdstrr1 = New OleDb.OleDbCommand("UPDATE " & eiiptbl & " SET  nw_protocol  = 'e' where ip = ? ", con)
+                        Dim cmdstrr1 = New OleDb.OleDbCommand("UPDATE " & eiiptbl & " SET  nw_protocol  = '" & If(disable, "d", "e") & "' where ip = ? ", con)
                         cmdstrr1.Parameters.AddWithValue("@ip", ipaddad)
                         cmdstrr1.ExecuteNonQuery()
                     End If
                 ElseIf prot_used = "b" Then
                     If given_net_num = ipaddrr Then
-                        Dim cmdstrr1 = New OleDb.OleDbCommand("update " & bgpiptbl & " set nw_protocol = 'b' ,as_number=" & aut_sysnum & " where ip_add=?", con)
+                        Dim cmdstrr1 = New OleDb.OleDbCommand("update " & bgpiptbl & " set nw_protocol = '" & If(disable, "d", "b") & "' ,as_number=" & aut_sysnum & " where ip_add=?", con)
                         cmdstrr1.Parameters.AddWithValue("@ip_add", ipaddad)
                         cmdstrr1.ExecuteNonQuery()
                     End If

@@ -146,15 +146,14 @@ outforvtp:
     Private Sub condfor_nonetworkcommand() 'if condition for no network command 
         Dim nwvspl() As String 'split string
         nwvspl = Split(query_rec, " ") 'split user query
-        network_num = nwvspl(1) 'network number
+        network_num = nwvspl(2) 'network number
         If prot_used = "r" Or prot_used = "e" Or prot_used = "b" Then
             If UBound(nwvspl) > 2 Then 'if more than two parameters i.e network and number then wrong use
                 cmdfnd = False
                 Exit Sub
             End If
-            ' protocol_disable does not read network_num, wild_mask or area_id. It marks every row
-            ' of the device for the protocol as 'd'.
-            Call protocol_disable() 'calling delete routing entry function
+            ' Only the interfaces in this network leave the protocol.
+            Call protocol_enable(network_num, CStr(0), 0, True)
         ElseIf prot_used = "o" Then
             If UBound(nwvspl) < 5 Then
                 cmdfnd = False
@@ -163,7 +162,7 @@ outforvtp:
             wild_mask = nwvspl(3) 'wildcard mask used for ospf protocol 
             ' area_id is an Integer; a dotted area is turned into its number.
             area_id = area_to_int(nwvspl(5)) 'area id used
-            Call protocol_disable() 'calling delete routing entry function
+            Call protocol_enable(network_num, wild_mask, area_id, True)
         End If
     End Sub
     Private Sub condfor_routingprotocol()

@@ -5,8 +5,8 @@ Imports Newtonsoft.Json.Schema
 Imports Newtonsoft
 Imports Newtonsoft.Json
 Partial Module modciscocp
-    'SET NETWORK FOR THE PROTOCOL SELECTED TO TRUE
-    Private Sub protocol_enable(ByVal given_net_num As String, Optional ByVal wild_mask As String = "", Optional ByVal area_id As Integer = 0)
+    'SET NETWORK FOR THE PROTOCOL SELECTED TO TRUE, or with disable ("no network") to 'd'
+    Private Sub protocol_enable(ByVal given_net_num As String, Optional ByVal wild_mask As String = "", Optional ByVal area_id As Integer = 0, Optional ByVal disable As Boolean = False)
         Dim tbl_name As String
         Dim dbcmd As OleDbCommand
         Dim dbreader As OleDbDataReader
@@ -35,7 +35,11 @@ Partial Module modciscocp
                 Next
                 net_num = dec_oct(0) & "." & dec_oct(1) & "." & dec_oct(2) & "." & dec_oct(3)
                 If prot_used = "o" Then
-                    If given_net_num = net_num Then
+                    If given_net_num = net_num And disable Then
+                        dbcmd = New OleDbCommand("UPDATE " & osiptbl & " SET  nw_protocol  = 'd' where ip = ? ", con)
+                        dbcmd.Parameters.AddWithValue("@ip", ip)
+                        dbcmd.ExecuteNonQuery()
+                    ElseIf given_net_num = net_num Then
                         ' OSPF rows carry an area, so they are updated through
                         ' update_ospfnetworknum and not with a plain flag.
                         update_ospfnetworknum(ip, area_id)
@@ -44,7 +48,7 @@ Partial Module modciscocp
                     If given_net_num = net_num Then
                         'change net protocol type to rprot
 
-                        dbcmd = New OleDbCommand("UPDATE " & riptbl & " SET  nw_protocol  = 'r' where ip = ? ", con)
+                        dbcmd = New OleDbCommand("UPDATE " & riptbl & " SET  nw_protocol  = '" & If(disable, "d", "r") & "' where ip = ? ", con)
                         dbcmd.Parameters.AddWithValue("@ip", ip)
                         dbcmd.ExecuteNonQuery()
 
@@ -54,7 +58,7 @@ Partial Module modciscocp
                     If given_net_num = net_num Then
                         'change net protocol type to rprot
 
-                        dbcmd = New OleDbCommand("UPDATE " & eiiptbl & " SET  nw_protocol  = 'e' where ip = ? ", con)
+                        dbcmd = New OleDbCommand("UPDATE " & eiiptbl & " SET  nw_protocol  = '" & If(disable, "d", "e") & "' where ip = ? ", con)
                         dbcmd.Parameters.AddWithValue("@ip", ip)
                         dbcmd.ExecuteNonQuery()
 
@@ -63,7 +67,7 @@ Partial Module modciscocp
                 ElseIf prot_used = "b" Then
                     If given_net_num = net_num Then
                         'change net protocol type to rprot
-                        dbcmd = New OleDbCommand("update " & bgpiptbl & " set nw_protocol = 'b' ,as_number=" & aut_sysnum & " where ip_add=?", con)
+                        dbcmd = New OleDbCommand("update " & bgpiptbl & " set nw_protocol = '" & If(disable, "d", "b") & "' ,as_number=" & aut_sysnum & " where ip_add=?", con)
                         dbcmd.Parameters.AddWithValue("@ip_add", ip)
                         dbcmd.ExecuteNonQuery()
                     End If
@@ -512,7 +516,7 @@ Partial Module modciscocp
     Private Sub condfor_nonetworkcommand()
         Dim netcmd() As String
         netcmd = Split(query_rec, " ")
-        network_num = netcmd(1)
+        network_num = netcmd(2)
 
 
         'If no network command given protocol should be disabled for the given network number
@@ -522,7 +526,7 @@ Partial Module modciscocp
             If UBound(netcmd) > 2 Then
                 cmdfnd = False
             Else
-                Call protocol_disable()
+                Call protocol_enable(network_num, CStr(0), 0, True)
 
 
             End If
@@ -530,7 +534,7 @@ Partial Module modciscocp
             If UBound(netcmd) >= 5 Then
                 wild_mask = netcmd(3)
                 area_id = area_to_int(netcmd(5))
-                Call protocol_disable()
+                Call protocol_enable(network_num, wild_mask, area_id, True)
             Else
                 cmdfnd = False
             End If

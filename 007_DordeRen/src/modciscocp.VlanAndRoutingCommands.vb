@@ -7,7 +7,11 @@ Imports Newtonsoft.Json.Schema
 
 Partial Module modciscocp
 
-    Private Sub protocol_enable(ByVal given_net_num As String, Optional ByVal wild_mask As String = "", Optional ByVal area_id As Integer = 0)
+    ''' <summary>
+    ''' Puts the device's interfaces in the given network under the protocol in use, or, with
+    ''' disable set ("no network"), takes them out of it ('d').
+    ''' </summary>
+    Private Sub protocol_enable(ByVal given_net_num As String, Optional ByVal wild_mask As String = "", Optional ByVal area_id As Integer = 0, Optional ByVal disable As Boolean = False)
 
         Dim ss(3), devbsnum As String
         Dim bnr As String
@@ -43,20 +47,24 @@ Partial Module modciscocp
                 Next
                 bnr = ss(0) & "." & ss(1) & "." & ss(2) & "." & ss(3)
                 If prot_used = "o" Then
-                    If given_net_num = bnr Then
+                    If given_net_num = bnr And disable Then
+                        Dim updcomd As New OleDbCommand("UPDATE " & osiptbl & " SET  nw_protocol  = 'd' where ip = ? ", con)
+                        updcomd.Parameters.AddWithValue("@ip", devbsnum)
+                        updcomd.ExecuteNonQuery()
+                    ElseIf given_net_num = bnr Then
                         update_ospfnetworknum(devbsnum, area_id)
                     End If
                 ElseIf prot_used = "r" Then
                     If given_net_num = bnr Then
                         Dim updcomd As OleDbCommand
-                        updcomd = New OleDbCommand("UPDATE " & riptbl & " SET  nw_protocol  = 'r'" & " where " & "ip" & " = ? ", con)
+                        updcomd = New OleDbCommand("UPDATE " & riptbl & " SET  nw_protocol  = '" & If(disable, "d", "r") & "'" & " where " & "ip" & " = ? ", con)
                         updcomd.Parameters.AddWithValue("@ip", devbsnum)
                         updcomd.ExecuteNonQuery()
                     End If
                 ElseIf prot_used = "e" Then
                     If given_net_num = bnr Then
                         Dim updcomd As OleDbCommand
-                        updcomd = New OleDbCommand("UPDATE " & eiiptbl & " SET  nw_protocol  = 'e'" & " where " & "ip" & " = ? ", con)
+                        updcomd = New OleDbCommand("UPDATE " & eiiptbl & " SET  nw_protocol  = '" & If(disable, "d", "e") & "'" & " where " & "ip" & " = ? ", con)
                         updcomd.Parameters.AddWithValue("@ip", devbsnum)
                         updcomd.ExecuteNonQuery()
                     End If
@@ -65,7 +73,7 @@ Partial Module modciscocp
                         Dim updcomd As OleDbCommand
                         ' The AS number comes from the module-level aut_sysnum, and the BGP table
                         ' is keyed on ip_add.
-                        updcomd = New OleDbCommand("update " & bgpiptbl & " set nw_protocol = 'b' ,as_number=" & aut_sysnum & " where ip_add=?", con)
+                        updcomd = New OleDbCommand("update " & bgpiptbl & " set nw_protocol = '" & If(disable, "d", "b") & "' ,as_number=" & aut_sysnum & " where ip_add=?", con)
                         updcomd.Parameters.AddWithValue("@ip_add", devbsnum)
                         updcomd.ExecuteNonQuery()
                     End If
@@ -547,7 +555,7 @@ outoftheloop:
     Private Sub condfor_nonetworkcommand()
         Dim wnmom() As String
         wnmom = Split(query_rec)
-        network_num = wnmom(1)
+        network_num = wnmom(2)
 
         If prot_used = "r" Or prot_used = "e" Or prot_used = "b" Then
             ' RIP, EIGRP and BGP accept only "no network <net>". A longer command is reported as
@@ -555,7 +563,7 @@ outoftheloop:
             If UBound(wnmom) > 2 Then
                 cmdfnd = False
             Else
-                protocol_disable()
+                protocol_enable(network_num, CStr(0), 0, True)
             End If
         ElseIf prot_used = "o" Then
             ' OSPF needs "no network <net> <wildcard> area <id>", with the wildcard at word 3 and
@@ -565,8 +573,8 @@ outoftheloop:
             Else
                 wild_mask = wnmom(3)
                 area_id = area_to_int(wnmom(5))
-                ' protocol_disable clears every interface of the device, not just this network.
-                protocol_disable()
+                ' Only the interfaces in this network leave the protocol.
+                protocol_enable(network_num, wild_mask, area_id, True)
 
             End If
         End If
