@@ -250,7 +250,7 @@ Partial Module modciscocp
     End Function
     ''' <summary>
     ''' For "route-map NAME ACTION SEQ" the name is word 1, the action word 2 and the sequence word
-    ''' 3.
+    ''' 3. Without action or sequence number the line is taken as permit, sequence 10.
     ''' </summary>
     Private Sub procto_update_routmaptbl(ByVal qrec As String)
         Dim cmd As OleDbCommand
@@ -260,6 +260,8 @@ Partial Module modciscocp
 
         ' Split without a delimiter splits on single spaces.
         rec = Split(qrec)
+        If UBound(rec) = 1 Then rec = Split(qrec & " permit")
+        If UBound(rec) = 2 Then rec = Split(Join(rec) & " 10")
         If UBound(rec) > 0 Then
             If rec(0) = "route-map" Then
                 ' Any action other than "permit" is stored as False.

@@ -286,6 +286,9 @@ Partial Module modciscocp
         Dim pstat As Boolean
         bgpdevid = findbgpnegdevid(deviceused)
         firstword = Split(qrec, " ")
+        ' A line without action or sequence number is taken as permit, sequence 10.
+        If UBound(firstword) = 1 Then firstword = Split(qrec & " permit", " ")
+        If UBound(firstword) = 2 Then firstword = Split(Join(firstword, " ") & " 10", " ")
         If UBound(firstword) > 0 Then
             If firstword(0) = "route-map" Then
                 If firstword(2) = "permit" Then

@@ -310,4 +310,25 @@ Public Class DordeRenConsoleTests
             Ui.CloseAll()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub ARouteMapLineWithOnlyItsNameIsRecorded()
+        Dim c = OpenConsole()
+        Db.Con = Function() modciscocp.con
+        Try
+            Cli.Line(c, "")
+            Cli.Line(c, "enable")
+            Cli.Line(c, "configure terminal")
+            ' The seeded tree lacks "route-map <name>".
+            Db.Sql("insert into tblsublabcmds values (991,1,'(config)#','route-map','(config)#',-1,0,NULL,NULL,0,NULL,NULL,NULL,-1,'nill','Create route-map',NULL,NULL)")
+            Db.Sql("insert into tblsublabcmds1 values (991,'<WORD>',0,0,NULL,NULL,NULL,0,NULL,'Route map tag',991,NULL)")
+            Cli.Line(c, "route-map MAP1")
+            Assert.Equal("10", Db.Sql("select seq_num from rout_map_tbl where routmap_name = 'MAP1' and permit <> 0"))
+        Finally
+            Db.Sql("delete from tblsublabcmds where tbl_index = 991")
+            Db.Sql("delete from tblsublabcmds1 where tbl_index = 991")
+            Db.Sql("delete from rout_map_tbl")
+            Ui.CloseAll()
+        End Try
+    End Sub
 End Class
