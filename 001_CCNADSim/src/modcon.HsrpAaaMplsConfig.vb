@@ -459,10 +459,12 @@ Partial Module modcon
         Dim blpermit As Boolean
         Dim devbgpneg As Integer = findbgpnegdevid(deviceused)
         rec = Split(qrec, " ")
+        ' A line without action or sequence number is taken as permit, sequence 10.
+        If UBound(rec) = 1 Then rec = Split(qrec & " permit", " ")
+        If UBound(rec) = 2 Then rec = Split(Join(rec, " ") & " 10", " ")
         If UBound(rec) > 0 Then
             If rec(0) = "route-map" Then
-                ' Any word other than "permit" is stored as deny (False). The line must have four
-                ' words, since rec(3) is the sequence number.
+                ' Any word other than "permit" is stored as deny (False).
                 If rec(2) = "permit" Then
                     blpermit = True
                 Else

@@ -272,4 +272,24 @@ Public Class ConsoleTests
             frm.Dispose()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub ARouteMapLineWithOnlyItsNameIsRecorded()
+        Dim frm = Cli.Open()
+        Try
+            Cli.Line(frm, "")
+            Cli.Line(frm, "enable")
+            Cli.Line(frm, "configure terminal")
+            ' The seeded tree lacks "route-map <name>".
+            Db.Sql("insert into tblsublabcmds values (991,1,'(config)#','route-map','(config)#',-1,0,NULL,NULL,0,NULL,NULL,NULL,-1,'nill','Create route-map',NULL,NULL)")
+            Db.Sql("insert into tblsublabcmds1 values (991,'<WORD>',0,0,NULL,NULL,NULL,0,NULL,'Route map tag',991,NULL)")
+            Cli.Line(frm, "route-map MAP1")
+            Assert.Equal("10", Db.Sql("select seq_num from rout_map_tbl where routmap_name = 'MAP1' and permit <> 0"))
+        Finally
+            Db.Sql("delete from tblsublabcmds where tbl_index = 991")
+            Db.Sql("delete from tblsublabcmds1 where tbl_index = 991")
+            Db.Sql("delete from rout_map_tbl")
+            frm.Dispose()
+        End Try
+    End Sub
 End Class
