@@ -729,7 +729,8 @@ Partial Public Class frmwirelesssimulator
         If blnlabsuccess = False Then
             gblnlabsuccess = True
             ' yes is the Access literal for True.
-            Dim cmd1 As New OleDbCommand("update Lab_DemoGUIAnswers set labsuccess=yes where labind=" & gintlabind, con)
+            Dim cmd1 As New OleDbCommand("update Lab_DemoGUIAnswers set labsuccess=yes where labind=" & gintlabind & " and devname=?", con)
+            cmd1.Parameters.AddWithValue("@devname", If(deviceused, ""))
             cmd1.ExecuteNonQuery()
         End If
     End Sub
