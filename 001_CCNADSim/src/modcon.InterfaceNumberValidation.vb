@@ -191,15 +191,16 @@ Partial Module modcon
             While sdr4.Read()
                 str = sdr4.Item(1)
                 ' Only this exact row is aliased. It lets the slot-only name, e.g. "FastEthernet0"
-                ' built from "0/0.5", match. After a match, interface_type is set back to the full
-                ' table name.
+                ' built from "0/0.5", match, while the row's full name must still equal the typed
+                ' slot/port, so "0/1.5" finds no row. After a match, interface_type is set back to
+                ' the full table name.
                 If str = "FastEthernet0/0" Then
                     str = "FastEthernet0"
                 End If
 
                 ' The subinterface number must be from 1 to 429497293. The string is converted to
                 ' a number for the comparison only once it is known to be numeric.
-                If StrComp(str, interface_type, CompareMethod.Text) = 0 AndAlso condtocheck_numeric(int_val(1)) AndAlso (int_val(1) >= 1 And int_val(1) <= 429497293) Then
+                If StrComp(str, interface_type, CompareMethod.Text) = 0 AndAlso StrComp(sdr4.Item(1), str2 & "/" & child_val(1), CompareMethod.Text) = 0 AndAlso condtocheck_numeric(int_val(1)) AndAlso (int_val(1) >= 1 And int_val(1) <= 429497293) Then
                     condfor_slotnumslashportnumdotsubintnum = True
                     int_num = child_val(1)
                     subint_num = int_val(1)

@@ -429,13 +429,14 @@ CHECK_FOR_EACH_ENTRY_IPv6:
             Do While dr.Read()
                 strdevintname = dr.Item(1)
                 ' A stored "FastEthernet0/0" is shortened to "FastEthernet0" so it can equal the
-                ' type-plus-slot name built above.
+                ' type-plus-slot name built above; the stored name must still equal the typed
+                ' slot/port, so "0/1.5" does not take "FastEthernet0/0".
                 If strdevintname = "FastEthernet0/0" Then
                     strdevintname = "FastEthernet0"
                 End If
                 ' The sub-interface number is compared numerically through implicit conversion and
                 ' must lie between 1 and 429497293.
-                If StrComp(strdevintname, interface_type, CompareMethod.Text) = 0 AndAlso condtocheck_numeric(stripportdot(1)) = True AndAlso stripportdot(1) >= 1 AndAlso stripportdot(1) <= 429497293 Then
+                If StrComp(strdevintname, interface_type, CompareMethod.Text) = 0 AndAlso StrComp(dr.Item(1), strtempintname & "/" & strsplitarr(1), CompareMethod.Text) = 0 AndAlso condtocheck_numeric(stripportdot(1)) = True AndAlso stripportdot(1) >= 1 AndAlso stripportdot(1) <= 429497293 Then
                     condfor_slotnumslashportnumdotsubintnum = True
                     int_num = strsplitarr(1)
                     subint_num = stripportdot(1)

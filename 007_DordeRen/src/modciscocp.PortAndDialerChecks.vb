@@ -160,9 +160,11 @@ Partial Module modciscocp
                 If tmp_port = "FastEthernet0/0" Then
                     tmp_port = "FastEthernet0"
                 End If
-                ' A part after the dot that is not numeric is rejected before it is converted.
+                ' The row's full name must also equal the typed slot/port, so the shortened
+                ' "FastEthernet0" takes "0/0.5" and not "0/1.5". A part after the dot that is not
+                ' numeric is rejected before it is converted.
                 ' Accepted subinterface numbers run from 1 to 429497293.
-                If StrComp(tmp_port, interface_type, CompareMethod.Text) = 0 AndAlso condtocheck_numeric(lstcmd(1)) AndAlso lstcmd(1) >= 1 AndAlso lstcmd(1) <= 429497293 Then
+                If StrComp(tmp_port, interface_type, CompareMethod.Text) = 0 AndAlso StrComp(rdr_llopst_chk.Item(1), inf_typ & "/" & lstcmd1(1), CompareMethod.Text) = 0 AndAlso condtocheck_numeric(lstcmd(1)) AndAlso lstcmd(1) >= 1 AndAlso lstcmd(1) <= 429497293 Then
                     condfor_slotnumslashportnumdotsubintnum = True
                     int_num = lstcmd1(1)
                     subint_num = lstcmd(1)
