@@ -182,14 +182,15 @@ Partial Public Class frmdesmain
 
         ' The SELECT * puts all ip columns before sub_int_det columns, so the ordinals read below
         ' (13, 14, 15, 16, 21) shift if a column is added to ip.
-        cmdremsubint = New OleDbCommand("SELECT * FROM ip INNER JOIN sub_int_det ON [ip].[ip_index]=[sub_int_det].[ref] where [ip].hostname = ? and [ip].[connected] = true order by [sub_int_det].[lineno] ", con)
+        cmdremsubint = New OleDbCommand("SELECT * FROM ip INNER JOIN sub_int_det ON [ip].[ip_index]=[sub_int_det].[ref] where [ip].hostname = ? and [ip].[connected] = true and [sub_int_det].[lineno] <> 0 order by [sub_int_det].[lineno] ", con)
         cmdremsubint.Parameters.AddWithValue("?", If(devicenet, ""))
         dr = cmdremsubint.ExecuteReader
 
         Do While dr.Read
             ' Each pass re-runs the query and handles only its first row, so work done in one pass
-            ' decides which row the next pass sees.
-            cmdremsubint = New OleDbCommand("SELECT * FROM ip INNER JOIN sub_int_det ON [ip].[ip_index]=[sub_int_det].[ref] where [ip].hostname = ? and [ip].[connected] = true order by [sub_int_det].[lineno] ", con)
+            ' decides which row the next pass sees. Rows of line number 0 are left out of both
+            ' queries, as no pass would remove them.
+            cmdremsubint = New OleDbCommand("SELECT * FROM ip INNER JOIN sub_int_det ON [ip].[ip_index]=[sub_int_det].[ref] where [ip].hostname = ? and [ip].[connected] = true and [sub_int_det].[lineno] <> 0 order by [sub_int_det].[lineno] ", con)
             cmdremsubint.Parameters.AddWithValue("?", If(devicenet, ""))
             drremsubint = cmdremsubint.ExecuteReader
             drremsubint.Read()
