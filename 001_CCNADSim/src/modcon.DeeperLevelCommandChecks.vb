@@ -213,11 +213,13 @@ Partial Module modcon
 
     End Sub
     ''' <summary>
-    ''' Matches token 3 by prefix at the fourth level. No match tries placeholder rows, one match is
-    ''' applied or descended, and two or more are ambiguous only for vlan.
+    ''' Matches token 3 by prefix at the fourth level. No match tries placeholder rows, one match (or
+    ''' the row that is the typed word in full) is applied or descended, and two or more are
+    ''' ambiguous only for vlan.
     ''' </summary>
     Private Sub checkthecommand_infourthlevel(ByVal cmdtyped As String, ByVal prompttemp As String)
         Dim count, v, j, lev As Integer
+        Dim exactcmd As String = ""
         Dim sql As String
         Dim dr2, dr4, dr5 As OleDbDataReader
 
@@ -246,8 +248,10 @@ Partial Module modcon
         dr2 = cmd2.ExecuteReader
         While dr2.Read
             count = count + 1
+            If StrComp(dr2(1) & "%", cmdtyped, CompareMethod.Text) = 0 Then exactcmd = dr2(1)
         End While
         dr2.Close()
+        If exactcmd <> "" Then count = 1 : cmdtyped = exactcmd
 
         If count = 0 Then
             'note there can be a senarios when the count is 0 but it is not an invalid command. for example in line cmnd block ctrl-c when c is the choice of value it will
@@ -794,6 +798,7 @@ Partial Module modcon
     Private Sub checkthecommand_infifthlevel(ByVal cmdtyped As String, ByVal prompttemp As String)
         Dim reader As OleDbDataReader
         Dim identitycounter As Integer = 0
+        Dim exactcmd As String = ""
         Dim strsql As String
         Dim valrvblesind As Integer
         Dim rvblesind As Integer
@@ -821,8 +826,10 @@ Partial Module modcon
         reader = sqlcom.ExecuteReader()
         While (reader.Read = True)
             identitycounter = identitycounter + 1
+            If StrComp(reader(1) & "%", cmdtyped, CompareMethod.Text) = 0 Then exactcmd = reader(1)
         End While
         reader.Close()
+        If exactcmd <> "" Then identitycounter = 1 : cmdtyped = exactcmd
         ' No keyword starts with the typed text, so the level is searched for rows whose command
         ' begins with "<", which stand for a value typed in place of a keyword.
         If (identitycounter = 0) Then
@@ -995,6 +1002,7 @@ Partial Module modcon
     Private Sub checkthecommand_insixthlevel(ByVal cmdtyped As String, ByVal prompttemp As String)
         Dim reader As OleDbDataReader
         Dim identitycounter As Integer = 0
+        Dim exactcmd As String = ""
         Dim strsql As String
         Dim valrvblesind As Integer
         Dim rvblesind As Integer
@@ -1017,8 +1025,10 @@ Partial Module modcon
         reader = sqlcom.ExecuteReader()
         While (reader.Read = True)
             identitycounter = identitycounter + 1
+            If StrComp(reader(1) & "%", cmdtyped, CompareMethod.Text) = 0 Then exactcmd = reader(1)
         End While
         reader.Close()
+        If exactcmd <> "" Then identitycounter = 1 : cmdtyped = exactcmd
         If (identitycounter = 0) Then
             cmdfnd = False
 
@@ -1367,12 +1377,13 @@ Partial Module modcon
     ''' </summary>
     Private Sub checkthecommand_inninethlevel(ByVal cmdtyped As String, ByVal prompttemp As String)
         Dim count As Integer = 0
+        Dim exactcmd As String = ""
         Dim s_cmd As String
         Dim dR As OleDbDataReader
         Dim ignorecmd_query As String
         ignorecmd_query = "<%"
         ' The prefix match works as it does at the seventh level, so abbreviations match and
-        ' multiple hits are treated as ambiguous.
+        ' multiple hits are treated as ambiguous unless one is the word as typed.
         cmdtyped = cmdtyped + "%"
         cmdfnd = False
         Dim findcmd_query As String = ("SELECT * From tblsublabcmds8 WHERE tblsublabcmds8.command like ? and ref in(SELECT tblsublabcmds7.tbl_index From tblsublabcmds7 WHERE tblsublabcmds7.tbl_index like '" & tblind(7) & "' and ref in(SELECT tblsublabcmds6.tbl_index From tblsublabcmds6 WHERE tblsublabcmds6.tbl_index like '" & tblind(6) & "' and ref in(SELECT tblsublabcmds5.tbl_index From tblsublabcmds5 WHERE tblsublabcmds5.tbl_index like '" & tblind(5) & "' and ref in(SELECT tblsublabcmds4.tbl_index From tblsublabcmds4 WHERE tblsublabcmds4.tbl_index like '" & tblind(4) & "'  and ref in(SELECT tblsublabcmds3.tbl_index From tblsublabcmds3 WHERE tblsublabcmds3.tbl_index like '" & tblind(3) & "' and ref in(SELECT tblsublabcmds2.tbl_index From tblsublabcmds2 WHERE tblsublabcmds2.tbl_index  like '" & tblind(2) & "' and ref in(SELECT tblsublabcmds1.tbl_index  From tblsublabcmds1 WHERE tblsublabcmds1.tbl_index like '" & tblind(1) & "' and ref in(select tblsublabcmds.tbl_index from tblsublabcmds where tblsublabcmds.tbl_index like '" & tblind(0) & "' and tblsublabcmds.ref = " & dev_used_ind & " )))))))) ")
@@ -1382,10 +1393,12 @@ Partial Module modcon
         dR = cmd.ExecuteReader()
         While dR.Read()
             count = count + 1
+            If StrComp(dR.Item(1) & "%", cmdtyped, CompareMethod.Text) = 0 Then exactcmd = dR.Item(1)
         End While
         ' The reader is closed before the single-match case runs the query again on the same
         ' connection.
         dR.Close()
+        If exactcmd <> "" Then count = 1 : cmdtyped = exactcmd
         If count = 0 Then
             cmdfnd = False
             checkthecondwhen_iiszero_forninethlevel("SELECT * From tblsublabcmds8 WHERE tblsublabcmds8.command like '" & ignorecmd_query & "' and ref in(SELECT tbl_index From tblsublabcmds7 WHERE tblsublabcmds7.tbl_index like '" & tblind(7) & "' and ref in( SELECT tblsublabcmds6.tbl_index From tblsublabcmds6 WHERE tblsublabcmds6.tbl_index like '" & tblind(6) & "' and ref in(SELECT tblsublabcmds5.tbl_index From tblsublabcmds5 WHERE tblsublabcmds5.tbl_index like '" & tblind(5) & "' and ref in(SELECT tblsublabcmds4.tbl_index From tblsublabcmds4 WHERE tblsublabcmds4.tbl_index like '" & tblind(4) & "'  and ref in(SELECT tblsublabcmds3.tbl_index From tblsublabcmds3 WHERE tblsublabcmds3.tbl_index like '" & tblind(3) & "' and ref in(SELECT tblsublabcmds2.tbl_index From tblsublabcmds2 WHERE tblsublabcmds2.tbl_index  like '" & tblind(2) & "' and ref in(SELECT tblsublabcmds1.tbl_index  From tblsublabcmds1 WHERE tblsublabcmds1.tbl_index like '" & tblind(1) & "' and ref in(select tblsublabcmds.tbl_index from tblsublabcmds where tblsublabcmds.tbl_index like '" & tblind(0) & "' and tblsublabcmds.ref = " & dev_used_ind & " )))))))) ", prompttemp)
@@ -1523,6 +1536,7 @@ Partial Module modcon
         Dim objcmd As OleDbCommand
         Dim objread As OleDbDataReader
         Dim count As Integer = 0
+        Dim exactcmd As String = ""
         Dim i, k As Integer
         Dim endcmd As String
 
@@ -1557,8 +1571,10 @@ Partial Module modcon
         objread = objcmd.ExecuteReader()
         Do While objread.Read
             count = count + 1
+            If StrComp(objread(1) & "%", cmdtyped, CompareMethod.Text) = 0 Then exactcmd = objread(1)
         Loop
         objread.Close()
+        If exactcmd <> "" Then count = 1 : cmdtyped = exactcmd
 
         ' Both statements run only when nothing matched, because the single-line If covers
         ' everything after Then. The fallback query takes this level's rows whose command begins
@@ -1573,8 +1589,9 @@ Partial Module modcon
             & "(SELECT tblsublabcmds2.tbl_index From tblsublabcmds2 WHERE tblsublabcmds2.tbl_index " & " like " & "'" & tblind(2) & "'" & " and ref in" _
             & "(SELECT tblsublabcmds1.tbl_index  From tblsublabcmds1 WHERE tblsublabcmds1.tbl_index" & " like " & "'" & tblind(1) & "'" & " and ref in" _
             & "(select tblsublabcmds.tbl_index from tblsublabcmds where tblsublabcmds.tbl_index" & " like " & "'" & tblind(0) & "'" & " and tblsublabcmds.ref = " & dev_used_ind & " ))))))))) ", prompttemp)
-        ' Two or more prefix matches mean the word is ambiguous. cmdfnd and cmdstatus are still
-        ' set True, so only ambcmd marks this case, and this routine never clears ambcmd.
+        ' Two or more prefix matches, none of them the word in full, mean the word is ambiguous.
+        ' cmdfnd and cmdstatus are still set True, so only ambcmd marks this case, and this
+        ' routine never clears ambcmd.
         If count >= 2 Then
             incompcmd = False
             cmdfnd = True
@@ -1655,6 +1672,7 @@ Partial Module modcon
         Dim objcmd As OleDbCommand
         Dim objread As OleDbDataReader
         Dim count As Integer = 0
+        Dim exactcmd As String = ""
         Dim i, k As Integer
         Dim endcmd As String
 
@@ -1680,8 +1698,10 @@ Partial Module modcon
         objread = objcmd.ExecuteReader()
         Do While objread.Read
             count = count + 1
+            If StrComp(objread(1) & "%", cmdtyped, CompareMethod.Text) = 0 Then exactcmd = objread(1)
         Loop
         objread.Close()
+        If exactcmd <> "" Then count = 1 : cmdtyped = exactcmd
 
         If count = 0 Then cmdfnd = False : checkthecondwhen_iiszero_foreighthlevel("SELECT * From tblsublabcmds7 WHERE tblsublabcmds7.command" & " like " & "'" & endsym & "'" & " and ref in" _
          & "(SELECT tblsublabcmds6.tbl_index From tblsublabcmds6 WHERE tblsublabcmds6.tbl_index" & " like " & "'" & tblind(6) & "'" & " and ref in" _

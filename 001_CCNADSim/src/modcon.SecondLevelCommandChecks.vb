@@ -227,6 +227,7 @@ Partial Module modcon
         Dim cmdrec As OleDbDataReader
         Dim cntrvble, cntaray As Integer
         Dim cmdcount As Integer = 0
+        Dim exactcmd As String = ""
         'use tblsublabcmds.tbl_index  insteadof   Tblsublabcmds2.ref in select command
         Dim seccmd As String = "<%"
         Dim secmdtyped As String = cmdtyped
@@ -240,8 +241,11 @@ Partial Module modcon
 
         While cmdrec.Read()
             cmdcount = cmdcount + 1
+            If StrComp(cmdrec(1), secmdtyped, CompareMethod.Text) = 0 Then exactcmd = cmdrec(1)
         End While
         cmdrec.Close()
+        ' A word typed in full is looked up alone, even where longer words begin with it.
+        If exactcmd <> "" Then cmdcount = 1 : strsql = Replace(strsql, "like '" & cmdtyped & "'", "like '" & Replace(exactcmd, "'", "''") & "'")
 
         Dim strsql1 As String
         If cmdcount = 0 Then
@@ -251,7 +255,7 @@ Partial Module modcon
             strsql1 = "SELECT * From tblsublabcmds2 WHERE tblsublabcmds2.command like '" & seccmd & "' and ref in (SELECT tblsublabcmds1.tbl_index  From tblsublabcmds1 WHERE tblsublabcmds1.tbl_index like '" & tblind(1) & "' and ref in(select tblsublabcmds.tbl_index from tblsublabcmds where tblsublabcmds.tbl_index like '" & tblind(0) & "' and tblsublabcmds.ref = " & dev_used_ind & " )) order by tblsublabcmds2.command "
             checkthecondwhen_iiszero_forthirdlevel(strsql1, prompttemp)
         Else
-            ' Two or more prefix matches are flagged as ambiguous.
+            ' Two or more prefix matches, none of them the word in full, are flagged as ambiguous.
             If cmdcount >= 2 Then
                 incompcmd = False
                 cmdfnd = True

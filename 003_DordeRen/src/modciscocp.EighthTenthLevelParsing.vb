@@ -12,6 +12,7 @@ Partial Module modciscocp
     Private Sub checkthecommand_intenthlevel(ByVal cmdtyped As String, ByVal prompttemp As String)
 
         Dim Count As Integer = 0
+        Dim exactcmd As String = ""
         Dim rdr As OleDbDataReader
         Dim newname As Integer
         Dim column As Integer
@@ -20,7 +21,7 @@ Partial Module modciscocp
         Dim cmdtypedtemp As String = cmdtyped
         ' The trailing % makes the lookup a prefix match, so an abbreviation finds every command
         ' that starts with it. One row means the abbreviation is unique; two or more mean it is
-        ' ambiguous.
+        ' ambiguous, unless one is the word in full.
         cmdtyped = cmdtyped + "%"
         cmdfnd = False
         Dim strsql, strsqltemp As String
@@ -33,8 +34,11 @@ Partial Module modciscocp
         rdr = cmdtypedrdr1.ExecuteReader
         While rdr.Read
             Count = Count + 1
+            If StrComp(rdr(1), cmdtypedtemp, CompareMethod.Text) = 0 Then exactcmd = rdr(1)
         End While
         rdr.Close()
+        ' A word typed in full is looked up alone, even where longer words begin with it.
+        If exactcmd <> "" Then Count = 1 : cmdtyped = exactcmd
 
 
         ' With no literal match, fall back to rows whose command starts with "<". Those rows stand
@@ -119,6 +123,7 @@ Partial Module modciscocp
     ''' </summary>
     Private Sub checkthecommand_ineighthlevel(ByVal cmdtyped As String, ByVal prompttemp As String)
         Dim Count As Integer = 0
+        Dim exactcmd As String = ""
         Dim strsql, cmd, strsqltemp As String
         Dim newname As Integer
         Dim column As String
@@ -136,8 +141,11 @@ Partial Module modciscocp
         rdr = cmdtypedrdr1.ExecuteReader
         While rdr.Read
             Count = Count + 1
+            If StrComp(rdr(1), cmdtypedtemp, CompareMethod.Text) = 0 Then exactcmd = rdr(1)
         End While
         rdr.Close()
+        ' A word typed in full is looked up alone, even where longer words begin with it.
+        If exactcmd <> "" Then Count = 1 : cmdtyped = exactcmd
 
         If Count = 0 Then ''try map category
             cmdfnd = False

@@ -225,6 +225,7 @@ Partial Module modciscocp
         Dim comm As OleDb.OleDbCommand
         Dim dr As OleDb.OleDbDataReader
         Dim rcnt As Integer = 0
+        Dim exactcmd As String = ""
         Dim usea, prop As String
         Dim pfndloop As Integer = 0
         Dim j As Integer = 0
@@ -248,9 +249,12 @@ Partial Module modciscocp
         ' this reader is forward-only and is closed before the count is tested.
         While dr.Read
             rcnt = rcnt + 1
+            If StrComp(dr(1), cmdtypedfrmt, CompareMethod.Text) = 0 Then exactcmd = dr(1)
         End While
 
         dr.Close()
+        ' A word typed in full is looked up alone, even where longer words begin with it.
+        If exactcmd <> "" Then rcnt = 1 : cmdtyped = exactcmd
         If rcnt = 0 Then
             cmdfnd = False
             ' When no word matches the prefix, the rows whose command starts with "<" under the
@@ -412,6 +416,7 @@ Partial Module modciscocp
         Dim comm As OleDb.OleDbCommand
         Dim dr As OleDb.OleDbDataReader
         Dim rcnt As Integer = 0
+        Dim exactcmd As String = ""
         Dim cmdfrmted As String = ""
         Dim propc As String
         Dim pfndloop As Integer = 0
@@ -428,9 +433,12 @@ Partial Module modciscocp
         dr = comm.ExecuteReader
         While dr.Read
             rcnt = rcnt + 1
+            If StrComp(dr(1), cmdtypedfrmt, CompareMethod.Text) = 0 Then exactcmd = dr(1)
         End While
 
         dr.Close()
+        ' A word typed in full is looked up alone, even where longer words begin with it.
+        If exactcmd <> "" Then rcnt = 1 : cmdtyped = exactcmd
         If rcnt = 0 Then
             cmdfnd = False
             sqlquery1 = "SELECT * From " & "tblsublabcmds5 " & "WHERE tblsublabcmds5.command like '" & chk & "' and ref in" & "(SELECT tblsublabcmds4.tbl_index From tblsublabcmds4 " & "WHERE tblsublabcmds4.tbl_index like '" & tblind(4) & "' " & " and ref in" & "(SELECT tblsublabcmds3.tbl_index From tblsublabcmds3 " & "WHERE tblsublabcmds3.tbl_index like '" & tblind(3) & "'" & " and ref in" & "(SELECT tblsublabcmds2.tbl_index From tblsublabcmds2 " & "WHERE tblsublabcmds2.tbl_index  like '" & tblind(2) & "'" & " and ref in" & "(SELECT tblsublabcmds1.tbl_index  From tblsublabcmds1 " & "WHERE tblsublabcmds1.tbl_index like '" & tblind(1) & "'" & " and ref in(select tblsublabcmds.tbl_index from tblsublabcmds where tblsublabcmds.tbl_index" & " like '" & tblind(0) & "'" & " and tblsublabcmds.ref = " & dev_used_ind & "  ))))) "

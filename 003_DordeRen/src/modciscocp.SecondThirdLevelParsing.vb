@@ -247,6 +247,7 @@ Partial Module modciscocp
         Dim variable As Integer
         Dim j As Double
         Dim cmdcounter As Integer = 0
+        Dim exactcmd As String = ""
         Dim noofrvbles As String
         Dim cmdtoc As String
         Dim i As Integer
@@ -270,9 +271,12 @@ Partial Module modciscocp
         While cmdrd.Read
 
             cmdcounter = cmdcounter + 1
+            If StrComp(cmdrd(1), temptyped, CompareMethod.Text) = 0 Then exactcmd = cmdrd(1)
 
         End While
         cmdrd.Close()
+        ' A word typed in full is looked up alone, even where longer words begin with it.
+        If exactcmd <> "" Then cmdcounter = 1 : strsql1 = Replace(strsql1, "like '" & cmdtyped & "'", "like '" & Replace(exactcmd, "'", "''") & "'")
         If cmdcounter = 0 Then
             cmdfnd = False
 

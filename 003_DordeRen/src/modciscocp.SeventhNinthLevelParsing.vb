@@ -360,6 +360,7 @@ Partial Module modciscocp
     Private Sub checkthecommand_inninethlevel(ByVal cmdtyped As String, ByVal prompttemp As String)
 
         Dim cmdcount As Integer = 0
+        Dim exactcmd As String = ""
         Dim cmdstr, ecmdtext As String
         Dim i As Integer
         Dim j As Double
@@ -390,9 +391,12 @@ Partial Module modciscocp
         While rcmd.Read()
 
             cmdcount += 1
+            If StrComp(rcmd(1), y, CompareMethod.Text) = 0 Then exactcmd = rcmd(1)
         End While
 
         rcmd.Close()
+        ' A word typed in full is looked up alone, even where longer words begin with it.
+        If exactcmd <> "" Then cmdcount = 1 : cmdtyped = exactcmd
 
         If cmdcount = 0 Then
 

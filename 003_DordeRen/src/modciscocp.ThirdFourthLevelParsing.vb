@@ -219,6 +219,7 @@ Partial Module modciscocp
                     "(select tblsublabcmds.tbl_index from tblsublabcmds where tblsublabcmds.tbl_index like '" & CStr(tblind(0)) & "' and tblsublabcmds.ref = " & CStr(dev_used_ind) & "  ))) "
 
         Dim identical_cnt As Integer = 0
+        Dim exactcmd As String = ""
 
         Dim command1a As New OleDbCommand(strsql, con)
         ' OLE DB binds "?" placeholders by position, not by name, so this must stay the only "?"
@@ -227,11 +228,14 @@ Partial Module modciscocp
         Dim dbReader1 As OleDbDataReader = command1a.ExecuteReader()
 
         ' This pass only counts prefix matches. None means the token must be a value, one means a
-        ' unique keyword, and two or more means ambiguous.
+        ' unique keyword, and two or more means ambiguous, unless one is the token in full.
         Do While dbReader1.Read()
             identical_cnt = identical_cnt + 1
+            If StrComp(dbReader1.Item(1), incmdtyped, CompareMethod.Text) = 0 Then exactcmd = dbReader1.Item(1)
         Loop
         dbReader1.Close()
+        ' A word typed in full is looked up alone, even where longer words begin with it.
+        If exactcmd <> "" Then identical_cnt = 1 : cmdtyped = exactcmd
 
 
         If identical_cnt = 0 Then

@@ -12,6 +12,7 @@ Partial Module modciscocp
         Dim objcmd As OleDbCommand
         Dim objread As OleDbDataReader
         Dim count As Integer = 0
+        Dim exactcmd As String = ""
         Dim i, k As Integer
         Dim endcmd As String
 
@@ -46,8 +47,10 @@ Partial Module modciscocp
         objread = objcmd.ExecuteReader()
         Do While objread.Read
             count = count + 1
+            If StrComp(objread(1) & "%", cmdtyped, CompareMethod.Text) = 0 Then exactcmd = objread(1)
         Loop
         objread.Close()
+        If exactcmd <> "" Then count = 1 : cmdtyped = exactcmd
 
         ' Both statements run only when nothing matched, because the single-line If covers
         ' everything after Then. The fallback query takes this level's rows whose command begins
@@ -62,8 +65,9 @@ Partial Module modciscocp
             & "(SELECT tblsublabcmds2.tbl_index From tblsublabcmds2 WHERE tblsublabcmds2.tbl_index " & " like " & "'" & tblind(2) & "'" & " and ref in" _
             & "(SELECT tblsublabcmds1.tbl_index  From tblsublabcmds1 WHERE tblsublabcmds1.tbl_index" & " like " & "'" & tblind(1) & "'" & " and ref in" _
             & "(select tblsublabcmds.tbl_index from tblsublabcmds where tblsublabcmds.tbl_index" & " like " & "'" & tblind(0) & "'" & " and tblsublabcmds.ref = " & dev_used_ind & " ))))))))) ", prompttemp)
-        ' Two or more prefix matches mean the word is ambiguous. cmdfnd and cmdstatus are still
-        ' set True, so only ambcmd marks this case, and this routine never clears ambcmd.
+        ' Two or more prefix matches, none of them the word in full, mean the word is ambiguous.
+        ' cmdfnd and cmdstatus are still set True, so only ambcmd marks this case, and this
+        ' routine never clears ambcmd.
         If count >= 2 Then
             incompcmd = False
             cmdfnd = True
@@ -146,6 +150,7 @@ Partial Module modciscocp
         Dim objcmd As OleDbCommand
         Dim objread As OleDbDataReader
         Dim count As Integer = 0
+        Dim exactcmd As String = ""
         Dim i, k As Integer
         Dim endcmd As String
 
@@ -171,8 +176,10 @@ Partial Module modciscocp
         objread = objcmd.ExecuteReader()
         Do While objread.Read
             count = count + 1
+            If StrComp(objread(1) & "%", cmdtyped, CompareMethod.Text) = 0 Then exactcmd = objread(1)
         Loop
         objread.Close()
+        If exactcmd <> "" Then count = 1 : cmdtyped = exactcmd
 
         If count = 0 Then cmdfnd = False : checkthecondwhen_iiszero_foreighthlevel("SELECT * From tblsublabcmds7 WHERE tblsublabcmds7.command" & " like " & "'" & endsym & "'" & " and ref in" _
          & "(SELECT tblsublabcmds6.tbl_index From tblsublabcmds6 WHERE tblsublabcmds6.tbl_index" & " like " & "'" & tblind(6) & "'" & " and ref in" _

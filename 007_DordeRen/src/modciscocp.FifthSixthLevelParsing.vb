@@ -197,6 +197,7 @@ Partial Module modciscocp
     Private Sub checkthecommand_infifthlevel(ByVal cmdtyped As String, ByVal prompttemp As String)
         Dim reader As OleDbDataReader
         Dim identitycounter As Integer = 0
+        Dim exactcmd As String = ""
         Dim strsql As String
         Dim valrvblesind As Integer
         Dim rvblesind As Integer
@@ -224,8 +225,10 @@ Partial Module modciscocp
         reader = sqlcom.ExecuteReader()
         While (reader.Read = True)
             identitycounter = identitycounter + 1
+            If StrComp(reader(1) & "%", cmdtyped, CompareMethod.Text) = 0 Then exactcmd = reader(1)
         End While
         reader.Close()
+        If exactcmd <> "" Then identitycounter = 1 : cmdtyped = exactcmd
         ' No keyword starts with the typed text, so the level is searched for rows whose command
         ' begins with "<", which stand for a value typed in place of a keyword.
         If (identitycounter = 0) Then
@@ -398,6 +401,7 @@ Partial Module modciscocp
     Private Sub checkthecommand_insixthlevel(ByVal cmdtyped As String, ByVal prompttemp As String)
         Dim reader As OleDbDataReader
         Dim identitycounter As Integer = 0
+        Dim exactcmd As String = ""
         Dim strsql As String
         Dim valrvblesind As Integer
         Dim rvblesind As Integer
@@ -420,8 +424,10 @@ Partial Module modciscocp
         reader = sqlcom.ExecuteReader()
         While (reader.Read = True)
             identitycounter = identitycounter + 1
+            If StrComp(reader(1) & "%", cmdtyped, CompareMethod.Text) = 0 Then exactcmd = reader(1)
         End While
         reader.Close()
+        If exactcmd <> "" Then identitycounter = 1 : cmdtyped = exactcmd
         If (identitycounter = 0) Then
             cmdfnd = False
 

@@ -204,12 +204,13 @@ Partial Module modciscocp
     ''' </summary>
     Private Sub checkthecommand_inninethlevel(ByVal cmdtyped As String, ByVal prompttemp As String)
         Dim count As Integer = 0
+        Dim exactcmd As String = ""
         Dim s_cmd As String
         Dim dR As OleDbDataReader
         Dim ignorecmd_query As String
         ignorecmd_query = "<%"
         ' The prefix match works as it does at the seventh level, so abbreviations match and
-        ' multiple hits are treated as ambiguous.
+        ' multiple hits are treated as ambiguous unless one is the word as typed.
         cmdtyped = cmdtyped + "%"
         cmdfnd = False
         Dim findcmd_query As String = ("SELECT * From tblsublabcmds8 WHERE tblsublabcmds8.command like ? and ref in(SELECT tblsublabcmds7.tbl_index From tblsublabcmds7 WHERE tblsublabcmds7.tbl_index like '" & tblind(7) & "' and ref in(SELECT tblsublabcmds6.tbl_index From tblsublabcmds6 WHERE tblsublabcmds6.tbl_index like '" & tblind(6) & "' and ref in(SELECT tblsublabcmds5.tbl_index From tblsublabcmds5 WHERE tblsublabcmds5.tbl_index like '" & tblind(5) & "' and ref in(SELECT tblsublabcmds4.tbl_index From tblsublabcmds4 WHERE tblsublabcmds4.tbl_index like '" & tblind(4) & "'  and ref in(SELECT tblsublabcmds3.tbl_index From tblsublabcmds3 WHERE tblsublabcmds3.tbl_index like '" & tblind(3) & "' and ref in(SELECT tblsublabcmds2.tbl_index From tblsublabcmds2 WHERE tblsublabcmds2.tbl_index  like '" & tblind(2) & "' and ref in(SELECT tblsublabcmds1.tbl_index  From tblsublabcmds1 WHERE tblsublabcmds1.tbl_index like '" & tblind(1) & "' and ref in(select tblsublabcmds.tbl_index from tblsublabcmds where tblsublabcmds.tbl_index like '" & tblind(0) & "' and tblsublabcmds.ref = " & dev_used_ind & " )))))))) ")
@@ -219,10 +220,12 @@ Partial Module modciscocp
         dR = cmd.ExecuteReader()
         While dR.Read()
             count = count + 1
+            If StrComp(dR.Item(1) & "%", cmdtyped, CompareMethod.Text) = 0 Then exactcmd = dR.Item(1)
         End While
         ' The reader is closed before the single-match case runs the query again on the same
         ' connection.
         dR.Close()
+        If exactcmd <> "" Then count = 1 : cmdtyped = exactcmd
         If count = 0 Then
             cmdfnd = False
             checkthecondwhen_iiszero_forninethlevel("SELECT * From tblsublabcmds8 WHERE tblsublabcmds8.command like '" & ignorecmd_query & "' and ref in(SELECT tbl_index From tblsublabcmds7 WHERE tblsublabcmds7.tbl_index like '" & tblind(7) & "' and ref in( SELECT tblsublabcmds6.tbl_index From tblsublabcmds6 WHERE tblsublabcmds6.tbl_index like '" & tblind(6) & "' and ref in(SELECT tblsublabcmds5.tbl_index From tblsublabcmds5 WHERE tblsublabcmds5.tbl_index like '" & tblind(5) & "' and ref in(SELECT tblsublabcmds4.tbl_index From tblsublabcmds4 WHERE tblsublabcmds4.tbl_index like '" & tblind(4) & "'  and ref in(SELECT tblsublabcmds3.tbl_index From tblsublabcmds3 WHERE tblsublabcmds3.tbl_index like '" & tblind(3) & "' and ref in(SELECT tblsublabcmds2.tbl_index From tblsublabcmds2 WHERE tblsublabcmds2.tbl_index  like '" & tblind(2) & "' and ref in(SELECT tblsublabcmds1.tbl_index  From tblsublabcmds1 WHERE tblsublabcmds1.tbl_index like '" & tblind(1) & "' and ref in(select tblsublabcmds.tbl_index from tblsublabcmds where tblsublabcmds.tbl_index like '" & tblind(0) & "' and tblsublabcmds.ref = " & dev_used_ind & " )))))))) ", prompttemp)

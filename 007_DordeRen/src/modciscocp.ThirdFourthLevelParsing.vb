@@ -219,11 +219,13 @@ Partial Module modciscocp
     End Sub
 
     ''' <summary>
-    ''' Matches token 3 by prefix at the fourth level. No match tries placeholder rows, one match is
-    ''' applied or descended, and two or more are ambiguous only for vlan.
+    ''' Matches token 3 by prefix at the fourth level. No match tries placeholder rows, one match (or
+    ''' the row that is the typed word in full) is applied or descended, and two or more are
+    ''' ambiguous only for vlan.
     ''' </summary>
     Private Sub checkthecommand_infourthlevel(ByVal cmdtyped As String, ByVal prompttemp As String)
         Dim count, v, j, lev As Integer
+        Dim exactcmd As String = ""
         Dim sql As String
         Dim dr2, dr4, dr5 As OleDbDataReader
 
@@ -252,8 +254,10 @@ Partial Module modciscocp
         dr2 = cmd2.ExecuteReader
         While dr2.Read
             count = count + 1
+            If StrComp(dr2(1) & "%", cmdtyped, CompareMethod.Text) = 0 Then exactcmd = dr2(1)
         End While
         dr2.Close()
+        If exactcmd <> "" Then count = 1 : cmdtyped = exactcmd
 
         If count = 0 Then
             'note there can be a senarios when the count is 0 but it is not an invalid command. for example in line cmnd block ctrl-c when c is the choice of value it will

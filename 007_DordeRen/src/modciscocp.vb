@@ -197,6 +197,7 @@ Partial Module modciscocp
         Dim nofrvbles As String
         Dim g As Integer
         Dim cnt As Integer = 0
+        Dim exactcmd As String = ""
         Dim k As Integer
         Dim finalcmnd As String
 
@@ -214,8 +215,11 @@ Partial Module modciscocp
         rd = com2.ExecuteReader()
         While rd.Read()
             cnt = cnt + 1
+            If StrComp(rd(1) & "%", cmdtyped, CompareMethod.Text) = 0 Then exactcmd = rd(1)
         End While
         rd.Close()
+        ' A word typed in full is looked up alone, even where longer words begin with it.
+        If exactcmd <> "" Then cnt = 1 : strthirdsql = Replace(strthirdsql, "like '" & Replace(cmdtyped, "'", "''") & "'", "like '" & Replace(exactcmd, "'", "''") & "'")
         If cnt = 0 Then
             cmdfnd = False
             checkthecondwhen_iiszero_forthirdlevel("SELECT * " &
