@@ -400,6 +400,7 @@ Partial Module modcon
         Dim dumstr2 As Object
         Dim cmdtypedstr As String
         Dim extra_dumstr As String
+        Dim exactcmd As String = ""
         cmdtypedstr = Replace(cmdtyped, "''", "'")
         cmdtyped = cmdtyped + "%"
         extra_dumstr = "<%"
@@ -410,8 +411,10 @@ Partial Module modcon
         Dim count1 As Integer = 0
         Do While drcmnd.Read
             count1 += 1
+            If StrComp(drcmnd(1), cmdtypedstr, CompareMethod.Text) = 0 Then exactcmd = drcmnd(1)
         Loop
         drcmnd.Close()
+        If exactcmd <> "" Then count1 = 1 : cmdtyped = Replace(exactcmd, "'", "''")
         If count1 = 0 Then
             cmd_left = ""
             ' If no keyword matches, the typed word is tried against the rows whose command starts
@@ -439,7 +442,8 @@ Partial Module modcon
         ElseIf count1 >= 2 Then
             ' "route" is a prefix of "router", so under ipv6 a typed "route" matches both rows. It
             ' is not reported as ambiguous: the query is ordered by command, so the first row read
-            ' is "route" itself. A typed "router" matches only one row and never reaches here.
+            ' is "route" itself. A "route" row is taken above as the word in full, and a typed
+            ' "router" matches only one row, so neither reaches here while both rows exist.
             If (dumstr = "route" Or dumstr = "router") And scmds(0) = "ipv6" Then
                 Dim comtblcmds1_1 As OleDbCommand = New OleDbCommand("select * from tblsublabcmds1 where command like '" & cmdtyped & "' and ref in(select tblsublabcmds.tbl_index from tblsublabcmds where tblsublabcmds.tbl_index like '" & cmdindex & "' and tblsublabcmds.ref = " & dev_used_ind & ") order by tblsublabcmds1.command ", con)
                 drcmnd1 = comtblcmds1_1.ExecuteReader
@@ -464,8 +468,8 @@ Partial Module modcon
             dumstr = drcmnd1(1)
             scmds(1) = drcmnd1(1)
             tblind(1) = drcmnd1(0)
-            ' With exactly one match: if more words follow and the row takes them, descend. If
-            ' this is the last word, report the completed keyword in cmd_left.
+            ' With exactly one match (or the word in full): if more words follow and the row takes
+            ' them, descend. If this is the last word, report the completed keyword in cmd_left.
             If drcmnd1(7) = True And cmdlevels >= 1 Then
                 check_commandin_thirdlevel(cmdtypedsplit(2), cmdlevels)
             ElseIf drcmnd1(7) = True And cmdlevels >= 0 Then
@@ -486,6 +490,7 @@ Partial Module modcon
         Dim addltblind As String = "<%"
 
         Dim cmd_typed As String
+        Dim exactcmd As String = ""
         cmd_typed = Replace(cmdtyped, "''", "'")
 
         cmdtyped = cmdtyped + "%"
@@ -501,8 +506,10 @@ Partial Module modcon
         Dim count1 As Integer = 0
         Do While drcmnd4.Read
             count1 += 1
+            If StrComp(drcmnd4(1), cmd_typed, CompareMethod.Text) = 0 Then exactcmd = drcmnd4(1)
         Loop
         drcmnd4.Close()
+        If exactcmd <> "" Then count1 = 1 : cmdcheck01 = Replace(cmdcheck01, "like '" & cmdtyped & "'", "like '" & Replace(exactcmd, "'", "''") & "'")
         If count1 = 0 Then
             cmd_left = ""
             Dim comtblcmds1_2 As OleDbCommand = New OleDbCommand("SELECT * From tblsublabcmds2 WHERE tblsublabcmds2.command like '" & addltblind & "' and ref in(SELECT tblsublabcmds1.tbl_index  From tblsublabcmds1 WHERE tblsublabcmds1.tbl_index like '" & tblind(1) & "' and ref in(select tblsublabcmds.tbl_index from tblsublabcmds where tblsublabcmds.tbl_index like '" & tblind(0) & "' and tblsublabcmds.ref = " & dev_used_ind & " )) order by tblsublabcmds2.command ", con)

@@ -1284,6 +1284,7 @@ OUTOFLOOP:
         Dim rds, rdsq, prevcmd As String
         Dim rdr1, rdr2 As OleDbDataReader
         Dim num As Integer
+        Dim exactcmd As String = ""
         Dim tval As Object
         tval = Replace(cmdtyped, "''", "'")
         rds = "<%"
@@ -1295,8 +1296,10 @@ OUTOFLOOP:
         rdr1 = rc2.ExecuteReader
         While rdr1.Read
             num = num + 1
+            If StrComp(rdr1.Item(1), tval, CompareMethod.Text) = 0 Then exactcmd = rdr1.Item(1)
         End While
         rdr1.Close()
+        If exactcmd <> "" Then num = 1 : cmdtyped = Replace(exactcmd, "'", "''")
         If num = 0 Then
             cmd_left = ""
             rds = "<%"
@@ -1355,6 +1358,7 @@ OUTOFLOOP:
         Dim sc As String
         Dim qc As String
         Dim jk As Integer
+        Dim exactcmd As String = ""
         sc = cmdtyped
         qc = "<%"
         ' The trailing % turns the LIKE into a prefix match: typed "sh" becomes "sh%" and matches
@@ -1372,9 +1376,11 @@ OUTOFLOOP:
         reader = cmtbl.ExecuteReader()
         While (reader.Read())
             jk = jk + 1
+            If StrComp(reader(1) & "%", cmdtyped, CompareMethod.Text) = 0 Then exactcmd = reader(1)
         End While
         ' Closed before the next ExecuteReader on the same connection.
         reader.Close()
+        If exactcmd <> "" Then jk = 1 : cmdtyped = exactcmd
         ' No prefix match. Fall back to rows whose command starts with "<" and test the raw token
         ' against each one's syntax.
         If jk = 0 Then
@@ -1420,8 +1426,8 @@ OUTOFLOOP:
             reader2 = cmtest.ExecuteReader()
             reader2.Read()
             temp = reader2(1)
-            ' scmds records the matched command only on a single prefix match, not on the
-            ' placeholder path.
+            ' scmds records the matched command only on a single prefix match or the word in
+            ' full, not on the placeholder path.
             scmds(4) = reader2(1)
             tblind(4) = reader2(0)
             ' With column 7 set, cmdlvl of 4 or more descends to the next token. With exactly 3,
@@ -1457,6 +1463,7 @@ OUTOFLOOP:
         Dim sc As String
         Dim qc As String
         Dim jk As Integer
+        Dim exactcmd As String = ""
 
         sc = cmdtyped
         qc = "<%"
@@ -1472,8 +1479,10 @@ OUTOFLOOP:
         reader = cmtbl.ExecuteReader()
         While (reader.Read())
             jk = jk + 1
+            If StrComp(reader(1) & "%", cmdtyped, CompareMethod.Text) = 0 Then exactcmd = reader(1)
         End While
         reader.Close()
+        If exactcmd <> "" Then jk = 1 : cmdtyped = exactcmd
         ' Placeholder rows are tried in the order the provider returns them. The first one that
         ' passes syntaxtblecheck wins.
         If jk = 0 Then
@@ -1543,6 +1552,7 @@ OUTOFLOOP:
         Dim sc As String
         Dim qc As String
         Dim jk As Integer
+        Dim exactcmd As String = ""
 
         sc = cmdtyped
         qc = "<%"
@@ -1556,8 +1566,10 @@ OUTOFLOOP:
         reader = cmtbl.ExecuteReader()
         While (reader.Read())
             jk = jk + 1
+            If StrComp(reader(1) & "%", cmdtyped, CompareMethod.Text) = 0 Then exactcmd = reader(1)
         End While
         reader.Close()
+        If exactcmd <> "" Then jk = 1 : cmdtyped = exactcmd
         If jk = 0 Then
             cmd_left = ""
             Dim cmtest3 As New OleDbCommand("SELECT * From tblsublabcmds6 WHERE tblsublabcmds6.command like '" & qc & "' and ref in(SELECT tblsublabcmds5.tbl_index From tblsublabcmds5 WHERE tblsublabcmds5.tbl_index like '" & tblind(5) & "' and ref in(SELECT tblsublabcmds4.tbl_index From tblsublabcmds4 WHERE tblsublabcmds4.tbl_index like '" & tblind(4) & "'  and ref in(SELECT tblsublabcmds3.tbl_index From tblsublabcmds3 WHERE tblsublabcmds3.tbl_index like '" & tblind(3) & "' and ref in(SELECT tblsublabcmds2.tbl_index From tblsublabcmds2 WHERE tblsublabcmds2.tbl_index  like '" & tblind(2) & "' and ref in(SELECT tblsublabcmds1.tbl_index  From tblsublabcmds1 WHERE tblsublabcmds1.tbl_index like '" & tblind(1) & "' and ref in(select tblsublabcmds.tbl_index from tblsublabcmds where tblsublabcmds.tbl_index like '" & tblind(0) & "' and tblsublabcmds.ref = " & dev_used_ind & "  )))))) ", con)
@@ -1626,6 +1638,7 @@ OUTOFLOOP:
         Dim sc As String
         Dim qc As String
         Dim jk As Integer
+        Dim exactcmd As String = ""
 
         sc = cmdtyped
         qc = "<%"
@@ -1639,8 +1652,10 @@ OUTOFLOOP:
         reader = cmtbl.ExecuteReader()
         While (reader.Read())
             jk = jk + 1
+            If StrComp(reader(1) & "%", cmdtyped, CompareMethod.Text) = 0 Then exactcmd = reader(1)
         End While
         reader.Close()
+        If exactcmd <> "" Then jk = 1 : cmdtyped = exactcmd
         If jk = 0 Then
             cmd_left = ""
             Dim cmtest3 As New OleDbCommand("SELECT * From tblsublabcmds7 WHERE tblsublabcmds7.command like '" & qc & "' and ref in(SELECT tblsublabcmds6.tbl_index From tblsublabcmds6 WHERE tblsublabcmds6.tbl_index like '" & tblind(6) & "' and ref in(SELECT tblsublabcmds5.tbl_index From tblsublabcmds5 WHERE tblsublabcmds5.tbl_index like '" & tblind(5) & "' and ref in(SELECT tblsublabcmds4.tbl_index From tblsublabcmds4 WHERE tblsublabcmds4.tbl_index like '" & tblind(4) & "'  and ref in(SELECT tblsublabcmds3.tbl_index From tblsublabcmds3 WHERE tblsublabcmds3.tbl_index like '" & tblind(3) & "' and ref in(SELECT tblsublabcmds2.tbl_index From tblsublabcmds2 WHERE tblsublabcmds2.tbl_index  like '" & tblind(2) & "' and ref in(SELECT tblsublabcmds1.tbl_index  From tblsublabcmds1 WHERE tblsublabcmds1.tbl_index like '" & tblind(1) & "' and ref in(select tblsublabcmds.tbl_index from tblsublabcmds where tblsublabcmds.tbl_index like '" & tblind(0) & "' and tblsublabcmds.ref = " & dev_used_ind & " ))))))) ", con)
@@ -1712,6 +1727,7 @@ OUTOFLOOP:
         Dim j As Object
 
         Dim i As Integer = 0
+        Dim exactcmd As String = ""
 
 
         Dim queryrec As OleDbDataReader
@@ -1763,8 +1779,10 @@ OUTOFLOOP:
         ' is closed before the next command runs on the same connection.
         Do While checkreader.Read()
             i = i + 1
+            If StrComp(checkreader(1) & "%", cmdtyped, CompareMethod.Text) = 0 Then exactcmd = checkreader(1)
         Loop
         checkreader.Close()
+        If exactcmd <> "" Then i = 1 : cmdtyped = exactcmd
         checkreader = Nothing
 
 
@@ -1832,9 +1850,9 @@ OUTOFLOOP:
             queryrec = Nothing
 
         Else
-            ' Two or more keywords start with the typed prefix; for example, "s" would match both
-            ' "shutdown" and "show" if both were children. Nothing is recorded for this level and
-            ' checking stops.
+            ' Two or more keywords start with the typed prefix, none of them the word in full; for
+            ' example, "s" would match both "shutdown" and "show" if both were children. Nothing is
+            ' recorded for this level and checking stops.
             If i >= 2 Then
                 cmd_left = "Ambigiuos Command"
 
@@ -1899,6 +1917,7 @@ OUTOFLOOP:
         Dim j As Object
 
         Dim i As Integer = 0
+        Dim exactcmd As String = ""
 
 
         Dim queryrec As OleDbDataReader
@@ -1946,8 +1965,10 @@ OUTOFLOOP:
 
         Do While checkreader.Read()
             i = i + 1
+            If StrComp(checkreader(1) & "%", cmdtyped, CompareMethod.Text) = 0 Then exactcmd = checkreader(1)
         Loop
         checkreader.Close()
+        If exactcmd <> "" Then i = 1 : cmdtyped = exactcmd
         checkreader = Nothing
 
 

@@ -16,6 +16,7 @@ Partial Module modciscocp
     Private Sub check_commandin_ninthlevel(ByVal cmdtyped As String, ByVal cmdlvl As Integer)
         Dim qmark As String
         Dim count As Integer
+        Dim exactcmd As String = ""
         Dim ubscmd As String
         Dim cmdobj As Object
         Dim cmd1stlvl As String
@@ -27,7 +28,8 @@ Partial Module modciscocp
 
         ' The trailing "%" makes LIKE a prefix match, so an abbreviated word such as "sh" also
         ' matches "shutdown". The number of rows found decides the outcome: 0 means no literal
-        ' match, 1 means a unique match and 2 or more means ambiguous.
+        ' match, 1 means a unique match and 2 or more means ambiguous, unless one is the word in
+        ' full.
         cmdtyped = cmdtyped + "%"
         count = 0
 
@@ -49,8 +51,10 @@ Partial Module modciscocp
         crdc9 = cmdc9.ExecuteReader()
         Do While (crdc9).Read()
             count += 1
+            If StrComp(crdc9.Item(1) & "%", cmdtyped, CompareMethod.Text) = 0 Then exactcmd = crdc9.Item(1)
         Loop
         crdc9.Close()
+        If exactcmd <> "" Then count = 1 : cmdtyped = exactcmd
 
         ' With no prefix match, the typed word is tried against each "<"-row in turn. The first
         ' row that syntaxtblecheck accepts ends the loop.
@@ -91,18 +95,18 @@ Partial Module modciscocp
             crds10.Close()
 
         ElseIf (count >= 2) Then
-            ' When a prefix fits several commands, the ambiguity is reported through cmd_left and
-            ' no deeper level is checked.
+            ' When a prefix fits several commands, none of them the word in full, the ambiguity is
+            ' reported through cmd_left and no deeper level is checked.
             cmd_left = "Ambigiuos Command"
             Exit Sub
         ElseIf (count = 1) Then
             ' A new command is built because the counting reader has already been read to the end
-            ' and closed. The new command starts with no parameters, so the prefix is added again.
+            ' and closed. The new command starts with no parameters, so the pattern is added again.
             Dim cmds9 As New OleDbCommand(cmdc9.CommandText, con)
             cmds9.Parameters.AddWithValue("?", cmdtyped)
 
             crdc9 = cmds9.ExecuteReader()
-            ' Read is not tested here because the counting query returned exactly one row.
+            ' Read is not tested here because this query returns exactly one row.
             crdc9.Read()
             ubscmd = crdc9.Item(1)
             scmds(8) = crdc9.Item(1)
@@ -147,6 +151,7 @@ Partial Module modciscocp
     Private Sub check_commandin_tenthlevel(ByVal cmdtyped As String, ByVal cmdlvl As Integer)
         Dim qmark As String
         Dim count As Integer
+        Dim exactcmd As String = ""
         Dim ubscmd As String
         Dim cmdobj As Object
         Dim cmd1stlvl As String
@@ -173,8 +178,10 @@ Partial Module modciscocp
         crdc9 = cmdc9.ExecuteReader()
         Do While (crdc9).Read()
             count += 1
+            If StrComp(crdc9.Item(1) & "%", cmdtyped, CompareMethod.Text) = 0 Then exactcmd = crdc9.Item(1)
         Loop
         crdc9.Close()
+        If exactcmd <> "" Then count = 1 : cmdtyped = exactcmd
 
         If (count = 0) Then
 

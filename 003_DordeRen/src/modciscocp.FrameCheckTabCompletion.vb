@@ -284,6 +284,7 @@ Partial Module modciscocp
 
         Dim syntaxsec As String
         Dim noofcmdfound As Integer
+        Dim exactcmd As String = ""
         Dim typedcmds As String
         Dim qrecpd As String
         Dim rectype As String
@@ -303,8 +304,10 @@ Partial Module modciscocp
         noofcmdfound = 0
         While dbr1.Read() = True
             noofcmdfound = noofcmdfound + 1
+            If StrComp(dbr1.Item(1) & "%", cmdtyped, CompareMethod.Text) = 0 Then exactcmd = dbr1.Item(1)
         End While
         dbr1.Close()
+        If exactcmd <> "" Then noofcmdfound = 1 : cmdtyped = exactcmd
 
         If noofcmdfound = 0 Then 'no command found in next levels , check for wild card commands '<%'
             cmd_left = ""
@@ -328,7 +331,8 @@ Partial Module modciscocp
             dbr11.Close()
         ElseIf noofcmdfound >= 2 Then
             ' "route%" matches both "route" and "router". Ordering by command makes the first row
-            ' "route", which is the one taken when the first word is "ipv6".
+            ' "route", which is the one taken when the first word is "ipv6". A "route" row is taken
+            ' above as the word in full, so this is reached only without one.
             If (chr = "route" Or chr = "router") And scmds(0) = "ipv6" Then
                 cmd = New System.Data.OleDb.OleDbCommand("select * from tblsublabcmds1 where command like ? and ref in(select tblsublabcmds.tbl_index from tblsublabcmds where tblsublabcmds.tbl_index like '" & cmdindex & "' and tblsublabcmds.ref = " & dev_used_ind & ") order by tblsublabcmds1.command ", con)
                 cmd.Parameters.AddWithValue("@command", cmdtyped)
@@ -378,6 +382,7 @@ Partial Module modciscocp
         Dim dbr11 As System.Data.OleDb.OleDbDataReader
 
         Dim noofcmdfound As Integer
+        Dim exactcmd As String = ""
 
 
         Dim sqlcmd As String
@@ -394,8 +399,10 @@ Partial Module modciscocp
         noofcmdfound = 0
         While dbr1.Read = True
             noofcmdfound = noofcmdfound + 1
+            If StrComp(dbr1.Item(1) & "%", cmdtyped, CompareMethod.Text) = 0 Then exactcmd = dbr1.Item(1)
         End While
         dbr1.Close()
+        If exactcmd <> "" Then noofcmdfound = 1 : cmdtyped = exactcmd
         If noofcmdfound = 0 Then
             cmd_left = ""
             cmd = New System.Data.OleDb.OleDbCommand("SELECT * From tblsublabcmds2 WHERE tblsublabcmds2.command like '" & qrecpd & "' and ref in(SELECT tblsublabcmds1.tbl_index  From tblsublabcmds1 WHERE tblsublabcmds1.tbl_index like '" & tblind(1) & "' and ref in(select tblsublabcmds.tbl_index from tblsublabcmds where tblsublabcmds.tbl_index like '" & tblind(0) & "' and tblsublabcmds.ref = " & dev_used_ind & " )) order by tblsublabcmds2.command ", con)
@@ -446,6 +453,7 @@ Partial Module modciscocp
         Dim dbrr11 As System.Data.OleDb.OleDbDataReader
 
         Dim noofcmdfound As Integer
+        Dim exactcmd As String = ""
         Dim rectype As String
         Dim obj As Object
 
@@ -465,8 +473,10 @@ Partial Module modciscocp
 
         While dbrr1.Read = True
             noofcmdfound = noofcmdfound + 1
+            If StrComp(dbrr1.Item(1) & "%", cmdtyped, CompareMethod.Text) = 0 Then exactcmd = dbrr1.Item(1)
         End While
         dbrr1.Close()
+        If exactcmd <> "" Then noofcmdfound = 1 : cmdtyped = exactcmd
 
         If noofcmdfound = 0 Then
             cmd_left = ""

@@ -13,6 +13,7 @@ Partial Module modciscocp
         Dim orgcmdtyped As String
         Dim labtyp As String
         Dim x As Integer
+        Dim exactcmd As String = ""
         Dim cmd As String
         Dim value As Object
 
@@ -33,10 +34,12 @@ Partial Module modciscocp
         Dim rdrX As OleDbDataReader = CMDX.ExecuteReader()
         Do While (rdrX.Read() = True)
             x = x + 1
+            If StrComp(rdrX.Item(1) & "%", cmdtyped, CompareMethod.Text) = 0 Then exactcmd = rdrX.Item(1)
         Loop
         ' The count reader is closed before any other command opens a reader on the shared
         ' connection.
         rdrX.Close()
+        If exactcmd <> "" Then x = 1 : cmdtyped = exactcmd
         Dim CMD1 As OleDb.OleDbCommand
         ' cmd_left is cleared first, so it stays empty when no placeholder accepts the input.
         If x = 0 Then
@@ -69,21 +72,22 @@ Partial Module modciscocp
             rdr1.Close()
         End If
 
-        ' Two or more prefix matches stop the search here. scmds(4) keeps its old value and
-        ' nothing deeper is checked.
+        ' Two or more prefix matches, none of them the word in full, stop the search here.
+        ' scmds(4) keeps its old value and nothing deeper is checked.
         If x >= 2 Then
             cmd_left = "Ambigiuos Command"
             Exit Sub
         End If
 
         If x = 1 Then
-            ' The count and the fetch are separate queries. The fetch repeats the same
-            ' parameterised prefix match to read the single row found.
+            ' The count and the fetch are separate queries. The fetch repeats the parameterised
+            ' match, or looks up the word in full where one row is that word, to read the single
+            ' row found.
             CMD1 = New OleDb.OleDbCommand("SELECT * From tblsublabcmds4 WHERE tblsublabcmds4.command like ? and ref in(SELECT tblsublabcmds3.tbl_index From tblsublabcmds3 WHERE tblsublabcmds3.tbl_index like '" & tblind(3) & "' and ref in(SELECT tblsublabcmds2.tbl_index From tblsublabcmds2 WHERE tblsublabcmds2.tbl_index  like '" & tblind(2) & "' and ref in(SELECT tblsublabcmds1.tbl_index  From tblsublabcmds1 WHERE tblsublabcmds1.tbl_index like '" & tblind(1) & "' and ref in(select tblsublabcmds.tbl_index from tblsublabcmds where tblsublabcmds.tbl_index like '" & tblind(0) & "' and tblsublabcmds.ref = " & dev_used_ind & " )))) order by tblsublabcmds4.command", con)
             CMD1.Parameters.AddWithValue("@cmdtyped", cmdtyped)
             Dim rdr As OleDbDataReader = CMD1.ExecuteReader()
-            ' The return value of Read is not checked. This relies on the count query having found
-            ' exactly one row.
+            ' The return value of Read is not checked. This relies on the fetch finding exactly one
+            ' row.
             rdr.Read()
             cmd = rdr.Item(1)
             ' scmds(4) records the full command text matched. tblind(4) stores its key, which the
@@ -129,6 +133,7 @@ Partial Module modciscocp
         Dim orgcmdtyped As String
         Dim labtyp As String
         Dim x As Integer
+        Dim exactcmd As String = ""
         Dim cmd As String
         Dim value As Object
 
@@ -143,8 +148,10 @@ Partial Module modciscocp
         Dim rdrX As OleDbDataReader = CMDX.ExecuteReader()
         Do While (rdrX.Read() = True)
             x = x + 1
+            If StrComp(rdrX.Item(1) & "%", cmdtyped, CompareMethod.Text) = 0 Then exactcmd = rdrX.Item(1)
         Loop
         rdrX.Close()
+        If exactcmd <> "" Then x = 1 : cmdtyped = exactcmd
         Dim CMD1 As OleDb.OleDbCommand
         If x = 0 Then
             cmd_left = ""
@@ -219,6 +226,7 @@ Partial Module modciscocp
         Dim orgcmdtyped As String
         Dim labtyp As String
         Dim x As Integer
+        Dim exactcmd As String = ""
         Dim cmd As String
         Dim value As Object
 
@@ -233,8 +241,10 @@ Partial Module modciscocp
         Dim rdrX As OleDbDataReader = CMDX.ExecuteReader()
         Do While (rdrX.Read() = True)
             x = x + 1
+            If StrComp(rdrX.Item(1) & "%", cmdtyped, CompareMethod.Text) = 0 Then exactcmd = rdrX.Item(1)
         Loop
         rdrX.Close()
+        If exactcmd <> "" Then x = 1 : cmdtyped = exactcmd
         Dim CMD1 As OleDb.OleDbCommand
         If x = 0 Then
             cmd_left = ""
@@ -311,6 +321,7 @@ Partial Module modciscocp
         Dim orgcmdtyped As String
         Dim labtyp As String
         Dim x As Integer
+        Dim exactcmd As String = ""
         Dim cmd As String
         Dim value As Object
 
@@ -324,8 +335,10 @@ Partial Module modciscocp
         Dim rdrX As OleDbDataReader = CMDX.ExecuteReader()
         Do While (rdrX.Read() = True)
             x = x + 1
+            If StrComp(rdrX.Item(1) & "%", cmdtyped, CompareMethod.Text) = 0 Then exactcmd = rdrX.Item(1)
         Loop
         rdrX.Close()
+        If exactcmd <> "" Then x = 1 : cmdtyped = exactcmd
         Dim CMD1 As OleDb.OleDbCommand
         If x = 0 Then
             cmd_left = ""

@@ -29,6 +29,7 @@ Partial Module modciscocp
         Dim j As Object
 
         Dim i As Integer = 0
+        Dim exactcmd As String = ""
 
 
         Dim queryrec As OleDbDataReader
@@ -80,8 +81,10 @@ Partial Module modciscocp
         ' is closed before the next command runs on the same connection.
         Do While checkreader.Read()
             i = i + 1
+            If StrComp(checkreader(1) & "%", cmdtyped, CompareMethod.Text) = 0 Then exactcmd = checkreader(1)
         Loop
         checkreader.Close()
+        If exactcmd <> "" Then i = 1 : cmdtyped = exactcmd
         checkreader = Nothing
 
 
@@ -149,9 +152,9 @@ Partial Module modciscocp
             queryrec = Nothing
 
         Else
-            ' Two or more keywords start with the typed prefix; for example, "s" would match both
-            ' "shutdown" and "show" if both were children. Nothing is recorded for this level and
-            ' checking stops.
+            ' Two or more keywords start with the typed prefix, none of them the word in full; for
+            ' example, "s" would match both "shutdown" and "show" if both were children. Nothing is
+            ' recorded for this level and checking stops.
             If i >= 2 Then
                 cmd_left = "Ambigiuos Command"
 
@@ -218,6 +221,7 @@ Partial Module modciscocp
         Dim j As Object
 
         Dim i As Integer = 0
+        Dim exactcmd As String = ""
 
 
         Dim queryrec As OleDbDataReader
@@ -265,8 +269,10 @@ Partial Module modciscocp
 
         Do While checkreader.Read()
             i = i + 1
+            If StrComp(checkreader(1) & "%", cmdtyped, CompareMethod.Text) = 0 Then exactcmd = checkreader(1)
         Loop
         checkreader.Close()
+        If exactcmd <> "" Then i = 1 : cmdtyped = exactcmd
         checkreader = Nothing
 
 

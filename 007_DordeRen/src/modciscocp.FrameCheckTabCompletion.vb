@@ -271,6 +271,7 @@ Partial Module modciscocp
         Dim rds, rdsq, prevcmd As String
         Dim rdr1, rdr2 As OleDbDataReader
         Dim num As Integer
+        Dim exactcmd As String = ""
         Dim tval As Object
         tval = Replace(cmdtyped, "''", "'")
         cmdtyped = cmdtyped & "%"
@@ -282,8 +283,10 @@ Partial Module modciscocp
         num = 0
         While rdr1.Read
             num = num + 1
+            If StrComp(rdr1.Item(1), tval, CompareMethod.Text) = 0 Then exactcmd = rdr1.Item(1)
         End While
         rdr1.Close()
+        If exactcmd <> "" Then num = 1 : cmdtyped = Replace(exactcmd, "'", "''")
         If num = 0 Then
             cmd_left = ""
             ' No second word matched by prefix, so this parent's rows whose command starts with
@@ -336,6 +339,7 @@ Partial Module modciscocp
 
         Dim tval As Object
         Dim num As Integer
+        Dim exactcmd As String = ""
         rds = "<%"
         tval = Replace(cmdtyped, "''", "'")
         cmdtyped = cmdtyped & "%"
@@ -347,8 +351,10 @@ Partial Module modciscocp
         num = 0
         While rdr1.Read
             num = num + 1
+            If StrComp(rdr1.Item(1), tval, CompareMethod.Text) = 0 Then exactcmd = rdr1.Item(1)
         End While
         rdr1.Close()
+        If exactcmd <> "" Then num = 1 : cmdtyped = Replace(exactcmd, "'", "''")
         If num = 0 Then
             cmd_left = ""
             rds = "<%"
@@ -395,6 +401,7 @@ Partial Module modciscocp
         Dim rds, rdsq, prevcmd As String
         Dim rdr1, rdr2 As OleDbDataReader
         Dim num As Integer
+        Dim exactcmd As String = ""
         Dim tval As Object
         tval = Replace(cmdtyped, "''", "'")
         rds = "<%"
@@ -406,8 +413,10 @@ Partial Module modciscocp
         rdr1 = rc2.ExecuteReader
         While rdr1.Read
             num = num + 1
+            If StrComp(rdr1.Item(1), tval, CompareMethod.Text) = 0 Then exactcmd = rdr1.Item(1)
         End While
         rdr1.Close()
+        If exactcmd <> "" Then num = 1 : cmdtyped = Replace(exactcmd, "'", "''")
         If num = 0 Then
             cmd_left = ""
             rds = "<%"

@@ -11,6 +11,7 @@ Partial Module modciscocp
         Dim sc As String
         Dim qc As String
         Dim jk As Integer
+        Dim exactcmd As String = ""
         sc = cmdtyped
         qc = "<%"
         ' The trailing % turns the LIKE into a prefix match: typed "sh" becomes "sh%" and matches
@@ -28,9 +29,11 @@ Partial Module modciscocp
         reader = cmtbl.ExecuteReader()
         While (reader.Read())
             jk = jk + 1
+            If StrComp(reader(1) & "%", cmdtyped, CompareMethod.Text) = 0 Then exactcmd = reader(1)
         End While
         ' Closed before the next ExecuteReader on the same connection.
         reader.Close()
+        If exactcmd <> "" Then jk = 1 : cmdtyped = exactcmd
         ' No prefix match. Fall back to rows whose command starts with "<" and test the raw token
         ' against each one's syntax.
         If jk = 0 Then
@@ -76,8 +79,8 @@ Partial Module modciscocp
             reader2 = cmtest.ExecuteReader()
             reader2.Read()
             temp = reader2(1)
-            ' scmds records the matched command only on a single prefix match, not on the
-            ' placeholder path.
+            ' scmds records the matched command only on a single prefix match or the word in
+            ' full, not on the placeholder path.
             scmds(4) = reader2(1)
             tblind(4) = reader2(0)
             ' With column 7 set, cmdlvl of 4 or more descends to the next token. With exactly 3,
@@ -113,6 +116,7 @@ Partial Module modciscocp
         Dim sc As String
         Dim qc As String
         Dim jk As Integer
+        Dim exactcmd As String = ""
 
         sc = cmdtyped
         qc = "<%"
@@ -128,8 +132,10 @@ Partial Module modciscocp
         reader = cmtbl.ExecuteReader()
         While (reader.Read())
             jk = jk + 1
+            If StrComp(reader(1) & "%", cmdtyped, CompareMethod.Text) = 0 Then exactcmd = reader(1)
         End While
         reader.Close()
+        If exactcmd <> "" Then jk = 1 : cmdtyped = exactcmd
         ' Placeholder rows are tried in the order the provider returns them. The first one that
         ' passes syntaxtblecheck wins.
         If jk = 0 Then
@@ -199,6 +205,7 @@ Partial Module modciscocp
         Dim sc As String
         Dim qc As String
         Dim jk As Integer
+        Dim exactcmd As String = ""
 
         sc = cmdtyped
         qc = "<%"
@@ -212,8 +219,10 @@ Partial Module modciscocp
         reader = cmtbl.ExecuteReader()
         While (reader.Read())
             jk = jk + 1
+            If StrComp(reader(1) & "%", cmdtyped, CompareMethod.Text) = 0 Then exactcmd = reader(1)
         End While
         reader.Close()
+        If exactcmd <> "" Then jk = 1 : cmdtyped = exactcmd
         If jk = 0 Then
             cmd_left = ""
             Dim cmtest3 As New OleDbCommand("SELECT * From tblsublabcmds6 WHERE tblsublabcmds6.command like '" & qc & "' and ref in(SELECT tblsublabcmds5.tbl_index From tblsublabcmds5 WHERE tblsublabcmds5.tbl_index like '" & tblind(5) & "' and ref in(SELECT tblsublabcmds4.tbl_index From tblsublabcmds4 WHERE tblsublabcmds4.tbl_index like '" & tblind(4) & "'  and ref in(SELECT tblsublabcmds3.tbl_index From tblsublabcmds3 WHERE tblsublabcmds3.tbl_index like '" & tblind(3) & "' and ref in(SELECT tblsublabcmds2.tbl_index From tblsublabcmds2 WHERE tblsublabcmds2.tbl_index  like '" & tblind(2) & "' and ref in(SELECT tblsublabcmds1.tbl_index  From tblsublabcmds1 WHERE tblsublabcmds1.tbl_index like '" & tblind(1) & "' and ref in(select tblsublabcmds.tbl_index from tblsublabcmds where tblsublabcmds.tbl_index like '" & tblind(0) & "' and tblsublabcmds.ref = " & dev_used_ind & "  )))))) ", con)
@@ -282,6 +291,7 @@ Partial Module modciscocp
         Dim sc As String
         Dim qc As String
         Dim jk As Integer
+        Dim exactcmd As String = ""
 
         sc = cmdtyped
         qc = "<%"
@@ -295,8 +305,10 @@ Partial Module modciscocp
         reader = cmtbl.ExecuteReader()
         While (reader.Read())
             jk = jk + 1
+            If StrComp(reader(1) & "%", cmdtyped, CompareMethod.Text) = 0 Then exactcmd = reader(1)
         End While
         reader.Close()
+        If exactcmd <> "" Then jk = 1 : cmdtyped = exactcmd
         If jk = 0 Then
             cmd_left = ""
             Dim cmtest3 As New OleDbCommand("SELECT * From tblsublabcmds7 WHERE tblsublabcmds7.command like '" & qc & "' and ref in(SELECT tblsublabcmds6.tbl_index From tblsublabcmds6 WHERE tblsublabcmds6.tbl_index like '" & tblind(6) & "' and ref in(SELECT tblsublabcmds5.tbl_index From tblsublabcmds5 WHERE tblsublabcmds5.tbl_index like '" & tblind(5) & "' and ref in(SELECT tblsublabcmds4.tbl_index From tblsublabcmds4 WHERE tblsublabcmds4.tbl_index like '" & tblind(4) & "'  and ref in(SELECT tblsublabcmds3.tbl_index From tblsublabcmds3 WHERE tblsublabcmds3.tbl_index like '" & tblind(3) & "' and ref in(SELECT tblsublabcmds2.tbl_index From tblsublabcmds2 WHERE tblsublabcmds2.tbl_index  like '" & tblind(2) & "' and ref in(SELECT tblsublabcmds1.tbl_index  From tblsublabcmds1 WHERE tblsublabcmds1.tbl_index like '" & tblind(1) & "' and ref in(select tblsublabcmds.tbl_index from tblsublabcmds where tblsublabcmds.tbl_index like '" & tblind(0) & "' and tblsublabcmds.ref = " & dev_used_ind & " ))))))) ", con)

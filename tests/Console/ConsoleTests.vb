@@ -274,6 +274,26 @@ Public Class ConsoleTests
     End Sub
 
     <Fact>
+    Public Sub AWordTypedInFullThatALongerWordBeginsCanBeFollowedByTheNextWord()
+        Dim frm = Cli.Open()
+        Try
+            Cli.Line(frm, "")
+            Cli.Line(frm, "enable")
+            ' Under "show word1" the third word is "word2" or "word2x"; the space typed after "word2" completes it.
+            For n = 1 To 3
+                Db.Sql("insert into tblsublabcmds" & n & " values (?,?,0,0,NULL,NULL,NULL,?,'Done','Word',?,NULL)", 984 + n, "word" & n, If(n < 3, -1, 0), If(n = 1, 9, 983 + n))
+            Next
+            Db.Sql("insert into tblsublabcmds2 values (988,'word2x',0,0,NULL,NULL,NULL,0,NULL,'Word',985,NULL)")
+            Assert.Equal("Done" & vbCrLf & "R1#", Cli.Line(frm, "show word1 word2 word3").Trim())
+        Finally
+            For n = 1 To 3
+                Db.Sql("delete from tblsublabcmds" & n & " where tbl_index between 985 and 988")
+            Next
+            frm.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ARouteMapLineWithOnlyItsNameIsRecorded()
         Dim frm = Cli.Open()
         Try
