@@ -542,7 +542,7 @@ strl1:
             Next
         Next
 
-        ' This runs only for 'no ip route', and deletes all static routes of the device.
+        ' This runs only for 'no ip route', and deletes the static route it names on the device.
         If StrComp(strcmdtyped, "no ip route", vbTextCompare) = 0 Then
             static_route_remove(deviceused)
         End If
@@ -566,7 +566,11 @@ strl1:
 
         dr_dev.Close()
 
-        Dim drstrupd As New OleDbCommand("delete from staticroutedet where refdev = " & devnum, con)
+        ' Only the route named after "no ip route" is deleted: its destination and mask and, when
+        ' typed, its next hop.
+        Dim route_vals() As String = Split(query_rec, " ")
+        Dim nexthop As String = If(UBound(route_vals) > 4, route_vals(5), "")
+        Dim drstrupd As OleDbCommand = cmd_withparams("delete from staticroutedet where refdev = " & devnum & " and dest_ipadd = ? and dest_mask = ? and (nexthop_ipadd = ? or ? = '')", route_vals(3), route_vals(4), nexthop, nexthop)
         drstrupd.ExecuteNonQuery()
     End Sub
 

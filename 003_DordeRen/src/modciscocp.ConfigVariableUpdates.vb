@@ -210,7 +210,7 @@ TabHostnameverified:
                 Next
             Next
         Next
-        ' Static routes are cleared only for "no ip route".
+        ' Only "no ip route" clears a static route, the one it names.
         If StrComp(strcmdtyped, "no ip route", vbTextCompare) = 0 Then
             static_route_remove(deviceused)
         End If
@@ -227,8 +227,15 @@ TabHostnameverified:
             dev_no = rdr(0)
         End If
         rdr.Close()
-        ' If no device row matched, dev_no stays 0 and the delete targets refdev 0.
-        cmd = New OleDbCommand("delete from staticroutedet where refdev = " & dev_no, con)
+        ' If no device row matched, dev_no stays 0 and the delete targets refdev 0. Only the route
+        ' named after "no ip route" goes: its destination and mask and, when typed, its next hop.
+        Dim route_vals() As String = Split(query_rec, " ")
+        Dim nexthop As String = If(UBound(route_vals) > 4, route_vals(5), "")
+        cmd = New OleDbCommand("delete from staticroutedet where refdev = " & dev_no & " and dest_ipadd = ? and dest_mask = ? and (nexthop_ipadd = ? or ? = '')", con)
+        cmd.Parameters.AddWithValue("@dest", route_vals(3))
+        cmd.Parameters.AddWithValue("@mask", route_vals(4))
+        cmd.Parameters.AddWithValue("@nexthop", nexthop)
+        cmd.Parameters.AddWithValue("@nexthop2", nexthop)
         cmd.ExecuteNonQuery()
     End Sub
 

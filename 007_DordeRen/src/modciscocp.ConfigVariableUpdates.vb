@@ -306,7 +306,7 @@ Partial Module modciscocp
         Next
 
 
-        ' This runs only for 'no ip route', and drops all static routes of the current device.
+        ' This runs only for 'no ip route', and drops the named static route of the current device.
         If StrComp(strcmdtyped, "no ip route", CompareMethod.Text) = 0 Then
             static_route_remove(deviceused)
         End If
@@ -334,8 +334,15 @@ Partial Module modciscocp
         ' The reader must be closed before another command runs on the same connection.
         oldbread.Close()
 
-        ' Every static route that refers to this device is deleted, not just one.
-        oldbcmd = New OleDbCommand("delete from staticroutedet where refdev = " & dev_no, con)
+        ' Only the route named after "no ip route" is deleted: its destination and mask and, when
+        ' typed, its next hop, as staticrouteinsert stored them.
+        Dim route_vals() As String = Split(query_rec, " ")
+        Dim nexthop As String = If(UBound(route_vals) > 4, route_vals(5), "")
+        oldbcmd = New OleDbCommand("delete from staticroutedet where refdev = " & dev_no & " and dest_ipadd = ? and dest_mask = ? and (nexthop_ipadd = ? or ? = '')", con)
+        oldbcmd.Parameters.AddWithValue("@dest", route_vals(3))
+        oldbcmd.Parameters.AddWithValue("@mask", route_vals(4))
+        oldbcmd.Parameters.AddWithValue("@nexthop", nexthop)
+        oldbcmd.Parameters.AddWithValue("@nexthop2", nexthop)
         oldbcmd.ExecuteNonQuery()
 
     End Sub

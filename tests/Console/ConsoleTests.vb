@@ -312,4 +312,31 @@ Public Class ConsoleTests
             frm.Dispose()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub NoIpRouteRemovesOnlyTheNamedRoute()
+        Dim frm = Cli.Open()
+        Try
+            Cli.Line(frm, "")
+            Cli.Line(frm, "enable")
+            Cli.Line(frm, "configure terminal")
+            ' The seeded tree lacks "no ip route <A.B.C.D> <A.B.C.D> <A.B.C.D>".
+            Db.Sql("insert into tblsublabcmds values (991,1,'(config)#','no','(config)#',-1,0,NULL,NULL,0,NULL,NULL,NULL,-1,'nill','Negate a command or set its defaults',NULL,NULL)")
+            Db.Sql("insert into tblsublabcmds1 values (991,'ip',0,0,NULL,NULL,NULL,-1,NULL,'Global IP configuration subcommands',991,NULL)")
+            Db.Sql("insert into tblsublabcmds2 values (991,'route',0,0,NULL,NULL,NULL,-1,NULL,'Establish static routes',991,NULL)")
+            Db.Sql("insert into tblsublabcmds3 values (991,'<A.B.C.D>',0,0,NULL,NULL,NULL,-1,NULL,'Destination prefix',991,NULL)")
+            Db.Sql("insert into tblsublabcmds4 values (991,'<A.B.C.D>',0,0,NULL,NULL,NULL,-1,NULL,'Destination prefix mask',991,NULL)")
+            Db.Sql("insert into tblsublabcmds5 values (991,'<A.B.C.D>',-1,1,'static_route',NULL,NULL,0,NULL,'Forwarding router''s address',991,NULL)")
+            Cli.Line(frm, "ip route 10.8.0.0 255.255.0.0 10.1.1.2")
+            Cli.Line(frm, "ip route 10.9.0.0 255.255.0.0 10.1.1.2")
+            Cli.Line(frm, "no ip route 10.9.0.0 255.255.0.0 10.1.1.2")
+            Assert.Equal({"10.8.0.0"}, Db.Rows("select dest_ipadd from staticroutedet"))
+        Finally
+            For n = 0 To 5
+                Db.Sql("delete from tblsublabcmds" & If(n = 0, "", CStr(n)) & " where tbl_index = 991")
+            Next
+            Db.Sql("delete from staticroutedet")
+            frm.Dispose()
+        End Try
+    End Sub
 End Class

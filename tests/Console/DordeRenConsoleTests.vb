@@ -331,4 +331,32 @@ Public Class DordeRenConsoleTests
             Ui.CloseAll()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub NoIpRouteRemovesOnlyTheNamedRoute()
+        Dim c = OpenConsole()
+        Db.Con = Function() modciscocp.con
+        Try
+            Cli.Line(c, "")
+            Cli.Line(c, "enable")
+            Cli.Line(c, "configure terminal")
+            ' The seeded tree lacks "no ip route <A.B.C.D> <A.B.C.D> <A.B.C.D>".
+            Db.Sql("insert into tblsublabcmds values (991,1,'(config)#','no','(config)#',-1,0,NULL,NULL,0,NULL,NULL,NULL,-1,'nill','Negate a command or set its defaults',NULL,NULL)")
+            Db.Sql("insert into tblsublabcmds1 values (991,'ip',0,0,NULL,NULL,NULL,-1,NULL,'Global IP configuration subcommands',991,NULL)")
+            Db.Sql("insert into tblsublabcmds2 values (991,'route',0,0,NULL,NULL,NULL,-1,NULL,'Establish static routes',991,NULL)")
+            Db.Sql("insert into tblsublabcmds3 values (991,'<A.B.C.D>',0,0,NULL,NULL,NULL,-1,NULL,'Destination prefix',991,NULL)")
+            Db.Sql("insert into tblsublabcmds4 values (991,'<A.B.C.D>',0,0,NULL,NULL,NULL,-1,NULL,'Destination prefix mask',991,NULL)")
+            Db.Sql("insert into tblsublabcmds5 values (991,'<A.B.C.D>',-1,1,'static_route',NULL,NULL,0,NULL,'Forwarding router''s address',991,NULL)")
+            Cli.Line(c, "ip route 10.8.0.0 255.255.0.0 10.1.1.2")
+            Cli.Line(c, "ip route 10.9.0.0 255.255.0.0 10.1.1.2")
+            Cli.Line(c, "no ip route 10.9.0.0 255.255.0.0 10.1.1.2")
+            Assert.Equal({"10.8.0.0"}, Db.Rows("select dest_ipadd from staticroutedet"))
+        Finally
+            For n = 0 To 5
+                Db.Sql("delete from tblsublabcmds" & If(n = 0, "", CStr(n)) & " where tbl_index = 991")
+            Next
+            Db.Sql("delete from staticroutedet")
+            Ui.CloseAll()
+        End Try
+    End Sub
 End Class
