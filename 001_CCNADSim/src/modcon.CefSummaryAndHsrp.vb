@@ -221,10 +221,10 @@ Partial Module modcon
             Else
                 'COST is EQUAL So dont take dec we have to comapre ipadres if any of hsrp member is primary going by add
                 If other_ip <> "" And other_ip <> "UA" And stradd_ip <> "" And stradd_ip <> "UA" Then
-                    If other_ip.CompareTo(stradd_ip) = 1 Then
+                    If functoipnum(other_ip) > functoipnum(stradd_ip) Then
                         strdevname = functoret_devnamefrom_routerdevtable(refvalue)
                         Return strdevname
-                    ElseIf other_ip.CompareTo(stradd_ip) = -1 Then
+                    ElseIf functoipnum(other_ip) < functoipnum(stradd_ip) Then
                         strdevname = functoret_devnamefrom_routerdevtable(other_refdevnameid)
                         Return strdevname
                     End If
