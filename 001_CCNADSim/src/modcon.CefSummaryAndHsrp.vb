@@ -155,6 +155,7 @@ Partial Module modcon
                     If checkinterface(int_name, strdevname) = False Then
                         ' This path returns Nothing while the others return "", so callers must
                         ' handle both.
+                        dr.Close()
                         Return Nothing
                     End If
                     stradd_ip = function_toret_refdevipfromhsrptable(refvalue, int_name)
@@ -164,12 +165,15 @@ Partial Module modcon
                     other_ip = stradd_ip
                     refdevname_for_other = strdevname   'GOTO LABEL AFTER OTHER DEVICE FOR COMPARISM IS PULLED OUT
                 Else
+                    dr.Close()
                     Return ""
                 End If
             Else
+                dr.Close()
                 Return ""
             End If
         Else
+            dr.Close()
             Return ""
         End If
         dr.Close()
@@ -192,14 +196,17 @@ Partial Module modcon
                     cost_according1 = 100
                 End If
                 inter_name = dr(6)
+                dr.Close()
                 If checkinterface(inter_name, refdevname_for_other) = False Then
                     Return ""
                 End If
                 stradd_ip = function_toret_refdevipfromhsrptable(other_refdevnameid, inter_name)
             Else
+                dr.Close()
                 Return ""
             End If
         Else
+            dr.Close()
             Return ""
         End If
 
@@ -308,6 +315,7 @@ Partial Module modcon
                 dr.Read()
                 int_status = dr(10)
             End If
+            dr.Close()
         Next
         If int_status = True Then
             Return True
@@ -329,6 +337,7 @@ Partial Module modcon
                 str_devname = dr(3)
                 If strdevname = str_devname Then
                     contstr = mast_ip(i)
+                    dr.Close()
                     Exit For
                 End If
             End If
