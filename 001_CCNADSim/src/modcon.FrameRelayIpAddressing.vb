@@ -548,6 +548,7 @@ Partial Module modcon
                     Exit Sub
                 End If
             Loop
+            frdevintreader.Close()
             If (last_val = 4) Then
                 ' A subinterface number of -1 with 'NA' address and mask marks a map on the main
                 ' interface.
