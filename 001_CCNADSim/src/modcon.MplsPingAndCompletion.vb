@@ -609,8 +609,9 @@ Partial Module modcon
             End While
             If j >= 0 Then
                 ' The result has the form "index#ip". For a result "3#" followed by an IP, j
-                ' becomes 3 and that IP is stored at newsrcip(3). An empty result, or Nothing,
-                ' leaves j and newsrcip unchanged.
+                ' becomes 3 and that IP is stored at newsrcip(3); newsrcip comes back with the
+                ' next device's other new addresses in the slots before it. An empty result, or
+                ' Nothing, leaves j and newsrcip unchanged.
                 totrace = fetch_therecords_forsrc1_ip_formpls(src1_ip, used_ip, uip_index, j, newsrcip)
                 If totrace <> "" Then
                     varip = Split(totrace, "#")
@@ -629,7 +630,7 @@ Partial Module modcon
 
         uip_index = uip_index + 1
     End Sub
-    Private Function fetch_therecords_forsrc1_ip_formpls(src1_ip As String, used_ip() As String, uip_index As Integer, k As Integer, ipaddress() As String) As String
+    Private Function fetch_therecords_forsrc1_ip_formpls(src1_ip As String, used_ip() As String, uip_index As Integer, k As Integer, ByRef ipaddress() As String) As String
         Dim strsql As String = ""
         Dim rdr As OleDbDataReader
         Dim int_status As Boolean
@@ -723,7 +724,7 @@ Partial Module modcon
         ' there is no new candidate.
         fetch_therecords_forsrc1_ip_formpls = strres
     End Function
-    Private Function fetch_therecords_for_otherip_formpls(nexthop_ip1 As String, nexthop_dev1 As String, l2_route As Boolean, used_ip() As String, ipaddress() As String, k As Integer, nexthop_mask1 As String, uip_index As Integer) As String
+    Private Function fetch_therecords_for_otherip_formpls(nexthop_ip1 As String, nexthop_dev1 As String, l2_route As Boolean, used_ip() As String, ByRef ipaddress() As String, k As Integer, nexthop_mask1 As String, uip_index As Integer) As String
         Dim rdr As OleDbDataReader
         Dim strsql As String
         Dim def_gate As Boolean
@@ -764,7 +765,7 @@ Partial Module modcon
         fetch_therecords_for_otherip_formpls = condfor_l_check2_formpls(condfor_l_check1_formpls(strsql, nexthop_ip1, used_ip, mplson), strsql, ipaddress, nexthop_ip1, used_ip, k, nexthop_dev1, nexthop_mask1, def_gate, uip_index, mplson)
 
     End Function
-    Private Function condfor_l_check2_formpls(l As Integer, strsql As String, ipaddress() As String, nexthop_ip1 As String, used_ip() As String, k As Integer, nexthop_dev1 As String, nexthop_mask1 As String, def_gate As Boolean, uip_index As Integer, blnmplsen As Boolean) As String
+    Private Function condfor_l_check2_formpls(l As Integer, strsql As String, ByRef ipaddress() As String, nexthop_ip1 As String, used_ip() As String, k As Integer, nexthop_dev1 As String, nexthop_mask1 As String, def_gate As Boolean, uip_index As Integer, blnmplsen As Boolean) As String
 
         Dim cmd As OleDbCommand
         Dim k1 As Integer

@@ -281,7 +281,7 @@ Partial Module modciscocp
         Next
         nexthop = strdev
     End Sub
-    Private Function fetch_therecords_forsrc1_ip_formpls(ByVal src1_ip As String, ByVal used_ip() As String, ByVal uip_index As Integer, ByVal k As Integer, ByVal ipaddress() As String) As String
+    Private Function fetch_therecords_forsrc1_ip_formpls(ByVal src1_ip As String, ByVal used_ip() As String, ByVal uip_index As Integer, ByVal k As Integer, ByRef ipaddress() As String) As String
 
         Dim int_ip_add As String = ""
         Dim blnintup As Boolean
@@ -362,7 +362,7 @@ Partial Module modciscocp
         End If
         Return fetch_therecords_forsrc1_ip_formpls
     End Function
-    Private Function fetch_therecords_for_otherip_formpls(ByVal nexthop_ip1 As String, ByVal nexthop_dev1 As String, ByVal l2_route As Boolean, ByVal used_ip() As String, ByVal ipaddress() As String, ByVal k As Integer, ByVal nexthop_mask1 As String, ByVal uip_index As Integer) As String
+    Private Function fetch_therecords_for_otherip_formpls(ByVal nexthop_ip1 As String, ByVal nexthop_dev1 As String, ByVal l2_route As Boolean, ByVal used_ip() As String, ByRef ipaddress() As String, ByVal k As Integer, ByVal nexthop_mask1 As String, ByVal uip_index As Integer) As String
         Dim mycom As OleDbCommand
         Dim dr As OleDbDataReader
         Dim int_area_num As Integer
@@ -400,7 +400,7 @@ Partial Module modciscocp
         fetch_therecords_for_otherip_formpls = strval
 next_nexthop:
     End Function
-    Private Function condfor_l_check2_formpls(ByVal l As Integer, ByVal strsql As String, ByVal ipaddress() As String, ByVal nexthop_ip1 As String, ByVal used_ip() As String, ByVal k As Integer, ByVal nexthop_dev1 As String, ByVal nexthop_mask1 As String, ByVal def_gate As Boolean, ByVal uip_index As Integer, ByVal blnmplsen As Boolean) As String
+    Private Function condfor_l_check2_formpls(ByVal l As Integer, ByVal strsql As String, ByRef ipaddress() As String, ByVal nexthop_ip1 As String, ByVal used_ip() As String, ByVal k As Integer, ByVal nexthop_dev1 As String, ByVal nexthop_mask1 As String, ByVal def_gate As Boolean, ByVal uip_index As Integer, ByVal blnmplsen As Boolean) As String
         Dim myCom As OleDbCommand
         Dim dataread As OleDbDataReader
         Dim k1, k2 As Integer

@@ -321,8 +321,9 @@ Partial Module modciscocp
             End While
             If j >= 0 Then
                 ' The result has the form "index#ip". For a result "3#" followed by an IP, j
-                ' becomes 3 and that IP is stored at newsrcip(3). An empty result, or Nothing,
-                ' leaves j and newsrcip unchanged.
+                ' becomes 3 and that IP is stored at newsrcip(3); newsrcip comes back with the
+                ' next device's other new addresses in the slots before it. An empty result, or
+                ' Nothing, leaves j and newsrcip unchanged.
                 totrace = fetch_therecords_forsrc1_ip_formpls(src1_ip, used_ip, uip_index, j, newsrcip)
                 If totrace <> "" Then
                     varip = Split(totrace, "#")
@@ -396,7 +397,7 @@ Partial Module modciscocp
     '*************************************************************
     '*************************************************************
 
-    Private Function fetch_therecords_forsrc1_ip_formpls(src1_ip As String, used_ip() As String, uip_index As Integer, k As Integer, ipaddress() As String) As String
+    Private Function fetch_therecords_forsrc1_ip_formpls(src1_ip As String, used_ip() As String, uip_index As Integer, k As Integer, ByRef ipaddress() As String) As String
         Dim strsql As String = ""
         Dim rdr As OleDbDataReader
         Dim int_status As Boolean
@@ -498,7 +499,7 @@ Partial Module modciscocp
     '*************************************************************
     '*************************************************************
 
-    Private Function fetch_therecords_for_otherip_formpls(nexthop_ip1 As String, nexthop_dev1 As String, l2_route As Boolean, used_ip() As String, ipaddress() As String, k As Integer, nexthop_mask1 As String, uip_index As Integer) As String
+    Private Function fetch_therecords_for_otherip_formpls(nexthop_ip1 As String, nexthop_dev1 As String, l2_route As Boolean, used_ip() As String, ByRef ipaddress() As String, k As Integer, nexthop_mask1 As String, uip_index As Integer) As String
         Dim rdr As OleDbDataReader
         Dim strsql As String
         Dim def_gate As Boolean
@@ -547,7 +548,7 @@ Partial Module modciscocp
     '*************************************************************
     '*************************************************************
 
-    Private Function condfor_l_check2_formpls(l As Integer, strsql As String, ipaddress() As String, nexthop_ip1 As String, used_ip() As String, k As Integer, nexthop_dev1 As String, nexthop_mask1 As String, def_gate As Boolean, uip_index As Integer, blnmplsen As Boolean) As String
+    Private Function condfor_l_check2_formpls(l As Integer, strsql As String, ByRef ipaddress() As String, nexthop_ip1 As String, used_ip() As String, k As Integer, nexthop_dev1 As String, nexthop_mask1 As String, def_gate As Boolean, uip_index As Integer, blnmplsen As Boolean) As String
 
         Dim cmd As OleDbCommand
         Dim k1 As Integer
