@@ -6,7 +6,7 @@ Partial Module modcon
     ''' destination is reached, and otherwise counts the candidate interfaces and hands them to
     ''' condfor_l_check2.
     ''' </summary>
-    Private Function fetch_therecords_for_otherip(ByVal nexthop_ip1 As String, ByVal nexthop_dev1 As String, ByVal l2_route As Boolean, ByVal used_ip() As String, ByVal ipaddress() As String, ByVal k As Integer, ByVal nexthop_mask1 As String, ByVal uip_index As Integer, ByVal protocol As String) As String
+    Private Function fetch_therecords_for_otherip(ByVal nexthop_ip1 As String, ByVal nexthop_dev1 As String, ByVal l2_route As Boolean, ByVal used_ip() As String, ByRef ipaddress() As String, ByVal k As Integer, ByVal nexthop_mask1 As String, ByVal uip_index As Integer, ByVal protocol As String) As String
         Dim nexthop, fetch_foro_ip, nexthop_devname As String
         Dim down_ip, new_path_array, total_k, intareanum1, def_nh_asnum As Integer
         Dim link_down_check, condition_check, condition_checkforlink, access_temp As Boolean
@@ -153,7 +153,7 @@ Partial Module modcon
     ''' This collects onward interfaces for a positive l, handles the no-record case for zero, and
     ''' takes the default gateway or another fallback for a negative l.
     ''' </summary>
-    Private Function condfor_l_check2(l As Integer, strsql As String, ipaddress() As String, nexthop_ip1 As String, used_ip() As String, k As Integer, nexthop_dev1 As String, nexthop_mask1 As String, def_gate As Boolean, uip_index As Integer, protocol As String) As String
+    Private Function condfor_l_check2(l As Integer, strsql As String, ByRef ipaddress() As String, nexthop_ip1 As String, used_ip() As String, k As Integer, nexthop_dev1 As String, nexthop_mask1 As String, def_gate As Boolean, uip_index As Integer, protocol As String) As String
         Dim condfor_l_check2_re As String
         Dim down_ip, prev_ip, total_k As Integer
         Dim elemenop_retriv As OleDbDataReader

@@ -303,7 +303,7 @@ Partial Module modcon
     ''' This looks up src1_ip's next hop, checks it against the route, ACL, area, AS and tunnel
     ''' rules, appends it to path and continues through fetch_therecords_for_otherip.
     ''' </summary>
-    Private Function fetch_therecords_forsrc1_ip(ByVal src1_ip As String, ByVal eiasnum As Integer, ByVal used_ip() As String, ByVal uip_index As Integer, ByVal k As Integer, ByVal ipaddress() As String) As String
+    Private Function fetch_therecords_forsrc1_ip(ByVal src1_ip As String, ByVal eiasnum As Integer, ByVal used_ip() As String, ByVal uip_index As Integer, ByVal k As Integer, ByRef ipaddress() As String) As String
         Dim s_cmd2 As String = ""
         Dim dr_cat6500 As OleDbDataReader
         Dim dev_asnum As Integer

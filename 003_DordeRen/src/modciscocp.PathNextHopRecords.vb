@@ -2,7 +2,7 @@ Imports System.Data.OleDb
 Imports System.IO
 Imports AxAcroPDFLib
 Partial Module modciscocp
-    Private Function fetch_therecords_forsrc1_ip(ByVal src1_ip As String, ByVal eiasnum As Integer, ByVal used_ip() As String, ByVal uip_index As Integer, ByVal k As Integer, ByVal ipaddress() As String) As String
+    Private Function fetch_therecords_forsrc1_ip(ByVal src1_ip As String, ByVal eiasnum As Integer, ByVal used_ip() As String, ByVal uip_index As Integer, ByVal k As Integer, ByRef ipaddress() As String) As String
         Dim cmdsql, nexthopip1, d_int, nexthopmask1, nw_protocol, f_ip As String
         Dim nd As Boolean
         Dim tmparr1 As Integer
@@ -131,7 +131,7 @@ Partial Module modciscocp
         End If
         Return fetch_therecords_forsrc1_ip
     End Function
-    Private Function fetch_therecords_for_otherip(ByVal nexthop_ip1 As String, ByVal nexthop_dev1 As String, ByVal l2_route As Boolean, ByVal used_ip() As String, ByVal ipaddress() As String, ByVal k As Integer, ByVal nexthop_mask1 As String, ByVal uip_index As Integer, ByVal protocol As String) As String
+    Private Function fetch_therecords_for_otherip(ByVal nexthop_ip1 As String, ByVal nexthop_dev1 As String, ByVal l2_route As Boolean, ByVal used_ip() As String, ByRef ipaddress() As String, ByVal k As Integer, ByVal nexthop_mask1 As String, ByVal uip_index As Integer, ByVal protocol As String) As String
         Dim str1 As String
         Dim interfaceup As Boolean
         Dim daretan As Boolean
@@ -259,7 +259,7 @@ Partial Module modciscocp
         r_f_check_str = condfor_l_check2(load_b, str1, ipaddress, nexthop_ip1, used_ip, k, nexthop_dev1, nexthop_mask1, def_gate, uip_index, protocol)
         fetch_therecords_for_otherip = r_f_check_str
     End Function
-    Private Function condfor_l_check2(ByVal l As Integer, ByVal strsql As String, ByVal ipaddress() As String, ByVal nexthop_ip1 As String, ByVal used_ip() As String, ByVal k As Integer, ByVal nexthop_dev1 As String, ByVal nexthop_mask1 As String, ByVal def_gate As Boolean, ByVal uip_index As Integer, ByVal protocol As String) As String
+    Private Function condfor_l_check2(ByVal l As Integer, ByVal strsql As String, ByRef ipaddress() As String, ByVal nexthop_ip1 As String, ByVal used_ip() As String, ByVal k As Integer, ByVal nexthop_dev1 As String, ByVal nexthop_mask1 As String, ByVal def_gate As Boolean, ByVal uip_index As Integer, ByVal protocol As String) As String
         Dim oscmd As OleDbCommand
         Dim osrd As OleDbDataReader
         If (l > 0) Then
