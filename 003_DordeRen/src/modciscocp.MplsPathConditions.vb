@@ -348,7 +348,7 @@ Partial Module modciscocp
     ''' <summary>
     ''' Follows the next hop of src1_ip and returns the candidate index to continue from.
     ''' </summary>
-    Private Function condforpathfind_for_nexthopip_formpls(ByVal src1_ip As String, ByVal src_ipaddress() As String, ByVal uip_index As Integer, ByVal uip_index1 As Integer, ByVal used_ip() As String, ByVal k As Integer, ByRef IpAddress() As String) As Integer
+    Private Function condforpathfind_for_nexthopip_formpls(ByVal src1_ip As String, ByVal src_ipaddress() As String, ByVal uip_index As Integer, ByVal uip_index1 As Integer, ByRef used_ip() As String, ByVal k As Integer, ByRef IpAddress() As String) As Integer
         Dim cmd As OleDbCommand
         Dim devname_path As OleDbDataReader
         Dim nego As String
