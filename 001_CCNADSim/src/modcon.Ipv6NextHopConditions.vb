@@ -146,7 +146,7 @@ Partial Module modcon
         End If
     End Sub
 
-    Private Sub condforpathfind_for_nexthopip(ByVal src1_ip As String, ByVal routemode As String, ByVal src_ipaddress() As String, ByVal strSrcIFaceProt As String, ByVal uip_index As Integer, ByVal uip_index1 As Integer, ByVal used_ip() As String, ByRef k As Integer, ByRef ipaddress() As String)
+    Private Sub condforpathfind_for_nexthopip(ByVal src1_ip As String, ByVal routemode As String, ByVal src_ipaddress() As String, ByVal strSrcIFaceProt As String, ByVal uip_index As Integer, ByVal uip_index1 As Integer, ByRef used_ip() As String, ByRef k As Integer, ByRef ipaddress() As String)
         Dim intrw As OleDbDataReader
         Dim dev_next As String = ""
         Dim nexthop_ip As String = ""

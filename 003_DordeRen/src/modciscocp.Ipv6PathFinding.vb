@@ -432,7 +432,7 @@ Partial Module modciscocp
     ''' Follows the next hop configured on src1_ip and appends it to path if it qualifies. If a next
     ''' hop exists but fails the checks, the last path entry is dropped instead.
     ''' </summary>
-    Private Sub condforpathfind_for_nexthopip(ByVal src1_ip As String, ByVal routemode As String, ByVal src_ipaddress() As String, ByVal strSrcIFaceProt As String, ByVal uip_index As Integer, ByVal uip_index1 As Integer, ByVal used_ip() As String, ByRef k As Integer, ByRef ipaddress() As String)
+    Private Sub condforpathfind_for_nexthopip(ByVal src1_ip As String, ByVal routemode As String, ByVal src_ipaddress() As String, ByVal strSrcIFaceProt As String, ByVal uip_index As Integer, ByVal uip_index1 As Integer, ByRef used_ip() As String, ByRef k As Integer, ByRef ipaddress() As String)
         Dim cmd As OleDbCommand
         Dim rdr As OleDbDataReader
         Dim nexthop_ip As String = ""

@@ -168,7 +168,7 @@ Partial Module modciscocp
             End If
         End While
     End Sub
-    Private Sub condforpathfind_for_nexthopip(ByVal src1_ip As String, ByVal routemode As String, ByVal src_ipaddress() As String, ByVal strSrcIFaceProt As String, ByVal uip_index As Integer, ByVal uip_index1 As Integer, ByVal used_ip() As String, ByRef k As Integer, ByRef ipaddress() As String)
+    Private Sub condforpathfind_for_nexthopip(ByVal src1_ip As String, ByVal routemode As String, ByVal src_ipaddress() As String, ByVal strSrcIFaceProt As String, ByVal uip_index As Integer, ByVal uip_index1 As Integer, ByRef used_ip() As String, ByRef k As Integer, ByRef ipaddress() As String)
         Dim rds2 As OleDbDataReader
         Dim cmds2 As OleDbCommand
         Dim nexthop_dev1, nexthop_ip1, nexthop_intname1 As String
