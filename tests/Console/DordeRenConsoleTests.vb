@@ -269,6 +269,31 @@ Public Class DordeRenConsoleTests
     End Sub
 
     <Fact>
+    Public Sub PingReachesAnAddressBehindTheFirstOfTwoNewNeighbours()
+        Dim c = OpenConsole()
+        Db.Con = Function() modciscocp.con
+        Try
+            Cli.Line(c, "")
+            Cli.Line(c, "enable")
+            ' All run RIP. R1 S0/0 - R2 S0/0 (the lab's link), R2 Fa0/0 - R3 Fa0/0, R3 Fa0/1 - R4 Fa0/0; R3 Fa0/2 leads nowhere.
+            ' R3 hands the walk two new addresses, Fa0/1 and Fa0/2, and only the first leads on to R4.
+            Db.Sql("update " & modciscocp.riptbl & " set nw_protocol = 'r'")
+            Db.Sql("insert into " & modciscocp.rdevtble & " (dev_no, dev_name) values (981, 'R3'), (982, 'R4')")
+            Dim add = "insert into " & modciscocp.riptbl & " (rip_index, nwnum, int_name, ip, mask, next_hop_devname, next_hop_intname, next_hopip, next_hopmask, nw_protocol, int_status, ref, in_acl_num, out_acl_num, mac_addr) values (?, 'UA', ?, ?, ?, ?, ?, ?, ?, 'r', -1, ?, -1, -1, 'UA')"
+            For Each r In {"981|2|FastEthernet0/0|10.2.2.1|R3|FastEthernet0/0|10.2.2.2", "982|981|FastEthernet0/0|10.2.2.2|R2|FastEthernet0/0|10.2.2.1", "983|981|FastEthernet0/1|10.3.3.1|R4|FastEthernet0/0|10.3.3.2", "984|981|FastEthernet0/2|10.4.4.1|NA|NA|NA", "985|982|FastEthernet0/0|10.3.3.2|R3|FastEthernet0/1|10.3.3.1"}
+                Dim f = r.Split("|"c)
+                Db.Sql(add, CInt(f(0)), f(2), f(3), "255.255.255.252", f(4), f(5), f(6), If(f(6) = "NA", "NA", "255.255.255.252"), CInt(f(1)))
+            Next
+            Assert.Contains("Success rate is 100 percent (5/5)", Cli.Line(c, "ping 10.3.3.2"))
+        Finally
+            Db.Sql("delete from " & modciscocp.riptbl & " where rip_index between 981 and 985")
+            Db.Sql("delete from " & modciscocp.rdevtble & " where dev_no in (981, 982)")
+            Db.Sql("update " & modciscocp.riptbl & " set nw_protocol = 'd'")
+            Ui.CloseAll()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ALaterValueRowDoesNotUndoACommandFoundUnderAnEarlierOne()
         Dim c = OpenConsole()
         Db.Con = Function() modciscocp.con
