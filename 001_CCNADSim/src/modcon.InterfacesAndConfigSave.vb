@@ -576,7 +576,11 @@ Partial Module modcon
                     Next
                 Next
             ElseIf devcategory = "Switch" Then
+                ' The switch's settings are read from this device's column, not deviceused's.
+                Dim curdevused As String = deviceused
+                deviceused = device_used
                 ipintdet = fetch_runningconfdet()
+                deviceused = curdevused
                 dsaa = New OleDbDataAdapter("SELECT * from " & rvblestble & " where Config_Variable = 'startup-config' ", con)
                 dsaa.Fill(dt8)
                 For Each dtrow In dt8.Rows

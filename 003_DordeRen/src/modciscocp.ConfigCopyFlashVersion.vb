@@ -480,7 +480,11 @@ Partial Module modciscocp
                 Next
             ElseIf dev_cat = "Switch" Then
 
+                ' The switch's settings are read from this device's column, not deviceused's.
+                Dim curdevused As String = deviceused
+                deviceused = tmpdevname
                 dev_config = fetch_runningconfdet()
+                deviceused = curdevused
 
                 da23 = New OleDb.OleDbDataAdapter("SELECT * from " & rvblestble & " where Config_Variable = 'startup-config' ", con)
                 da23.Fill(dtc23)

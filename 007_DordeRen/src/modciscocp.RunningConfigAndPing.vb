@@ -300,7 +300,11 @@ Partial Module modciscocp
                 Next
 
             ElseIf devtype = "Switch" Then
+                ' The switch's settings are read from this device's column, not deviceused's.
+                Dim curdevused As String = deviceused
+                deviceused = devname
                 str_temprefvar = fetch_runningconfdet()
+                deviceused = curdevused
                 Dim rstable_adp As New OleDbDataAdapter("SELECT * from " + rvblestble + " where Config_Variable = 'startup-config' ", con)
                 rstable_adp.Fill(rstable_datatable)
                 For Each r As DataRow In rstable_datatable.Rows

@@ -41,6 +41,21 @@ Public Class FileTests
     End Sub
 
     <Fact>
+    Public Sub LoadedStartupConfigOfASwitchIsBuiltFromItsOwnSettings()
+        Dim cp = Open()
+        FileAnswer = Temp(".con")
+        Try
+            Node(cp, "Save Configuration")
+            File.WriteAllText(FileAnswer, File.ReadAllText(FileAnswer).Replace("startup-config:%% Non-volatile configuration memory is not present", "startup-config:saved"))
+            Assert.Equal({"Load Config File", "Configuration loaded successfully"}, Node(cp, "Load Configuration"))
+            Assert.Contains("HostName" & vbNewLine & "SW1" & vbNewLine, Db.Rows("select SW1 from routervariables where Config_Variable = 'startup-config'").Single())
+        Finally
+            File.Delete(FileAnswer)
+            FileAnswer = Nothing
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ExportedFileReplacesTheNetwork()
         Dim cp = Open()
         FileAnswer = Temp(".exp")
