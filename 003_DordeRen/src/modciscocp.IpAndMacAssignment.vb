@@ -572,7 +572,7 @@ Partial Module modciscocp
     Private Sub condfor_areacommand()
         'This sub procedure extracts the area id in the area command
         Dim cmdsar() As String
-        Dim area_ido, vl_area_id As Integer
+        Dim area_ido As Integer, vl_area_id As String
 
         cmdsar = Split(query_rec, " ")
         ' area_id is the module-level field; the second word is the area number, e.g. "area 1

@@ -454,7 +454,7 @@ Partial Module modciscocp
 
     Private Sub condfor_areacommand()
         Dim arr2() As String
-        Dim rarea_id As Integer
+        Dim rarea_id As String
         arr2 = Split(query_rec, " ")
         ' area_id comes from token 1 of query_rec, while the keyword tests use scmds. Both must
         ' describe the same command.
