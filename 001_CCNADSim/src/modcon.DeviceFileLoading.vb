@@ -14,17 +14,18 @@ Private Sub checkinlevel9()
     ' with "sh". An empty entry lists them all.
     objcmd.Parameters.AddWithValue("@command", cmd_str)
     Dim has_next As Boolean
+    Dim exactcmd As String = ""
     Dim objdr As OleDbDataReader = objcmd.ExecuteReader
     While objdr.Read
         cmd_name = objdr(1)
         cmd_desc = IIf(IsDBNull(objdr(9)), "", objdr(9))
         ' Columns are read by position: 0 is tbl_index, 1 the command, 7 the has-next flag and 9
         ' the description. The table's column order must stay as it is.
-        has_next = objdr(7)
-        ' Only the last row read survives in has_next and tblind(8), so with several matches the
-        ' last one in command order decides whether to go down a level. With no rows, has_next
-        ' stays False and only the heading is shown.
-        tblind(8) = objdr(0)
+        ' has_next and tblind(8) keep the row that is the typed word in full, else the last row
+        ' read, so with several matches that row decides whether to go down a level. With no
+        ' rows, has_next stays False and only the heading is shown.
+        If exactcmd = "" Then has_next = objdr(7) : tblind(8) = objdr(0)
+        If StrComp(cmd_name, cmds(8), CompareMethod.Text) = 0 Then exactcmd = cmd_name
         If cmd_name = "end_cmd" Then
             cmd_name = "carriage return"
         End If

@@ -247,6 +247,7 @@ Partial Module modcon
         Dim actcmd As String = cmds(1)
         Dim check_cmd As String
         Dim lt As Boolean
+        Dim exactcmd As String = ""
         Dim cmd, cmds1, cmds5 As String
         cmds1 = "Possible completions"
         check_cmd = actcmd & "%"
@@ -257,14 +258,15 @@ Partial Module modcon
         cmd1.Parameters.AddWithValue("@command", check_cmd)
 
         Dim dr1 As OleDbDataReader = cmd1.ExecuteReader
-        ' When several rows match, the last one in command order decides lt and the index carried
-        ' to the next level. With no rows, lt stays False and only the heading is shown.
+        ' When several rows match, the row that is the typed word in full, else the last one in
+        ' command order, decides lt and the index carried to the next level. With no rows, lt
+        ' stays False and only the heading is shown.
         While dr1.Read
             cmd = dr1(1)
             ' A null description is shown as empty.
             cmds5 = IIf(IsDBNull(dr1(9)), "", dr1(9))
-            lt = dr1(7)
-            tblind(1) = dr1(0)
+            If exactcmd = "" Then lt = dr1(7) : tblind(1) = dr1(0)
+            If StrComp(cmd, cmds(1), CompareMethod.Text) = 0 Then exactcmd = cmd
 
             ' The end_cmd row is listed as "carriage return".
             If cmd = "end_cmd" Then cmd = "carriage return"
@@ -277,8 +279,8 @@ Partial Module modcon
 
         dr1.Close()
 
-        ' Goes one level deeper only if the last match has column 7 set and the learner has typed
-        ' a further word.
+        ' Goes one level deeper only if that match has column 7 set and the learner has typed a
+        ' further word.
         If lt = True And cmdlevel >= 1 Then
             'check is next sub command level
             'if level then do this
@@ -295,6 +297,7 @@ Partial Module modcon
         Dim cmd, cmds1 As String
         Dim check_cmd As String
         Dim lt As Boolean
+        Dim exactcmd As String = ""
         Dim cmds5 As String
         cmds1 = "Possible completions"
         ' Each deeper level reads the next word. Level 3 reads cmds(2) and is reached only with
@@ -310,8 +313,8 @@ Partial Module modcon
         While dr1.Read
             cmd = dr1(1)
             cmds5 = IIf(IsDBNull(dr1(9)), "", dr1(9))
-            lt = dr1(7)
-            tblind(2) = dr1(0)
+            If exactcmd = "" Then lt = dr1(7) : tblind(2) = dr1(0)
+            If StrComp(cmd, cmds(2), CompareMethod.Text) = 0 Then exactcmd = cmd
             If cmd = "end_cmd" Then cmd = "carriage return"
             cmds1 = cmds1 & vbCrLf & cmd & Space(40 - Len(cmd)) & cmds5
 
@@ -335,6 +338,7 @@ Partial Module modcon
         Dim check_cmd As String
         Dim cmds5 As String
         Dim lt As Boolean
+        Dim exactcmd As String = ""
         cmds1 = "Possible completions"
         check_cmd = cmds(3) & "%"
         Dim cmd6 As OleDbCommand
@@ -344,8 +348,8 @@ Partial Module modcon
         While dr6.Read
             cmd = dr6(1)
             cmds5 = IIf(IsDBNull(dr6(9)), "", dr6(9))
-            lt = dr6(7)
-            tblind(3) = dr6(0)
+            If exactcmd = "" Then lt = dr6(7) : tblind(3) = dr6(0)
+            If StrComp(cmd, cmds(3), CompareMethod.Text) = 0 Then exactcmd = cmd
             If cmd = "end_cmd" Then cmd = "carriage return"
             cmds1 = cmds1 & vbCrLf & cmd & Space(40 - Len(cmd)) & cmds5
         End While
@@ -367,6 +371,7 @@ Partial Module modcon
         Dim check_cmd As String
         Dim cmds5 As String
         Dim lt As Boolean
+        Dim exactcmd As String = ""
         cmds1 = "Possible completions"
         check_cmd = cmds(4) & "%"
         Dim cmd6 As OleDbCommand
@@ -376,8 +381,8 @@ Partial Module modcon
         While dr6.Read
             cmd = dr6(1)
             cmds5 = IIf(IsDBNull(dr6(9)), "", dr6(9))
-            lt = dr6(7)
-            tblind(4) = dr6(0)
+            If exactcmd = "" Then lt = dr6(7) : tblind(4) = dr6(0)
+            If StrComp(cmd, cmds(4), CompareMethod.Text) = 0 Then exactcmd = cmd
             If cmd = "end_cmd" Then cmd = "carriage return"
             cmds1 = cmds1 & vbCrLf & cmd & Space(40 - Len(cmd)) & cmds5
         End While
@@ -399,6 +404,7 @@ Partial Module modcon
         Dim check_cmd As String
         Dim cmds5 As String
         Dim lt As Boolean
+        Dim exactcmd As String = ""
         cmds1 = "Possible completions"
         check_cmd = cmds(5) & "%"
         Dim cmd6 As OleDbCommand
@@ -409,8 +415,8 @@ Partial Module modcon
         While dr6.Read
             cmd = dr6(1)
             cmds5 = IIf(IsDBNull(dr6(9)), "", dr6(9))
-            lt = dr6(7)
-            tblind(5) = dr6(0)
+            If exactcmd = "" Then lt = dr6(7) : tblind(5) = dr6(0)
+            If StrComp(cmd, cmds(5), CompareMethod.Text) = 0 Then exactcmd = cmd
             If cmd = "end_cmd" Then cmd = "carriage return"
             cmds1 = cmds1 & vbCrLf & cmd & Space(40 - Len(cmd)) & cmds5
         End While
@@ -432,6 +438,7 @@ Partial Module modcon
         Dim check_cmd As String
         Dim cmds5 As String
         Dim lt As Boolean
+        Dim exactcmd As String = ""
         cmds1 = "Possible completions"
         check_cmd = cmds(6) & "%"
         Dim cmd6 As OleDbCommand
@@ -442,8 +449,8 @@ Partial Module modcon
         While dr6.Read
             cmd = dr6(1)
             cmds5 = IIf(IsDBNull(dr6(9)), "", dr6(9))
-            lt = dr6(7)
-            tblind(6) = dr6(0)
+            If exactcmd = "" Then lt = dr6(7) : tblind(6) = dr6(0)
+            If StrComp(cmd, cmds(6), CompareMethod.Text) = 0 Then exactcmd = cmd
             If cmd = "end_cmd" Then cmd = "carriage return"
             cmds1 = cmds1 & vbCrLf & cmd & Space(40 - Len(cmd)) & cmds5
         End While
@@ -465,6 +472,7 @@ Partial Module modcon
         Dim check_cmd As String
         Dim cmds5 As String
         Dim lt As Boolean
+        Dim exactcmd As String = ""
         cmds1 = "Possible completions"
         check_cmd = cmds(7) & "%"
         Dim cmd6 As OleDbCommand
@@ -475,8 +483,8 @@ Partial Module modcon
         While dr6.Read
             cmd = dr6(1)
             cmds5 = IIf(IsDBNull(dr6(9)), "", dr6(9))
-            lt = dr6(7)
-            tblind(7) = dr6(0)
+            If exactcmd = "" Then lt = dr6(7) : tblind(7) = dr6(0)
+            If StrComp(cmd, cmds(7), CompareMethod.Text) = 0 Then exactcmd = cmd
             If cmd = "end_cmd" Then cmd = "carriage return"
             cmds1 = cmds1 & vbCrLf & cmd & Space(40 - Len(cmd)) & cmds5
         End While

@@ -8,6 +8,7 @@ Partial Module modciscocp
         Dim inoutdr As OleDbDataReader
         Dim lncmd As String
         Dim linode As Boolean
+        Dim exactcmd As String = ""
         Dim cmdhelp As String
         lncmd = cmds(4) & "%"
         cmdhelp = "Possible completions"
@@ -18,8 +19,8 @@ Partial Module modciscocp
         Do While inoutdr.Read
             inout = CStr(inoutdr.Item(1))
             des = CStr(IIf(IsDBNull(inoutdr.Item(9)), "", inoutdr.Item(9)))
-            linode = CBool(inoutdr.Item(7))
-            tblind(4) = CInt(inoutdr.Item(0))
+            If exactcmd = "" Then linode = CBool(inoutdr.Item(7)) : tblind(4) = CInt(inoutdr.Item(0))
+            If StrComp(inout, cmds(4), CompareMethod.Text) = 0 Then exactcmd = inout
             If inout = "end_cmd" Then
                 inout = "carriage return"
             End If
@@ -40,6 +41,7 @@ Partial Module modciscocp
         Dim inoutdr As OleDbDataReader
         Dim lncmd As String
         Dim linode As Boolean
+        Dim exactcmd As String = ""
         Dim cmdhelp As String
         lncmd = cmds(5) & "%"
         cmdhelp = "Possible completions"
@@ -50,8 +52,8 @@ Partial Module modciscocp
         Do While inoutdr.Read
             inout = CStr(inoutdr.Item(1))
             des = CStr(IIf(IsDBNull(inoutdr.Item(9)), "", inoutdr.Item(9)))
-            linode = CBool(inoutdr.Item(7))
-            tblind(5) = CInt(inoutdr.Item(0))
+            If exactcmd = "" Then linode = CBool(inoutdr.Item(7)) : tblind(5) = CInt(inoutdr.Item(0))
+            If StrComp(inout, cmds(5), CompareMethod.Text) = 0 Then exactcmd = inout
             If inout = "end_cmd" Then
                 inout = "carriage return"
             End If
@@ -74,6 +76,7 @@ Partial Module modciscocp
         Dim inoutdr As OleDbDataReader
         Dim lncmd As String
         Dim linode As Boolean
+        Dim exactcmd As String = ""
         Dim cmdhelp As String
         lncmd = cmds(6) & "%"
         cmdhelp = "Possible completions"
@@ -84,8 +87,8 @@ Partial Module modciscocp
         Do While inoutdr.Read
             inout = CStr(inoutdr.Item(1))
             des = CStr(IIf(IsDBNull(inoutdr.Item(9)), "", inoutdr.Item(9)))
-            linode = CBool(inoutdr.Item(7))
-            tblind(6) = CInt(inoutdr.Item(0))
+            If exactcmd = "" Then linode = CBool(inoutdr.Item(7)) : tblind(6) = CInt(inoutdr.Item(0))
+            If StrComp(inout, cmds(6), CompareMethod.Text) = 0 Then exactcmd = inout
             If inout = "end_cmd" Then
                 inout = "carriage return"
             End If
@@ -108,6 +111,7 @@ Partial Module modciscocp
         Dim inoutdr As OleDbDataReader
         Dim lncmd As String
         Dim linode As Boolean
+        Dim exactcmd As String = ""
         Dim cmdhelp As String
         lncmd = cmds(7) & "%"
         cmdhelp = "Possible completions"
@@ -118,8 +122,8 @@ Partial Module modciscocp
         Do While inoutdr.Read
             inout = CStr(inoutdr.Item(1))
             des = CStr(IIf(IsDBNull(inoutdr.Item(9)), "", inoutdr.Item(9)))
-            linode = CBool(inoutdr.Item(7))
-            tblind(7) = CInt(inoutdr.Item(0))
+            If exactcmd = "" Then linode = CBool(inoutdr.Item(7)) : tblind(7) = CInt(inoutdr.Item(0))
+            If StrComp(inout, cmds(7), CompareMethod.Text) = 0 Then exactcmd = inout
             If inout = "end_cmd" Then
                 inout = "carriage return"
             End If
@@ -142,6 +146,7 @@ Partial Module modciscocp
         Dim inoutdr As OleDbDataReader
         Dim lncmd As String
         Dim linode As Boolean
+        Dim exactcmd As String = ""
         Dim cmdhelp As String
         lncmd = cmds(8) & "%"
         cmdhelp = "Possible completions"
@@ -152,8 +157,8 @@ Partial Module modciscocp
         Do While inoutdr.Read
             inout = CStr(inoutdr.Item(1))
             des = CStr(IIf(IsDBNull(inoutdr.Item(9)), "", inoutdr.Item(9)))
-            linode = CBool(inoutdr.Item(7))
-            tblind(8) = CInt(inoutdr.Item(0))
+            If exactcmd = "" Then linode = CBool(inoutdr.Item(7)) : tblind(8) = CInt(inoutdr.Item(0))
+            If StrComp(inout, cmds(8), CompareMethod.Text) = 0 Then exactcmd = inout
             If inout = "end_cmd" Then
                 inout = "carriage return"
             End If

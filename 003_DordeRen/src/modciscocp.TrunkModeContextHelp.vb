@@ -467,6 +467,7 @@ Partial Module modciscocp
         Dim cmdinterim As String
         Dim descinterim As String
         Dim tmparr2 As Boolean
+        Dim exactcmd As String = ""
         Dim strcmd As OleDbCommand
         Dim ds1 As OleDbDataReader
         Dim interimstr As String
@@ -481,11 +482,11 @@ Partial Module modciscocp
         While ds1.Read
             cmdinterim = ds1.Item(1)
             descinterim = IIf(IsDBNull(ds1.Item(9)), "", ds1.Item(9))
-            ' tmparr2 and tblind(1) keep the values of the last row read, so whether to go deeper
-            ' depends on the last match in command order. With no rows tmparr2 stays False, and
-            ' the help is just the heading.
-            tmparr2 = ds1.Item(7)
-            tblind(1) = ds1.Item(0)
+            ' tmparr2 and tblind(1) keep the values of the row that is the typed word in full,
+            ' else of the last row read, so whether to go deeper depends on that match. With no
+            ' rows tmparr2 stays False, and the help is just the heading.
+            If exactcmd = "" Then tmparr2 = ds1.Item(7) : tblind(1) = ds1.Item(0)
+            If StrComp(cmdinterim, cmds(1), CompareMethod.Text) = 0 Then exactcmd = cmdinterim
             ' end_cmd marks that the command may end here, and is shown as "carriage return".
             If cmdinterim = "end_cmd" Then
 
@@ -515,6 +516,7 @@ Partial Module modciscocp
         Dim cmdinterim As String
         Dim descinterim As String
         Dim tmparr2 As Boolean
+        Dim exactcmd As String = ""
         Dim strcmd As OleDbCommand
         Dim ds1 As OleDbDataReader
         Dim interimstr As String
@@ -530,8 +532,8 @@ Partial Module modciscocp
         While ds1.Read
             cmdinterim = ds1.Item(1)
             descinterim = IIf(IsDBNull(ds1.Item(9)), "", ds1.Item(9))
-            tmparr2 = ds1.Item(7)
-            tblind(2) = ds1.Item(0)
+            If exactcmd = "" Then tmparr2 = ds1.Item(7) : tblind(2) = ds1.Item(0)
+            If StrComp(cmdinterim, cmds(2), CompareMethod.Text) = 0 Then exactcmd = cmdinterim
             If cmdinterim = "end_cmd" Then
 
                 cmdinterim = "carriage return"
@@ -557,6 +559,7 @@ Partial Module modciscocp
         Dim cmdinterim As String
         Dim descinterim As String
         Dim tmparr2 As Boolean
+        Dim exactcmd As String = ""
         Dim strcmd As OleDbCommand
         Dim ds1 As OleDbDataReader
         Dim interimstr As String
@@ -572,8 +575,8 @@ Partial Module modciscocp
         While ds1.Read
             cmdinterim = ds1.Item(1)
             descinterim = IIf(IsDBNull(ds1.Item(9)), "", ds1.Item(9))
-            tmparr2 = ds1.Item(7)
-            tblind(3) = ds1.Item(0)
+            If exactcmd = "" Then tmparr2 = ds1.Item(7) : tblind(3) = ds1.Item(0)
+            If StrComp(cmdinterim, cmds(3), CompareMethod.Text) = 0 Then exactcmd = cmdinterim
             If cmdinterim = "end_cmd" Then
 
                 cmdinterim = "carriage return"

@@ -25,6 +25,7 @@ Partial Module modciscocp
         Dim strcommand6 As String                   'A STRING FOR POSSIBLE ANSWERS
         Dim strdesc6 As String                      'A STRING FOR CMD DESC IN TABLE
         Dim test As Boolean
+        Dim exactcmd As String = ""
         sql6 = cmds(5) + "%"
         strcommand6 = "Possible completions"
         tblcmdssel6 = New OleDbCommand("SELECT * From tblsublabcmds5 WHERE tblsublabcmds5.command like ? and ref in(SELECT tblsublabcmds4.tbl_index From tblsublabcmds4 WHERE tblsublabcmds4.tbl_index like '" & tblind(4) & "'  and ref in(SELECT tblsublabcmds3.tbl_index From tblsublabcmds3 WHERE tblsublabcmds3.tbl_index like '" & tblind(3) & "' and ref in(SELECT tblsublabcmds2.tbl_index From tblsublabcmds2 WHERE tblsublabcmds2.tbl_index  like '" & tblind(2) & "' and ref in(SELECT tblsublabcmds1.tbl_index  From tblsublabcmds1 WHERE tblsublabcmds1.tbl_index like '" & tblind(1) & "' and ref in(select tblsublabcmds.tbl_index from tblsublabcmds where tblsublabcmds.tbl_index like '" & tblind(0) & "' and tblsublabcmds.ref = " & dev_used_ind & " ))))) order by tblsublabcmds5.command ", con)
@@ -33,8 +34,8 @@ Partial Module modciscocp
         While tblcmdsselrdr6.Read()
             strdesc6 = tblcmdsselrdr6(1)
             tblcmdsstr6 = IIf(IsDBNull(tblcmdsselrdr6(9)), "", tblcmdsselrdr6(9))
-            test = tblcmdsselrdr6(7)
-            tblind(5) = tblcmdsselrdr6(0)
+            If exactcmd = "" Then test = tblcmdsselrdr6(7) : tblind(5) = tblcmdsselrdr6(0)
+            If StrComp(strdesc6, cmds(5), CompareMethod.Text) = 0 Then exactcmd = strdesc6
             If strdesc6 = "end_cmd" Then
                 strdesc6 = "carriage return"
             End If
@@ -57,6 +58,7 @@ Partial Module modciscocp
         Dim strcommand7 As String
         Dim strdesc7 As String
         Dim test7 As Boolean
+        Dim exactcmd As String = ""
         sql7 = cmds(6) + "%"
         strcommand7 = "Possible completions"
         tblcmdssel7 = New OleDbCommand("SELECT * From tblsublabcmds6 WHERE tblsublabcmds6.command like ? and ref in(SELECT tblsublabcmds5.tbl_index From tblsublabcmds5 WHERE tblsublabcmds5.tbl_index like '" & tblind(5) & "' and ref in(SELECT tblsublabcmds4.tbl_index From tblsublabcmds4 WHERE tblsublabcmds4.tbl_index like '" & tblind(4) & "'  and ref in(SELECT tblsublabcmds3.tbl_index From tblsublabcmds3 WHERE tblsublabcmds3.tbl_index like '" & tblind(3) & "' and ref in(SELECT tblsublabcmds2.tbl_index From tblsublabcmds2 WHERE tblsublabcmds2.tbl_index  like '" & tblind(2) & "' and ref in(SELECT tblsublabcmds1.tbl_index  From tblsublabcmds1 WHERE tblsublabcmds1.tbl_index like '" & tblind(1) & "' and ref in(select tblsublabcmds.tbl_index from tblsublabcmds where tblsublabcmds.tbl_index like '" & tblind(0) & "' and tblsublabcmds.ref = " & dev_used_ind & " )))))) order by tblsublabcmds6.command ", con)
@@ -65,8 +67,8 @@ Partial Module modciscocp
         While tblcmdsselrdr7.Read()
             strdesc7 = tblcmdsselrdr7(1)
             tblcmdsstr7 = IIf(IsDBNull(tblcmdsselrdr7(9)), "", tblcmdsselrdr7(9))
-            test7 = tblcmdsselrdr7(7)
-            tblind(6) = tblcmdsselrdr7(0)
+            If exactcmd = "" Then test7 = tblcmdsselrdr7(7) : tblind(6) = tblcmdsselrdr7(0)
+            If StrComp(strdesc7, cmds(6), CompareMethod.Text) = 0 Then exactcmd = strdesc7
             If strdesc7 = "end_cmd" Then
                 strdesc7 = "carriage return"
             End If
@@ -90,6 +92,7 @@ Partial Module modciscocp
         Dim strcommand8 As String
         Dim strdesc8 As String
         Dim test8 As Boolean
+        Dim exactcmd As String = ""
         sql8 = cmds(7) + "%"
         strcommand8 = "Possible completions"
         tblcmdssel8 = New OleDbCommand("SELECT * From tblsublabcmds7 WHERE tblsublabcmds7.command like ? and ref in(SELECT tblsublabcmds6.tbl_index From tblsublabcmds6 WHERE tblsublabcmds6.tbl_index like '" & tblind(6) & "' and ref in(SELECT tblsublabcmds5.tbl_index From tblsublabcmds5 WHERE tblsublabcmds5.tbl_index like '" & tblind(5) & "' and ref in(SELECT tblsublabcmds4.tbl_index From tblsublabcmds4 WHERE tblsublabcmds4.tbl_index like '" & tblind(4) & "'  and ref in(SELECT tblsublabcmds3.tbl_index From tblsublabcmds3 WHERE tblsublabcmds3.tbl_index like '" & tblind(3) & "' and ref in(SELECT tblsublabcmds2.tbl_index From tblsublabcmds2 WHERE tblsublabcmds2.tbl_index  like '" & tblind(2) & "' and ref in(SELECT tblsublabcmds1.tbl_index  From tblsublabcmds1 WHERE tblsublabcmds1.tbl_index like '" & tblind(1) & "' and ref in(select tblsublabcmds.tbl_index from tblsublabcmds where tblsublabcmds.tbl_index like '" & tblind(0) & "' and tblsublabcmds.ref = " & dev_used_ind & " ))))))) order by tblsublabcmds7.command ", con)
@@ -98,8 +101,8 @@ Partial Module modciscocp
         While tblcmdsselrdr8.Read()
             strdesc8 = tblcmdsselrdr8(1)
             tblcmdsstr8 = IIf(IsDBNull(tblcmdsselrdr8(9)), "", tblcmdsselrdr8(9))
-            test8 = tblcmdsselrdr8(7)
-            tblind(7) = tblcmdsselrdr8(0)
+            If exactcmd = "" Then test8 = tblcmdsselrdr8(7) : tblind(7) = tblcmdsselrdr8(0)
+            If StrComp(strdesc8, cmds(7), CompareMethod.Text) = 0 Then exactcmd = strdesc8
             If strdesc8 = "end_cmd" Then
                 strdesc8 = "carriage return"
             End If
@@ -123,6 +126,7 @@ Partial Module modciscocp
         Dim strcommand9 As String
         Dim strdesc9 As String
         Dim test9 As Boolean
+        Dim exactcmd As String = ""
         sql9 = cmds(8) + "%"
         strcommand9 = "Possible completions"
         tblcmdssel9 = New OleDbCommand("SELECT * From tblsublabcmds8 WHERE tblsublabcmds8.command like ? and ref in(SELECT tblsublabcmds7.tbl_index From tblsublabcmds7 WHERE tblsublabcmds7.tbl_index like '" & tblind(7) & "' and ref in(SELECT tblsublabcmds6.tbl_index From tblsublabcmds6 WHERE tblsublabcmds6.tbl_index like '" & tblind(6) & "' and ref in(SELECT tblsublabcmds5.tbl_index From tblsublabcmds5 WHERE tblsublabcmds5.tbl_index like '" & tblind(5) & "' and ref in(SELECT tblsublabcmds4.tbl_index From tblsublabcmds4 WHERE tblsublabcmds4.tbl_index like '" & tblind(4) & "'  and ref in(SELECT tblsublabcmds3.tbl_index From tblsublabcmds3 WHERE tblsublabcmds3.tbl_index like '" & tblind(3) & "' and ref in(SELECT tblsublabcmds2.tbl_index From tblsublabcmds2 WHERE tblsublabcmds2.tbl_index  like '" & tblind(2) & "' and ref in(SELECT tblsublabcmds1.tbl_index  From tblsublabcmds1 WHERE tblsublabcmds1.tbl_index like '" & tblind(1) & "' and ref in(select tblsublabcmds.tbl_index from tblsublabcmds where tblsublabcmds.tbl_index like '" & tblind(0) & "' and tblsublabcmds.ref = " & dev_used_ind & " )))))))) order by tblsublabcmds8.command ", con)
@@ -131,8 +135,8 @@ Partial Module modciscocp
         While tblcmdsselrdr9.Read()
             strdesc9 = tblcmdsselrdr9(1)
             tblcmdsstr9 = IIf(IsDBNull(tblcmdsselrdr9(9)), "", tblcmdsselrdr9(9))
-            test9 = tblcmdsselrdr9(7)
-            tblind(8) = tblcmdsselrdr9(0)
+            If exactcmd = "" Then test9 = tblcmdsselrdr9(7) : tblind(8) = tblcmdsselrdr9(0)
+            If StrComp(strdesc9, cmds(8), CompareMethod.Text) = 0 Then exactcmd = strdesc9
             If strdesc9 = "end_cmd" Then
                 strdesc9 = "carriage return"
             End If

@@ -408,15 +408,16 @@ out:
         Dim cmd As New OleDbCommand("SELECT * From tblsublabcmds1 WHERE tblsublabcmds1.command like ? and ref in(select tblsublabcmds.tbl_index from tblsublabcmds where tblsublabcmds.tbl_index like '" & tblind(0) & "' and tblsublabcmds.ref = " & dev_used_ind & ") order by tblsublabcmds1.command ", con)
         cmd.Parameters.AddWithValue("?", strcmd)
         Dim nextlevel As Boolean
+        Dim exactcmd As String = ""
         Dim rs As OleDbDataReader = cmd.ExecuteReader
         While (rs.Read)
             cmdname = rs(1)
             cmddesc = IIf(IsDBNull(rs(9)), "", rs(9))
-            ' nextlevel and tblind(1) keep the values from the last row in command order, so only
-            ' that row decides whether to descend. With no rows, nextlevel stays False and only
-            ' the heading is shown.
-            nextlevel = rs(7)
-            tblind(1) = rs(0)
+            ' nextlevel and tblind(1) keep the values from the row that is the typed word in full,
+            ' else from the last row in command order, so only that row decides whether to
+            ' descend. With no rows, nextlevel stays False and only the heading is shown.
+            If exactcmd = "" Then nextlevel = rs(7) : tblind(1) = rs(0)
+            If StrComp(cmdname, cmds(1), CompareMethod.Text) = 0 Then exactcmd = cmdname
             ' "end_cmd" marks a point where the command may end, and is shown as "carriage
             ' return".
             If (cmdname = "end_cmd") Then
@@ -447,12 +448,13 @@ out:
         Dim cmd As New OleDbCommand("SELECT * From tblsublabcmds2 WHERE tblsublabcmds2.command like ? and ref in(SELECT tblsublabcmds1.tbl_index  From tblsublabcmds1 WHERE tblsublabcmds1.tbl_index like '" & tblind(1) & "' and ref in(select tblsublabcmds.tbl_index from tblsublabcmds where tblsublabcmds.tbl_index like '" & tblind(0) & "' and tblsublabcmds.ref = " & dev_used_ind & " )) order by tblsublabcmds2.command ", con)
         cmd.Parameters.AddWithValue("?", strcmd)
         Dim nextlevel As Boolean
+        Dim exactcmd As String = ""
         Dim rs As OleDbDataReader = cmd.ExecuteReader
         While (rs.Read)
             cmdname = rs(1)
             cmddesc = IIf(IsDBNull(rs(9)), "", rs(9))
-            nextlevel = rs(7)
-            tblind(2) = rs(0)
+            If exactcmd = "" Then nextlevel = rs(7) : tblind(2) = rs(0)
+            If StrComp(cmdname, cmds(2), CompareMethod.Text) = 0 Then exactcmd = cmdname
             If (cmdname = "end_cmd") Then
                 cmdname = "carriage return"
             End If
@@ -478,11 +480,12 @@ out:
         cmd.Parameters.AddWithValue("?", strcmd)
         Dim rs As OleDbDataReader = cmd.ExecuteReader
         Dim nextlevel As Boolean
+        Dim exactcmd As String = ""
         While (rs.Read)
             cmdname = rs(1)
             cmddesc = IIf(IsDBNull(rs(9)), "", rs(9))
-            nextlevel = rs(7)
-            tblind(3) = rs(0)
+            If exactcmd = "" Then nextlevel = rs(7) : tblind(3) = rs(0)
+            If StrComp(cmdname, cmds(3), CompareMethod.Text) = 0 Then exactcmd = cmdname
             If (cmdname = "end_cmd") Then
                 cmdname = "carriage return"
             End If
@@ -508,11 +511,12 @@ out:
         cmd.Parameters.AddWithValue("?", strcmd)
         Dim rs As OleDbDataReader = cmd.ExecuteReader
         Dim nextlevel As Boolean
+        Dim exactcmd As String = ""
         While (rs.Read)
             cmdname = rs(1)
             cmddesc = IIf(IsDBNull(rs(9)), "", rs(9))
-            nextlevel = rs(7)
-            tblind(4) = rs(0)
+            If exactcmd = "" Then nextlevel = rs(7) : tblind(4) = rs(0)
+            If StrComp(cmdname, cmds(4), CompareMethod.Text) = 0 Then exactcmd = cmdname
             If (cmdname = "end_cmd") Then
                 cmdname = "carriage return"
             End If

@@ -337,6 +337,30 @@ Public Class DordeRenConsoleTests
     End Sub
 
     <Fact>
+    Public Sub ChoicesAfterAWordTypedInFullThatALongerWordBeginsAreItsOwn()
+        Dim c = OpenConsole()
+        Db.Con = Function() modciscocp.con
+        Try
+            Cli.Line(c, "")
+            Cli.Line(c, "enable")
+            ' Under "show" the second word is "word1" or "word1x"; "w" begins two words under "word1" and one under "word1x".
+            Db.Sql("insert into tblsublabcmds1 values (991,'word1',0,0,NULL,NULL,NULL,-1,NULL,'Word',9,NULL)")
+            Db.Sql("insert into tblsublabcmds1 values (992,'word1x',0,0,NULL,NULL,NULL,-1,NULL,'Word',9,NULL)")
+            Db.Sql("insert into tblsublabcmds2 values (991,'wa',0,0,NULL,NULL,NULL,0,NULL,'Word',991,NULL)")
+            Db.Sql("insert into tblsublabcmds2 values (992,'wb',0,0,NULL,NULL,NULL,0,NULL,'Word',991,NULL)")
+            Db.Sql("insert into tblsublabcmds2 values (993,'wz',0,0,NULL,NULL,NULL,0,NULL,'Word',992,NULL)")
+            ' The space after an ambiguous word lists the words it begins.
+            Dim shown = Cli.Line(c, "show word1 w", " "c)
+            Assert.Contains("wb", shown)
+            Assert.DoesNotContain("wz", shown)
+        Finally
+            Db.Sql("delete from tblsublabcmds1 where tbl_index between 991 and 992")
+            Db.Sql("delete from tblsublabcmds2 where tbl_index between 991 and 993")
+            Ui.CloseAll()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ARouteMapLineWithOnlyItsNameIsRecorded()
         Dim c = OpenConsole()
         Db.Con = Function() modciscocp.con
