@@ -10,17 +10,19 @@ Partial Module modcon
     ''' </summary>
     Private Function inoutboundcheckfornamedaclist(ByVal ipadd As String, ByVal ipadd1 As String, ByVal boundtype As String) As Boolean
         Dim nxt As Boolean = True
-        Dim cmd As New OleDbCommand("SELECT acl_name,in_acl_name,out_acl_name  FROM Namd_Aclist", con)
+        Dim cmd As New OleDbCommand("SELECT acl_name,in_acl_name,out_acl_name,ref_dev  FROM Namd_Aclist", con)
         Dim rd As OleDbDataReader
         Dim acllname As String
         Dim inaclname As String
         Dim outaclname As String
+        Dim acldev As Integer
         rd = cmd.ExecuteReader()
         If rd.HasRows Then
             rd.Read()
             acllname = CStr(rd.Item(0))
             inaclname = CStr(rd.Item(1))
             outaclname = CStr(rd.Item(2))
+            acldev = rd.Item(3)
             If acllname = inaclname Then
                 nxt = False
             End If
@@ -29,7 +31,8 @@ Partial Module modcon
         ' connection.
         rd.Close()
         If Not nxt Then
-            Dim nincmd As New OleDbCommand("SELECT * FROM Namd_Aclist_Det", con)
+            Dim nincmd As New OleDbCommand("SELECT * FROM Namd_Aclist_Det where ref_dev=?", con)
+            nincmd.Parameters.AddWithValue("?", acldev)
             rd = nincmd.ExecuteReader()
             ' If the list applies but has no entries, the traffic is blocked.
             If rd.HasRows Then

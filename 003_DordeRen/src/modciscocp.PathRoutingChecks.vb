@@ -478,17 +478,19 @@ Module modciscocp
     ''' </summary>
     Private Function inoutboundcheckfornamedaclist(ipadd As String, ipadd1 As String, boundtype As String) As Boolean
         Dim inout_chk As Boolean = True
-        Dim cmd As OleDbCommand = New OleDbCommand("SELECT acl_name,in_acl_name,out_acl_name  FROM Namd_Aclist", con)
+        Dim cmd As OleDbCommand = New OleDbCommand("SELECT acl_name,in_acl_name,out_acl_name,ref_dev  FROM Namd_Aclist", con)
         Dim dbread, dbread1 As OleDbDataReader
         Dim aclname As String
         Dim inaclname As String
         Dim outaclname As String
+        Dim acldev As Integer
         dbread = cmd.ExecuteReader()
         If (dbread.HasRows = True) Then
             dbread.Read()
             aclname = CStr(dbread.Item(0))
             inaclname = CStr(dbread.Item(1))
             outaclname = CStr(dbread.Item(2))
+            acldev = CInt(dbread.Item(3))
             If (aclname = inaclname) Then
                 inout_chk = False
             End If
@@ -497,7 +499,8 @@ Module modciscocp
         If (inout_chk = False) Then
             Dim trprot As String
             Dim prot_checkdata As Boolean
-            cmd = New OleDbCommand("SELECT * FROM Namd_Aclist_Det", con)
+            cmd = New OleDbCommand("SELECT * FROM Namd_Aclist_Det where ref_dev=?", con)
+            cmd.Parameters.AddWithValue("?", acldev)
             dbread = cmd.ExecuteReader()
             If (dbread.HasRows = False) Then
                 inout_chk = False

@@ -457,8 +457,9 @@ Partial Module modciscocp
     ''' </summary>
     Private Function inoutboundcheckfornamedaclist(ByVal ipadd As String, ByVal ipadd1 As String, ByVal boundtype As String) As Boolean
         Dim withres As Boolean = True
-        Dim named_acllist_command As OleDbCommand = New OleDbCommand("SELECT acl_name,in_acl_name,out_acl_name  FROM Namd_Aclist", con)
+        Dim named_acllist_command As OleDbCommand = New OleDbCommand("SELECT acl_name,in_acl_name,out_acl_name,ref_dev  FROM Namd_Aclist", con)
         Dim in_acl_name, out_acl_name, dest_ip_command As String
+        Dim acl_dev As Integer
         Dim reader As OleDbDataReader
         reader = named_acllist_command.ExecuteReader()
         If reader.HasRows = True Then
@@ -466,13 +467,15 @@ Partial Module modciscocp
             Dim acl_name As String = reader.Item(0)
             in_acl_name = reader.Item(1)
             out_acl_name = reader.Item(2)
+            acl_dev = reader.Item(3)
             If acl_name = in_acl_name Then
                 withres = False
             End If
         End If
         reader.Close()
         If Not withres Then
-            Dim namedacl_det_command As OleDbCommand = New OleDbCommand("SELECT * FROM Namd_Aclist_Det", con)
+            Dim namedacl_det_command As OleDbCommand = New OleDbCommand("SELECT * FROM Namd_Aclist_Det where ref_dev=?", con)
+            namedacl_det_command.Parameters.AddWithValue("?", acl_dev)
             reader = namedacl_det_command.ExecuteReader()
             If reader.HasRows = True Then
                 Dim matched As Boolean = False

@@ -97,6 +97,25 @@ Public Class ConsoleTests
     End Sub
 
     <Fact>
+    Public Sub ANamedListTakesOnlyTheEntriesOfItsOwnDevice()
+        Dim frm = Cli.Open()
+        Try
+            Ui.Closing(Sub() frm.cmdexpfile.PerformClick(), Ui.FileName(Ui.Folder & "/defaultr.exp"))
+            Cli.Line(frm, "")
+            ' R2 takes list "A" in on Serial0/0 and permits all; another device's list, stored first, denies all.
+            Dim r2 = Db.Sql("select dev_no from " & CCNADSim.modcon.rdevtble & " where dev_name = 'R2'")
+            Db.Sql("insert into Namd_Aclist (acl_name, ref_dev, intname, int_ipadd, in_acl_name, out_acl_name) values ('A', ?, 'Serial0/0', '10.1.1.2', 'A', '')", r2)
+            Db.Sql("insert into Namd_Aclist_Det (acl_pmt, acl_deny, prot_type, saddr, swcmask, daddr, dwcmask, ref_dev) values (0, -1, 'ip', '0.0.0.0', '255.255.255.255', '0.0.0.0', '255.255.255.255', 99)")
+            Db.Sql("insert into Namd_Aclist_Det (acl_pmt, acl_deny, prot_type, saddr, swcmask, daddr, dwcmask, ref_dev) values (-1, 0, 'ip', '0.0.0.0', '255.255.255.255', '0.0.0.0', '255.255.255.255', ?)", r2)
+            Assert.Contains("Success rate is 100 percent (5/5)", Cli.Line(frm, "ping 10.1.1.2"))
+        Finally
+            Db.Sql("delete from Namd_Aclist")
+            Db.Sql("delete from Namd_Aclist_Det")
+            frm.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub NetworkDiagramPicksTheDeviceAndExitCloses()
         Dim frm = Cli.Open()
         Cli.Line(frm, "")
