@@ -465,11 +465,13 @@ Partial Public Class frmdesmain
     Private Sub mnunew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnunew.Click
         If picedit Then
             If Not mnusave_file Then
-                ' Only Yes saves; No and Cancel both go on to clear the canvas.
+                ' Only Yes saves; No goes on to clear the canvas, and Cancel keeps it.
                 Dim n As Integer = MsgBox("Do you want to save the network", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, "Save the Network?")
                 If n = MsgBoxResult.Yes Then
 
                     proctoquitwith_saving()
+                ElseIf n = MsgBoxResult.Cancel Then
+                    Exit Sub
                 End If
             End If
         End If

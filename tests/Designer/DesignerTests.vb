@@ -190,9 +190,12 @@ Partial Public Class DesignerTests
     End Sub
 
     <Fact>
-    Public Sub FileNewClearsTheDesignAfterTheSavePrompt()
+    Public Sub FileNewClearsTheDesignAfterTheSavePromptUnlessCancelled()
         PlaceDevices(frm)
         Connect(frm, "Serial", 100, 100, "Serial0/0", 300, 100, "Serial0/0")
+        Answering(Sub() frm.mnunew.PerformClick(), Ui.Press(DialogResult.Cancel))
+        Assert.Equal({"R1", "R2", "SW1"}, Db.Rows("select hostname from devicenames order by hostname"))
+        Assert.NotEmpty(frm.ShapeCon.Shapes.Where(Function(l) l.Visible))
         Answering(Sub() frm.mnunew.PerformClick(), Ui.Press(DialogResult.No))
         Assert.Empty(Db.Rows("select * from devicenames"))
         Assert.Empty(Db.Rows("select * from ip"))
